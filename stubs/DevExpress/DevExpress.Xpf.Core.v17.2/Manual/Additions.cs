@@ -1,5 +1,5 @@
-// Stand-in: compile-time stand-in for the DevExpress WPF library: members and types the trial compile of
-// the project's code asked for beyond the generated list. They hold values only; no behaviour.
+// Stand-in: compile-time stand-in for the DevExpress WPF library: members and types the project's code
+// uses beyond the generated list. They hold values only; no behaviour.
 using System;
 using System.Collections;
 using System.Collections.Generic;

@@ -1,5 +1,5 @@
-// Stand-in: compile-time stand-in for the DevExpress WPF library: more members and types the trial compile
-// of the project's code (and the requests of the parts using it) asked for. They hold values only.
+// Stand-in: compile-time stand-in for the DevExpress WPF library: more members and types the project's
+// code uses. They hold values only.
 using System;
 using System.Collections.Generic;
 using System.Windows;

@@ -1,5 +1,5 @@
-// Stand-in: compile-time stand-in for the DevExpress WPF library: members the full trial compile of 003
-// (and the requests of the parts using it) asked for. They hold values only.
+// Stand-in: compile-time stand-in for the DevExpress WPF library: members the code of 003 uses.
+// They hold values only.
 using System;
 using System.Windows;
 

@@ -1,5 +1,5 @@
-// Stand-in: compile-time stand-in for the DevExpress WPF library: members the full trial compile of 003
-// asked for in the third round. They hold values only.
+// Stand-in: compile-time stand-in for the DevExpress WPF library: more members the code of 003 uses.
+// They hold values only.
 using System;
 using System.Windows;
 
