@@ -20,7 +20,7 @@ namespace FenraTo.Common
                     return ImageCache[imgTempnull];
                 else
                 {
-                    BitmapImage src = new BitmapImage(new Uri("/SolvoRa;component/Images/Success.png", UriKind.Relative));
+                    BitmapImage src = new BitmapImage(new Uri("/FenraTo;component/Images/Success.png", UriKind.Relative));
                     ImageCache.Add(imgTempnull, src);
                     return src;
                 }
@@ -35,7 +35,7 @@ namespace FenraTo.Common
                         return ImageCache[imgTempsucccess];
                     else
                     {
-                        BitmapImage src = new BitmapImage(new Uri("/SolvoRa;component/Images/Success.png", UriKind.Relative));
+                        BitmapImage src = new BitmapImage(new Uri("/FenraTo;component/Images/Success.png", UriKind.Relative));
                         ImageCache.Add(imgTempsucccess, src);
                         return src;
                     }
@@ -47,7 +47,7 @@ namespace FenraTo.Common
                         return ImageCache[imgTempFail];
                     else
                     {
-                        BitmapImage src = new BitmapImage(new Uri("/SolvoRa;component/Images/Fail.png", UriKind.Relative));
+                        BitmapImage src = new BitmapImage(new Uri("/FenraTo;component/Images/Fail.png", UriKind.Relative));
                         ImageCache.Add(imgTempFail, src);
                         return src;
                     }

@@ -61,8 +61,8 @@ namespace FenraTo.CustomControl
         {
             string vImageSource = string.Empty;
             // The pack URI always uses AssemblyName rather than CallingAssembly, so images must
-            // live in that assembly under CustomControl/Button1/Images. For example, "Save" gives
-            // "/SolvoRa;component/CustomControl/Button1/Images/Save.png".
+            // live in that assembly under CustomControl/Button1/Images. For example, "next" gives
+            // "/FenraTo;component/CustomControl/Button1/Images/next.png".
             vImageSource = string.Format("/{0};component/CustomControl/Button1/Images/{1}.png", AssemblyName, vImage);
             return vImageSource;
         }
@@ -75,7 +75,7 @@ namespace FenraTo.CustomControl
         {
             get
             {
-                return "SolvoRa";
+                return "FenraTo";
             }
         }
 
