@@ -42,7 +42,7 @@ namespace FenraTo
         }
 
         /// <summary>
-        /// Builds a pack URI into the "SolvoRa" component assembly. The assembly argument is never
+        /// Builds a pack URI into the program's own assembly, FenraTo. The assembly argument is never
         /// used to form the URI, so images always load from that fixed assembly.
         /// </summary>
         public static System.Windows.Media.Imaging.BitmapImage LoadBitmapFromResource(string pathInApplication, System.Reflection.Assembly assembly = null)
