@@ -439,7 +439,7 @@ namespace FenraTo
 
                 }
 
-                return lmaxval;
+                return lmaxval == -99999999999.99 ? 0 : lmaxval;
             }
             catch (Exception xe)
             {
@@ -579,7 +579,10 @@ namespace FenraTo
                 if (pMode == "NEFT" && string.IsNullOrWhiteSpace(ABMSCIPayReq.cIfsccode))
                 {
                     if (cboClientBank.SelectedItem != null)
+                    {
                         ABMSCIPayReq.cIfsccode = Convert.ToString((cboClientBank.SelectedItem as GetClientBank).IFSCCode);
+                        ABMSCIPayReq.PaymentMode = pMode;
+                    }
                     else 
                     {
                         cboPayMode.SelectedIndex = 1;
