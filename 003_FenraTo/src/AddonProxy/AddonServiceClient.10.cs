@@ -454,10 +454,11 @@ namespace FenraTo.AddonProxy {
                 completion.mResult = null;
                 try {
                     if (this.Client.TwoTier) {
-                        // The two-tier path fills RoleButtonArrey by ref, but Raise reports
-                        // client.RoleButton. Compare CommonRolesDetailsCall, which copies the
-                        // array into RoleButton after its business layer call.
+                        // The two-tier path fills RoleButtonArrey by ref, and Raise reports
+                        // client.RoleButton. As in CommonRolesDetailsCall, the array is copied
+                        // into RoleButton after the business layer call.
                         completion.mResult = new BLL.bllgetNorkomMast(this.Client.CurrentUserObj).getNorkomMasterDetails(ref this.Client.RoleButtonArrey);
+                        this.Client.RoleButton = new System.Collections.Generic.List<string>(this.Client.RoleButtonArrey);
                     } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The remote path writes the role list straight into the shared client
@@ -508,8 +509,9 @@ namespace FenraTo.AddonProxy {
                 try {
                     if (this.Client.TwoTier) {
                         // As with getNorkomMasterDetails, the two-tier path fills RoleButtonArrey,
-                        // while the event reports RoleButton.
+                        // which is then copied into RoleButton that the event reports.
                         completion.mResult = new BLL.bllAutoCshBnk(this.Client.CurrentUserObj).getMasterDetails(ref this.Client.RoleButtonArrey);
+                        this.Client.RoleButton = new System.Collections.Generic.List<string>(this.Client.RoleButtonArrey);
                     } else {
                         AddonServiceClient service = ServiceFactory.CreateAddonServiceClient();
                         // The remote path writes the role list into the shared client field
