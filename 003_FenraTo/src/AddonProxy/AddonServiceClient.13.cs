@@ -506,6 +506,7 @@ namespace FenraTo.AddonProxy {
                         if (TwoTier)
                         {
                             mResult = new BLL.bllOnlineOfflineBrokerageSave(CurrentUserObj).getSelectionDetails(out RoleButtonArrey);
+                            RoleButton = new List<string>(RoleButtonArrey);
                         }
                         else
                         {
@@ -1085,6 +1086,7 @@ namespace FenraTo.AddonProxy {
                         else
                         {
                             AddonServiceClient proxy = ServiceFactory.CreateAddonServiceClient();
+                            mResult = proxy.SaveDefSetting(mParam);
 							}
                     }
                     catch (Exception ex)
