@@ -21,7 +21,7 @@ namespace FenraTo.AddonProxy {
                 // otherwise another thread changed it, so retry with the value CompareExchange
                 // returned.
                 current = System.Threading.Interlocked.CompareExchange(ref slot, combined, previous);
-            } while (current != previous);
+            } while (!object.ReferenceEquals(current, previous));
         }
 
         /// <summary>
@@ -37,7 +37,7 @@ namespace FenraTo.AddonProxy {
                 // must be removed twice; removing the last handler yields null.
                 System.EventHandler<T> reduced = (System.EventHandler<T>)System.Delegate.Remove(previous, value);
                 current = System.Threading.Interlocked.CompareExchange(ref slot, reduced, previous);
-            } while (current != previous);
+            } while (!object.ReferenceEquals(current, previous));
         }
         
         public event System.EventHandler<GetCTCLTemplateMasterGridCompletedEventArgs> GetCTCLTemplateMasterGridCompleted;
