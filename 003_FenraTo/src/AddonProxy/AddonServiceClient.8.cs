@@ -187,11 +187,13 @@ namespace FenraTo.AddonProxy
                         // downloads never overwrite each other's output.
                         string vPdfZipName = "PdfZip_" + Guid.NewGuid().ToString();
 
-                        if (vDocFileList == null && vDocFileList.Count == 0) return;
-                        BLL.Compressor.createZip(vPdfZipName, vDocFileList.ToArray());
-                        // In two-tier mode the caller receives only the generated zip name, not a
-                        // path.
-                        mResult = vPdfZipName;
+                        if (vDocFileList != null && vDocFileList.Count > 0)
+                        {
+                            BLL.Compressor.createZip(vPdfZipName, vDocFileList.ToArray());
+                            // In two-tier mode the caller receives only the generated zip name, not a
+                            // path.
+                            mResult = vPdfZipName;
+                        }
                     }
                     else
                     {
