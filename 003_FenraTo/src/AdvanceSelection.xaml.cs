@@ -469,7 +469,7 @@ namespace FenraTo
                     {
                         item.NSelect = false;
                         d.AddRange(_Branchcode.Where(obj => obj.CROCODE == item.CROCODE).ToList());
-                        leBranch.ItemsSource = d;
+                        leBranch.ItemsSource = d.ToList();
                         if (d.Count > 0)
                         {
                             leBranch.Text = d.First().BRANCHCODE;
@@ -561,6 +561,9 @@ namespace FenraTo
 
                         }
                     }
+                    this.cbcZone.IsEnabled = chkZone.IsChecked != true;
+                    this.leRegion.IsEnabled = chkRegion.IsChecked != true;
+                    this.leBranch.IsEnabled = chkBranch.IsChecked != true;
                     // These handlers are attached after the lists are assigned, so filling the
                     // controls does not fire the zone cascade. They are attached even when the
                     // service returns an error.
@@ -630,12 +633,12 @@ namespace FenraTo
 
 
                 // Border brushes are chosen by name prefix: "Out" takes the outer brush and "Inr"
-                // the inner brush. Names need at least three characters for Substring. An unnamed
-                // Border ends the whole method, so later loops do not run.
+                // the inner brush. An unnamed Border, or one whose name is shorter than the three
+                // characters Substring reads, is skipped.
                 foreach (var x in this.GetChildren<System.Windows.Controls.Border>(this.lyoutCtrl))
                 {
-                    if (string.IsNullOrWhiteSpace(x.Name))
-                        return;
+                    if (string.IsNullOrWhiteSpace(x.Name) || x.Name.Length < 3)
+                        continue;
 
                     if (x.Name.Substring(0, 3) == "Out")
                     {
@@ -652,8 +655,8 @@ namespace FenraTo
                 // named "le" are left unchanged.
                 foreach (var implicitStyle in this.GetChildren<DevExpress.Xpf.Editors.ComboBoxEdit>(this.lyoutCtrl))
                 {
-                    if (string.IsNullOrWhiteSpace(implicitStyle.Name))
-                        return;
+                    if (string.IsNullOrWhiteSpace(implicitStyle.Name) || implicitStyle.Name.Length < 3)
+                        continue;
 
                     if (implicitStyle.Name.Substring(0, 3) == "cbc")
                     {
@@ -663,8 +666,8 @@ namespace FenraTo
                 }
                 foreach (var implicitStyle in this.GetChildren<DevExpress.Xpf.Editors.CheckEdit>(this.lyoutCtrl))
                 {
-                    if (string.IsNullOrWhiteSpace(implicitStyle.Name))
-                        return;
+                    if (string.IsNullOrWhiteSpace(implicitStyle.Name) || implicitStyle.Name.Length < 3)
+                        continue;
 
                     if (implicitStyle.Name.Substring(0, 3) == "chk")
                     {
@@ -674,8 +677,8 @@ namespace FenraTo
                 }
                 foreach (var implicitStyle in this.GetChildren<DevExpress.Xpf.LayoutControl.LayoutItem>(this.lyoutCtrl))
                 {
-                    if (string.IsNullOrWhiteSpace(implicitStyle.Name))
-                        return;
+                    if (string.IsNullOrWhiteSpace(implicitStyle.Name) || implicitStyle.Name.Length < 3)
+                        continue;
 
                     if (implicitStyle.Name.Substring(0, 3) == "lbl")
                     {
