@@ -315,20 +315,20 @@ namespace FenraTo
                     {
                         // Each header shows the finance date minus that bucket's day count. For
                         // example, a count of 30 gives the date 30 days before the finance date.
-                        // The day counts used here are the ones already held, before the lines
-                        // below replace them.
-                        _GrdHeader.tcTotaldays1 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays1).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays2 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays2).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays3 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays3).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays4 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays4).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays5 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays5).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays6 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays6).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays7 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays7).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays8 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays8).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays9 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays9).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays10 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays10).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays11 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays11).ToString("dd/MM/yyyy");
-                        _GrdHeader.tcTotaldays12 = dtxtFinDate.DateTime.AddDays((double)-_GrdHeader.tnTotaldays12).ToString("dd/MM/yyyy");
+                        // The day counts used here are this screen's current ones, the same
+                        // values the lines below copy into the header.
+                        _GrdHeader.tcTotaldays1 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays1).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays2 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays2).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays3 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays3).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays4 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays4).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays5 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays5).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays6 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays6).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays7 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays7).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays8 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays8).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays9 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays9).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays10 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays10).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays11 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays11).ToString("dd/MM/yyyy");
+                        _GrdHeader.tcTotaldays12 = dtxtFinDate.DateTime.AddDays((double)-tnTotaldays12).ToString("dd/MM/yyyy");
 
                         _GrdHeader.tnTotaldays1 = tnTotaldays1;
                         _GrdHeader.tnTotaldays2 = tnTotaldays2;
