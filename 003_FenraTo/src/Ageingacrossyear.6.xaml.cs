@@ -555,6 +555,8 @@ namespace FenraTo
                 {
                     loRow = new AgeingAcrossYearSC();
                     loRow = grvwDebtCredtAgeing.FocusedRowData.Row as AgeingAcrossYearSC;
+                    if (loRow == null)
+                        return;
 
                     grdDebtCredtAnalysis.Columns["Inactive"].AllowEditing = DefaultBoolean.True;
                     grdDebtCredtAnalysis.Columns["Inactive"].ReadOnly = true;
