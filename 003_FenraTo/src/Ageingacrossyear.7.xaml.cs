@@ -52,7 +52,7 @@ namespace FenraTo
 
                     (from x in AgeingAcrossYearlst select x)
                                       .ToList()
-                                      .ForEach(y => y.Inactive = (AgeingAcrossYearlst.Contains(y) ? 0 : y.Inactive));
+                                      .ForEach(y => y.Inactive = (AgeingAcrossYearTemp.Contains(y) ? 0 : y.Inactive));
                     // ItemsSource is cleared before being set again, because assigning the same
                     // list instance back would not make the grid re-read the changed Inactive
                     // values.
