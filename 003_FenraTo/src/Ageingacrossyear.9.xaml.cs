@@ -36,18 +36,18 @@ namespace FenraTo
         #region Debit Credit Analysis Events
 
         /// <summary>
-        /// Builds the period sent to the server: Sdate from the April of dtxtFinDate's year, Edate
+        /// Builds the period sent to the server: Sdate from the April that starts dtxtFinDate's financial year, Edate
         /// equal to dtxtFinDate itself. It is called several times per fill, and each call reads
         /// the control again.
         /// </summary>
         public modDates fnGetDate()
         {
             modDates obj_modDates = new modDates();
-            // The start date is 1 April of the year of dtxtFinDate, not of the financial year that
-            // contains it. A date in January to March gives an April after it, e.g. 15-02-2024
-            // yields Sdate 01-04-2024 and Edate 15-02-2024. The pattern "dd/MM/yyyy" fixes the
+            // The start date is 1 April of the financial year that contains dtxtFinDate. A date in
+            // January to March takes the April of the previous year, e.g. 15-02-2024
+            // yields Sdate 01-04-2023 and Edate 15-02-2024. The pattern "dd/MM/yyyy" fixes the
             // parse so it does not depend on culture.
-            obj_modDates.Sdate = DateTime.ParseExact("01/04/" + dtxtFinDate.DateTime.ToString("yyyy") + "", "dd/MM/yyyy", null);
+            obj_modDates.Sdate = DateTime.ParseExact("01/04/" + (dtxtFinDate.DateTime.Month >= 4 ? dtxtFinDate.DateTime.Year : dtxtFinDate.DateTime.Year - 1).ToString("0000") + "", "dd/MM/yyyy", null);
             obj_modDates.Edate = dtxtFinDate.DateTime;
             return obj_modDates;
         }
@@ -200,6 +200,8 @@ namespace FenraTo
             ServiceClient objXmlService = new ServiceClient();
             objXmlService.SebiblocknewpurchaseCompleted += delegate(object sender, SebiblocknewpurchaseCompletedEventArgs e)
             {
+                if (e.Error != null || e.Cancelled)
+                    return;
                 FlyouT.SettingType objs = new FlyouT.SettingType();
                 // The objs flag is set but never read. The save dialog depends only on
                 // e.Result.success.
@@ -319,6 +321,8 @@ namespace FenraTo
             objXmlService.getDebtCredtAnalysisCompleted += delegate(object sender, getDebtCredtAnalysisCompletedEventArgs e)
             {
                 FlyouT objf = new FlyouT();
+                if (e.Error != null || e.Cancelled)
+                    return;
 
                 if (e.Result.success)
                 {
@@ -432,13 +436,15 @@ namespace FenraTo
         #region Exposure Help Methods
         /// <summary>
         /// Registers the completion handler before sending, then builds the service type and the
-        /// positional parameter array for the fill. Each call subscribes another handler on the
-        /// shared ServiceProxy event, so earlier handlers run again on later results.
+        /// positional parameter array for the fill. The handler removes itself from the
+        /// shared ServiceProxy event when its reply arrives.
         /// </summary>
         public void FillGridRecordsForDebtCreditAnalysis()
         {
-            FenraTo.ServiceProxy.FillGeneralRecordsToServerCompleted += delegate(object sender, AppControls.SrvCommon.FillGeneralRecordsToServerCompletedEventArgs e)
+            EventHandler<AppControls.SrvCommon.FillGeneralRecordsToServerCompletedEventArgs> fillCompleted = null;
+            fillCompleted = delegate(object sender, AppControls.SrvCommon.FillGeneralRecordsToServerCompletedEventArgs e)
             {
+                FenraTo.ServiceProxy.FillGeneralRecordsToServerCompleted -= fillCompleted;
                 if (e.Cancelled == false && e.Error == null)
                 {
                     if (e.Result.success == true)
@@ -472,7 +478,13 @@ namespace FenraTo
                         }
                     }
                 }
+                if (e.Cancelled == true || e.Error != null || e.Result.success != true)
+                {
+                    PleaseWait.Close();
+                    MessageHelper.Show(e.Error != null ? e.Error.Message : "No data received from server");
+                }
             };
+            FenraTo.ServiceProxy.FillGeneralRecordsToServerCompleted += fillCompleted;
             ServiceType objr = new ServiceType();
             objr.dBackDate = fnGetDate().Sdate;
             objr.dPdtDate = fnGetDate().Edate;
