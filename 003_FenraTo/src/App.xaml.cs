@@ -192,6 +192,8 @@ namespace FenraTo
             // re-enter it.
             this.DispatcherUnhandledException -= new System.Windows.Threading.DispatcherUnhandledExceptionEventHandler(App_DispatcherUnhandledException);
             e.Handled = true;
+            try
+            {
 
             // {6}, {8} and {9} are line breaks, and {11} prints isClosing as True or False.
             string stErr = string.Format("UserName : {0} Firmnumber {1} Financialyear {2} DataString {3} Version {4} Close State:{11} DateTime : {5}{6} StackTrace{6}{7}{8}Message{9}{10}",
@@ -222,8 +224,12 @@ namespace FenraTo
             using (var sw = new StreamWriter(fs))
                 sw.WriteLine(stErr + Environment.NewLine);
 
-            // Re-attached only when the handler reaches this line.
-            this.DispatcherUnhandledException += new System.Windows.Threading.DispatcherUnhandledExceptionEventHandler(App_DispatcherUnhandledException);
+            }
+            finally
+            {
+                // Re-attached on every exit from the handler.
+                this.DispatcherUnhandledException += new System.Windows.Threading.DispatcherUnhandledExceptionEventHandler(App_DispatcherUnhandledException);
+            }
         }
 
         public string ClientCode
