@@ -122,12 +122,13 @@ namespace FenraTo.AuditReport
                     if (nchkEntireVoucher.IsChecked == false)
                     {
                         lnEntireVoucher = 0;
+                        long lnVoucherFromNo, lnVoucherToNo;
                         if (string.IsNullOrWhiteSpace(ctxtVoucherFrom.Text) || string.IsNullOrWhiteSpace(ctxtVoucherTo.Text))
                         {
                             AppControls.MessageHelper.Show("Please Enter Voucher To & From for Retrive Data", "Voucher Problem", ctxtVoucherFrom);
                             return;
                         }
-                        else if (string.Compare(ctxtVoucherFrom.Text, ctxtVoucherTo.Text) == 1)
+                        else if (long.TryParse(ctxtVoucherFrom.Text, out lnVoucherFromNo) && long.TryParse(ctxtVoucherTo.Text, out lnVoucherToNo) ? lnVoucherFromNo > lnVoucherToNo : string.Compare(ctxtVoucherFrom.Text, ctxtVoucherTo.Text) == 1)
                         {
                             AppControls.MessageHelper.Show("End Voucher Number cannot be Less then Start Voucher Number", "Voucher Problem", ctxtVoucherFrom);
                             return;
@@ -185,7 +186,7 @@ namespace FenraTo.AuditReport
                             else
                                 lcBooktypefilter = " and (tblAuditdematedt.cBooktypecode='" + EscapeSql(lcBookTypeCode).Replace(";", "' Or tblAuditdematedt.cBooktypecode='") + "') ";
                         }
-                        if (Convert.ToInt32(ntxtSettlemetnfrom.Text) <= 0 || Convert.ToInt32(ntxtSettlementto.Text) <= 0)
+                        if (string.IsNullOrWhiteSpace(ntxtSettlemetnfrom.Text) || string.IsNullOrWhiteSpace(ntxtSettlementto.Text) || Convert.ToInt32(ntxtSettlemetnfrom.Text) <= 0 || Convert.ToInt32(ntxtSettlementto.Text) <= 0)
                         {
                             lcSettlementfilter = "";
                         }
@@ -220,7 +221,7 @@ namespace FenraTo.AuditReport
                         {
                             lcBooktypefilter = " and (tblauditdematdel.cBooktypecode='" + EscapeSql(lcBookTypeCode).Replace(";", "' Or tblauditdematdel.cBooktypecode='") + "') ";
                         }
-                        if (Convert.ToInt32(ntxtSettlemetnfrom.Text) <= 0 || Convert.ToInt32(ntxtSettlementto.Text) <= 0)
+                        if (string.IsNullOrWhiteSpace(ntxtSettlemetnfrom.Text) || string.IsNullOrWhiteSpace(ntxtSettlementto.Text) || Convert.ToInt32(ntxtSettlemetnfrom.Text) <= 0 || Convert.ToInt32(ntxtSettlementto.Text) <= 0)
                         {
                             lcSettlementfilter = "";
                         }
@@ -346,7 +347,7 @@ namespace FenraTo.AuditReport
                 else if (OptionType == "brAuditUserC1791")
                 {
                     loWebSrv.getAuditUserLogonCompleted += new EventHandler<getAuditUserLogonCompletedEventArgs>(loWebSrv_getAuditUserLogonCompleted);
-                    loWebSrv.getAuditUserLogonAsync(fdate, Tdate, lcOperator, null);
+                    loWebSrv.getAuditUserLogonAsync(fdate, Tdate, lcOperatorFilter, null);
                 }
                 else if (OptionType == "brauddemat1664")
                 {
