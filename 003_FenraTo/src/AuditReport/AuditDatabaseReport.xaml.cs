@@ -364,6 +364,11 @@ namespace FenraTo.AuditReport
                                 this.IsLoading = false;
                             }
                         }
+                        else
+                        {
+                            grConAuditTrans.ItemsSource = null;
+                            this.IsLoading = false;
+                        }
                     }
                     else
                     {
@@ -374,7 +379,11 @@ namespace FenraTo.AuditReport
                     }
                 }
                 else
+                {
                     MessageHelper.Show(e.p_Error);
+                    grConAuditTrans.ItemsSource = null;
+                    this.IsLoading = false;
+                }
             }
             catch (Exception ex)
             { LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name); }
