@@ -121,10 +121,10 @@ namespace FenraTo.AuditReport
                     return;
                 }
 
-                // Compares the dates as parsed back from the displayed text, so it depends on the
-                // display format and the current culture. An equal From and To passes, and the
-                // report covers that single day.
-                if (Convert.ToDateTime(dtDateTo.DisplayText) < Convert.ToDateTime(dtDateFrom.DisplayText))
+                // Compares the dates parsed from the displayed text as dd/MM/yyyy in en-GB, the
+                // same as FillGrid. An equal From and To passes, and the report covers that single
+                // day.
+                if (DateTime.ParseExact(Helper.year4Dig(dtDateTo.DisplayText), "dd/MM/yyyy", CultureInfo.CreateSpecificCulture("en-GB")) < DateTime.ParseExact(Helper.year4Dig(dtDateFrom.DisplayText), "dd/MM/yyyy", CultureInfo.CreateSpecificCulture("en-GB")))
                 {
                     MessageHelper.Show("Please Select Proper DateTime.");
                     return;
@@ -288,6 +288,10 @@ namespace FenraTo.AuditReport
             }
             catch (Exception ex)
             {
+                this.grdAuditDomicile.ShowLoadingPanel = false;
+                this.navCrud.EnableButton(ButtonType.INFO, true);
+                EnableDisable(true);
+                MessageHelper.Show(ex.Message);
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
         }
@@ -303,8 +307,9 @@ namespace FenraTo.AuditReport
                 this.navCrud.EnableButton(ButtonType.INFO, true);
                 EnableDisable(true);
                 // The list is replaced before the error check, so a failed call leaves an empty
-                // list. The grid still shows the rows from the previous successful refresh.
+                // list. The grid is cleared of the rows from the previous refresh.
                 _lstAuditUsUkjobdetails = new List<AuditUsUkjobdetails>();
+                grdAuditDomicile.ItemsSource = null;
                 if (e.Error == null)
                 {
                     _lstAuditUsUkjobdetails = Server.Deserialize(e.Result) as List<AuditUsUkjobdetails>;
@@ -379,6 +384,8 @@ namespace FenraTo.AuditReport
                 lstOperator.Clear();
                 lstOperator = null;
             }
+
+            ThemeManager.ApplicationThemeChanged -= new ThemeChangedRoutedEventHandler(ThemeManager_ApplicationThemeChanged);
 
             app = null;
 
