@@ -123,10 +123,9 @@ namespace FenraTo.AuditReport
                     MessageHelper.Show("Please Select Operator.");
                     return;
                 }
-                // The display text is parsed with the current culture, unlike FillGrid, which
-                // parses it as dd/MM/yyyy. If the text cannot be parsed, the exception is logged
-                // and nothing is fetched.
-                if (Convert.ToDateTime(dtDateTo.DisplayText) < Convert.ToDateTime(dtDateFrom.DisplayText))
+                // The display text is parsed as dd/MM/yyyy, the same as FillGrid. If the text
+                // cannot be parsed, the exception is logged and nothing is fetched.
+                if (DateTime.ParseExact(Helper.year4Dig(dtDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB")) < DateTime.ParseExact(Helper.year4Dig(dtDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB")))
                 {
                     MessageHelper.Show("Please Select Proper DateTime.");
                     return;
@@ -244,10 +243,12 @@ namespace FenraTo.AuditReport
                 string Op = cboOperators.Text.Replace(';', ',');
                 op.getAuditReportRulesToDeliverCompleted += (src, res) =>
                 {
+                    if (grdAuditDomicile == null) return;
                     grdAuditDomicile.ShowLoadingPanel = false;
                     // The list is reset before the error check, so a failed call leaves an empty
-                    // list. The grid keeps whatever it showed before.
+                    // list. The grid is cleared of whatever it showed before.
                     _lstAuditruletodeliver = new List<Auditruletodeliver>();
+                    grdAuditDomicile.ItemsSource = null;
                     if (res.Error == null)
                     {
                         // The 'as' cast yields null when the payload is not a
@@ -259,8 +260,8 @@ namespace FenraTo.AuditReport
                         }
                         else
                         {
-                            // The grid is only rebound when rows came back, so an empty result
-                            // leaves the previous rows on screen.
+                            // The grid is only rebound when rows came back; otherwise it stays
+                            // cleared.
                             grdAuditDomicile.ItemsSource = _lstAuditruletodeliver;
                         }
                     }
@@ -351,6 +352,7 @@ namespace FenraTo.AuditReport
         {
             // Handlers are detached and the channel is aborted before the client is dropped. Abort
             // closes the connection without waiting on pending async calls.
+            ThemeManager.ApplicationThemeChanged -= new ThemeChangedRoutedEventHandler(ThemeManager_ApplicationThemeChanged);
             if (mOptionHistory != null)
             {
                 mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
