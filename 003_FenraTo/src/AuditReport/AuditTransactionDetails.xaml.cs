@@ -211,6 +211,7 @@ namespace FenraTo.AuditReport
                     else
                     {
                         MessageHelper.Show("Please Select Account Name for Retrive Data");
+                        ddpFromDate.IsEnabled = ddpToDate.IsEnabled = true;
                         grConAuditTrans.ItemsSource = "";
                         return;
                     }
@@ -229,6 +230,7 @@ namespace FenraTo.AuditReport
                     else
                     {
                         MessageHelper.Show("Please Select Operator Name for Retrive Data");
+                        ddpFromDate.IsEnabled = ddpToDate.IsEnabled = true;
                         grConAuditTrans.ItemsSource = "";
                         return;
                     }
@@ -245,6 +247,7 @@ namespace FenraTo.AuditReport
                 {
                    
                     MessageHelper.Show("From Date can not be greater than To Date");
+                    ddpFromDate.IsEnabled = ddpToDate.IsEnabled = true;
                     grConAuditTrans.ShowLoadingPanel = false;
                     grConAuditTrans.ItemsSource = "";
                     return;
