@@ -180,16 +180,17 @@ namespace FenraTo.AuditReport
                 o.getAuditReportDomicileCountryLookUpCompleted += (src, res)
                     =>
                 {
+                    if (grdAuditDomicile == null) return;
                     grdAuditDomicile.ShowLoadingPanel = false;
-                    // The list is replaced before the result is checked. On an empty or failed
-                    // result, the grid keeps its previous ItemsSource while this field no longer
-                    // matches it.
+                    // The list is replaced before the result is checked. On a failed result, the
+                    // grid keeps its previous ItemsSource while this field no longer matches it.
                     _lstAuditdomicilecountry = new List<Auditdomicilecountry>();
                     if (res.Error == null)
                     {
                         _lstAuditdomicilecountry = Serialization.Server.Deserialize(res.Result) as List<Auditdomicilecountry>;
                         if (_lstAuditdomicilecountry == null || _lstAuditdomicilecountry.Count == 0)
                         {
+                            grdAuditDomicile.ItemsSource = _lstAuditdomicilecountry;
                             MessageHelper.Show("Data does not exist for Criteria Specified");
                             // On every path the Refresh button is enabled again, undoing the
                             // disable done in RefreshClick. Export is re-enabled only when rows
@@ -217,6 +218,9 @@ namespace FenraTo.AuditReport
             catch (Exception ex)
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                grdAuditDomicile.ShowLoadingPanel = false;
+                navCrud.EnableButton(ButtonType.Refresh, true);
+                MessageHelper.Show(ex.Message);
             }
         }
         /// <summary>
@@ -232,10 +236,8 @@ namespace FenraTo.AuditReport
                     MessageHelper.Show("Please Select Operator.");
                     return;
                 }
-                // This check uses Convert.ToDateTime, which parses with the current culture, while
-                // FillGrid parses the same text as dd/MM/yyyy. For example, on a US-culture
-                // machine "03/04/2024" reads as 4 March here and as 3 April there.
-                if (Convert.ToDateTime(dtDateTo.DisplayText) < Convert.ToDateTime(dtDateFrom.DisplayText))
+                // This check parses the text as dd/MM/yyyy under en-GB, the same way FillGrid does.
+                if (DateTime.ParseExact(Helper.year4Dig(dtDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB")) < DateTime.ParseExact(Helper.year4Dig(dtDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB")))
                 {
                     MessageHelper.Show("Please Select Proper DateTime.");
                     return;
@@ -378,6 +380,7 @@ namespace FenraTo.AuditReport
         /// </summary>
         public void Dispose()
         {
+            ThemeManager.ApplicationThemeChanged -= new ThemeChangedRoutedEventHandler(ThemeManager_ApplicationThemeChanged);
             if (mOptionHistory != null)
             {
                 mOptionHistory.OptionHistoryCompleted -= new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
