@@ -332,15 +332,16 @@ namespace FenraTo
             }
         }
         /// <summary>
-        /// Validates the header before a save or a client lookup. Only the series month or date
-        /// mismatch sets lcErrorOccured; the voucher and date failures just show a message and
-        /// return, so callers that test lcErrorOccured do not see them.
+        /// Validates the header before a save or a client lookup. Every failure, series, voucher or
+        /// date, sets lcErrorOccured, shows a message and returns, so callers that test
+        /// lcErrorOccured see it.
         /// </summary>
         private void SaveCheck()
         {
             try
             {
                 string fsSeriesType = string.Empty;
+                lcErrorOccured = false;
                 
                 fsSeriesType = (leSeries.SelectedItem as Model.getSeriesmaster).SERIESTYPE;
                 // Trim never returns null, so this branch is entered whenever SERIESTYPE itself is
@@ -389,12 +390,14 @@ namespace FenraTo
                 {
                     if (Convert.ToInt32(txtvoucher.EditValue) == 0)
                     {
+                        lcErrorOccured = true;
                         MessageHelper.Show("Voucher # can not be Equal to 0", "Voucher Problem", txtvoucher);
                         return;
                     }
                 }
                 else
                 {
+                    lcErrorOccured = true;
                     MessageHelper.Show("Voucher # can not be Empty", "Voucher Problem", txtvoucher);
                     return;
                 }
@@ -412,16 +415,19 @@ namespace FenraTo
                 int lnLd = (ltCd - ldLockDate).Days;
                 if (lnSd < 0)
                 {
+                    lcErrorOccured = true;
                     MessageHelper.Show("Voucher Date can not be Less than Setup Date", "Voucher Problem", dtpVchrDt);
                     return;
                 }
                 else if (lnEd > 0)
                 {
+                    lcErrorOccured = true;
                     MessageHelper.Show("Voucher Date can not be Greater than Setup Date", "Voucher Problem", dtpVchrDt);
                     return;
                 }
                 else if (lnLd <= 0)
                 {
+                    lcErrorOccured = true;
                     MessageHelper.Show("File has been Locked by System Administrator", "Voucher Problem", dtpVchrDt);
                     return;
                 }
@@ -1418,7 +1424,7 @@ namespace FenraTo
                             colCheque.EditSettings = Cheque;
                             TextEditSettings Narration = new TextEditSettings();
                             Narration.MaskType = DevExpress.Xpf.Editors.MaskType.RegEx;
-                            Narration.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,45}";
+                            Narration.Mask = "[A-Z 0-9'!@#$%^*()_-+={}:;./?]{1,45}";
                             Narration.MaxLength = 45;
                             colNarration.EditSettings = Narration;
                             List<Model.tblClDetails> FillClBrgs = DeCompressor.Execute<List<Model.tblClDetails>>(loService[0].ListItem, "");
@@ -1427,14 +1433,15 @@ namespace FenraTo
                                 // CCLIENTCODE in this reply carries the row handle sent with the
                                 // request, not a client code; it must parse as a small integer.
                                 lnRow = Convert.ToInt16(FillClBrgs[0].CCLIENTCODE);
-                                // Once a client's details are filled the row's columns are locked;
-                                // the third-party setting keeps the account column editable.
+                                // Once a client's details are filled the filled columns are locked
+                                // while amount and cheque stay editable; the third-party setting
+                                // keeps the account column editable.
                                 colAcCode.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                                colAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                                colAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                                 colBankName.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                                 if (!lcThirdpartycheque)
                                     colAcNo.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                                colCheque.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                                colCheque.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                                 colNarration.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                                 colNarrat2.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                                 colNarrat3.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
