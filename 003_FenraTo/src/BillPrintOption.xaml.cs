@@ -517,6 +517,10 @@ namespace FenraTo
                 {
                     udslist = ctxtUdsSel.Text;
                 }
+                else
+                {
+                    udslist = string.Empty;
+                }
             }
         }
         #endregion User Define Functions
