@@ -27,6 +27,7 @@ namespace FenraTo
                         // The stream is read during EndInit, so it is disposed only after the
                         // image has been initialised from it.
                         ImageObject.BeginInit();
+                        ImageObject.CacheOption = BitmapCacheOption.OnLoad;
                         ImageObject.StreamSource = ms;
                         ImageObject.EndInit();
                         ms.Dispose();
