@@ -550,9 +550,9 @@ namespace FenraTo.ClientMaster
                         if (lc != null)
                         {
                             var lc1 = gridConBankDetails.GetFocusedRowCellValue("Cbankactno");
-                            // The same precedence applies, and a null account number on another
-                            // column reaches ToString and throws.
-                            if (lc1 == null && e.Column.FieldName == "Cbankactno" || string.IsNullOrWhiteSpace(lc1.ToString()))
+                            // The same precedence applies, so a blank or null account number
+                            // raises the message whichever column was being edited.
+                            if (lc1 == null && e.Column.FieldName == "Cbankactno" || string.IsNullOrWhiteSpace(Convert.ToString(lc1)))
                                 MessageHelper.Show("Bank Account No can not be left Empty", "Message Box", true, gridConBankDetails, gridConBankDetails.Columns["Cbankactno"]);
                         }
                     }
@@ -819,9 +819,9 @@ namespace FenraTo.ClientMaster
             if (loclientdp != null)
             {
                 // A new row is added only if no row exists with both the bank name and the account
-                // number blank. Otherwise the existing blank row is reused. Blank fields are
-                // trimmed, so a row with a null name or number throws.
-                List<BankDetailsSC> lcemptylist = loclientdp.Where(p => p.BankName.Trim() == string.Empty & p.Cbankactno.Trim() == string.Empty).ToList();
+                // number blank. Otherwise the existing blank row is reused. A null name or
+                // number counts as blank.
+                List<BankDetailsSC> lcemptylist = loclientdp.Where(p => string.IsNullOrWhiteSpace(p.BankName) & string.IsNullOrWhiteSpace(p.Cbankactno)).ToList();
 
                 if (lcemptylist.Count == 0)
                 {
@@ -905,7 +905,7 @@ namespace FenraTo.ClientMaster
             if (loclientdp1 != null)
             {
                 // The blank check for DP rows looks only at the DP code.
-                List<DPDetailsSC> lcemptylist = loclientdp1.Where(p => p.Cdpcode.Trim() == string.Empty).ToList();
+                List<DPDetailsSC> lcemptylist = loclientdp1.Where(p => string.IsNullOrWhiteSpace(p.Cdpcode)).ToList();
                 if (lcemptylist.Count == 0)
                 {
                     loclientdp1.Add(new DPDetailsSC
@@ -1060,8 +1060,8 @@ namespace FenraTo.ClientMaster
                         }
 
                         // On update, a client with no DP rows gets one blank row. A null DP result
-                        // throws here.
-                        if (loclientdp1.Count == 0)
+                        // is treated the same way.
+                        if (loclientdp1 == null || loclientdp1.Count == 0)
                         {
                             loclientdp1 = new List<DPDetailsSC>();
                             CreateRowDP();
@@ -1072,8 +1072,11 @@ namespace FenraTo.ClientMaster
                             if (gridConDpDetails.Columns[i].FieldName != "Cbenaccount" && gridConDpDetails.Columns[i].FieldName != "Cpoagiven")
                                 gridConDpDetails.Columns[i].AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                         }
-                        BankDpDetailContext.IsEnable = true;
-                        BankDpDetailContext.IsReadOnly = false;
+                        if (BankDpDetailContext != null)
+                        {
+                            BankDpDetailContext.IsEnable = true;
+                            BankDpDetailContext.IsReadOnly = false;
+                        }
                     }
                 }
             }
@@ -1583,10 +1586,10 @@ namespace FenraTo.ClientMaster
                                 {
                                     string lcMaskedBankNo = string.Empty;
                                     lcMaskedBankNo = Convert.ToString(gridConBankDetails.GetCellValue(grVWBankDetail.FocusedRowHandle, "cMaskedbankactno"));
-                                    // If the masked text contains "**" after its first character,
-                                    // the stored real number is kept. Otherwise the typed text
-                                    // becomes the account number.
-                                    if (lcMaskedBankNo.IndexOf("**") > 0)
+                                    // If the masked text contains "**" anywhere, the stored real
+                                    // number is kept. Otherwise the typed text becomes the
+                                    // account number.
+                                    if (lcMaskedBankNo.IndexOf("**") >= 0)
                                         lcMaskedBankNo = Convert.ToString(gridConBankDetails.GetCellValue(grVWBankDetail.FocusedRowHandle, "Cbankactno"));
                                     else
                                         lcMaskedBankNo = Convert.ToString(gridConBankDetails.GetCellValue(grVWBankDetail.FocusedRowHandle, "cMaskedbankactno"));
