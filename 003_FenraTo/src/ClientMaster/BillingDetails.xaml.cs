@@ -113,7 +113,7 @@ namespace FenraTo.ClientMaster
                 
                 cbcsharesdelivery.ItemsSource = _static.BillDelivery;
                 cbcsharesdelivery.DisplayMember = "DisplayMember";
-                cbcbilldelivery.ValueMember = "CValueMember";
+                cbcsharesdelivery.ValueMember = "CValueMember";
                 BillDetailsContext.Csharesdelivery = cbcsharesdelivery.Text;
             }
 
@@ -144,7 +144,7 @@ namespace FenraTo.ClientMaster
             List<ListContainer> LstGrp = null;
             // The old context is dropped first so that a failed reply cannot leave the previous
             // client's values on screen.
-            BillDetailsContext = null; IsLoading = false;
+            BillDetailsContext = new BillDetailsSC(); IsLoading = false;
 
 
             // Only the first container of the reply is read. Only its first record is shown.
@@ -263,7 +263,11 @@ namespace FenraTo.ClientMaster
                 // "/service1.svc" ends in "/Handler/ImportHairCut.ashx" instead. If that exact,
                 // case-sensitive text is not present, the address is used unchanged.
                 UploadProgressBar.WebHandlerUri = new System.Uri(app.Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
-                // These handlers are attached on every call to this method.
+                // These handlers are attached on every call to this method, after any earlier
+                // attachment is removed.
+                UploadProgressBar.UploadError -= new EventHandler<UploadErrorEventArgs>(UploadProgressBar_UploadError);
+                UploadProgressBar.FileUploadCompleted -= new EventHandler<UploadItemEventArgs>(UploadProgressBar_FileUploadCompleted);
+                UploadProgressBar.TotalUploadCompleted -= new EventHandler(UploadProgressBar_TotalUploadCompleted);
                 UploadProgressBar.UploadError += new EventHandler<UploadErrorEventArgs>(UploadProgressBar_UploadError);
                 UploadProgressBar.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(UploadProgressBar_FileUploadCompleted);
                 UploadProgressBar.TotalUploadCompleted += new EventHandler(UploadProgressBar_TotalUploadCompleted);
