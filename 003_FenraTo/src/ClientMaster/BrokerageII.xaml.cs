@@ -122,11 +122,15 @@ namespace FenraTo.ClientMaster
                 // and turnover codes at index 3.
                 _MasterProxy.getBrokCodeMasterAsync(2, null);
 
-                // These handlers are added on each call without being removed first, so a repeated
-                // AddClick runs each handler more than once per edit.
+                // These handlers are removed before they are added, so a repeated AddClick runs
+                // each handler once per edit.
+                grvwCarryFwd.CellValueChanged -= new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
+                grvwTurnover.CellValueChanged -= new CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
                 grvwCarryFwd.CellValueChanged += new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
                 grvwTurnover.CellValueChanged += new CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
 
+                grvwCarryFwd.CellValueChanging -= new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
+                grvwTurnover.CellValueChanging -= new CellValueChangedEventHandler(grvwTurnover_CellValueChanging);
                 grvwCarryFwd.CellValueChanging += new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
                 grvwTurnover.CellValueChanging += new CellValueChangedEventHandler(grvwTurnover_CellValueChanging);
 
@@ -145,6 +149,10 @@ namespace FenraTo.ClientMaster
                 _MasterProxy.getBrokCodeMasterCompleted += new EventHandler<FenraTo.MasterProxy.getBrokCodeMasterCompletedEventArgs>(_MasterProxy_getBrokCodeMasterCompleted);
                 _MasterProxy.getBrokCodeMasterAsync(2, null);
 
+                grvwCarryFwd.CellValueChanged -= new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
+                grvwTurnover.CellValueChanged -= new CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
+                grvwCarryFwd.CellValueChanging -= new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
+                grvwTurnover.CellValueChanging -= new CellValueChangedEventHandler(grvwTurnover_CellValueChanging);
                 grvwCarryFwd.CellValueChanged += new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
                 grvwTurnover.CellValueChanged += new CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
                 grvwCarryFwd.CellValueChanging += new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
@@ -306,10 +314,14 @@ namespace FenraTo.ClientMaster
                     grdTurnover.Columns[3].EditSettings = lcNewDate2;
                     grdTurnover.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
 
-                    // These handlers are added again here, on top of the ones added in AddClick.
+                    // Handlers added in AddClick are removed first, so each one runs once per edit.
+                    grvwCarryFwd.CellValueChanged -= new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
+                    grvwTurnover.CellValueChanged -= new CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
                     grvwCarryFwd.CellValueChanged += new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
                     grvwTurnover.CellValueChanged += new CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
 
+                    grvwCarryFwd.CellValueChanging -= new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
+                    grvwTurnover.CellValueChanging -= new CellValueChangedEventHandler(grvwTurnover_CellValueChanging);
                     grvwCarryFwd.CellValueChanging += new CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
                     grvwTurnover.CellValueChanging += new CellValueChangedEventHandler(grvwTurnover_CellValueChanging);
 
@@ -420,6 +432,7 @@ namespace FenraTo.ClientMaster
                 if (ExistingTurnBrok != null)
                 {
                     MessageHelper.Show("Record Already Exist");
+                    selitemBrok.NBroktransno = NBroktransno;
 
                     // On a duplicate the edited row is put back to its brokerage code and to the
                     // open-ended date, so the same period is not stored twice.
@@ -506,9 +519,9 @@ namespace FenraTo.ClientMaster
                 }
                 CarryForwardBrokSC selitemCarry = grdCarryForward.SelectedItem as CarryForwardBrokSC;
                 // Unlike the turnover check, this one also matches the brokerage code, and it
-                // excludes a row by comparing its list position with its own Rowid instead of
-                // comparing with the edited row's Rowid.
-                var ExistingCarryBrok = GridCarryList.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcCarryBookCd && i.NProductcode == lnCarryProdCode && i.Cbadlabrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtbadlavalidupto == lcGridValue && GridCarryList.IndexOf(i) != i.Rowid);
+                // excludes the edited row itself by reference, since added rows keep the
+                // default Rowid.
+                var ExistingCarryBrok = GridCarryList.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcCarryBookCd && i.NProductcode == lnCarryProdCode && i.Cbadlabrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtbadlavalidupto == lcGridValue && !object.ReferenceEquals(i, selitemCarry));
                 selitemCarry.NBroktransno = 0;
 
                 grdCarryForward.RefreshRow(grvwCarryFwd.FocusedRowHandle);
@@ -516,6 +529,7 @@ namespace FenraTo.ClientMaster
                 if (ExistingCarryBrok != null)
                 {
                     MessageHelper.Show("Record Already Exist");
+                    selitemCarry.NBroktransno = NBroktransno;
 
                     grdCarryForward.SetCellValue(e.RowHandle, "Cbadlabrokcode", lcBrokCode);
                     grdCarryForward.SetCellValue(e.RowHandle, "Dtbadlavalidupto", "31/12/2999");
