@@ -125,9 +125,11 @@ namespace FenraTo.ClientMaster
                 cbcSalesTrade.ValueMember = "CValueMember";
                 cbcSalesTrade.AutoComplete = true;
                 cbcSalesTrade.ImmediatePopup = true;
-                // The handlers are attached again each time this branch runs and are never removed
-                // here, so repeated updates raise each handler more than once per edit.
+                // The handlers are removed before they are attached again, so repeated updates
+                // raise each handler once per edit.
+                this.grvwExtraLevies.CellValueChanging -= grvwExtraLevies_CellValueChanging;
                 this.grvwExtraLevies.CellValueChanging += grvwExtraLevies_CellValueChanging;
+                this.grvwExtraLevies.CellValueChanged -= grvwExtraLevies_CellValueChanged;
                 this.grvwExtraLevies.CellValueChanged += grvwExtraLevies_CellValueChanged;
                 this.ExtraChargesContext.IsReadOnly = false;
 
@@ -183,6 +185,7 @@ namespace FenraTo.ClientMaster
                     lcNewDate1.NullText = "31/12/2999";
                     grdExtraLevies.Columns[3].EditSettings = lcNewDate1;
                     grdExtraLevies.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    this.grvwExtraLevies.CellValueChanged -= grvwExtraLevies_CellValueChanged;
                     this.grvwExtraLevies.CellValueChanged += grvwExtraLevies_CellValueChanged;
 
                     cbcOneSide.ItemsSource = _static.OneSideOn;
@@ -213,6 +216,7 @@ namespace FenraTo.ClientMaster
                     cbcOrderpercen.AutoComplete = true;
                     cbcOrderpercen.ImmediatePopup = true;
                     cbcOrderpercen.SelectedIndex = 0;
+                    this.grvwExtraLevies.CellValueChanging -= grvwExtraLevies_CellValueChanging;
                     this.grvwExtraLevies.CellValueChanging += grvwExtraLevies_CellValueChanging;
                 }
             }
@@ -403,9 +407,8 @@ namespace FenraTo.ClientMaster
         void _MasterProxy_getBrokCodeMasterCompleted(object sender, getBrokCodeMasterCompletedEventArgs e)
         {
             List<ListContainer> _ListContainer = null;
-            // The handler removes itself from the current proxy field. If another request has
-            // replaced _MasterProxy in the meantime, it is removed from the wrong client.
-            _MasterProxy.getBrokCodeMasterCompleted -= _MasterProxy_getBrokCodeMasterCompleted;
+            // The handler removes itself from the client that raised it.
+            ((MasterServiceClient)sender).getBrokCodeMasterCompleted -= _MasterProxy_getBrokCodeMasterCompleted;
             List<BrokExtraCodeMasterSC> lstBrokCodeMasterSC = null;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out _ListContainer))
             {
