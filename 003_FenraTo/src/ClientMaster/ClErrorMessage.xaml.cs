@@ -86,9 +86,13 @@ namespace FenraTo.ClientMaster
 
         private void btnClick_Click(object sender, EventArgs e)
         {
-            // SelectedItem is cast directly; the button click relies on the clicked row already
-            // being the grid's selected item.
-            var loItem = (ClErrorMessageSC)loErrorGrid.SelectedItem;
+            // The clicked row is taken from the button's cell data; SelectedItem is used only when
+            // no cell data is available.
+            var loElement = sender as System.Windows.FrameworkElement;
+            var loCellData = loElement != null ? loElement.DataContext as GridCellData : null;
+            var loItem = (loCellData != null && loCellData.RowData != null ? loCellData.RowData.Row : loErrorGrid.SelectedItem) as ClErrorMessageSC;
+            if (loItem == null)
+                return;
             // Navigation is by tab name only; the control name is not passed on.
             _cl.ErrorGenForm(loItem.CTABNAME);
         }
