@@ -191,9 +191,18 @@ namespace FenraTo.ClientMaster
             }
         }
 
+        private BrokerageI _ZoomBrokerageI = null;
+        private BrokerageII _ZoomBrokerageII = null;
+        private BrokerageIII _ZoomBrokerageIII = null;
+
         private void bbBrokerageI_ItemClick(object sender, ItemClickEventArgs e)
         {
             if (_BrokerageI == null) _BrokerageI = new BrokerageI();
+            // Zoom handlers go on once per page instance: the page is reused across clicks, and
+            // InitAllPages may create it before the first click.
+            if (_ZoomBrokerageI != _BrokerageI)
+            {
+            _ZoomBrokerageI = _BrokerageI;
 
             // Each zoom handler reads the row that is selected in the grid of the form that raised
             // the event. It opens the master for that row's code under the BrokZoom form name,
@@ -217,6 +226,7 @@ namespace FenraTo.ClientMaster
                 GenerateForm(FormName.BrokZoom, ctrl);
             };
 
+            }
             // The zoom handlers are attached before the form is shown, so a zoom is available as
             // soon as the grids appear.
             GenerateForm(FormName.BrokerageI, _BrokerageI);
@@ -239,6 +249,11 @@ namespace FenraTo.ClientMaster
         private void bbBrokerageII_ItemClick(object sender, ItemClickEventArgs e)
         {
             if (_BrokerageII == null) _BrokerageII = new BrokerageII();
+            // Zoom handlers go on once per page instance: the page is reused across clicks, and
+            // InitAllPages may create it before the first click.
+            if (_ZoomBrokerageII != _BrokerageII)
+            {
+            _ZoomBrokerageII = _BrokerageII;
             _BrokerageII.BrokITurnZoom += (s1, e1) =>
             {
                 string TurnOverBrok = string.Empty;
@@ -257,6 +272,7 @@ namespace FenraTo.ClientMaster
                 GenerateForm(FormName.BrokZoom, ctrl);
             };
 
+            }
             GenerateForm(FormName.BrokerageII, _BrokerageII);
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
@@ -277,6 +293,11 @@ namespace FenraTo.ClientMaster
         private void bbBrokerage_ItemClick(object sender, ItemClickEventArgs e)
         {
             if (_BrokerageIII == null) _BrokerageIII = new BrokerageIII();
+            // Zoom handlers go on once per page instance: the page is reused across clicks, and
+            // InitAllPages may create it before the first click.
+            if (_ZoomBrokerageIII != _BrokerageIII)
+            {
+            _ZoomBrokerageIII = _BrokerageIII;
             _BrokerageIII.BrokIIIZoom += (s1, e1) =>
             {
                 string glbCharges = string.Empty;
@@ -285,6 +306,7 @@ namespace FenraTo.ClientMaster
                 GlobalCharges ctrl = new GlobalCharges(glbCharges);
                 GenerateForm(FormName.BrokZoom, ctrl);
             };
+            }
             GenerateForm(FormName.BrokerageIII, _BrokerageIII);
 
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
