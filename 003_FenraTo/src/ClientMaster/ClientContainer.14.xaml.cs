@@ -88,11 +88,10 @@ namespace FenraTo.ClientMaster
 
         void OnDialogClosed(object sender, EventArgs e)
         {
-            // This is a plain object and not a string, so the cast below throws
-            // InvalidCastException.
-            object panDetail = new object();
+            // The PAN detail is converted to its text form for the source.
+            object panDetail = Clientcode.PanDetail;
             _SampleData.PanDetail = Clientcode.PanDetail;
-            _SampleData.Source = (string)panDetail;
+            _SampleData.Source = Convert.ToString(panDetail);
         }
     }
 }
