@@ -219,7 +219,7 @@ namespace FenraTo.ClientMaster
                 // The first pass over the address proof code copies the proof reference id and
                 // proof date into the matching KRA II document fields, but only when all of those
                 // fields are still empty, so values already entered are never overwritten.
-                switch (Convert.ToString(objkraclientdetails1.Caddressproofcode))
+                switch (objkraclientdetails1 == null ? string.Empty : objkraclientdetails2 == null ? (Convert.ToString(objkraclientdetails1.Caddressproofcode) == "31" ? "31" : string.Empty) : Convert.ToString(objkraclientdetails1.Caddressproofcode))
                 {
                     case "01":
                         if (string.IsNullOrEmpty(objkraclientdetails2.Cpassportno) && (string.IsNullOrEmpty(objkraclientdetails2.Cpassportplace)) && (string.IsNullOrEmpty(objkraclientdetails2.Dtpassportissue.ToString())) && (string.IsNullOrEmpty(objkraclientdetails2.Dtpassportexpiry.ToString())) )                    
@@ -333,7 +333,7 @@ namespace FenraTo.ClientMaster
             // when the fields are still empty, i.e. when the copy did not fill them either. The
             // switch here is on CCoraddressproofcode rather than Caddressproofcode, so the copy
             // and the check can look at different documents.
-            switch (Convert.ToString(objkraclientdetails1.CCoraddressproofcode))
+            switch (objkraclientdetails1 == null ? string.Empty : objkraclientdetails2 == null ? (Convert.ToString(objkraclientdetails1.CCoraddressproofcode) == "31" ? "31" : string.Empty) : Convert.ToString(objkraclientdetails1.CCoraddressproofcode))
                 {
                     case "01":
                         if (string.IsNullOrEmpty(objkraclientdetails2.Cpassportno) && (string.IsNullOrEmpty(objkraclientdetails2.Cpassportplace)) && (string.IsNullOrEmpty(objkraclientdetails2.Dtpassportissue.ToString())) && (string.IsNullOrEmpty(objkraclientdetails2.Dtpassportexpiry.ToString())))
@@ -410,13 +410,13 @@ namespace FenraTo.ClientMaster
         }
 
                     // An internet trading client needs a software provider value of at least 1.
-                    if (Convert.ToInt16(objOtherdetails.Ninternettradingclient) == 1 && objOtherdetails.NInternetsoftware <1 )
+                    if (objOtherdetails != null && Convert.ToInt16(objOtherdetails.Ninternettradingclient) == 1 && objOtherdetails.NInternetsoftware <1 )
                     {
                         objErrorMsg.Add(new ClErrorMessageSC { CTABNAME = "OtherDetails", CCONTROLNAME = "Other Details-Internet Trading Client", CMESSAGE = "Internet Trading Software provider should not 0  for Internet Trading Client", CTABCOMPLETE = "Other Details" });
                     }
 
                 // A Body Corporate with CIN flag "Y" must give a non-zero number of directors.
-                if (objClientInformationDetails.Uccclientcategory.Trim() == "Body Corporate" && objkraclientdetails1.CorpCinFlag == "Y" && objGroupTag.NoofDirectors == 0)
+                if (objClientInformationDetails.Uccclientcategory.Trim() == "Body Corporate" && objkraclientdetails1 != null && objkraclientdetails1.CorpCinFlag == "Y" && objGroupTag != null && objGroupTag.NoofDirectors == 0)
                 {
                     objErrorMsg.Add(new ClErrorMessageSC { CTABNAME = "KRAI", CCONTROLNAME = "Corporate CIN Flag", CMESSAGE = "No. of Directors to give for UCC category Body Corporate and CIN flag Y", CTABCOMPLETE = "KRA Details II" });
                 }
