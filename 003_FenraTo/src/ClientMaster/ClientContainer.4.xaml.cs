@@ -195,9 +195,8 @@ namespace FenraTo.ClientMaster
                             for (int i = 0; i <= 19; i++)
                             {
                                 // A pair is kept only when both its code and its name hold text.
-                                // ToString() is called on each value first, so a null referrer
-                                // field would throw here.
-                                if (!string.IsNullOrWhiteSpace(ref_C.GetValue(i).ToString()) && !string.IsNullOrWhiteSpace(ref_N.GetValue(i).ToString()))
+                                // A null referrer field counts as empty and is skipped.
+                                if (!string.IsNullOrWhiteSpace((string)ref_C.GetValue(i)) && !string.IsNullOrWhiteSpace((string)ref_N.GetValue(i)))
                                 {
                                     // ReferenceCode holds the one-based slot number, not a running
                                     // count. If only slots 2 and 5 are filled, the rows get codes
