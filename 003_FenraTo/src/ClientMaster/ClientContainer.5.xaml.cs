@@ -199,6 +199,7 @@ namespace FenraTo.ClientMaster
             else
             {
                 MessageHelper.Show(e.Error.Message);
+                base.IsLoading = false;
                 // The fields are reset only when a code was typed, so an empty box stays as it is.
                 if (!string.IsNullOrWhiteSpace(seClientBOID.Text) && seClientBOID != null)
                 {
