@@ -106,7 +106,7 @@ namespace FenraTo.ClientMaster
                     });
                 }
             }
-            return _BankDetails.DpDetailContext;
+            return _BankDetails != null ? _BankDetails.DpDetailContext : new List<DPDetailsSC>();
         }
     }
 }
