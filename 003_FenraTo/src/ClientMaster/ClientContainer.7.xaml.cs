@@ -31,7 +31,7 @@ namespace FenraTo.ClientMaster
                 if (_ActiveForm.ToString() == "FenraTo.ClientMaster.FatcaDetails")
                 {
                     var objUccCategory = _ClientInformation.ClientInformationContext.Uccclientcategory;
-                    if (objUccCategory != null || !string.IsNullOrWhiteSpace(objUccCategory))
+                    if (!string.IsNullOrWhiteSpace(this._ClientInformation.ClientInformationContext.UccCategory))
                     {                      
                         // The category list is filtered on the first character of the chosen UCC
                         // category, matched against CompanyFlag. For example, a category text
@@ -54,7 +54,7 @@ namespace FenraTo.ClientMaster
                 if (_ActiveForm.ToString() == "FenraTo.ClientMaster.SecondHolderFatcaDetails")
                 {
                     var objUccCategory = _ClientInformation.ClientInformationContext.Uccclientcategory;
-                    if (objUccCategory != null || !string.IsNullOrWhiteSpace(objUccCategory))
+                    if (!string.IsNullOrWhiteSpace(this._ClientInformation.ClientInformationContext.UccCategory))
                     {                   
                         var _list = _ClientInformation._fatcaCategory.Where(u => u.CompanyFlag == this._ClientInformation.ClientInformationContext.UccCategory.Substring(0,1).ToString()).ToList();
                         var _newList = new List<ClientUccCategoryMasterSC>();
@@ -69,7 +69,7 @@ namespace FenraTo.ClientMaster
                 if (_ActiveForm.ToString() == "FenraTo.ClientMaster.ThirdHolderFatcaDetails")
                 {
                     var objUccCategory = _ClientInformation.ClientInformationContext.Uccclientcategory;
-                    if (objUccCategory != null || !string.IsNullOrWhiteSpace(objUccCategory))
+                    if (!string.IsNullOrWhiteSpace(this._ClientInformation.ClientInformationContext.UccCategory))
                     {
                        
                         var _list = _ClientInformation._fatcaCategory.Where(u => u.CompanyFlag == this._ClientInformation.ClientInformationContext.UccCategory.Substring(0, 1).ToString()).ToList();         
