@@ -259,7 +259,7 @@ namespace FenraTo.ClientMaster
         /// </summary>
         void cbcUccCategory_Validate(object sender, ValidationEventArgs e)
         {
-            if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.ValueChanged
+            if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.LostFocus
                 && e.UpdateSource.ToString() == "LostFocus"
                 && !String.IsNullOrEmpty(txtPanCard.Text)
                )
