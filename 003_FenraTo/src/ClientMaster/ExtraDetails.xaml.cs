@@ -61,9 +61,9 @@ namespace FenraTo.ClientMaster
         MasterServiceClient _MasterProxy = null;
         StaticCollection _static = new StaticCollection();
         /// <summary>
-        /// Set to true when the funds date is later than the system date, and also after a closure
-        /// or reactivation date passes its check. While it is true, both the closure and
-        /// reactivation checks are skipped. Only the funds-date handlers set it back to false.
+        /// Set to true when the funds date is later than the system date. While it is true, both
+        /// the closure and reactivation checks are skipped. Only the funds-date handlers set it
+        /// back to false.
         /// </summary>
         bool _CheckDateFlag = false;
         public ExtraDetails()
@@ -164,6 +164,8 @@ namespace FenraTo.ClientMaster
                 ExtraDetailContext = new ExtraDetailsSC();
                 EnableWapServiceContext = new WapServiceDetailsSC();
                 EnableClientAcessContext = new ClientAccessPasswordSC();
+                if (_MasterProxy != null)
+                    _MasterProxy.getExtraDetailsCompleted -= new EventHandler<getExtraDetailsCompletedEventArgs>(_MasterProxy_getExtraDetailsCompleted);
                 _MasterProxy = ServiceFactory.CreateMasterClient();
                 _MasterProxy.getExtraDetailsCompleted += new EventHandler<getExtraDetailsCompletedEventArgs>(_MasterProxy_getExtraDetailsCompleted);
                 _MasterProxy.getExtraDetailsAsync(RecordNo, Clientcode, null);
@@ -193,16 +195,15 @@ namespace FenraTo.ClientMaster
                 if (ExtraDetailContext != null)
                 {
                     // In update mode the interest basis list is reloaded and its first item is
-                    // written into Spanintereston. This replaces whatever value the loaded record
-                    // carried.
+                    // written into Spanintereston only when the loaded record carried no value.
                     if (UserAction.CrudState == "Updated")
                     {
-                
+                        string loadedSpan = ExtraDetailContext.Spanintereston;
                         cbcSpanInterest.ItemsSource = _static.SpanInterest;
                         cbcSpanInterest.DisplayMember = "DisplayMember";
                         cbcSpanInterest.ValueMember = "CValueMember";
                         cbcSpanInterest.SelectedIndex = 0;
-                        ExtraDetailContext.Spanintereston = cbcSpanInterest.Text;
+                        ExtraDetailContext.Spanintereston = string.IsNullOrEmpty(loadedSpan) ? cbcSpanInterest.Text : loadedSpan;
                         ExtraDetailContext.IsReadOnly = false;
                         EnableWapServiceContext.IsReadOnly = false;
                         txtwappassword.IsReadOnly = false;
@@ -360,7 +361,7 @@ namespace FenraTo.ClientMaster
                     if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                     {
                         System.DateTime startDate, currentDate;
-                        if (ExtraDetailContext.Dpoadatefunds != null || !string.IsNullOrWhiteSpace(dtpoadatefunds.DisplayText))
+                        if (!string.IsNullOrWhiteSpace(dtpoadatefunds.DisplayText))
                         {
                             // The display text goes through year4Dig before it is parsed with the
                             // fixed four-digit "dd/MM/yyyy" pattern in en-GB culture. ParseExact
@@ -401,7 +402,7 @@ namespace FenraTo.ClientMaster
                         System.DateTime startDate;
                         // The parsed display text is written back to the bound date, so the
                         // context holds the date as it was entered.
-                        if (ExtraDetailContext.Dpoadatesecs != null || !string.IsNullOrWhiteSpace(dtpoadatesec.DisplayText))
+                        if (!string.IsNullOrWhiteSpace(dtpoadatesec.DisplayText))
                         {
                             startDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtpoadatesec.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                             ExtraDetailContext.Dpoadatesecs = startDate;
@@ -464,10 +465,9 @@ namespace FenraTo.ClientMaster
                 {
                     if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                     {
-                        // Skipped while _CheckDateFlag is set. Passing this check sets the flag,
-                        // so the reactivation check below stays off until a funds-date handler
-                        // clears it.
-                        if (dtClosureDate != null && !_CheckDateFlag)
+                        // Skipped while _CheckDateFlag is set. Passing this check leaves the flag
+                        // clear, so later closure and reactivation checks still run.
+                        if (dtClosureDate != null && !_CheckDateFlag && !string.IsNullOrWhiteSpace(dtAgreementDate.DisplayText))
                         {
                             System.DateTime closureDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtClosureDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                             System.DateTime agreementDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtAgreementDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
@@ -482,7 +482,7 @@ namespace FenraTo.ClientMaster
                                 return;
                             }
                             else
-                                _CheckDateFlag = true;
+                                _CheckDateFlag = false;
                         }
                     }
                 }
@@ -497,9 +497,9 @@ namespace FenraTo.ClientMaster
                 {
                     if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                     {
-                        // Shares _CheckDateFlag with the closure check. A closure date that has
-                        // passed therefore also turns this check off.
-                        if (dtReactivationDate != null && !_CheckDateFlag)
+                        // Shares _CheckDateFlag with the closure check. A date that has passed
+                        // turns neither check off.
+                        if (dtReactivationDate != null && !_CheckDateFlag && !string.IsNullOrWhiteSpace(dtAgreementDate.DisplayText))
                         {
                             System.DateTime reactiveationDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtReactivationDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                             System.DateTime agreementDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtAgreementDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
@@ -510,7 +510,7 @@ namespace FenraTo.ClientMaster
                                 return;
                             }
                             else
-                                _CheckDateFlag = true;
+                                _CheckDateFlag = false;
                         }
                     }
                 }
