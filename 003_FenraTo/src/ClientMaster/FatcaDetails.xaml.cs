@@ -192,7 +192,7 @@ namespace FenraTo.ClientMaster
                 {
                     //Country - city, pincode, state logic
 
-                    Model.getCityStateLookupSC _objCountry = cbcForeignCountry.SelectedItem as Model.getCityStateLookupSC;
+                    Model.getKraCityStateLookupSC _objCountry = cbcForeignCountry.SelectedItem as Model.getKraCityStateLookupSC;
                     
                     if (_objCountry != null)
                     {
@@ -941,8 +941,9 @@ namespace FenraTo.ClientMaster
                     if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                     {
                         // The length rule applies only when the saved foreign country is "INDIA"
-                        // and something has been typed. A blank mobile number raises no message.
-                        if (!string.IsNullOrWhiteSpace(this.nForeignmobile.Text) && this.FatcaDetailsContext.ForeignCountry == "INDIA")
+                        // (in any case) and something has been typed. A blank mobile number raises
+                        // no message.
+                        if (!string.IsNullOrWhiteSpace(this.nForeignmobile.Text) && string.Equals(this.FatcaDetailsContext.ForeignCountry, "INDIA", StringComparison.OrdinalIgnoreCase))
                         {
                             string _strLength = Convert.ToString(this.nForeignmobile.Text);
                             int _len = _strLength.Length;
@@ -968,7 +969,7 @@ namespace FenraTo.ClientMaster
                     {
                         // Both pincode messages are suppressed while _CheckCancel._CancelFlag is
                         // set, so leaving the tab through cancel does not pop a warning.
-                        if (!string.IsNullOrWhiteSpace(this.nForeignpincode.Text) && this.FatcaDetailsContext.ForeignCountry == "INDIA" && !_CheckCancel._CancelFlag)
+                        if (!string.IsNullOrWhiteSpace(this.nForeignpincode.Text) && string.Equals(this.FatcaDetailsContext.ForeignCountry, "INDIA", StringComparison.OrdinalIgnoreCase) && !_CheckCancel._CancelFlag)
                         {
                             string _strLength = Convert.ToString(this.nForeignpincode.Text);
                             int _len = _strLength.Length;
