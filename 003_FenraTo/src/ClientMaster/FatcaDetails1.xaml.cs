@@ -47,6 +47,7 @@ namespace FenraTo.ClientMaster
 
         private FenraTo.App app = (FenraTo.App)Application.Current;
         MasterServiceClient _MasterProxy = null;
+        private MasterServiceClient _fatcaProxy = null;
         private StaticCollection _static = new StaticCollection();
         List<getCityStateLookupSC> _cityper = new List<getCityStateLookupSC>();
         List<getCityStateLookupSC> _citystate = new List<getCityStateLookupSC>();
@@ -173,6 +174,7 @@ namespace FenraTo.ClientMaster
                 FatcaDetailsIContext = new FatcaDetailsISC();
                 _MasterProxy = ServiceFactory.CreateMasterClient();
                 _MasterProxy.getFatcaDetailsCompleted += new EventHandler<getFatcaDetailsCompletedEventArgs>(_MasterProxy_getFatcaDetailsCompleted);
+                _fatcaProxy = _MasterProxy;
                 // The "FatcaTab1" argument tells the service which tab's data to return; the
                 // record is read from position 1 of the response.
                 _MasterProxy.getFatcaDetailsAsync(RecordNo, Clientcode, "FatcaTab1", null);
@@ -180,11 +182,13 @@ namespace FenraTo.ClientMaster
         }
         private void _MasterProxy_getFatcaDetailsCompleted(object sender, getFatcaDetailsCompletedEventArgs e)
         {
+            // Only the response to the latest getRecord request is applied.
+            if (!ReferenceEquals(sender, _fatcaProxy)) return;
             List<ListContainer> objlistcontainer = null;
             this.IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out objlistcontainer))
             {
-                if (objlistcontainer != null && objlistcontainer.Count > 0)
+                if (objlistcontainer != null && objlistcontainer.Count > 1)
                 {
                     var StaffList = DeCompressor.Execute<List<FatcaDetailsISC>>(objlistcontainer[1].ListItem);
                     // Only the first returned record is used; if none come back the blank record
