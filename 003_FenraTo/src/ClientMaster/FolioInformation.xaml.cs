@@ -175,6 +175,7 @@ namespace FenraTo.ClientMaster
                                     {
                                         AppControls.MessageHelper.Show("Enter Valid UID", "Error", txtUidAadhar);
                                         txtUidAadhar.Text = "";
+                                        ClientInformationContext.Uidaadhar = txtUidAadhar.Text;
                                         return;
                                     }
                                     // Only an exact 12 digit value is written to the context; an
@@ -196,6 +197,7 @@ namespace FenraTo.ClientMaster
                                         }
                                     }
 
+                                    if (string.IsNullOrWhiteSpace(txtUidAadhar.Text)) ClientInformationContext.Uidaadhar = txtUidAadhar.Text;
                                     return;
                                 }
                                 else
@@ -448,9 +450,9 @@ namespace FenraTo.ClientMaster
                         {
                             var date = new DateTime();
                             // The shown date is expanded to a four digit year and read as
-                            // day/month/year in the en-GB culture; a value that does not match
-                            // throws.
-                            date = DateTime.ParseExact(FenraTo.Helper.year4Dig(DtClientAccess.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                            // day/month/year (the editor's mask adds HH:mm) in the en-GB culture;
+                            // a value that does not match is not checked further.
+                            if (!DateTime.TryParseExact(FenraTo.Helper.year4Dig(DtClientAccess.DisplayText), new[] { "dd/MM/yyyy", "dd/MM/yyyy HH:mm" }, new CultureInfo("en-GB"), DateTimeStyles.None, out date)) return;
                             var curdate = DateTime.ParseExact(CurrentCompany.sysDate, "dd/MM/yyyy", new CultureInfo("en-GB"));
                             // Days counts whole days, so any date after the company system date
                             // gives a negative count; this shows a warning only and keeps the
