@@ -308,7 +308,7 @@ namespace FenraTo.ClientMaster
                         {
                             // A pair becomes a grid row only when both its code and its name are
                             // non-blank; half-filled slots are dropped.
-                            if( !string.IsNullOrWhiteSpace(refc.GetValue(i).ToString()) && !string.IsNullOrWhiteSpace( refname.GetValue(i).ToString()))
+                            if( !string.IsNullOrWhiteSpace(Convert.ToString(refc.GetValue(i))) && !string.IsNullOrWhiteSpace( Convert.ToString(refname.GetValue(i))))
                             {
                                 // ReferenceCode keeps the slot number rather than the row
                                 // position; for example, if only slots 1 and 3 are filled, the
@@ -532,7 +532,7 @@ namespace FenraTo.ClientMaster
             {
                 if (leSubFamily != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CSubFamilyname = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CSubFamilycode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     List<getSubFamilySC> SubFamilyFound = _getSortSubFamily.Where(j => j.CSubFamilycode == e.EditValue.ToString()).ToList();
                     if (SubFamilyFound.Count > 0)
                     {
@@ -549,11 +549,11 @@ namespace FenraTo.ClientMaster
             {
                 if (leDealer != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CDealername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CDealercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
 
-                    // Dealer entries are matched on name against the edit value here, whereas the
-                    // EditValueChanged handler matches on code.
-                    List<getDealerMasterSC> DealerFound = _getSortDealer.Where(j => j.CDealername == e.EditValue.ToString()).ToList();
+                    // Dealer entries are matched on code against the edit value here, as the
+                    // EditValueChanged handler does.
+                    List<getDealerMasterSC> DealerFound = _getSortDealer.Where(j => j.CDealercode == e.EditValue.ToString()).ToList();
                     if (DealerFound.Count > 0)
                     {
                         txtDealerName.Text = DealerFound.FirstOrDefault().CDealername != null ? DealerFound.FirstOrDefault().CDealername : string.Empty;
@@ -569,7 +569,7 @@ namespace FenraTo.ClientMaster
             {
                 if (leTeamleader != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CTeamleadername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CTeamleadercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     List<getTeamLeaderSC> TeamLFound = _getSortTeamleader.Where(j => j.CTeamleadercode == e.EditValue.ToString()).ToList();
                     if (TeamLFound.Count > 0)
                     {
@@ -586,7 +586,7 @@ namespace FenraTo.ClientMaster
             {
                 if (leIntroducer != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CIntroducername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CIntroducercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     List<getIntroducerMasterSC> IntroducerFound = _getSortIntroducer.Where(j => j.CIntroducercode == e.EditValue.ToString()).ToList();
                     if (IntroducerFound.Count > 0)
                     {
@@ -603,7 +603,7 @@ namespace FenraTo.ClientMaster
             {
                 if (leRelationship != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CRelationshipname = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CRelationshipcode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     List<getRelationshipGroupSC> RelationFound = _getSortRelation.Where(j => j.CRelationshipcode == e.EditValue.ToString()).ToList();
                     if (RelationFound.Count > 0)
                     {
@@ -620,7 +620,7 @@ namespace FenraTo.ClientMaster
             {
                 if (leInvestorCode != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CInvestorname = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CInvestorcode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     List<getInvestorGroupSC> InvestorFound = _getSortInvestor.Where(j => j.CInvestorcode == e.EditValue.ToString()).ToList();
                     if (InvestorFound.Count > 0)
                     {
@@ -638,9 +638,9 @@ namespace FenraTo.ClientMaster
             {
                 if (leCurrDealer != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CurDealername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CurDealercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
 
-                    List<getCurDealerMasterSC> CurDlrFound = _getSortCurDealer.Where(j => j.CurDealername == e.EditValue.ToString()).ToList();
+                    List<getCurDealerMasterSC> CurDlrFound = _getSortCurDealer.Where(j => j.CurDealercode == e.EditValue.ToString()).ToList();
                     if (CurDlrFound.Count > 0)
                     {
                         CCurtxtDealerName.Text = CurDlrFound.FirstOrDefault().CurDealername != null ? CurDlrFound.FirstOrDefault().CurDealername : string.Empty;
@@ -656,9 +656,9 @@ namespace FenraTo.ClientMaster
             {
                 if (leRealFamily != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CRealFamilyname = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    GroupDetailDataContext.CRealFamilycode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
 
-                    List<getRealFamilyMasterSC> RealFamFound = _getSortRealFamily.Where(j => j.CRealFamilyname == e.EditValue.ToString()).ToList();
+                    List<getRealFamilyMasterSC> RealFamFound = _getSortRealFamily.Where(j => j.CRealFamilycode == e.EditValue.ToString()).ToList();
                     if (RealFamFound.Count > 0)
                     {
                         CCurtxtRealFamily.Text = RealFamFound.FirstOrDefault().CRealFamilyname != null ? RealFamFound.FirstOrDefault().CRealFamilyname : string.Empty;
@@ -1265,7 +1265,7 @@ namespace FenraTo.ClientMaster
                                 // The digit and length checks run only for an editor with this
                                 // name; any other editor that raises Validate passes through
                                 // unchanged.
-                                if (txt.Name == "txtUidAadharFH")
+                                if (txt.Name == "ctxtPartners")
                                 {
                                     if (!e.Value.ToString().All(char.IsDigit))
                                     {
