@@ -386,8 +386,8 @@ namespace FenraTo.ClientMaster.Helper
             }
         }
         /// <summary>
-        /// Acts on Space only. ComboBoxEdit and LookUpEditBase branches are not exclusive, so a
-        /// control that is both is toggled by each in turn.
+        /// Acts on Space only. ComboBoxEdit and LookUpEditBase branches are exclusive, so a
+        /// control that is both is toggled once by the ComboBoxEdit branch.
         /// </summary>
         public void ComboBoxKey(object sender, KeyEventArgs e)
         {
@@ -402,15 +402,15 @@ namespace FenraTo.ClientMaster.Helper
                     else
                         control2.ShowPopup();
                 }
-                // This branch is the reverse of the ComboBoxEdit one: it shows the popup only when
-                // it is already open and read-only, and otherwise closes it.
-                if (control is LookUpEditBase)
+                // This branch matches the ComboBoxEdit one: it closes the popup only when it is
+                // already open and read-only, and otherwise shows it.
+                else if (control is LookUpEditBase)
                 {
                     var control2 = (LookUpEditBase)control;
                     if (control2.IsPopupOpen && control2.IsReadOnly)
-                        control2.ShowPopup();
-                    else
                         control2.ClosePopup();
+                    else
+                        control2.ShowPopup();
                 }
                 if (control is AppControls.MyComboBoxEdit)
                 {
