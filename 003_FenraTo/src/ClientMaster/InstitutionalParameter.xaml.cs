@@ -127,7 +127,8 @@ namespace FenraTo.ClientMaster
                 _MasterProxy = ServiceFactory.CreateMasterClient();
                 _MasterProxy.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
                 _MasterProxy.getMasterDetailsAsync(2, null);
-                InstitutionParameterContext.IsReadOnly = false;
+                if (InstitutionParameterContext != null)
+                    InstitutionParameterContext.IsReadOnly = false;
 
                 grvwContaram.AllowEditing = true;
                 grdContaram.Columns[0].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
@@ -386,12 +387,14 @@ namespace FenraTo.ClientMaster
             // The loop stops before the last column, so column 21 (Order Minimum) is not touched.
             for (int i = 0; i < grdContaram.Columns.Count - 1; i++)
             {
-                grdContaram.Columns[i].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                grdContaram.Columns[i].AllowEditing = DevExpress.Utils.DefaultBoolean.Default;
            } 
+            grvwContaram.AllowEditing = false;
 
             // Setting the context flag is what makes the address lines, STP provider, domicile and
             // check boxes read-only through their bindings.
-            InstitutionParameterContext.IsReadOnly = true;
+            if (InstitutionParameterContext != null)
+                InstitutionParameterContext.IsReadOnly = true;
         }
         public string GetTitle()
         {
