@@ -156,6 +156,7 @@ namespace FenraTo.ClientMaster
                 cbcNationalityseholder.ValueMember = "Cnationalitycode";
                 
                 //prefix third holder
+                cbcthirdholderprefix.ItemsSource = _static.Prefix;
                 cbcthirdholderprefix.DisplayMember = "DisplayMember";
                 cbcthirdholderprefix.ValueMember = "CValueMember";
                   
