@@ -72,7 +72,7 @@ namespace FenraTo.ClientMaster
             // marks that entry as 'I', meaning NA.
             cbcCorpCinFlag.SelectedIndex = 1;//('I') NA
             // A new record starts as not politically exposed.
-            if (KRADetails1Context != null) KRADetails1Context.CPoliticalExposed = "N";
+            if (KRADetails1Context != null && string.IsNullOrWhiteSpace(KRADetails1Context.CPoliticalExposed)) KRADetails1Context.CPoliticalExposed = "N";
             _MasterProxy = ServiceFactory.CreateMasterClient();
             _MasterProxy.getMasterDetailsCompleted += new EventHandler<getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
             // The code 33 selects which master data set the service returns. The index layout read
@@ -88,6 +88,7 @@ namespace FenraTo.ClientMaster
                 if (UserAction == "Inserted" || UserAction == "Updated")
                     FillDetails();
 
+            if (string.IsNullOrEmpty(UserAction)) return;
             if (UserAction.Substring(0, 1) == "I")
             {
                 // On insert, the exemption and nationality lock states are set only while the tab
@@ -142,8 +143,10 @@ namespace FenraTo.ClientMaster
                     txtOther.IsEnabled = false;
                 }
                 KRADetails1Context.IsReadOnly = false;
-                // An update resets political exposure to "N", whatever value was loaded.
-                KRADetails1Context.CPoliticalExposed = "N";
+                // An update defaults political exposure to "N" only when the loaded record holds
+                // no value.
+                if (string.IsNullOrWhiteSpace(KRADetails1Context.CPoliticalExposed))
+                    KRADetails1Context.CPoliticalExposed = "N";
             }
         }
 
@@ -548,9 +551,9 @@ namespace FenraTo.ClientMaster
                 {
                     if (e.EditValue != null)
                         KRADetails1Context.Coccupationdesc = leOccupation.Text;
-                    // Occupation code "99" unlocks the free-text occupation field. The null check
-                    // above guards only the first statement, so a null EditValue throws here.
-                    if (e.EditValue.ToString() == "99")
+                    // Occupation code "99" unlocks the free-text occupation field. A null
+                    // EditValue locks it.
+                    if (e.EditValue != null && e.EditValue.ToString() == "99")
                         cbcoccupatioothers.IsReadOnly = false;
                     else
                         cbcoccupatioothers.IsReadOnly = true;
@@ -697,7 +700,8 @@ namespace FenraTo.ClientMaster
         {
             if (UserAction.CrudState != null)
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
-                    KRADetails1Context.Cothercountrycode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    if (e.EditValue != null)
+                        KRADetails1Context.Cothercountrycode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
         }
         #endregion txtOther_PopupClosed
 
