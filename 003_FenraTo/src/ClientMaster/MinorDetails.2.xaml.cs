@@ -24,10 +24,8 @@ namespace FenraTo.ClientMaster
                 if (_chkFlag == true)
                 {
 
-                    // This check and the "Nominee_2" check below are separate ifs, not an else-if
-                    // chain. A "Nominee_3" call therefore also takes the else branch of the
-                    // "Nominee_2" check and writes MinorNomineeContext. Only a "Nominee_2" call
-                    // skips that branch.
+                    // This check and the "Nominee_2" check below form an else-if chain, so only a
+                    // tab value other than "Nominee_2" or "Nominee_3" writes MinorNomineeContext.
                     if (tabname == "Nominee_3")
                     {
                         ThirdNominee.C3rdnomineeaddress1 = null;
@@ -48,7 +46,7 @@ namespace FenraTo.ClientMaster
                     // The tabs for the second and third nominee write straight to the named editor
                     // controls. Any other tab value writes through the bound MinorNomineeContext
                     // instead.
-                    if (tabname == "Nominee_2")
+                    else if (tabname == "Nominee_2")
                     {
                         ctxtadd12.EditValue = ClientDataContext.Address1per;
                         ctxtadd22.EditValue = ClientDataContext.Address2per;
@@ -84,8 +82,7 @@ namespace FenraTo.ClientMaster
                 }
                 else if (_chkFlag == false)
                 {
-                    // Clearing mirrors the copy above. The same separate-if layout means a
-                    // "Nominee_3" clear also resets MinorNomineeContext in the else branch.
+                    // Clearing mirrors the copy above, with the same else-if chain.
                     if (tabname == "Nominee_3")
                     {
                         ctxtadd13.EditValue = null;
@@ -99,7 +96,7 @@ namespace FenraTo.ClientMaster
                         Tel123.EditValue = null;
                         Tel223.EditValue = null;
                     }
-                    if (tabname == "Nominee_2")
+                    else if (tabname == "Nominee_2")
                     {
                         ctxtadd12.EditValue = null;
                         ctxtadd22.EditValue = null;
@@ -148,10 +145,9 @@ namespace FenraTo.ClientMaster
                         ctxtguardiantel12.EditValue = ClientDataContext.Telphone1per;
                         ctxtguardiantel123.EditValue = ClientDataContext.Telphone2per;
                     }
-                    // This is also a separate if. A "Nominee_3" call falls through to the else
-                    // below, and a "Nominee_2" call runs this block's else as well. Because of
-                    // that, MinorGuardianContext is written for every tab value.
-                    if (tabname == "Nominee_3")
+                    // This is an else-if on the check above, so only a tab value other than
+                    // "Nominee_2" or "Nominee_3" writes MinorGuardianContext.
+                    else if (tabname == "Nominee_3")
                     {
                         ctxtguardianadd123.EditValue = ClientDataContext.Address1per;
                         ctxtguardianadd223.EditValue = ClientDataContext.Address2per;
@@ -186,22 +182,54 @@ namespace FenraTo.ClientMaster
                 }
                 else if (_chkFlag == false)
                 {
-                    // Unticking for a minor ignores tabname and clears all three guardians at
-                    // once. Each chained assignment evaluates right to left, so every property in
-                    // the chain gets the same null or 0.
-                    MinorGuardianContext.Cguardianaddress1 = SecondGurd.c2ndgudianaddress1 = Thirdgurd.c3rdgudianaddress1 = null;
-                    MinorGuardianContext.Cguardianaddress2 = SecondGurd.c2ndgudianaddress2 = Thirdgurd.c3rdgudianaddress2 = null;
-                    MinorGuardianContext.Cguardianaddress3 = SecondGurd.c2ndgudianaddress3 = Thirdgurd.c3rdgudianaddress3 = null;
-                    // The pincode fields take 0 as their empty value, matching the nominee clear.
-                    MinorGuardianContext.Cguardianpincode = SecondGurd.C2ndguardianpincode = Thirdgurd.C3rdguardianpincode = 0;
-                    MinorGuardianContext.Cguardiancity = SecondGurd.c2ndgudiancity = Thirdgurd.c3rdgudiancity = null;
-                    MinorGuardianContext.Cguardiancountry = SecondGurd.c2ndgudiancountry = Thirdgurd.c3rdgudiancountry = null;
-                    MinorGuardianContext.Cguardianstate = SecondGurd.c2ndgudianstate = Thirdgurd.c3rdgudianstate = null;
-                    MinorGuardianContext.Cguardiantel1 = SecondGurd.c2ndgudiantel1 = Thirdgurd.c3rdgudiantel1 = null;
-                    MinorGuardianContext.Cguardiantel2 = SecondGurd.c2ndgudiantel2 = Thirdgurd.c3rdgudiantel2 = null;
-                    MinorGuardianContext.Cguardiantel3 = SecondGurd.c2ndgudiantel3 = Thirdgurd.c3rdgudiantel3 = null;
-                    MinorGuardianContext.Cguardianmobile1 = SecondGurd.c2ndgudianmobile1 = Thirdgurd.c3rdgudianmobile1 = null;
-                    MinorGuardianContext.Cguardianfaxno = SecondGurd.c2ndgudianfaxno = Thirdgurd.c3rdgudianfaxno = null;
+                    // Unticking for a minor clears only the guardian that tabname picks. Each
+                    // property is reset to null or 0.
+                    if (tabname == "Nominee_2")
+                    {
+                        SecondGurd.c2ndgudianaddress1 = null;
+                        SecondGurd.c2ndgudianaddress2 = null;
+                        SecondGurd.c2ndgudianaddress3 = null;
+                        // The pincode fields take 0 as their empty value, matching the nominee clear.
+                        SecondGurd.C2ndguardianpincode = 0;
+                        SecondGurd.c2ndgudiancity = null;
+                        SecondGurd.c2ndgudiancountry = null;
+                        SecondGurd.c2ndgudianstate = null;
+                        SecondGurd.c2ndgudiantel1 = null;
+                        SecondGurd.c2ndgudiantel2 = null;
+                        SecondGurd.c2ndgudiantel3 = null;
+                        SecondGurd.c2ndgudianmobile1 = null;
+                        SecondGurd.c2ndgudianfaxno = null;
+                    }
+                    else if (tabname == "Nominee_3")
+                    {
+                        Thirdgurd.c3rdgudianaddress1 = null;
+                        Thirdgurd.c3rdgudianaddress2 = null;
+                        Thirdgurd.c3rdgudianaddress3 = null;
+                        Thirdgurd.C3rdguardianpincode = 0;
+                        Thirdgurd.c3rdgudiancity = null;
+                        Thirdgurd.c3rdgudiancountry = null;
+                        Thirdgurd.c3rdgudianstate = null;
+                        Thirdgurd.c3rdgudiantel1 = null;
+                        Thirdgurd.c3rdgudiantel2 = null;
+                        Thirdgurd.c3rdgudiantel3 = null;
+                        Thirdgurd.c3rdgudianmobile1 = null;
+                        Thirdgurd.c3rdgudianfaxno = null;
+                    }
+                    else
+                    {
+                        MinorGuardianContext.Cguardianaddress1 = null;
+                        MinorGuardianContext.Cguardianaddress2 = null;
+                        MinorGuardianContext.Cguardianaddress3 = null;
+                        MinorGuardianContext.Cguardianpincode = 0;
+                        MinorGuardianContext.Cguardiancity = null;
+                        MinorGuardianContext.Cguardiancountry = null;
+                        MinorGuardianContext.Cguardianstate = null;
+                        MinorGuardianContext.Cguardiantel1 = null;
+                        MinorGuardianContext.Cguardiantel2 = null;
+                        MinorGuardianContext.Cguardiantel3 = null;
+                        MinorGuardianContext.Cguardianmobile1 = null;
+                        MinorGuardianContext.Cguardianfaxno = null;
+                    }
                     _chkSelectedindex = false;
                 }
             }
@@ -219,9 +247,8 @@ namespace FenraTo.ClientMaster
             {
                 if (_chkFlag == true)
                 {
-                    // Here "Nominee_2" is tested before "Nominee_3". The checks are still separate
-                    // ifs, so a "Nominee_2" call also runs the else branch of the "Nominee_3"
-                    // check and writes MinorNomineeContext.
+                    // Here "Nominee_2" is tested before "Nominee_3". The checks form an else-if
+                    // chain, so only a tab value other than these two writes MinorNomineeContext.
                     if (tabname == "Nominee_2")
                     {
                         ctxtadd12.EditValue = ClientDataContext.Address1cor;
@@ -237,7 +264,7 @@ namespace FenraTo.ClientMaster
                         Tel12.EditValue = ClientDataContext.Telphone1cor;
                         Tel22.EditValue = ClientDataContext.Telphone2cor;
                     }
-                    if (tabname == "Nominee_3")
+                    else if (tabname == "Nominee_3")
                     {
                         ctxtadd13.EditValue = ClientDataContext.Address1cor;
                         ctxtadd223.EditValue = ClientDataContext.Address2cor;
@@ -269,8 +296,7 @@ namespace FenraTo.ClientMaster
                 }
                 else if (_chkFlag == false)
                 {
-                    // The clear follows the same order as the copy, so a "Nominee_2" clear also
-                    // resets MinorNomineeContext through the else branch.
+                    // The clear follows the same order and else-if chain as the copy.
                     if (tabname == "Nominee_2")
                     {
                         ctxtadd12.EditValue = null;
@@ -284,7 +310,7 @@ namespace FenraTo.ClientMaster
                         Tel12.EditValue = null;
                         Tel22.EditValue = null;
                     }
-                    if (tabname == "Nominee_3")
+                    else if (tabname == "Nominee_3")
                     {
                         ctxtadd13.EditValue = null;
                         ctxtadd223.EditValue = null;
@@ -332,9 +358,9 @@ namespace FenraTo.ClientMaster
                         ctxtguardiantel12.EditValue = ClientDataContext.Telphone1cor;
                         ctxtguardiantel123.EditValue = ClientDataContext.Telphone2cor;
                     }
-                    // This separate if sends every tab value other than "Nominee_3", including
-                    // "Nominee_2", into the else branch that writes MinorGuardianContext.
-                    if (tabname == "Nominee_3")
+                    // This else-if sends every tab value other than "Nominee_2" and "Nominee_3"
+                    // into the else branch that writes MinorGuardianContext.
+                    else if (tabname == "Nominee_3")
                     {
                         ctxtguardianadd123.EditValue = ClientDataContext.Address1cor;
                         ctxtguardianadd223.EditValue = ClientDataContext.Address2cor;
@@ -369,8 +395,8 @@ namespace FenraTo.ClientMaster
                 }
                 else if (_chkFlag == false)
                 {
-                    // A "Nominee_2" clear also runs the else branch below, because the "Nominee_3"
-                    // check is a separate if.
+                    // The "Nominee_3" check below is an else-if, so a "Nominee_2" clear skips the
+                    // else branch.
                     if (tabname == "Nominee_2")
                     {
                         ctxtguardianadd12.EditValue = null;
@@ -384,7 +410,7 @@ namespace FenraTo.ClientMaster
                         ctxtguardiantel12.EditValue = null;
                         ctxtguardiantel123.EditValue = null;
                     }
-                    if (tabname == "Nominee_3")
+                    else if (tabname == "Nominee_3")
                     {
                         ctxtguardianadd123.EditValue = null;
                         ctxtguardianadd223.EditValue = null;
