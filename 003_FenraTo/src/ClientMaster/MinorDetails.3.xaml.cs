@@ -122,9 +122,9 @@ namespace FenraTo.ClientMaster
             if (UserAction.CrudState != null && UserAction.CrudState != "")
             {
                 string mobileno = string.Empty;
-                // These mobile checks run on ValueChanging, not on LostFocus. The warning can
-                // therefore appear while the user is still typing.
-                if (e.UpdateSource == UpdateEditorSource.ValueChanging)
+                // These mobile checks run on LostFocus, so the warning appears only after the
+                // user leaves the box.
+                if (e.UpdateSource == UpdateEditorSource.LostFocus)
                 {
                     if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                     {
@@ -167,7 +167,7 @@ namespace FenraTo.ClientMaster
             if (UserAction.CrudState != null && UserAction.CrudState != "")
             {
                 string mobileno = string.Empty;
-                if (e.UpdateSource == UpdateEditorSource.ValueChanging)
+                if (e.UpdateSource == UpdateEditorSource.LostFocus)
                 {
                     if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                     {
