@@ -245,11 +245,13 @@ namespace FenraTo.ClientMaster
             }
         }
         /// <summary>
-        /// Appends a blank row to loclientdp and makes that list the grid source. Rows bound from
-        /// another list are not carried into it.
+        /// Appends a blank row to the list currently bound to the grid, falling back to loclientdp,
+        /// and makes that list the grid source.
         /// </summary>
         void addRowItem_ItemClick(object sender, DevExpress.Xpf.Bars.ItemClickEventArgs e)
         {
+            if (grdIncomeDetails.ItemsSource is List<OtherIncomeDetailsSC>)
+                loclientdp = (List<OtherIncomeDetailsSC>)grdIncomeDetails.ItemsSource;
             if (loclientdp == null)
                 loclientdp = new List<OtherIncomeDetailsSC>();
             loclientdp.Add(new OtherIncomeDetailsSC());
