@@ -55,6 +55,7 @@ namespace FenraTo.ClientMaster
                 SegmentDetailContext = new System.Collections.Generic.List<Model.SegmentActivationDetailsSC>();
                 ProductDetailContext = new System.Collections.Generic.List<Model.ProductActivationDetailsSC>();
                 CommodityitemContext = new System.Collections.Generic.List<Model.CommodityitemsSC>();
+                this.grvwSegment.CellValueChanged -= grvwSegment_CellValueChanged;
                 this.grvwSegment.CellValueChanged += grvwSegment_CellValueChanged;
                 // A new proxy per call; the field keeps only the latest one for Dispose.
                 _MasterProxy = ServiceFactory.CreateMasterClient();
@@ -145,9 +146,9 @@ namespace FenraTo.ClientMaster
             this.grdSegment.Columns[2].EditSettings = lcdpidcond;
             this.grdSegment.Columns[2].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
 
-            // Segment columns 2 and 7 share one settings object.
-            this.grdSegment.Columns[7].EditSettings = lcdpidcond;
-            this.grdSegment.Columns[7].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+            // Segment columns 2 and 3 share one settings object.
+            this.grdSegment.Columns[3].EditSettings = lcdpidcond;
+            this.grdSegment.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
             // Locks Remarks, Reason for Activation and the hidden Segment Code.
             this.grdSegment.Columns[8].AllowEditing = DevExpress.Utils.DefaultBoolean.False;
             this.grdSegment.Columns[9].AllowEditing = DevExpress.Utils.DefaultBoolean.False;
@@ -362,7 +363,7 @@ namespace FenraTo.ClientMaster
 
 
 
-                if (objResult.Count > 1)
+                if (objResult.Count > 2)
                 {
                     this.CommodityitemContext = DeCompressor.Execute<System.Collections.Generic.List<Model.CommodityitemsSC>>(objResult[2].ListItem, "");
                     lcFlag = new DevExpress.Xpf.Editors.Settings.ComboBoxEditSettings();
