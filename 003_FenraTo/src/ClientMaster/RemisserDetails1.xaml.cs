@@ -444,7 +444,7 @@ namespace FenraTo.ClientMaster
         #region Client Notes PopUp Close Event
         private void CtxtClientnotes_PopupClosed(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
-            if (e.EditValue.ToString() != null) RemissierDetail1Context.cClientnotes = e.EditValue.ToString();
+            if (e.EditValue != null) RemissierDetail1Context.cClientnotes = e.EditValue.ToString();
         }
         #endregion
 
@@ -480,8 +480,8 @@ namespace FenraTo.ClientMaster
         {
             if (!string.IsNullOrWhiteSpace(ctxtcashsegment.Text))
             {
-                if (!ctxtcashsegment.Text.StartsWith(@"*") && !ctxtcashsegment.Text.Contains(@"*BASE*")
-                   | !ctxtcashsegment.Text.Equals("*FLOOR*") | (!ctxtcashsegment.Text.Equals("*BS+OR*")) | !ctxtcashsegment.Text.Equals("*BSDED*") | (!ctxtcashsegment.Text.Equals("*TO*")))
+                if (!ctxtcashsegment.Text.StartsWith(@"*") || (!ctxtcashsegment.Text.Contains(@"*BASE*")
+                   & !ctxtcashsegment.Text.Equals("*FLOOR*") & (!ctxtcashsegment.Text.Equals("*BS+OR*")) & !ctxtcashsegment.Text.Equals("*BSDED*") & (!ctxtcashsegment.Text.Equals("*TO*"))))
                 {
                     // This is a warning only. The entered text is left in place.
                     AppControls.MessageHelper.Show("Business Rule should begin with *BASE* or *FLOOR* or *BS+OR* or *BSDED*  or *GROSS*", "Message Box", ctxtcashsegment);
@@ -883,9 +883,9 @@ namespace FenraTo.ClientMaster
             {
                 _GetSubBrok1 = DeCompressor.Execute<List<ClientDetailSC>>(_returnResult[0].ListItem);
                 _GetSubBrok3 = DeCompressor.Execute<List<ClientDetailSC>>(_returnResult[1].ListItem);
-                // The branch code of the first sub-broker is remembered. This needs at least one
-                // entry in the first list, or the indexer throws.
-                _OldBranchCode = _GetSubBrok1[0].Branchcode;
+                // The branch code of the first sub-broker is remembered when the first list has at
+                // least one entry.
+                if (_GetSubBrok1.Count > 0) _OldBranchCode = _GetSubBrok1[0].Branchcode;
                 // Lookups 1 and 2 share one sequence sorted by name. The handlers look up names in
                 // the unsorted _GetSubBrok1 by code, so the sort order affects only the popup and
                 // not the matching.
@@ -927,7 +927,7 @@ namespace FenraTo.ClientMaster
                 if (UserAction.CrudState == "Updated")
                 {
 
-                    RemissierDetail1Context.IsReadOnly = false;
+                    if (RemissierDetail1Context != null) RemissierDetail1Context.IsReadOnly = false;
                 }
                 else if (_RemiList != null && _RemiList.Count > 0)
                 {
