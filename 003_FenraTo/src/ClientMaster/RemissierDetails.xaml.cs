@@ -366,6 +366,7 @@ namespace FenraTo.ClientMaster
         }
         #region "Check vol brokcode"
         bool lbchkbrokcode = false;
+        private readonly Dictionary<object, int> _volBrokRows = new Dictionary<object, int>();
         private void CheckVolBrokCode(string mValue, string vCheckedFor)
         {
 
@@ -373,6 +374,7 @@ namespace FenraTo.ClientMaster
             {
                 this.IsLoading = true;
                 this._MasterProxy = ServiceFactory.CreateMasterClient();
+                _volBrokRows[this._MasterProxy] = grvwSubbrok.FocusedRowHandle;
                 this._MasterProxy.CheckVolBrokCodeCompleted += new EventHandler<FenraTo.MasterProxy.CheckVolBrokCodeCompletedEventArgs>(_MasterProxy_CheckVolBrokCodeCompleted);
                 // The column name is sent both as an argument and as the user state, so the
                 // callback knows which of the four cells to reset.
@@ -386,11 +388,14 @@ namespace FenraTo.ClientMaster
             lbchkbrokcode = false;
             // The handler unhooks itself because each check creates a new proxy and attaches a new
             // handler.
-            _MasterProxy.CheckVolBrokCodeCompleted -= new EventHandler<FenraTo.MasterProxy.CheckVolBrokCodeCompletedEventArgs>(_MasterProxy_CheckVolBrokCodeCompleted);
+            ((FenraTo.MasterProxy.MasterServiceClient)sender).CheckVolBrokCodeCompleted -= new EventHandler<FenraTo.MasterProxy.CheckVolBrokCodeCompletedEventArgs>(_MasterProxy_CheckVolBrokCodeCompleted);
+            int rowHandle;
+            if (!_volBrokRows.TryGetValue(sender, out rowHandle))
+                rowHandle = grvwSubbrok.FocusedRowHandle;
+            _volBrokRows.Remove(sender);
             if (e.Error == null && !string.IsNullOrWhiteSpace(e.Result))
             {
                 MyMessageHelper.ShowMessage(e.Result);
-                int rowHandle = grvwSubbrok.FocusedRowHandle;
                 // UserState carries the column's x:Name passed from CheckVolBrokCode
                 // ("colvolbrok1".."colvolbrok4"), not the field name. The four branches depend on
                 // those XAML names.
@@ -398,7 +403,7 @@ namespace FenraTo.ClientMaster
                 {
                     // A non-empty result from the server is a message rejecting the code. The cell
                     // is reset to a single space, the same blank value new rows are given.
-                    grdSubBrok.SetCellValue(grvwSubbrok.FocusedRowHandle, "cvolbrok1", " ");
+                    grdSubBrok.SetCellValue(rowHandle, "cvolbrok1", " ");
                     // Refocusing is queued on the dispatcher so it runs after the grid finishes
                     // the current cell change.
                     Dispatcher.BeginInvoke(new Action(() => grdSubBrok.CurrentColumn = grdSubBrok.Columns["cvolbrok1"]));
@@ -406,19 +411,19 @@ namespace FenraTo.ClientMaster
                 else
                     if (e.UserState.ToString() == "colvolbrok2")
                     {
-                        grdSubBrok.SetCellValue(grvwSubbrok.FocusedRowHandle, "cvolbrok2", " ");
+                        grdSubBrok.SetCellValue(rowHandle, "cvolbrok2", " ");
                         Dispatcher.BeginInvoke(new Action(() => grdSubBrok.CurrentColumn = grdSubBrok.Columns["cvolbrok2"]));
                     }
                     else
                         if (e.UserState.ToString() == "colvolbrok3")
                         {
-                            grdSubBrok.SetCellValue(grvwSubbrok.FocusedRowHandle, "cvolbrok3", " ");
+                            grdSubBrok.SetCellValue(rowHandle, "cvolbrok3", " ");
                             Dispatcher.BeginInvoke(new Action(() => grdSubBrok.CurrentColumn = grdSubBrok.Columns["cvolbrok3"]));
                         }
                         else
                             if (e.UserState.ToString() == "colvolbrok4")
                             {
-                                grdSubBrok.SetCellValue(grvwSubbrok.FocusedRowHandle, "cvolbrok4", " ");
+                                grdSubBrok.SetCellValue(rowHandle, "cvolbrok4", " ");
                                 Dispatcher.BeginInvoke(new Action(() => grdSubBrok.CurrentColumn = grdSubBrok.Columns["cvolbrok4"]));
                             }
             }
