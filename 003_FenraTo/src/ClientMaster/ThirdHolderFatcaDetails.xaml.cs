@@ -144,7 +144,7 @@ namespace FenraTo.ClientMaster
                                 var _iteminfo = _items.Where(j => j.Cidproofcode == e.EditValue.ToString());
                                
 
-                                if(_iteminfo!=null)
+                                if(_iteminfo.FirstOrDefault()!=null)
                                     leIDProof1.Text = _iteminfo.FirstOrDefault().Cidproofdesc;
                             }
                         }
@@ -369,7 +369,8 @@ namespace FenraTo.ClientMaster
                                 var _items = leTaxExmptCode.ItemsSource as List<getTaxExemptionSC>;
                                 var _iteminfo = _items.Where(j => j.CTaxCode == e.EditValue.ToString());
 
-                                leTaxExmptCode.Text = _iteminfo.FirstOrDefault().CTaxDescription;
+                                if (_iteminfo.FirstOrDefault() != null)
+                                    leTaxExmptCode.Text = _iteminfo.FirstOrDefault().CTaxDescription;
                             }
                         }
                     }
