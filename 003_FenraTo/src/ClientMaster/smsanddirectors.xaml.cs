@@ -159,8 +159,10 @@ namespace FenraTo.ClientMaster
             lcdpidcond.AllowNullInput = true;  
 
             grdSmsDetails.Columns[3].EditSettings = lcdpidcond;
-            // AddDefault can run more than once, from both insert and update, and each call adds
-            // these handlers again. A single edit can then raise them several times.
+            // AddDefault can run more than once, from both insert and update, so these handlers
+            // are detached before being attached again. A single edit raises each of them once.
+            this.grvwSmsDetails.CellValueChanging -= grvwSmsDetails_CellValueChanging;
+            this.grvwSmsDetails.CellValueChanged -= new CellValueChangedEventHandler(grvwSmsDetails_CellValueChanged);
             this.grvwSmsDetails.CellValueChanging += grvwSmsDetails_CellValueChanging;
             this.grvwSmsDetails.CellValueChanged += new CellValueChangedEventHandler(grvwSmsDetails_CellValueChanged);
         }
@@ -173,8 +175,8 @@ namespace FenraTo.ClientMaster
                 {
                     if (e.Column.FieldName == "Csendsms" | e.Column.FieldName == "Cindicator")
                     {
-                        string Csendsms = grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Csendsms"]).ToString();
-                        string Cindicator = grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Cindicator"]).ToString();
+                        string Csendsms = Convert.ToString(grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Csendsms"]));
+                        string Cindicator = Convert.ToString(grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Cindicator"]));
                         // The Indicator column is editable only while Send SMS is "Y". Value is
                         // editable only when an indicator is also set. Switching to "N" clears
                         // both.
@@ -308,6 +310,11 @@ namespace FenraTo.ClientMaster
                 {
                     UserDefineDetailContext = userdefineDetails[0];
                     grpUserDefined.DataContext = userdefineDetails[0];
+                }
+                else
+                {
+                    UserDefineDetailContext = new UserdefinedDetailsSC();
+                    grpUserDefined.DataContext = UserDefineDetailContext;
                 }
                 if (UserDefineDetailContext != null)
                 {
