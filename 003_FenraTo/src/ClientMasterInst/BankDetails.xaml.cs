@@ -94,7 +94,7 @@ namespace FenraTo.ClientMasterInst
         private void FillMaster()
         {
             _MasterProxy = ServiceFactory.CreateMasterClient();
-            _MasterProxy.getMasterDetailsCompleted += new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
+            _MasterProxy.getMasterDetailsCompleted -= new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
             _MasterProxy.getMasterDetailsCompleted += new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
             _MasterProxy.getMasterDetailsAsync(35, "");
         }
@@ -464,7 +464,7 @@ namespace FenraTo.ClientMasterInst
                         if (_cBankname != null)
                         {
                             object _cBankacno = gridConBankDetails.GetFocusedRowCellValue("Cbankactno");
-                            if (_cBankacno == null && e.Column.FieldName == "Cbankactno" || string.IsNullOrWhiteSpace(_cBankacno.ToString()))
+                            if (_cBankacno == null && e.Column.FieldName == "Cbankactno" || string.IsNullOrWhiteSpace(Convert.ToString(_cBankacno)))
                                 AppControls.MessageHelper.Show("Bank Account No can not be left Empty", "Message Box", true, gridConBankDetails, gridConBankDetails.Columns["Cbankactno"]);
                         }
                     }
@@ -882,7 +882,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (lo != null)
                         {
-                            var _SelDpid = e.Value.ToString();
+                            var _SelDpid = Convert.ToString(e.Value);
                             var _SelDCode = gridConDpDetails.GetFocusedRowCellValue("Cdpcode");
                             List<getBenMasterDetailSC> Loclist = lo.Where(i => i.Cbendpid == _SelDpid.ToString() & i.Cbendpcode == _SelDCode.ToString()).ToList();
                             if (Loclist != null && Loclist.Count > 0)
@@ -1079,9 +1079,9 @@ namespace FenraTo.ClientMasterInst
             if (loclientdp != null)
             {
                 // A new row is added only when no row with an empty bank name and account number
-                // is already waiting. This keeps at most one blank row. Trim throws if either
-                // field is null.
-                List<BankDetailsSC> _lCheckRows = loclientdp.Where(p => p.BankName.Trim() == string.Empty & p.Cbankactno.Trim() == string.Empty).ToList();
+                // is already waiting. This keeps at most one blank row. A null name or number
+                // counts as empty.
+                List<BankDetailsSC> _lCheckRows = loclientdp.Where(p => string.IsNullOrWhiteSpace(p.BankName) & string.IsNullOrWhiteSpace(p.Cbankactno)).ToList();
                 if (_lCheckRows.Count == 0)
                 {
                     // New rows get the first product from the product settings held in lcdpidcond.
@@ -1127,7 +1127,7 @@ namespace FenraTo.ClientMasterInst
             {
                 // Only one DP row with an empty DP code may be waiting. If one exists, focus moves
                 // to it and no row is added.
-                List<DPDetailsSC> _lCheckRows = loclientdp1.Where(p => p.Cdpcode.Trim() == string.Empty).ToList();
+                List<DPDetailsSC> _lCheckRows = loclientdp1.Where(p => string.IsNullOrWhiteSpace(p.Cdpcode)).ToList();
                 if (_lCheckRows.Count == 0)
                 {
                     // The exchange comes from the first exchange in the master list, and the
@@ -1228,15 +1228,15 @@ namespace FenraTo.ClientMasterInst
                     }
                 }
                 List<BankandDpOtherDetailsSC> _lObj = DeCompressor.Execute<List<BankandDpOtherDetailsSC>>(_lObjlist[2].ListItem);
-                // The third list must hold at least one record, because index 0 is read without a
-                // check.
-                BankDpDetailContext = _lObj[0];
+                // An empty third list leaves the other-details context cleared.
+                if (_lObj != null && _lObj.Count > 0)
+                    BankDpDetailContext = _lObj[0];
                 // On update, a client without DP rows gets one blank row to start from.
                 if (UserAction.CrudState == "Updated")
                 {
                     for (int x = 0; x < gridConBankDetails.Columns.Count - 1; x++)
                         gridConBankDetails.Columns[x].AllowEditing = DefaultBoolean.False;
-                    if (loclientdp1.Count == 0)
+                    if (loclientdp1 == null || loclientdp1.Count == 0)
                     {
                         loclientdp1 = new List<DPDetailsSC>();
                         CreateRowDP();
@@ -1247,8 +1247,11 @@ namespace FenraTo.ClientMasterInst
                             continue;
                         gridConDpDetails.Columns[i].AllowEditing = DefaultBoolean.False;
                     }
-                    BankDpDetailContext.IsEnable = true;
-                    BankDpDetailContext.IsReadOnly = false;
+                    if (BankDpDetailContext != null)
+                    {
+                        BankDpDetailContext.IsEnable = true;
+                        BankDpDetailContext.IsReadOnly = false;
+                    }
                 }
             }
         }
@@ -1563,7 +1566,7 @@ namespace FenraTo.ClientMasterInst
 
                                 if (_cCOPco2 != null)
                                 {
-                                    List<BankDetailsSC> _lCheckRows = loclientdp.Where(i => i.BankName.Trim() == string.Empty & i.Cbankactno.Trim() == string.Empty).ToList();
+                                    List<BankDetailsSC> _lCheckRows = loclientdp.Where(i => string.IsNullOrWhiteSpace(i.BankName) & string.IsNullOrWhiteSpace(i.Cbankactno)).ToList();
                                     if (_lCheckRows.Count == 0)
                                     {
                                         loclientdp.Add(new BankDetailsSC() { Nbankacttype = "Savings", Productname = _cCOPco2.FirstOrDefault().Productname.Trim().ToString(), Cpoagiven = "N", Cwmsflag = "N", Cdefaultmode = "Cheque", BankName = string.Empty });
