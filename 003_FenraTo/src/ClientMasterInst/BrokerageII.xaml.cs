@@ -74,6 +74,10 @@ namespace FenraTo.ClientMasterInst
                 _MasterProxy = ServiceFactory.CreateMasterClient();
                 _MasterProxy.getBrokCodeMasterAsync(2, null);
                 _MasterProxy.getBrokCodeMasterCompleted += new EventHandler<getBrokCodeMasterCompletedEventArgs>(_MasterProxy_getBrokCodeMasterCompleted);
+                grvwCarryFwd.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
+                grvwTurnover.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
+                grvwCarryFwd.CellValueChanging -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
+                grvwTurnover.CellValueChanging -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwTurnover_CellValueChanging);
                 grvwCarryFwd.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
                 grvwTurnover.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
                 grvwCarryFwd.CellValueChanging += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
@@ -167,6 +171,10 @@ namespace FenraTo.ClientMasterInst
                 grdCarryForward.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 grdTurnover.Columns[3].EditSettings = lcNewDate2;
                 grdTurnover.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                grvwCarryFwd.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
+                grvwTurnover.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
+                grvwCarryFwd.CellValueChanging -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
+                grvwTurnover.CellValueChanging -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwTurnover_CellValueChanging);
                 grvwCarryFwd.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanged);
                 grvwTurnover.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwTurnover_CellValueChanged);
                 grvwCarryFwd.CellValueChanging += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(grvwCarryFwd_CellValueChanging);
@@ -248,22 +256,22 @@ namespace FenraTo.ClientMasterInst
                     // no row and does no duplicate check.
                     if (lcGridValue == Convert.ToDateTime("31/12/2999"))
                         return;
-                    obj = grdTurnover.SelectedItem as TurnoverBrokSC;
+                    obj = grdTurnover.GetRow(grvwTurnover.FocusedRowHandle) as TurnoverBrokSC;
                     // This looks for another row with the same exchange, book type, book type
-                    // code, product, brokerage code, description and date. A row whose list
-                    // position equals its Rowid is not counted. SingleOrDefault throws if more
-                    // than one row matches.
-                    TurnoverBrokSC loMatch = GridTurnList.SingleOrDefault(i => i.Cexchange == lcExchBrok
+                    // code, product, brokerage code, description and date. The edited row itself
+                    // is not counted. The first matching row is used.
+                    TurnoverBrokSC loMatch = GridTurnList.FirstOrDefault(i => i.Cexchange == lcExchBrok
                        && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcTurnBookCd &&
-                       i.NProductcode == lnTurnProdCode && i.Cturnbrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtturnvalidupto == lcGridValue && GridTurnList.IndexOf(i) != i.Rowid);
+                       i.NProductcode == lnTurnProdCode && i.Cturnbrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtturnvalidupto == lcGridValue && i != obj);
                     // The transaction number on the edited row is zeroed before the duplicate
-                    // result is acted on. It stays zero even when the edit is rejected below.
+                    // result is acted on. It is put back when the edit is rejected below.
                     obj.NBroktransno = 0;
                     grdTurnover.RefreshRow(grvwTurnover.FocusedRowHandle);
 
                     if (loMatch != null)
                     {
                         MessageHelper.Show("Record Already Exist");
+                        obj.NBroktransno = lnTransNoCol;
                         // On a duplicate, the brokerage code is written back and the date is
                         // returned to open-ended 31/12/2999.
                         grdTurnover.SetCellValue(e.RowHandle, "Cturnbrokcode", lcBrokCode);
@@ -327,19 +335,20 @@ namespace FenraTo.ClientMasterInst
                     DateTime lcGridValue = (DateTime)grdCarryForward.GetCellValue(grvwCarryFwd.FocusedRowHandle, "Dtbadlavalidupto");
                     if (lcGridValue == Convert.ToDateTime("31/12/2999"))
                         return;
-                    obj = grdCarryForward.SelectedItem as CarryForwardBrokSC;
-                    CarryForwardBrokSC loMatch = GridCarryList.SingleOrDefault(i => i.Cexchange == lcExchBrok
+                    obj = grdCarryForward.GetRow(grvwCarryFwd.FocusedRowHandle) as CarryForwardBrokSC;
+                    CarryForwardBrokSC loMatch = GridCarryList.FirstOrDefault(i => i.Cexchange == lcExchBrok
                      && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcCarryBookCd
-                     && i.NProductcode == lnCarryProdCode && i.Cbadlabrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtbadlavalidupto == lcGridValue && GridCarryList.IndexOf(i) != i.Rowid);
+                     && i.NProductcode == lnCarryProdCode && i.Cbadlabrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtbadlavalidupto == lcGridValue && i != obj);
                     // The carry-forward side follows the same rules as the turnover handler. The
                     // edited row's transaction number is zeroed before the duplicate result is
-                    // used.
+                    // used, and put back when the edit is rejected.
                     obj.NBroktransno = 0;
                     grdCarryForward.RefreshRow(grvwCarryFwd.FocusedRowHandle);
 
                     if (loMatch != null)
                     {
                         MessageHelper.Show("Record Already Exist");
+                        obj.NBroktransno = lnTransNoCol;
                         grdCarryForward.SetCellValue(e.RowHandle, "Cbadlabrokcode", lcBrokCode);
                         grdCarryForward.SetCellValue(e.RowHandle, "Dtbadlavalidupto", "31/12/2999");
                         grdCarryForward.RefreshRow(e.RowHandle);
