@@ -111,7 +111,9 @@ namespace FenraTo.ClientMasterInst
                 cbcSalesTrade.AutoComplete = true;
                 cbcSalesTrade.ImmediatePopup = true;
 
+                grvwExtraLevies.CellValueChanging -= grvwExtraLevies_CellValueChanging;
                 grvwExtraLevies.CellValueChanging += new CellValueChangedEventHandler(grvwExtraLevies_CellValueChanging);
+                grvwExtraLevies.CellValueChanged -= grvwExtraLevies_CellValueChanged;
                 grvwExtraLevies.CellValueChanged += new CellValueChangedEventHandler(grvwExtraLevies_CellValueChanged);
                 ExtraChargesContext.IsReadOnly = false;
             }
@@ -173,8 +175,9 @@ namespace FenraTo.ClientMasterInst
                 grdExtraLevies.Columns[3].EditSettings = lcNewDate1;
                 grdExtraLevies.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.False;
 
-                // This handler is also attached in AddClick for updates, so both paths together
-                // can run it twice per edit.
+                // This handler is also attached in AddClick for updates; it is detached first so
+                // it runs once per edit.
+                grvwExtraLevies.CellValueChanged -= grvwExtraLevies_CellValueChanged;
                 grvwExtraLevies.CellValueChanged += new CellValueChangedEventHandler(grvwExtraLevies_CellValueChanged);
 
                 cbcOneSide.ItemsSource = _static.OneSideOn;
@@ -197,6 +200,7 @@ namespace FenraTo.ClientMasterInst
                 cbcSalesTrade.ImmediatePopup = true;
                 cbcSalesTrade.SelectedIndex = 0;
 
+                grvwExtraLevies.CellValueChanging -= grvwExtraLevies_CellValueChanging;
                 grvwExtraLevies.CellValueChanging +=new CellValueChangedEventHandler(grvwExtraLevies_CellValueChanging);
             }
         }
@@ -260,9 +264,9 @@ namespace FenraTo.ClientMasterInst
 
                 ExtraLeviesChargesSC loBrokRow = grdExtraLevies.SelectedItem as ExtraLeviesChargesSC;
                 // The match must be a different list entry from the edited row: an entry counts as
-                // a duplicate only when its list position differs from its Rowid, so the row being
+                // a duplicate only when it is not the edited row object itself, so the row being
                 // edited does not match itself. SingleOrDefault throws if two entries match.
-                ExtraLeviesChargesSC loBrokI = loExtra.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcExtraBookCd && i.Nproductcode == lnExtraProdCode && i.Clientextrabrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtclientextravalidupto == lcGridValue && loExtra.IndexOf(i) != i.Rowid);
+                ExtraLeviesChargesSC loBrokI = loExtra.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcExtraBookCd && i.Nproductcode == lnExtraProdCode && i.Clientextrabrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtclientextravalidupto == lcGridValue && !ReferenceEquals(i, loBrokRow));
 
                 // Zeroing the transaction number on the edited row happens before the duplicate
                 // check, so it is set whether or not the edit is then reverted.
@@ -361,7 +365,7 @@ namespace FenraTo.ClientMasterInst
         {
             List<ListContainer> loConList = null;
             // Unsubscribing first means this handler runs once for each request made.
-            _MasterProxy.getBrokCodeMasterCompleted -= _MasterProxy_getBrokCodeMasterCompleted;
+            ((MasterServiceClient)sender).getBrokCodeMasterCompleted -= _MasterProxy_getBrokCodeMasterCompleted;
             List<BrokExtraCodeMasterSC> loBrokerExtraCode = null;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out loConList))
             {
