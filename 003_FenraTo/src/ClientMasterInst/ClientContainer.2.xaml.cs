@@ -135,7 +135,7 @@ namespace FenraTo.ClientMasterInst
                 GenerateForm(FormName.ExtraDetails, _ExtraDetails);
                 GenerateForm(FormName.KRAI, _KRADetails1);
                 GenerateForm(FormName.KRAII, _KRADetailsII);
-                GenerateForm(FormName.JointHolder, _KRADetailsII);
+                GenerateForm(FormName.JointHolder, _JointHolders);
                 GenerateForm(FormName.FATCA, _FatcaDetails);
                 GenerateForm(FormName.FATCA1, _FatcaDetails1);
                 GenerateForm(FormName.SHFATCA, _ShFatcaDetails);
