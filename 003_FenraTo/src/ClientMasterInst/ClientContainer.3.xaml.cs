@@ -147,6 +147,7 @@ namespace FenraTo.ClientMasterInst
                     // SelectedItem may be null here; only the "as" cast is guarded, not the member
                     // reads below, so the catch logs any failure.
                     var val = gcSearch.GridControl.SelectedItem as getSearchData;
+                    bool dummyPicked = false;
                     if (_flagtrue)
                     {
                         seTerminalBOID.Text = val.CTERMINALID;
@@ -158,6 +159,7 @@ namespace FenraTo.ClientMasterInst
                         {
                             seDummyClient.Text = val.CCLIENTCODE;
                             FiredFrom = string.Empty;
+                            dummyPicked = true;
                         }
                         else
                         {
@@ -167,12 +169,15 @@ namespace FenraTo.ClientMasterInst
                     }
 
 
-                    // The selected client code is applied to seClientBOID on every branch,
-                    // including the dummy and terminal ones, and the record is reloaded for it.
+                    // The selected client code is applied to seClientBOID for a client or terminal
+                    // pick, not for a dummy one, and the record is reloaded for it.
                     var clientCode = ((getSearchData) gcSearch.GridControl.SelectedItem).CCLIENTCODE;
 
-                    seClientBOID.Text=clientCode;
-                    GetCurrRecord(null, clientCode);
+                    if (!dummyPicked)
+                    {
+                        seClientBOID.Text=clientCode;
+                        GetCurrRecord(null, clientCode);
+                    }
                     gcSearch.Hide();
                     completedWork = false;
                 }
