@@ -187,10 +187,9 @@ namespace FenraTo.ClientMasterInst
                         _KRADetails1.txtOther.IsReadOnly = true;
                         _KRADetails1.txtOther.IsEnabled = false;
                     }
-                    // Takes the fourth character of the PAN text, so any non-blank text must have
-                    // at least four characters or Substring throws. Blank text yields an empty
-                    // string, which never matches "P".
-                    var _panCardValue = !string.IsNullOrWhiteSpace(_ClientInformation.txtPanCard.Text) ? _ClientInformation.txtPanCard.Text.Substring(3, 1) : string.Empty;
+                    // Takes the fourth character of the PAN text. Blank text or text shorter than
+                    // four characters yields an empty string, which never matches "P".
+                    var _panCardValue = !string.IsNullOrWhiteSpace(_ClientInformation.txtPanCard.Text) && _ClientInformation.txtPanCard.Text.Length > 3 ? _ClientInformation.txtPanCard.Text.Substring(3, 1) : string.Empty;
                     // Either a "P" in the fourth PAN position or the Individual category is enough
                     // to treat the client as an individual entity.
                     if (_panCardValue == "P" | ClientInformationContext.Uccclientcategory == "Individual")
@@ -240,7 +239,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         // Same fourth-character PAN test as on the KRA tab, but here only the PAN
                         // decides. The category is not consulted.
-                        var _panCardValue = !string.IsNullOrWhiteSpace(_ClientInformation.txtPanCard.Text) ? _ClientInformation.txtPanCard.Text.Substring(3, 1) : string.Empty;
+                        var _panCardValue = !string.IsNullOrWhiteSpace(_ClientInformation.txtPanCard.Text) && _ClientInformation.txtPanCard.Text.Length > 3 ? _ClientInformation.txtPanCard.Text.Substring(3, 1) : string.Empty;
                         if (_panCardValue == "P")
                         {
                             // Clearing the source empties the reference grid, not just locks it.
