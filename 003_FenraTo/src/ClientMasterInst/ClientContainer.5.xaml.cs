@@ -57,14 +57,14 @@ namespace FenraTo.ClientMasterInst
                             : _RemissierDetails1.cbcjobbingtype1.Text
                         : string.Empty);
 
-                    // Calling ToString() on the cell value throws NullReferenceException when the
-                    // cell is null and its rate is not being replaced. A null cell reaches this
-                    // branch when the Old value is not 0.
+                    // Convert.ToString turns a null cell value into an empty string when its rate
+                    // is not being replaced. A null cell reaches this branch when the Old value is
+                    // not 0.
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deliveryrate1", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate1) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate1"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate11)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate1").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate1"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype1", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcdeliverytype1.Text)
@@ -76,7 +76,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate1) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate1"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate11)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate1").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate1"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype1", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype1.Text)
@@ -88,7 +88,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate1) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate1"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate11)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate1").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate1"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype1", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcoptiontype1.Text)
@@ -117,7 +117,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate2) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate2"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate12)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate2").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate2"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype2", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcdeliverytype2.Text)
@@ -129,7 +129,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate2) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate2"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate12)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate2").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate2"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype2", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype2.Text)
@@ -141,7 +141,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate2) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate2"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate12)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate2").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate2"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype2", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcoptiontype2.Text)
@@ -173,7 +173,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate3) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate3"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate13)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate3").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate3"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype3", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcdeliverytype3.Text)
@@ -185,7 +185,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate3) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate3"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate13)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate3").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate3"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype3", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype3.Text)
@@ -197,7 +197,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate3) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate3"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate13)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate3").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate3"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype3", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcoptiontype3.Text)
@@ -226,7 +226,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate4) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate4"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate14)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate4").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate4"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype4", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcdeliverytype4.Text)
@@ -238,7 +238,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate4) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate4"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate14)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate4").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate4"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype4", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype4.Text)
@@ -250,7 +250,7 @@ namespace FenraTo.ClientMasterInst
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate4) ==
                           Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate4"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate14)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate4").ToString()
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate4"))
                         : string.Empty);
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype4", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcoptiontype4.Text)
