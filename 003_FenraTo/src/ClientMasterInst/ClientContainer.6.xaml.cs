@@ -128,6 +128,8 @@ namespace FenraTo.ClientMasterInst
             searchMethod();
         }
 
+        private BrokerageI _ZoomBrokerageI = null;
+
         /// <summary>
         /// <Description>This method is open Brokerage1 form in Brokerage Details</Description>
         /// </summary>
@@ -138,9 +140,12 @@ namespace FenraTo.ClientMasterInst
             if (_BrokerageI == null)
                 _BrokerageI = new BrokerageI();
 
-            // Handlers are added on every click while _BrokerageI is kept and reused, so each
-            // later click attaches another copy and one zoom event then opens the zoom form once
-            // per earlier click.
+            // Handlers are added once per _BrokerageI instance, since the form is kept and reused
+            // across clicks (InitAllPages may create it first) and one zoom event must open the
+            // zoom form once.
+            if (_ZoomBrokerageI != _BrokerageI)
+            {
+                _ZoomBrokerageI = _BrokerageI;
             _BrokerageI.BrokIZoom += new EventHandler((s1, e1) =>
             {
                 string BrokCode = string.Empty;
@@ -175,6 +180,7 @@ namespace FenraTo.ClientMasterInst
                 FenraTo.Master.BrokerageMaster.TurnOverBrokerage _child = new FenraTo.Master.BrokerageMaster.TurnOverBrokerage(BrokCode);
                 GenerateForm(FormName.BrokZoom, _child);
             });
+            }
 
             // The form is shown before loading so AddClick and getRecord act on a form already
             // placed in the container.
