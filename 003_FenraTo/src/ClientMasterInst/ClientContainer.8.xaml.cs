@@ -397,7 +397,7 @@ namespace FenraTo.ClientMasterInst
         {
             try
             {
-                if (e.Key == Key.CrSel)
+                if (e.Key == Key.LeftCtrl || e.Key == Key.RightCtrl)
                     _CtrlPressed = true;
 
                 // Keys pressed while not armed are ignored entirely, including the digit keys.
@@ -622,8 +622,8 @@ namespace FenraTo.ClientMasterInst
                             _ClientInformation.ClientInformationContext.Cashturnoverbrok = _DummyDetails[0].Cashturnoverbrok;
                             _ClientInformation.ClientInformationContext.Nriclient = _DummyDetails[0].Nriclient;
 
-                            _ClientInformation.ClientInformationContext.Cfobrokerage = _DummyDetails[0].CMarginclient;
-                            _ClientInformation.ClientInformationContext.CMarginclient = _DummyDetails[0].Nstorenetratein4Digit;
+                            _ClientInformation.ClientInformationContext.Cfobrokerage = _DummyDetails[0].Cfobrokerage;
+                            _ClientInformation.ClientInformationContext.CMarginclient = _DummyDetails[0].CMarginclient;
                             _ClientInformation.ClientInformationContext.Nstorenetratein4Digit = _DummyDetails[0].Nstorenetratein4Digit;
 
                             _ClientInformation.ClientInformationContext.Cmaintainportfolio = _DummyDetails[0].Cmaintainportfolio;
