@@ -198,7 +198,7 @@ namespace FenraTo.ClientMasterInst
 							// only slot 3 is filled, one row is produced with ReferenceCode "3".
 							for (int i = 0; i <= 19; i++)
 							{
-								if (!string.IsNullOrWhiteSpace(referedcode.GetValue(i).ToString()) && !string.IsNullOrWhiteSpace(referedname.GetValue(i).ToString()))
+								if (!string.IsNullOrWhiteSpace(referedcode[i]) && !string.IsNullOrWhiteSpace(referedname[i]))
 								{
 									_GroupDetails.Add(new Model.getReferenceMasterSC()
 									{
