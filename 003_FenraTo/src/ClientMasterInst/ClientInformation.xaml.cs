@@ -1196,10 +1196,11 @@ namespace FenraTo.ClientMasterInst
                         {
 
                             // The client access date may not be later than the company's system
-                            // date. Both are parsed as dd/MM/yyyy in en-GB, and Helper.year4Dig is
-                            // applied to the displayed text first.
-                            DateTime LocClientAccessDate = DateTime.ParseExact(Helper.year4Dig(DtClientAccess.DisplayText), "dd/MM/yyyy",
-                                            new System.Globalization.CultureInfo("en-GB"));
+                            // date. Both are parsed in en-GB, and Helper.year4Dig is applied to the
+                            // displayed text first; the editor's mask shows dd/MM/yyyy HH:mm.
+                            DateTime LocClientAccessDate;
+                            if (!DateTime.TryParseExact(Helper.year4Dig(DtClientAccess.DisplayText), new[] { "dd/MM/yyyy", "dd/MM/yyyy HH:mm" },
+                                            new System.Globalization.CultureInfo("en-GB"), System.Globalization.DateTimeStyles.None, out LocClientAccessDate)) return;
 
                             DateTime LocCompDate = DateTime.ParseExact(CurrentCompany.sysDate, "dd/MM/yyyy",
                                     new System.Globalization.CultureInfo("en-GB"));
@@ -1342,7 +1343,7 @@ namespace FenraTo.ClientMasterInst
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
                     if (leAddressProof != null)
-                        ClientInformationContext.Addressproofper = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                        ClientInformationContext.Addressproofper = e.EditValue != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                 }
             }
         }
@@ -1355,9 +1356,9 @@ namespace FenraTo.ClientMasterInst
                 {
                     // The same code goes to both Addressproofcor and Caddressproofcode.
                     // Caddressproofcode is also the field the "same as" copy fills.
-                    ClientInformationContext.Addressproofcor = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;   
+                    ClientInformationContext.Addressproofcor = e.EditValue != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;   
                     if (leCorrAddressProof != null)
-                        ClientInformationContext.Caddressproofcode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                        ClientInformationContext.Caddressproofcode = e.EditValue != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                 }
             }
         }
@@ -1371,7 +1372,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    ClientInformationContext.Cnationalitycode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                    ClientInformationContext.Cnationalitycode = e.EditValue != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                 }
             }
         }
@@ -1688,7 +1689,7 @@ namespace FenraTo.ClientMasterInst
                             {
                                 // A GST number must have 15 characters. Its first two must equal
                                 // the first two of the state code, and characters 3–12 must equal
-                                // the PAN text exactly as it is shown.
+                                // the PAN, ignoring case; a masked PAN is read from the context.
                                 if (ctxtGstNumber.Text.Length != 15)
                                 {
                                     MessageHelper.Show("GST number should be 15 digit", "Error");
@@ -1724,7 +1725,8 @@ namespace FenraTo.ClientMasterInst
                                     return;
                                 }
 
-                                if (ctxtGstNumber.Text.Substring(2, 10) != txtPanCard.Text)
+                                var lv_gst_pan = txtPanCard.Text.IndexOf("**") > 0 ? ClientInformationContext.Pancardno : txtPanCard.Text;
+                                if (!string.Equals(ctxtGstNumber.Text.Substring(2, 10), lv_gst_pan, StringComparison.OrdinalIgnoreCase))
                                 {
                                     MessageHelper.Show("Invalid GST Number", "Error");
                                     return;
