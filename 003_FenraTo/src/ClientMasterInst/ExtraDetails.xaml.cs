@@ -21,8 +21,8 @@ namespace FenraTo.ClientMasterInst
         MasterServiceClient _MasterProxy = null;
         StaticCollection _static = new StaticCollection();
         /// <summary>
-        /// Set when the funds POA date is found to lie after the system date, and set again once a
-        /// closure date passes its check. While it is set, the closure-date check is skipped.
+        /// Set when the funds POA date is found to lie after the system date. While it is set, the
+        /// closure-date check is skipped.
         /// </summary>
         bool _CheckDateFlag = false;
         #endregion
@@ -151,6 +151,8 @@ namespace FenraTo.ClientMasterInst
         public void getRecord(int RecordNo, string Clientcode)
         {
             if (_TabContainer.TabActive == false) IsLoading = true;
+            if (_MasterProxy != null)
+                _MasterProxy.getExtraDetailsCompleted -= new EventHandler<getExtraDetailsCompletedEventArgs>(_MasterProxy_getExtraDetailsCompleted);
             _MasterProxy = ServiceFactory.CreateMasterClient();
             _MasterProxy.getExtraDetailsAsync(RecordNo, Clientcode);
             _MasterProxy.getExtraDetailsCompleted += new EventHandler<getExtraDetailsCompletedEventArgs>(_MasterProxy_getExtraDetailsCompleted);
@@ -184,14 +186,15 @@ namespace FenraTo.ClientMasterInst
                     if (ExtraDetailContext != null)
                     {
                         // In update mode the span-interest combo resets to its first entry, and
-                        // that entry's text overwrites the loaded value.
+                        // that entry's text is used only when no value was loaded.
                         if (UserAction.CrudState == "Updated")
                         {
+                            string loadedSpan = ExtraDetailContext.Spanintereston;
                             cbcSpanInterest.ItemsSource = _static.SpanInterest;
                             cbcSpanInterest.DisplayMember = "DisplayMember";
                             cbcSpanInterest.ValueMember = "CValueMember";
                             cbcSpanInterest.SelectedIndex = 0;
-                            ExtraDetailContext.Spanintereston = cbcSpanInterest.Text;
+                            ExtraDetailContext.Spanintereston = string.IsNullOrEmpty(loadedSpan) ? cbcSpanInterest.Text : loadedSpan;
                             ExtraDetailContext.IsReadOnly = false;
                             EnableWapServiceContext.IsReadOnly = false;
                             txtwappassword.IsReadOnly = false;
@@ -298,9 +301,9 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    // With a bound value but empty text, ParseExact throws. The text must match
+                    // Empty text is skipped, so only entered text is parsed. The text must match
                     // dd/MM/yyyy exactly, so 5/3/2024 fails.
-                    if (ExtraDetailContext.Dpoadatefunds != null || !string.IsNullOrWhiteSpace(dtpoadatefunds.DisplayText))
+                    if (!string.IsNullOrWhiteSpace(dtpoadatefunds.DisplayText))
                     {
                         DateTime poafunds = DateTime.ParseExact(dtpoadatefunds.DisplayText, "dd/MM/yyyy", new CultureInfo("en-GB"));
                         // The system date comes from the company setting in the same fixed format.
@@ -328,7 +331,7 @@ namespace FenraTo.ClientMasterInst
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
                     // No today check is done here, unlike the funds POA date.
-                    if (ExtraDetailContext.Dpoadatesecs != null || !string.IsNullOrWhiteSpace(dtpoadatesec.DisplayText))
+                    if (!string.IsNullOrWhiteSpace(dtpoadatesec.DisplayText))
                     {
                         DateTime poasec = DateTime.ParseExact(dtpoadatesec.DisplayText, "dd/MM/yyyy", new CultureInfo("en-GB"));
                         ExtraDetailContext.Dpoadatesecs = poasec;
@@ -392,9 +395,9 @@ namespace FenraTo.ClientMasterInst
                             MessageHelper.Show("Closure Date cannot be less than Agreement Date", "Message Box", dtClosureDate);
                             return;
                         }
-                        // After one successful check, further closure edits are not validated
-                        // again until a valid funds POA date clears the flag.
-                        _CheckDateFlag = true;
+                        // A successful check leaves the flag clear, so further closure edits are
+                        // validated again.
+                        _CheckDateFlag = false;
                     }
                 }
             }
