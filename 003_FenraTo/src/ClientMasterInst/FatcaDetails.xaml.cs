@@ -171,14 +171,14 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                 {
-                    getCityStateLookupSC _objCountry = cbcForeignCountry.SelectedItem as getCityStateLookupSC;
+                    getKraCityStateLookupSC _objCountry = cbcForeignCountry.SelectedItem as getKraCityStateLookupSC;
                     if (_objCountry != null)
                     {
                         if (_objCountry.Ccountry == "India")
                         {
                             // The comparison with "India" is case-sensitive.
                             // nForeignmobile_LostFocus and nForeignpincode_LostFocus instead
-                            // compare FatcaDetailsContext.ForeignCountry with "INDIA".
+                            // compare FatcaDetailsContext.ForeignCountry with "INDIA", ignoring case.
                             IEnumerable<getCityStateLookupSC> _type = _citystate.Where(i => i.Ccountry == _objCountry.Ccountry);
 
                             List<getCityStateLookupSC> _disallowValues = new List<getCityStateLookupSC>();
@@ -274,7 +274,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.IDtype1Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (leIDProof1 != null)
+                        if (leIDProof1 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(leIDProof1)).ItemsSource as List<getKraIDProofSC>);
                             var _temps = from j in _items where j.Cidproofcode == e.EditValue.ToString() select j;
@@ -296,7 +296,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.IDtype2Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (leIDProof2 != null)
+                        if (leIDProof2 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(leIDProof2)).ItemsSource as List<getKraIDProofSC>);
                             var _temps = from j in _items where j.Cidproofcode == e.EditValue.ToString() select j;
@@ -318,7 +318,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.IDtype3Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (leIDProof3 != null)
+                        if (leIDProof3 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(leIDProof3)).ItemsSource as List<getKraIDProofSC>);
                             var _temps = from j in _items where j.Cidproofcode == e.EditValue.ToString() select j;
@@ -340,7 +340,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.IDtype4Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (leIDProof4 != null)
+                        if (leIDProof4 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(leIDProof4)).ItemsSource as List<getKraIDProofSC>);
                             var _temps = from j in _items where j.Cidproofcode == e.EditValue.ToString() select j;
@@ -362,7 +362,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.SourceofwealthCode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (leSourceWealth != null)
+                        if (leSourceWealth != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(leSourceWealth)).ItemsSource as List<getSourceWealthSC>);
                             var _temps = from j in _items where j.CCode == e.EditValue.ToString() select j;
@@ -384,7 +384,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.Taxresidence1Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (cbcTaxResi1 != null)
+                        if (cbcTaxResi1 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(cbcTaxResi1)).ItemsSource as List<getKraCityStateLookupSC>);
                             var _temps = from j in _items where j.Ccountry == e.EditValue.ToString() select j;
@@ -406,7 +406,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.Taxresidence2Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (cbcTaxResi2 != null)
+                        if (cbcTaxResi2 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(cbcTaxResi2)).ItemsSource as List<getKraCityStateLookupSC>);
                             var _temps = from j in _items where j.Ccountry == e.EditValue.ToString() select j;
@@ -428,7 +428,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.Taxresidence3Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (cbcTaxResi3 != null)
+                        if (cbcTaxResi3 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(cbcTaxResi3)).ItemsSource as List<getKraCityStateLookupSC>);
                             var _temps = from j in _items where j.Ccountry == e.EditValue.ToString() select j;
@@ -450,7 +450,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.Taxresidence4Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (cbcTaxResi4 != null)
+                        if (cbcTaxResi4 != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(cbcTaxResi4)).ItemsSource as List<getKraCityStateLookupSC>);
                             var _temps = from j in _items where j.Ccountry == e.EditValue.ToString() select j;
@@ -472,7 +472,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         if (e.EditValue != null)
                             FatcaDetailsContext.cTaxexemptcode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                        if (leTaxExmptCode != null)
+                        if (leTaxExmptCode != null && e.EditValue != null)
                         {
                             var _items = (((DevExpress.Xpf.Editors.LookUpEditBase)(leTaxExmptCode)).ItemsSource as List<getTaxExemptionSC>);
                             var _temps = from j in _items where j.CTaxCode == e.EditValue.ToString() select j;
@@ -497,7 +497,7 @@ namespace FenraTo.ClientMasterInst
                         // ExchangeName source, not from the service.
                         ComboBoxSource listedexc = _static.ExchangeName;
                         var _TempListExch = from i in listedexc where i.CValueMember == e.EditValue.ToString() select i;
-                        if (_TempListExch != null)
+                        if (e.EditValue != null && _TempListExch != null)
                             cbcListedExch.Text = _TempListExch.FirstOrDefault().DisplayMember;
                     }
                 }
@@ -531,7 +531,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (FatcaDetailsContext != null || e.EditValue != null)
+                    if (FatcaDetailsContext != null && e.EditValue != null)
                     {
                         FatcaDetailsContext.CountryBirthCode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     }
@@ -551,7 +551,7 @@ namespace FenraTo.ClientMasterInst
                             FatcaDetailsContext.CorpServicesCode = ReturnCorpServiceCode(e.EditValue.ToString());
                         ComboBoxSource _CorpServices = _static.CorpServices;
                         var obj = from i in _CorpServices where i.CValueMember == e.EditValue.ToString() select i;
-                        if (obj != null)
+                        if (e.EditValue != null && obj != null)
                             cbcCorpService.Text = obj.FirstOrDefault().DisplayMember;
                     }
                 }
@@ -564,7 +564,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (FatcaDetailsContext != null || e.EditValue != null)
+                    if (FatcaDetailsContext != null && e.EditValue != null)
                     {
                         FatcaDetailsContext.cFFIFEflag = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     }
@@ -578,7 +578,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (FatcaDetailsContext != null || e.EditValue != null)
+                    if (FatcaDetailsContext != null && e.EditValue != null)
                     {
                         FatcaDetailsContext.cGIINno = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     }
@@ -859,7 +859,7 @@ namespace FenraTo.ClientMasterInst
         }
 
         /// <summary>
-        /// Checks the minimum mobile length only when the saved foreign country is exactly "INDIA"
+        /// Checks the minimum mobile length only when the saved foreign country is "INDIA", ignoring case,
         /// and the box is not empty. Fewer than 10 characters shows a message, with the field
         /// passed to MessageHelper.Show. Longer input is already limited by the mask.
         /// </summary>
@@ -869,7 +869,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                 {
-                    if(!string.IsNullOrWhiteSpace(nForeignmobile.Text) && FatcaDetailsContext.ForeignCountry == "INDIA")
+                    if(!string.IsNullOrWhiteSpace(nForeignmobile.Text) && string.Equals(FatcaDetailsContext.ForeignCountry, "INDIA", StringComparison.OrdinalIgnoreCase))
                     {
                         string StringMobileNo = Convert.ToString(nForeignmobile.Text);
                         int Length = StringMobileNo.Length;
@@ -896,7 +896,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" || UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (!string.IsNullOrWhiteSpace(nForeignpincode.Text) && FatcaDetailsContext.ForeignCountry == "INDIA" && !_CheckCancel._CancelFlag)
+                    if (!string.IsNullOrWhiteSpace(nForeignpincode.Text) && string.Equals(FatcaDetailsContext.ForeignCountry, "INDIA", StringComparison.OrdinalIgnoreCase) && !_CheckCancel._CancelFlag)
                     {
                         string StringMobileNo = Convert.ToString(nForeignpincode.Text);
                         int Length = StringMobileNo.Length;
