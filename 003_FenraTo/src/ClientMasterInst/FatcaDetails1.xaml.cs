@@ -174,21 +174,23 @@ namespace FenraTo.ClientMasterInst
 
         void _MasterProxy_getFatcaDetailsCompleted(object sender, FenraTo.MasterProxy.getFatcaDetailsCompletedEventArgs e)
         {
+            // Only the response to the latest getRecord request is applied.
+            if (!ReferenceEquals(sender, _MasterProxy)) return;
             List<Model.ListContainer> ActiveTab = null;
 
             this.IsLoading = false;
 
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<Model.ListContainer>>(e.Result, out ActiveTab))
             {
-                if (ActiveTab.Count > 0)
+                if (ActiveTab.Count > 1)
                 {
                     // The FATCA record sits at index 1 of the returned container list, and only
-                    // the first row is used; a count of 1 or an empty inner list would fail here,
-                    // since only Count > 0 is checked.
+                    // the first row is used; an empty inner list leaves the current context as is.
                     var _itemsource = DeCompressor.Execute<List<Model.FatcaDetailsISC>>(ActiveTab[1].ListItem);
                     // Replacing the context rebinds every field on the layout to the loaded
                     // record.
-                    FatcaDetailsIContext = _itemsource[0];
+                    if (_itemsource != null && _itemsource.Count > 0)
+                        FatcaDetailsIContext = _itemsource[0];
                 }
             }
         }
