@@ -145,11 +145,12 @@ namespace FenraTo.ClientMasterInst
                     // 20 to 29 takeOnly
                     if (_getlablename.Count >= i && _getlablename.Count <= FordisplayCount)
                     {
-                        // The window is the twenty-first to thirtieth entries of the server list.
+                        // The window is the twenty-first to thirtieth entries of the server list,
+                        // as far as the list goes.
                         // It is applied only when the server returns between 20 and 30 labels. Any
                         // other count leaves _LabelName empty, so the User Defined box gets no
                         // fields at all.
-                        for (int j = i; j < FordisplayCount; j++)
+                        for (int j = i; j < FordisplayCount && j < _getlablename.Count; j++)
                         {
                             _LabelName.Add(new GetLabelidentifierSC { Labelidentifier = _getlablename[j].Labelidentifier, Nlabelnumber = _getlablename[j].Nlabelnumber });
 
@@ -312,7 +313,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         // A slot is shown only when both its code and its name are non-blank.
                         // Half-filled slots are dropped from the grid.
-                        if (!string.IsNullOrWhiteSpace(VL_Refernce_RefCode.GetValue(i).ToString()) && !string.IsNullOrWhiteSpace(VL_Refernce_RefName.GetValue(i).ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(VL_Refernce_RefCode.GetValue(i))) && !string.IsNullOrWhiteSpace(Convert.ToString(VL_Refernce_RefName.GetValue(i))))
                         {
                             // ReferenceCode keeps the original slot number, not the row position.
                             // For example, if only slots 2 and 5 are filled, the grid shows S.No
@@ -645,9 +646,9 @@ namespace FenraTo.ClientMasterInst
             {
                 if (leSubFamily != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    // These PopupClosed handlers store the selected value in the record's name
+                    // These PopupClosed handlers store the selected value in the record's code
                     // property. The shown name comes from the first matching master row.
-                    GroupDetailDataContext.CSubFamilyname = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
+                    GroupDetailDataContext.CSubFamilycode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
                     var _getsubfamily = _getSortSubFamily.Where(j => j.CSubFamilycode == e.EditValue.ToString()).ToList();
                     if (_getsubfamily.Count > 0)
                     {
@@ -665,8 +666,8 @@ namespace FenraTo.ClientMasterInst
             {
                 if (leDealer != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CDealername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
-                    var _getdealer = _getSortDealer.Where(j => j.CDealername == e.EditValue.ToString()).ToList();
+                    GroupDetailDataContext.CDealercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
+                    var _getdealer = _getSortDealer.Where(j => j.CDealercode == e.EditValue.ToString()).ToList();
                     if (_getdealer.Count > 0)
                     {
                         txtDealerName.Text = _getdealer.FirstOrDefault().CDealername != null ? _getdealer.FirstOrDefault().CDealername : string.Empty;
@@ -683,7 +684,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (leTeamleader != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CTeamleadername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
+                    GroupDetailDataContext.CTeamleadercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
                     var _getteamleader = _getSortTeamleader.Where(j => j.CTeamleadercode == e.EditValue.ToString()).ToList();
                     if (_getteamleader.Count > 0)
                     {
@@ -701,7 +702,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (leIntroducer != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CIntroducername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
+                    GroupDetailDataContext.CIntroducercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
                     var _getintroducer = _getSortIntroducer.Where(j => j.CIntroducercode == e.EditValue.ToString()).ToList();
                     if (_getintroducer.Count > 0)
                     {
@@ -719,7 +720,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (leRelationship != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CRelationshipname = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
+                    GroupDetailDataContext.CRelationshipcode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
                     var _getrelationship = _getSortRelation.Where(j => j.CRelationshipcode == e.EditValue.ToString()).ToList();
                     if (_getrelationship.Count > 0)
                     {
@@ -737,7 +738,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (leInvestorCode != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CInvestorname = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
+                    GroupDetailDataContext.CInvestorcode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
                     var _getinvestor = _getSortInvestor.Where(j => j.CInvestorcode == e.EditValue.ToString()).ToList();
                     if (_getinvestor.Count > 0)
                     {
@@ -755,8 +756,8 @@ namespace FenraTo.ClientMasterInst
             {
                 if (leCurrDealer != null && !string.IsNullOrWhiteSpace(e.EditValue.ToString()))
                 {
-                    GroupDetailDataContext.CurDealername = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
-                    var _currdealer = _getSortCurDealer.Where(j => j.CurDealername == e.EditValue.ToString()).ToList();
+                    GroupDetailDataContext.CurDealercode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? (e.EditValue.ToString()) : string.Empty;
+                    var _currdealer = _getSortCurDealer.Where(j => j.CurDealercode == e.EditValue.ToString()).ToList();
                     if (_currdealer.Count > 0)
                     {
                         CCurtxtDealerName.Text = _currdealer.FirstOrDefault().CurDealername != null ? _currdealer.FirstOrDefault().CurDealername : string.Empty;
