@@ -138,7 +138,8 @@ namespace FenraTo.ClientMasterInst
                 _MasterProxy.getMasterDetailsCompleted += _MasterProxy_getMasterDetailsCompleted;
                 _MasterProxy.getMasterDetailsAsync(2, "");
 
-                InstitutionParameterContext.IsReadOnly = false;
+                if (InstitutionParameterContext != null)
+                    InstitutionParameterContext.IsReadOnly = false;
                 grvwContaram.AllowEditing = true;
                 grdContaram.Columns[0].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
             }
@@ -368,10 +369,12 @@ namespace FenraTo.ClientMasterInst
             // Stops one short of the last column, so Round Off Stamp's Stamp Inc/Dec column is
             // never changed here.
             for (int i = 0; i < grdContaram.Columns.Count - 1; i++)
-                grdContaram.Columns[i].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                grdContaram.Columns[i].AllowEditing = DevExpress.Utils.DefaultBoolean.Default;
+            grvwContaram.AllowEditing = false;
 
-            // Throws if called after a failed load set the context to null.
-            InstitutionParameterContext.IsReadOnly = true;
+            // Skipped if a failed load set the context to null.
+            if (InstitutionParameterContext != null)
+                InstitutionParameterContext.IsReadOnly = true;
         }
 
         /// <summary>
