@@ -148,6 +148,7 @@ namespace FenraTo.ClientMasterInst
                 cbcNationalityseholder.ValueMember = "Ccountry";
                 cbcNationalityseholder.DisplayMember = "Cdescription";
 
+                cbcthirdholderprefix.ItemsSource = _static.Prefix;
                 cbcthirdholderprefix.DisplayMember = "DisplayMember";
                 cbcthirdholderprefix.ValueMember = "CValueMember";
 
