@@ -96,7 +96,7 @@ namespace FenraTo.ClientMasterInst
             cbcCorpCinFlag.SelectedIndex = 0;
 
             // A new record starts as not politically exposed.
-            if (KRADetails1Context != null)
+            if (KRADetails1Context != null && string.IsNullOrWhiteSpace(KRADetails1Context.CPoliticalExposed))
                 KRADetails1Context.CPoliticalExposed = "N";
 
             _MasterProxy = ServiceFactory.CreateMasterClient();
@@ -116,6 +116,7 @@ namespace FenraTo.ClientMasterInst
 
             chkMainAddress.IsEnabled = true;
 
+            if (string.IsNullOrEmpty(UserAction)) return;
             // The action is dispatched on its first letter: "I" means insert and "U" means update.
             // Any other value leaves the controls unchanged.
             if (UserAction.Substring(0, 1) == "I")
@@ -177,9 +178,10 @@ namespace FenraTo.ClientMasterInst
                 }
                 KRADetails1Context.IsReadOnly = false;
 
-                // Every update resets the politically-exposed flag to "N", whatever value the
-                // loaded record held.
-                KRADetails1Context.CPoliticalExposed = "N";
+                // An update defaults the politically-exposed flag to "N" only when the loaded
+                // record holds no value.
+                if (string.IsNullOrWhiteSpace(KRADetails1Context.CPoliticalExposed))
+                    KRADetails1Context.CPoliticalExposed = "N";
 
             }
         }
@@ -525,7 +527,7 @@ namespace FenraTo.ClientMasterInst
                 // reference but keeps the date.
                 this.KRADetails1Context.Caddressproofdesc = this.KRADetails1Context.CCoraddressproofdesc;
                 this.KRADetails1Context.Cpfraddressproofrefid = this.KRADetails1Context.Caddressproofrefid;
-                this.KRADetails1Context.Daddressproofdate = this.KRADetails1Context.Dpfraddressproofdate;
+                this.KRADetails1Context.Dpfraddressproofdate = this.KRADetails1Context.Daddressproofdate;
             }
             else if (this.chkMainAddress.IsChecked == false)
             {
