@@ -85,6 +85,11 @@ namespace FenraTo.ClientMasterInst
                     IsLoading = true;
                 // Each call creates a new proxy and subscribes to it. Only the latest proxy is
                 // kept for Dispose to abort and unsubscribe.
+                if (_MasterProxy != null)
+                {
+                    _MasterProxy.getKRADetailsIICompleted -= _MasterProxy_getKRADetailsIICompleted;
+                    _MasterProxy.Abort();
+                }
                 _MasterProxy = ServiceFactory.CreateMasterClient(); _MasterProxy.getKRADetailsIICompleted +=
                     _MasterProxy_getKRADetailsIICompleted; _MasterProxy.getKRADetailsIIAsync(RecordNo, Clientcode, null);
             }
@@ -99,7 +104,7 @@ namespace FenraTo.ClientMasterInst
             // IsLoading is cleared before the result is checked, so a failed call also ends the
             // loading state.
             List<Model.KraClientDetailsIISC> c; IsLoading = false;
-            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<Model.KraClientDetailsIISC>>(e.Result, out c))
+            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<Model.KraClientDetailsIISC>>(e.Result, out c) && c != null && c.Count > 0)
             {
                 // Only the first row of the returned list is used.
                 KRADetailsIIContext = c[0];
