@@ -146,6 +146,7 @@ namespace FenraTo.ClientMasterInst
                     cbcguardiancity.ValueMember = "Ccity";
                     cbcguardiancity.DisplayMember = "Ccity";
                     // The nominee date check is attached once the lookups have loaded.
+                    dtdob.LostFocus -= new RoutedEventHandler(dtdob_LostFocus);
                     dtdob.LostFocus += new RoutedEventHandler(dtdob_LostFocus);
                     // On insert the pincode boxes are emptied, so a new entry does not start with
                     // the bound value.
@@ -162,9 +163,11 @@ namespace FenraTo.ClientMasterInst
         }
         private void dtdob_LostFocus(object sender, RoutedEventArgs e)
         {
-            // The date text must be in dd/MM/yyyy form. ParseExact throws for any other text,
-            // including an empty box.
-            DateTime D1 = DateTime.ParseExact(dtdob.DisplayText, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+            // The date text must be in dd/MM/yyyy form. Any other text, including an empty box,
+            // is ignored.
+            DateTime D1;
+            if (!DateTime.TryParseExact(dtdob.DisplayText, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"), System.Globalization.DateTimeStyles.None, out D1))
+                return;
             if (D1 <= System.DateTime.Today)
             {
                 // A minor is anyone born fewer than 6575 days before today. For example, a date
@@ -391,7 +394,9 @@ namespace FenraTo.ClientMasterInst
 
         private void dtguardiandob_LostFocus(object sender, RoutedEventArgs e)
         {
-            DateTime D1 = DateTime.ParseExact(dtguardiandob.DisplayText, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+            DateTime D1;
+            if (!DateTime.TryParseExact(dtguardiandob.DisplayText, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"), System.Globalization.DateTimeStyles.None, out D1))
+                return;
             if (D1 <= System.DateTime.Today)
             {
                 // The guardian uses the same 6575-day threshold, but here it only warns. The date
@@ -425,6 +430,7 @@ namespace FenraTo.ClientMasterInst
                     // its own handler, which clears the shared nominee fields. If the order were
                     // reversed, that clear would wipe the address just copied.
                     this.chkCorrNomAddress.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 // The flag is true again here, because the nested handler has already reset it to
                 // false.
@@ -449,6 +455,7 @@ namespace FenraTo.ClientMasterInst
                     // The correspondence box is unchecked first, so its clearing handler runs
                     // before the permanent address is copied in.
                     this.chkCorrMinorAddress.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 this.PerManentAddress(true, "Minor");
             }
@@ -471,6 +478,7 @@ namespace FenraTo.ClientMasterInst
                     // Unchecking the permanent box runs its clear first, and the correspondence
                     // copy then wins.
                     this.chkSameMinorPermanent.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 this.CorresPondenceAddress(true, "Minor");
             }
@@ -493,6 +501,7 @@ namespace FenraTo.ClientMasterInst
                     // Unchecking the permanent box runs its clear first, and the correspondence
                     // copy then wins.
                     this.chkSameNomPermanent.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 this.CorresPondenceAddress(true, "Nominee");
             }
