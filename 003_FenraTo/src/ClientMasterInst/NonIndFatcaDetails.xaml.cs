@@ -135,7 +135,9 @@ namespace FenraTo.ClientMasterInst
                     // here.
                     List<NonIndFatcaDetailsSC> lstNonIndFatcaDetailsSC = DeCompressor.Execute<List<NonIndFatcaDetailsSC>>(lstResult[4].ListItem);
                     // Only the first record in the fourth-index list is shown. An empty list here
-                    // throws instead of leaving the previous record on screen.
+                    // leaves the previous record on screen.
+                    if (lstNonIndFatcaDetailsSC == null || lstNonIndFatcaDetailsSC.Count == 0)
+                        return;
                     this.NonIndFatcaDetailsContext = lstNonIndFatcaDetailsSC[0];
                     // Only the "Updated" state leaves the loaded record editable. Any other state,
                     // including null, shows it read-only.
