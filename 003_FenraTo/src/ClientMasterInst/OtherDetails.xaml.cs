@@ -53,10 +53,13 @@ namespace FenraTo.ClientMasterInst
             cbcClientPay.DisplayMember = "DisplayMember";
             cbcClientPay.ValueMember = "CValueMember";
             
-            // The first client pay category is chosen by default, and its display text is copied
-            // into the context so a new record has a value.
-            cbcClientPay.SelectedIndex = 0;
-            OtherDetailContext.Cclientpaycategory = cbcClientPay.Text;
+            // When the context has no client pay category, the first one is chosen by default, and
+            // its display text is copied into the context so a new record has a value.
+            if (string.IsNullOrEmpty(OtherDetailContext.Cclientpaycategory))
+            {
+                cbcClientPay.SelectedIndex = 0;
+                OtherDetailContext.Cclientpaycategory = cbcClientPay.Text;
+            }
 
             IList<GridColumnRecord> grid = new List<GridColumnRecord>();
             grid.Add(new GridColumnRecord { CTCLNo = 1, CTCLSoftware = "Asian CERC" });
@@ -192,12 +195,12 @@ namespace FenraTo.ClientMasterInst
 
         void addRowItem_ItemClick(object sender, DevExpress.Xpf.Bars.ItemClickEventArgs e)
         {
+            loclientdp = OtherIncomeDetailContext;
             if (loclientdp == null)
                 loclientdp = new List<Model.OtherIncomeDetailsSC>();
             loclientdp.Add(new Model.OtherIncomeDetailsSC());
             // loclientdp is added to and set again as ItemsSource, so the new blank row shows up.
-            // If ItemsSource was later replaced by a service list, the grid goes back to
-            // loclientdp's rows only.
+            // loclientdp is taken from the grid's current source, so rows already shown are kept.
             grdIncomeDetails.ItemsSource = loclientdp;
 
             grvwincome.MoveNextRow();
