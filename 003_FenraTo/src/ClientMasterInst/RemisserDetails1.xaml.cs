@@ -134,6 +134,7 @@ namespace FenraTo.ClientMasterInst
                 // Container item 2 holds the remissier details, and only the first record in it is
                 // used.
                 var A_SubRemisser1 = DeCompressor.Execute<System.Collections.Generic.List<Model.RemissierDetail1SC>>(ListContainer[2].ListItem);
+                if (A_SubRemisser1 == null || A_SubRemisser1.Count == 0) return;
                 RemissierDetail1Context = A_SubRemisser1[0];
                 // The loaded record is editable only when the current action is "Updated"; every
                 // other state shows it read-only.
@@ -452,7 +453,7 @@ namespace FenraTo.ClientMasterInst
         {
             if (!string.IsNullOrWhiteSpace(ctxtcashsegment.Text))
             {
-                if (!ctxtcashsegment.Text.StartsWith("*") && !ctxtcashsegment.Text.Contains("*BASE*") | !ctxtcashsegment.Text.Equals("*FLOOR*") | !ctxtcashsegment.Text.Equals("*BS+OR*") | !ctxtcashsegment.Text.Equals("*BSDED*") | !ctxtcashsegment.Text.Equals("*TO*"))
+                if (!ctxtcashsegment.Text.StartsWith("*") || (!ctxtcashsegment.Text.Contains("*BASE*") & !ctxtcashsegment.Text.Equals("*FLOOR*") & !ctxtcashsegment.Text.Equals("*BS+OR*") & !ctxtcashsegment.Text.Equals("*BSDED*") & !ctxtcashsegment.Text.Equals("*TO*")))
                 {
                     AppControls.MessageHelper.Show("Business Rule should begin with *BASE* or *FLOOR* or *BS+OR* or *BSDED*  or *GROSS*", "Message Box", ctxtcashsegment);
                 }
