@@ -86,7 +86,7 @@ namespace FenraTo.ClientMasterInst
         {
             List<GetLabelidentifierSC> _LabelName = null;
             bool flag = DeCompressor.ErrorHandle(e.Error, "",null,"");
-            bool flag1 = DeCompressor.Execute(e.Result, out _LabelName, false, "","");
+            bool flag1 = flag && DeCompressor.Execute(e.Result, out _LabelName, false, "","");
 
             if (flag && flag1)
             {
@@ -110,7 +110,7 @@ namespace FenraTo.ClientMasterInst
             List<ListContainer> _objModule = null;
             IsLoading = false;
             bool flag = DeCompressor.ErrorHandle(e.Error, "",null,"");
-            bool flag1 = DeCompressor.Execute(e.Result, out _objModule, false, "","");
+            bool flag1 = flag && DeCompressor.Execute(e.Result, out _objModule, false, "","");
 
             if (flag && flag1)
             {
@@ -163,9 +163,10 @@ namespace FenraTo.ClientMasterInst
            lcdpidcond.ImmediatePopup = true;
            lcdpidcond.AllowNullInput = true;
            grdSmsDetails.Columns[3].EditSettings = lcdpidcond;
-           // AddDefault runs on every Update action and every master load, and each call adds
-           // these handlers again, so one cell edit can run a handler, and show the prompt, more
-           // than once.
+           // AddDefault runs on every Update action and every master load, so each call detaches
+           // these handlers before adding them, keeping one of each.
+           grvwSmsDetails.CellValueChanging -= new CellValueChangedEventHandler(grvwSmsDetails_CellValueChanging);
+           grvwSmsDetails.CellValueChanged -= new CellValueChangedEventHandler(grvwSmsDetails_CellValueChanged);
            grvwSmsDetails.CellValueChanging += new CellValueChangedEventHandler(grvwSmsDetails_CellValueChanging);
            grvwSmsDetails.CellValueChanged += new CellValueChangedEventHandler(grvwSmsDetails_CellValueChanged);
         }
@@ -184,8 +185,8 @@ namespace FenraTo.ClientMasterInst
                     {
                         // Reads the focused row while e.RowHandle names the edited row; the two
                         // are assumed to be the same row.
-                        string _strFlag = grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Csendsms"]).ToString();
-                        string _strIndicator = grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Cindicator"]).ToString();
+                        string _strFlag = Convert.ToString(grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Csendsms"]));
+                        string _strIndicator = Convert.ToString(grdSmsDetails.GetCellValue(grdSmsDetails.View.FocusedRowHandle, grdSmsDetails.Columns["Cindicator"]));
                         // Indicator (column 3) is editable only when Send SMS is "Y"; on "N" any
                         // indicator is cleared first so no stale comparison stays behind.
                         if (_strFlag == "Y")
@@ -278,18 +279,23 @@ namespace FenraTo.ClientMasterInst
             SmsDetailsContext = null;
             IsLoading = false;
             bool flag = DeCompressor.ErrorHandle(e.Error, "",null,"");
-            bool flag1 = DeCompressor.Execute(e.Result, out _SmsUserdefine, false, "","");
+            bool flag1 = flag && DeCompressor.Execute(e.Result, out _SmsUserdefine, false, "","");
             if (flag && flag1)
             {
                 // Slot 0 holds SMS rows and slot 1 the user-defined record; a reply with fewer
                 // slots throws.
                 SmsDetailsContext = DeCompressor.Execute<List<SmsDetailsSC>>(_SmsUserdefine[0].ListItem, "");
                 List<UserdefinedDetailsSC> lstUserDefine = DeCompressor.Execute<List<UserdefinedDetailsSC>>(_SmsUserdefine[1].ListItem, "");
-                // With no user-defined record returned, the previous context stays bound.
+                // With no user-defined record returned, an empty record is bound.
                 if (lstUserDefine != null && lstUserDefine.Count > 0)
                 {
                     UserDefineDetailContext = lstUserDefine[0];
                     grpUserDefined.DataContext = lstUserDefine[0];
+                }
+                else
+                {
+                    UserDefineDetailContext = new UserdefinedDetailsSC();
+                    grpUserDefined.DataContext = UserDefineDetailContext;
                 }
                 if (UserDefineDetailContext != null)
                 {
@@ -376,10 +382,8 @@ namespace FenraTo.ClientMasterInst
         {
             var newCollection = new List<MyStructure>();
            
-            // The loop stops at Count-1, so the last label from the server never gets a field;
-            // with four labels only Userdefine1..Userdefine3 are built. The null check inside
-            // comes after _LabelName.Count, so it never takes effect.
-            for (int index = 0; index < _LabelName.Count-1; index++)
+            // The null check inside comes after _LabelName.Count, so it never takes effect.
+            for (int index = 0; index < _LabelName.Count; index++)
             {
                 newCollection.Add(new MyStructure()
                 {
