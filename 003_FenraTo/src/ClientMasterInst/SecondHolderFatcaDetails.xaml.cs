@@ -131,9 +131,9 @@ namespace FenraTo.ClientMasterInst
                 // always evaluated. The result is the same as with "||".
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    // The handler goes on when either the context or the chosen value is present,
-                    // not only when both are.
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    // The handler goes on only when both the context and the chosen value are
+                    // present.
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.SHIDtype1Code = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
@@ -143,7 +143,7 @@ namespace FenraTo.ClientMasterInst
                             // After storing the code, the editor text is set to the description of
                             // the matching item, so the form shows the description and not the
                             // code.
-                            var IDProof1 = list.Where(j => j.Cidproofcode == e.EditValue.ToString()); if (IDProof1 != null) leIDProof1.Text = IDProof1.FirstOrDefault().Cidproofdesc; }
+                            var IDProof1 = list != null ? list.FirstOrDefault(j => j.Cidproofcode == e.EditValue.ToString()) : null; if (IDProof1 != null) leIDProof1.Text = IDProof1.Cidproofdesc; }
                     }
                 }
             }
@@ -212,14 +212,14 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.SHSourceofwealthCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (leSourceWealth != null)
                         { var list = leSourceWealth.ItemsSource as List<Model.getSourceWealthSC>;
-                            var sourceWealth = list.Where(j => j.CCode == e.EditValue.ToString()); if (sourceWealth != null) leSourceWealth.Text = sourceWealth.FirstOrDefault().CSWealth; }
+                            var sourceWealth = list.FirstOrDefault(j => j.CCode == e.EditValue.ToString()); if (sourceWealth != null) leSourceWealth.Text = sourceWealth.CSWealth; }
                     }
                 }
             }
@@ -231,14 +231,14 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.cSHTaxresidence1 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi1 != null)
                         { var list = cbcTaxResi1.ItemsSource as List<Model.getKraCityStateLookupSC>;
-                            var TaxResi1 = list.Where(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi1 != null) cbcTaxResi1.Text = TaxResi1.FirstOrDefault().Cdescription; }
+                            var TaxResi1 = list.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi1 != null) cbcTaxResi1.Text = TaxResi1.Cdescription; }
                     }
                 }
             }
@@ -250,14 +250,14 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.cSHTaxresidence2 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi2 != null)
                         { var list = cbcTaxResi2.ItemsSource as List<Model.getKraCityStateLookupSC>;
-                            var TaxResi2 = list.Where(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi2 != null) cbcTaxResi2.Text = TaxResi2.FirstOrDefault().Cdescription; }
+                            var TaxResi2 = list.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi2 != null) cbcTaxResi2.Text = TaxResi2.Cdescription; }
                     }
                 }
             }
@@ -269,14 +269,14 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.cSHTaxresidence3 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi3 != null)
                         { var list = cbcTaxResi3.ItemsSource as List<Model.getKraCityStateLookupSC>;
-                            var TaxResi3 = list.Where(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi3 != null) cbcTaxResi3.Text = TaxResi3.FirstOrDefault().Cdescription; }
+                            var TaxResi3 = list.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi3 != null) cbcTaxResi3.Text = TaxResi3.Cdescription; }
                     }
                 }
             }
@@ -288,14 +288,14 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.cSHTaxresidence4 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi4 != null)
                         { var list = cbcTaxResi4.ItemsSource as List<Model.getKraCityStateLookupSC>;
-                            var TaxResi4 = list.Where(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi4 != null) cbcTaxResi4.Text = TaxResi4.FirstOrDefault().Cdescription; }
+                            var TaxResi4 = list.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString()); if (TaxResi4 != null) cbcTaxResi4.Text = TaxResi4.Cdescription; }
                     }
                 }
             }
@@ -307,17 +307,16 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.cSHTaxexemptcode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (leTaxExmptCode != null)
                         { var list = leTaxExmptCode.ItemsSource as List<Model.getTaxExemptionSC>;
-                            var TextTaxExmptCode = list.Where(j => j.CTaxCode == e.EditValue.ToString());
-                            // Here the description is set without first checking the filtered
-                            // result.
-                            leTaxExmptCode.Text = TextTaxExmptCode.FirstOrDefault().CTaxDescription; }
+                            var TextTaxExmptCode = list.FirstOrDefault(j => j.CTaxCode == e.EditValue.ToString());
+                            // Here the description is set only when a matching item is found.
+                            if (TextTaxExmptCode != null) leTaxExmptCode.Text = TextTaxExmptCode.CTaxDescription; }
                     }
                 }
             }
@@ -329,7 +328,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.cSHListedExchCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
@@ -350,7 +349,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.SHAddressTypeCode = ReturnAddressTypeCode(e.EditValue.ToString());
@@ -371,7 +370,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         // Unlike the other popup handlers, this one writes the country of birth
                         // without a separate null check on the value.
@@ -387,7 +386,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.SHCorpServicesCode = ReturnCorpServiceCode(e.EditValue.ToString());
@@ -408,7 +407,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         // The FFI flag is stored from the popup value. A whitespace value is
                         // stored as an empty string.
@@ -424,7 +423,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         // The GIIN number is stored from the popup value, with whitespace stored
                         // as an empty string.
@@ -460,7 +459,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
                         // The nature of business code is stored first, and the displayed text is
                         // then taken from the static NatureBusiness list.
@@ -606,7 +605,7 @@ namespace FenraTo.ClientMasterInst
 
                         // Only reason code "B" unlocks the matching free-text reason box. Any
                         // other code locks it.
-                        if (e.EditValue.ToString() == "B")
+                        if (e.EditValue != null && e.EditValue.ToString() == "B")
                             txtTaxPayReason1.IsReadOnly = false;
                         else
                             txtTaxPayReason1.IsReadOnly = true;
@@ -625,7 +624,7 @@ namespace FenraTo.ClientMasterInst
                         SHFatcaDetailsContext.TaxPayReasonSH2 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                     // Here the "B" test is not inside a context check, unlike reason 1.
-                    if (e.EditValue.ToString() == "B")
+                    if (e.EditValue != null && e.EditValue.ToString() == "B")
                         txtTaxPayReason2.IsReadOnly = false;
                     else
                         txtTaxPayReason2.IsReadOnly = true;
@@ -642,7 +641,7 @@ namespace FenraTo.ClientMasterInst
                     if (e.EditValue != null)
                         SHFatcaDetailsContext.TaxPayReasonSH3 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
-                    if (e.EditValue.ToString() == "B")
+                    if (e.EditValue != null && e.EditValue.ToString() == "B")
                         txtTaxPayReason3.IsReadOnly = false;
                     else
                         txtTaxPayReason3.IsReadOnly = true;
@@ -659,7 +658,7 @@ namespace FenraTo.ClientMasterInst
                     if (e.EditValue != null)
                         SHFatcaDetailsContext.TaxPayReasonSH4 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
-                    if (e.EditValue.ToString() == "B")
+                    if (e.EditValue != null && e.EditValue.ToString() == "B")
                         txtTaxPayReason4.IsReadOnly = false;
                     else
                         txtTaxPayReason4.IsReadOnly = true;
