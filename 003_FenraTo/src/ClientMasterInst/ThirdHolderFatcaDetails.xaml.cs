@@ -137,7 +137,7 @@ namespace FenraTo.ClientMasterInst
             {
                 if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                 {
-                    if (THFatcaDetailsContext != null || e.EditValue != null)
+                    if (THFatcaDetailsContext != null && e.EditValue != null)
                     {
                         if (e.EditValue != null)
                             THFatcaDetailsContext.THIDtype1Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
@@ -145,10 +145,9 @@ namespace FenraTo.ClientMasterInst
                         {
                             var items = leIDProof1.ItemsSource as List<getKraIDProofSC>;
                             // The description lookup needs the chosen code to be present in the
-                            // bound list; Where never returns null, so the check below does not
-                            // guard FirstOrDefault.
+                            // bound list; the check below skips the text when no item matches.
                             var data = items.Where(j => j.Cidproofcode == e.EditValue.ToString());
-                            if (data != null)
+                            if (data.FirstOrDefault() != null)
                                 leIDProof1.Text = data.FirstOrDefault().Cidproofdesc;
                         }
                     }
@@ -347,7 +346,8 @@ namespace FenraTo.ClientMasterInst
                         {
                             var items = leTaxExmptCode.ItemsSource as List<getTaxExemptionSC>;
                             var data = items.Where(j => j.CTaxCode == e.EditValue.ToString());
-                            leTaxExmptCode.Text = data.FirstOrDefault().CTaxDescription;
+                            if (e.EditValue != null && data.FirstOrDefault() != null)
+                                leTaxExmptCode.Text = data.FirstOrDefault().CTaxDescription;
                         }
                     }
                 }
@@ -404,7 +404,8 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (THFatcaDetailsContext != null || e.EditValue != null)
                     {
-                        THFatcaDetailsContext.THCountryBirthCode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                        if (e.EditValue != null)
+                            THFatcaDetailsContext.THCountryBirthCode = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                     }
                 }
             }
@@ -563,6 +564,8 @@ namespace FenraTo.ClientMasterInst
                 if (_container.Count > 0)
                 {
                     List<ThirdHolderFatcaDetailsSC> _THFatcaDetails = DeCompressor.Execute<List<ThirdHolderFatcaDetailsSC>>(_container[3].ListItem);
+                    if (_THFatcaDetails == null || _THFatcaDetails.Count == 0)
+                        return;
                     THFatcaDetailsContext = _THFatcaDetails[0];
                     var AddressType = _static.AddressType;
                     var CorpServices = _static.CorpServices;
@@ -644,7 +647,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (e.EditValue != null)
                         THFatcaDetailsContext.TaxPayReasonTH2 = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
-                    if (e.EditValue.ToString() == "B")
+                    if (e.EditValue != null && e.EditValue.ToString() == "B")
                         txtTaxPayReason2.IsReadOnly = false;
                     else
                         txtTaxPayReason2.IsReadOnly = true;
