@@ -14,22 +14,24 @@ namespace FenraTo.Common
                 SolidColorBrush black = new SolidColorBrush(System.Windows.Media.Colors.Black);
 
                 // The bound value is expected as "flag|voucherType", for example "0|PY123". With
-                // no '|' there is no second element, and a type shorter than two characters makes
-                // Substring throw.
+                // no '|' there is no second element, and a type shorter than two characters cannot
+                // match.
                 string[] _recoData = System.Convert.ToString(value).Split('|');
+                int _flag;
+                bool _isReco = _recoData.Length > 1 && _recoData[1].Length >= 2 && int.TryParse(_recoData[0], out _flag) && _flag == 0 && (_recoData[1].Substring(0, 2) == "PY" || _recoData[1].Substring(0, 2) == "RE");
                 
                 // Green background only when the flag is 0 and the type starts with PY or RE, and
                 // only if the parameter is "BackGr".
-                if (System.Convert.ToInt32(_recoData[0]) == 0 && (System.Convert.ToString(_recoData[1]).Substring(0, 2) == "PY" || System.Convert.ToString(_recoData[1]).Substring(0, 2) == "RE") && parameter != null && parameter.ToString() == "BackGr") return officeGreen;
+                if (_isReco && parameter != null && parameter.ToString() == "BackGr") return officeGreen;
                 
                 
                 else if (parameter != null && parameter.ToString() == "ForGr")
                 {
                     // Only under this theme is foreground overridden: black on green rows, white
                     // elsewhere.
-                    if (ThemeManager.ApplicationThemeName == "Metropolis Dark")
+                    if (ThemeManager.ApplicationThemeName == "MetropolisDark")
                     {
-                        if (System.Convert.ToInt32(_recoData[0]) == 0 && (System.Convert.ToString(_recoData[1]).Substring(0,2) == "PY" || System.Convert.ToString(_recoData[1]).Substring(0, 2) == "RE")) return (black);
+                        if (_isReco) return (black);
                         else return (white);
                     }
                     
