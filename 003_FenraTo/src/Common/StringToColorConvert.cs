@@ -39,7 +39,7 @@ namespace FenraTo.Common {
             else if ((parameter != null) && (parameter.ToString() == "ForGr")) {
                 // On this theme, light rows ("CO" and "PO") keep black text and all other rows get
                 // white text. Every other theme always gets black text.
-                if (ThemeManager.ApplicationThemeName == "Metropolis Dark") {
+                if (ThemeManager.ApplicationThemeName == "MetropolisDark") {
                     if ((System.Convert.ToString(value) == "CO") || (System.Convert.ToString(value) == "PO") )
                         return DefFore;
                     else
@@ -77,7 +77,7 @@ namespace FenraTo.Common {
             else if ((parameter != null) && (parameter.ToString() == "ForGr")) {
                 // On this theme, coloured rows ("EX" and "AS") keep black text and other rows get
                 // white text.
-                if (ThemeManager.ApplicationThemeName == "Metropolis Dark") {
+                if (ThemeManager.ApplicationThemeName == "MetropolisDark") {
                     if ((System.Convert.ToString(value) == "EX") || (System.Convert.ToString(value) == "AS")) 
                         return DefFore;
                     else
