@@ -306,7 +306,7 @@ namespace FenraTo
                             IsLoading = true;
                             _MainReportProxy = ServiceFactory.CreateMainReportsClient();
                             _MainReportProxy.ContdigitalclifilterCompleted += _MainReportProxy_ContdigitalclifilterCompleted;
-                                _MainReportProxy.ContdigitalclifilterAsync(dtpTranDate.DateTime, System.Convert.ToInt16(strUDS), 0, tcMainstring, _datFileCondition, cNaming, cPrintBounce, cPrintFailure, _grdCashCSV, _grdFutureCSV, i_ECnfrm, i_Family, cMergeReportStatus, iFBS, _fNumber, iFBS, _grdHoldingSauda, i_SubBroker, ctxtFileName.Text, i_Inst, i_BFCBS, null);
+                                _MainReportProxy.ContdigitalclifilterAsync(dtpTranDate.DateTime, System.Convert.ToInt16(strUDS), 0, tcMainstring, _datFileCondition, cNaming, cPrintBounce, cPrintFailure, _grdCashCSV, _grdFutureCSV, i_ECnfrm, i_Family, cMergeReportStatus, iFBS, _fNumber, _tNumber, _grdHoldingSauda, i_SubBroker, ctxtFileName.Text, i_Inst, i_BFCBS, null);
                         }
 
                     }
