@@ -148,6 +148,7 @@ using System.Windows.Threading;
 
                 mClient.ContclifilterCompleted += new EventHandler<MainReportProxy.ContclifilterCompletedEventArgs>((src, e) =>
                 {
+                    if (grdCntrctDtls == null || lo_UdsWnd == null) return;
                     grdCntrctDtls.ShowLoadingPanel = false;
                     lo_UdsWnd.GridControl.ShowLoadingPanel = false;
 
@@ -246,7 +247,7 @@ using System.Windows.Threading;
                 }
                 else
                 {
-                    MessageHelper.Show("File is in an incorrect format", "", navPrintOk);
+                    return true;
                 }
                 chkEntireAc.IsChecked = false;
                 chkRangeUDS.SelectedItem = "UDS";
@@ -257,14 +258,19 @@ using System.Windows.Threading;
                 txtUdsSelection.IsEnabled = true;
                 txtUdsSelection.Text = ContentLine;
                 txtUdsSelection.Focus();
-                fileReader = null;
-                fileStream = null;
                 dlg = null;
             }
             catch (Exception ex)
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 this.IsLoading = false;
+            }
+            finally
+            {
+                if (fileReader != null) fileReader.Dispose();
+                if (fileStream != null) fileStream.Dispose();
+                fileReader = null;
+                fileStream = null;
             }
             return true;
 
