@@ -95,6 +95,7 @@ namespace FenraTo
             {
                 IsSinglePDF = 6;
                 ccboContractNaming.Text = "E-signer";
+                format = ((ccboContractNaming.SelectedItem as tblld).Str1);
             }
             // ErrorHandle returns false when the call failed, and then nothing else runs.
             if (!DeCompressor.ErrorHandle(e.Error, ""))
