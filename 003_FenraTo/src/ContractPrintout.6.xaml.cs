@@ -28,15 +28,15 @@ namespace FenraTo
                 // sends every run to the preview branch.
                 if (ccboSendOutput.DisplayText == "PDF")
                 {
-                    showProgWindow();
                     loWebSrv = ServiceFactoryDuplex.CreateDuplex();
                     // A new duplex client is created and subscribed on each PDF run, so the
                     // completion handler is attached to that run's client only.
                     loWebSrv.SendContractReportMailCompleted += new EventHandler<SendContractReportMailCompletedEventArgs>(loWebSrv_SendContractReportMailCompleted);
-                    // The mail request completes asynchronously. The progress window shown above
+                    // The mail request completes asynchronously. The progress window shown below
                     // stays open until the completion handler runs, and a failed call surfaces
                     // there rather than in this catch.
                     loWebSrv.SendContractReportMailAsync(lcParameters, "");
+                    showProgWindow();
                 }
                 else
                 {
@@ -115,9 +115,9 @@ namespace FenraTo
             }
             catch (Exception ex)
             {
-                // Errors are logged with the method name and not shown to the user, so a failure
-                // here leaves the screen unchanged.
+                // Errors are logged with the method name and their message is shown to the user.
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                MessageHelper.Show(ex.Message);
             }
         }
 
