@@ -60,6 +60,7 @@ namespace FenraTo {
                     {
                         // A null ZipName means no file was produced; the user then sees no message
                         // at all.
+                        if (!DeCompressor.ErrorHandle(e1.Error, "", null, "")) return;
                         if (e1.Result.ZipName == null) return;
                         byte[] lstrZipName = e1.Result.ZipStream;
                         // Takes the first four characters of the zip name as a label for the
