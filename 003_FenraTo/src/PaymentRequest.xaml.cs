@@ -540,7 +540,7 @@ namespace FenraTo
                 {
                     lnserv = srv3;
                 }
-                return lnserv;
+                return lnserv == -99999999999.99 ? 0 : lnserv;
             }
             catch (Exception ex)
             {
