@@ -23,9 +23,9 @@ namespace FenraTo
                 return Brushes;
             else if (parameter != null && parameter.ToString() == "ForGr")
             {
-                // White text only under the "Metropolis Dark" theme and only for a zero value;
+                // White text only under the "MetropolisDark" theme and only for a zero value;
                 // every other combination gets black text.
-                if (DevExpress.Xpf.Core.ThemeManager.ApplicationThemeName.ToString() == "Metropolis Dark" && System.Convert.ToString(value) == "0")
+                if (DevExpress.Xpf.Core.ThemeManager.ApplicationThemeName.ToString() == "MetropolisDark" && System.Convert.ToString(value) == "0")
                     return whitebrush;
                 else
                     return blackbrush;
