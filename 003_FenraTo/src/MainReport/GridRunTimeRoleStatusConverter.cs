@@ -22,7 +22,7 @@ namespace FenraTo.MainReport
             {
                 // Dark theme: black text on the yellow row, white elsewhere; other themes always
                 // get black text.
-                if (DevExpress.Xpf.Core.ThemeManager.ApplicationThemeName.ToString() == "Metropolis Dark")
+                if (DevExpress.Xpf.Core.ThemeManager.ApplicationThemeName.ToString() == "MetropolisDark")
                 {
                     // Must stay the same string as the background test above so text and fill
                     // change together.
