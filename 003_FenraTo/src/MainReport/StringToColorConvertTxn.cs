@@ -38,7 +38,7 @@ namespace FenraTo.MainReport
             {
                 // On the dark theme, highlighted rows get black text so it stays readable on their
                 // light backgrounds, and other rows get white text.
-                if (DevExpress.Xpf.Core.ThemeManager.ApplicationThemeName.ToString() == "Metropolis Dark")
+                if (DevExpress.Xpf.Core.ThemeManager.ApplicationThemeName.ToString() == "MetropolisDark")
                 {
                     // This list must match the background codes above, or a highlighted row would
                     // get white text on a light fill.
