@@ -41,7 +41,7 @@ namespace FenraTo
             {
                 // Under the dark theme, highlighted PO and CO rows get black text so it stays
                 // readable on their light backgrounds. All other rows get white text.
-                if (ThemeManager.ApplicationThemeName == "Metropolis Dark" )
+                if (ThemeManager.ApplicationThemeName == "MetropolisDark" )
                 {
                     if (System.Convert.ToString(value) == "CO" || System.Convert.ToString(value) == "PO")
                     {
