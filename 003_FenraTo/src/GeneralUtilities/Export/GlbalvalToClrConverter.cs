@@ -21,7 +21,7 @@ public class GlbalvalToClrConverter : IValueConverter
             if (parameter != null && parameter.ToString() == "BackGr")
             { if (System.Convert.ToString(value) == "PE") return ClrBack; else if (System.Convert.ToString(value) == "CE") return ClrBack2; else return ClrTrans; }
             else if (parameter != null && parameter.ToString() == "ForGr")
-            { if (ThemeManager.ApplicationThemeName.ToString() == "Metropolis Dark") return ClrFore; else return ClrFore; }
+            { if (ThemeManager.ApplicationThemeName.ToString() == "MetropolisDark") return ClrFore; else return ClrFore; }
             // Without a recognised parameter the bound value itself is returned.
             return value;
         }
