@@ -42,7 +42,7 @@ namespace FenraTo
             {
                 // Dark theme: black text on highlighted rows, white on the others. Light themes
                 // always get black.
-                if (ThemeManager.ApplicationThemeName == "Metropolis Dark")
+                if (ThemeManager.ApplicationThemeName == "MetropolisDark")
                 {
                     if (System.Convert.ToString(value) == "EX" || System.Convert.ToString(value) == "AS")
                     {
