@@ -54,7 +54,7 @@ namespace FenraTo
             }
             else if (parameter != null && parameter.ToString() == "ForeWhite")
             {
-                if (ThemeManager.ApplicationThemeName == "Metropolis Dark")
+                if (ThemeManager.ApplicationThemeName == "MetropolisDark")
                 {
                     // Dark theme: black text on the three highlighted kinds, white otherwise.
                     if (System.Convert.ToString(value).Trim() == "PO")
