@@ -40,8 +40,8 @@ namespace FenraTo
                     }
                     else
                     {
-                        // This theme name has no space, unlike the "Metropolis Dark" check used in
-                        // the other converters.
+                        // "MetropolisDark", with no space, is the DevExpress theme's name; the other
+                        // converters compare with the same name.
                         if (ThemeManager.ApplicationThemeName == "MetropolisDark")
                             return new SolidColorBrush(Colors.White);
                         else
