@@ -17,21 +17,23 @@ namespace FenraTo
             string[] paraval;
 
             // The value must be "number|code". For example "0|PY123" is highlighted. A missing "|"
-            // or a code shorter than two characters throws.
+            // or a code shorter than two characters cannot match.
             paraval = System.Convert.ToString(value).Split('|');
+            int _flag;
+            bool _isReco = paraval.Length > 1 && paraval[1].Length >= 2 && int.TryParse(paraval[0], out _flag) && _flag == 0 && (paraval[1].Substring(0, 2) == "PY" || paraval[1].Substring(0, 2) == "RE");
 
             // Only rows where the first part is zero and the code starts with PY or RE get the
             // green background.
-            if (System.Convert.ToInt32(paraval[0]) == 0 && (System.Convert.ToString(paraval[1]).Substring(0, 2) == "PY" || System.Convert.ToString(paraval[1]).Substring(0, 2) == "RE") && parameter != null && parameter.ToString() == "BackGr")
+            if (_isReco && parameter != null && parameter.ToString() == "BackGr")
             {
                 return a;
             }
             else if (parameter != null && parameter.ToString() == "ForGr")
             {
                 // Outside the dark theme, "ForGr" falls through to return the value unchanged.
-                if (ThemeManager.ApplicationThemeName == "Metropolis Dark")
+                if (ThemeManager.ApplicationThemeName == "MetropolisDark")
                 {
-                    if (System.Convert.ToInt32(paraval[0]) == 0 && (System.Convert.ToString(paraval[1]).Substring(0, 2) == "PY" || System.Convert.ToString(paraval[1]).Substring(0, 2) == "RE"))
+                    if (_isReco)
                     {
                         return c;
                     }
