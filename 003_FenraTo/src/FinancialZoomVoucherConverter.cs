@@ -22,12 +22,14 @@ namespace FenraTo
 
             string[] paraval;
 
-            // Expects the same "number|code" format as the bank reconciliation converter, with the
-            // same failures on malformed input.
+            // Expects the same "number|code" format as the bank reconciliation converter; malformed
+            // input cannot match.
             paraval = System.Convert.ToString(value).Split('|');
+            int _flag;
+            bool _isReco = paraval.Length > 1 && paraval[1].Length >= 2 && int.TryParse(paraval[0], out _flag) && _flag == 0 && (paraval[1].Substring(0, 2) == "PY" || paraval[1].Substring(0, 2) == "RE");
 
             // Green background only when the first part is zero and the code begins with PY or RE.
-            if (System.Convert.ToInt32(paraval[0]) == 0 && (System.Convert.ToString(paraval[1]).Substring(0, 2) == "PY" || System.Convert.ToString(paraval[1]).Substring(0, 2) == "RE") && parameter != null && parameter.ToString() == "BackGr")
+            if (_isReco && parameter != null && parameter.ToString() == "BackGr")
             {
                 return a;
             }
@@ -35,9 +37,9 @@ namespace FenraTo
             {
                 // Dark theme: black text on highlighted rows, white on the rest. Other themes
                 // return the value unchanged.
-                if (ThemeManager.ApplicationThemeName == "Metropolis Dark")
+                if (ThemeManager.ApplicationThemeName == "MetropolisDark")
                 {
-                    if (System.Convert.ToInt32(paraval[0]) == 0 && (System.Convert.ToString(paraval[1]).Substring(0, 2) == "PY" || System.Convert.ToString(paraval[1]).Substring(0, 2) == "RE"))
+                    if (_isReco)
                     {
                         return c;
                     }
