@@ -21,11 +21,12 @@ namespace FenraTo.MainReports
             SolidColorBrush WhiteColor = new System.Windows.Media.SolidColorBrush(System.Windows.Media.Colors.White);
             SolidColorBrush BlackColor = new System.Windows.Media.SolidColorBrush(System.Windows.Media.Colors.Black);
             string[] strmain = System.Convert.ToString(value).Split('|');
+            int _flag;
+            bool _isReco = strmain.Length > 1 && strmain[1].Length >= 2 && int.TryParse(strmain[0], out _flag) && _flag == 0 && (strmain[1].Substring(0, 2) == "PY" || strmain[1].Substring(0, 2) == "RE");
             // Value is expected as "lockcount|voucherno". Green is returned only when the lock
             // count parses to 0, the voucher starts with PY or RE, and the parameter is "BackGr".
-            // A value with no '|' or a voucher shorter than two characters makes this line throw,
-            // because the indexing and Substring run before the parameter check.
-            if (System.Convert.ToInt32(strmain[0]) == 0 && (System.Convert.ToString(strmain[1]).Substring(0, 2) == "PY" || System.Convert.ToString(strmain[1]).Substring(0, 2) == "RE") && parameter != null && parameter.ToString() == "BackGr")
+            // A value with no '|' or a voucher shorter than two characters cannot match.
+            if (_isReco && parameter != null && parameter.ToString() == "BackGr")
                 return EditedVoucher;
 
             // Otherwise the raw combined string is passed back unchanged.
