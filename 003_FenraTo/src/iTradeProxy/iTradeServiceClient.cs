@@ -141,7 +141,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetClScriptAddMarginCompletedEventArgs> updated = ((System.EventHandler<GetClScriptAddMarginCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetClScriptAddMarginCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<GetClScriptAddMarginCompletedEventArgs> current;
@@ -152,7 +152,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetClScriptAddMarginCompletedEventArgs> updated = ((System.EventHandler<GetClScriptAddMarginCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetClScriptAddMarginCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -166,7 +166,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetClScriptAddMarginGridCompletedEventArgs> updated = ((System.EventHandler<GetClScriptAddMarginGridCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetClScriptAddMarginGridCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<GetClScriptAddMarginGridCompletedEventArgs> current;
@@ -177,7 +177,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetClScriptAddMarginGridCompletedEventArgs> updated = ((System.EventHandler<GetClScriptAddMarginGridCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetClScriptAddMarginGridCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -191,7 +191,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetClientScriptMarginSearchCompletedEventArgs> updated = ((System.EventHandler<GetClientScriptMarginSearchCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetClientScriptMarginSearchCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<GetClientScriptMarginSearchCompletedEventArgs> current;
@@ -202,7 +202,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetClientScriptMarginSearchCompletedEventArgs> updated = ((System.EventHandler<GetClientScriptMarginSearchCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetClientScriptMarginSearchCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -216,7 +216,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetEquateInstrumentIDCompletedEventArgs> updated = ((System.EventHandler<GetEquateInstrumentIDCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetEquateInstrumentIDCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<GetEquateInstrumentIDCompletedEventArgs> current;
@@ -227,7 +227,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetEquateInstrumentIDCompletedEventArgs> updated = ((System.EventHandler<GetEquateInstrumentIDCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetEquateInstrumentIDCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -241,7 +241,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getclScAddiMarginSaveCompletedEventArgs> updated = ((System.EventHandler<getclScAddiMarginSaveCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getclScAddiMarginSaveCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<getclScAddiMarginSaveCompletedEventArgs> current;
@@ -252,7 +252,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getclScAddiMarginSaveCompletedEventArgs> updated = ((System.EventHandler<getclScAddiMarginSaveCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getclScAddiMarginSaveCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -266,7 +266,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getclientTermCodeCompletedEventArgs> updated = ((System.EventHandler<getclientTermCodeCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getclientTermCodeCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<getclientTermCodeCompletedEventArgs> current;
@@ -277,7 +277,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getclientTermCodeCompletedEventArgs> updated = ((System.EventHandler<getclientTermCodeCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getclientTermCodeCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -291,7 +291,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<InsertEquateSpanfiledetailsCompletedEventArgs> updated = ((System.EventHandler<InsertEquateSpanfiledetailsCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._InsertEquateSpanfiledetailsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<InsertEquateSpanfiledetailsCompletedEventArgs> current;
@@ -302,7 +302,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<InsertEquateSpanfiledetailsCompletedEventArgs> updated = ((System.EventHandler<InsertEquateSpanfiledetailsCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._InsertEquateSpanfiledetailsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -316,7 +316,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getScheduledJobLogCompletedEventArgs> updated = ((System.EventHandler<getScheduledJobLogCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getScheduledJobLogCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<getScheduledJobLogCompletedEventArgs> current;
@@ -327,7 +327,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getScheduledJobLogCompletedEventArgs> updated = ((System.EventHandler<getScheduledJobLogCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getScheduledJobLogCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -341,7 +341,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<InsertJobDetailsCompletedEventArgs> updated = ((System.EventHandler<InsertJobDetailsCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._InsertJobDetailsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<InsertJobDetailsCompletedEventArgs> current;
@@ -352,7 +352,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<InsertJobDetailsCompletedEventArgs> updated = ((System.EventHandler<InsertJobDetailsCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._InsertJobDetailsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -366,7 +366,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetFinishJobDetailsCompletedEventArgs> updated = ((System.EventHandler<GetFinishJobDetailsCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetFinishJobDetailsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<GetFinishJobDetailsCompletedEventArgs> current;
@@ -377,7 +377,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<GetFinishJobDetailsCompletedEventArgs> updated = ((System.EventHandler<GetFinishJobDetailsCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._GetFinishJobDetailsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -391,7 +391,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getOnlineOfflineDataCompletedEventArgs> updated = ((System.EventHandler<getOnlineOfflineDataCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getOnlineOfflineDataCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<getOnlineOfflineDataCompletedEventArgs> current;
@@ -402,7 +402,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getOnlineOfflineDataCompletedEventArgs> updated = ((System.EventHandler<getOnlineOfflineDataCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getOnlineOfflineDataCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
@@ -416,7 +416,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getjobsCompletedEventArgs> updated = ((System.EventHandler<getjobsCompletedEventArgs>)(System.Delegate.Combine(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getjobsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
             remove {
                 System.EventHandler<getjobsCompletedEventArgs> current;
@@ -427,7 +427,7 @@ namespace FenraTo.iTradeProxy {
                     System.EventHandler<getjobsCompletedEventArgs> updated = ((System.EventHandler<getjobsCompletedEventArgs>)(System.Delegate.Remove(previous, value)));
                     current = System.Threading.Interlocked.CompareExchange(ref this._getjobsCompleted, updated, previous);
                 }
-                while ((current != previous));
+                while (!object.ReferenceEquals(current, previous));
             }
         }
         
