@@ -54,7 +54,7 @@ namespace FenraTo.ReportDataProxy {
                     // makes the retry see the latest list.
                     handler = System.Threading.Interlocked.CompareExchange(ref this.getPortfolioDosFileCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
             remove {
                 System.EventHandler<getPortfolioDosFileCompletedEventArgs> handler = this.getPortfolioDosFileCompletedHandler;
@@ -64,7 +64,7 @@ namespace FenraTo.ReportDataProxy {
                     System.EventHandler<getPortfolioDosFileCompletedEventArgs> handler3 = ((System.EventHandler<getPortfolioDosFileCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
                     handler = System.Threading.Interlocked.CompareExchange(ref this.getPortfolioDosFileCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
         }
 
@@ -109,7 +109,7 @@ namespace FenraTo.ReportDataProxy {
                     // delivered.
                     handler = System.Threading.Interlocked.CompareExchange(ref this.getClientAGTSReportCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
             remove {
                 System.EventHandler<getClientAGTSReportCompletedEventArgs> handler = this.getClientAGTSReportCompletedHandler;
@@ -119,7 +119,7 @@ namespace FenraTo.ReportDataProxy {
                     System.EventHandler<getClientAGTSReportCompletedEventArgs> handler3 = ((System.EventHandler<getClientAGTSReportCompletedEventArgs>)(System.Delegate.Remove(handler2, value)));
                     handler = System.Threading.Interlocked.CompareExchange(ref this.getClientAGTSReportCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
         }
 
@@ -135,7 +135,7 @@ namespace FenraTo.ReportDataProxy {
                     System.EventHandler<getClientATGSEntirePDFCompletedEventArgs> handler3 = ((System.EventHandler<getClientATGSEntirePDFCompletedEventArgs>)(System.Delegate.Combine(handler2, value)));
                     handler = System.Threading.Interlocked.CompareExchange(ref this.getClientATGSEntirePDFCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
             remove {
                 System.EventHandler<getClientATGSEntirePDFCompletedEventArgs> handler = this.getClientATGSEntirePDFCompletedHandler;
@@ -147,7 +147,7 @@ namespace FenraTo.ReportDataProxy {
                     // this handler called once, from the list read before the swap.
                     handler = System.Threading.Interlocked.CompareExchange(ref this.getClientATGSEntirePDFCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
         }
 
@@ -165,7 +165,7 @@ namespace FenraTo.ReportDataProxy {
                     // subscribe or unsubscribe this event at the same moment.
                     handler = System.Threading.Interlocked.CompareExchange(ref this.FiletoClszipCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
             remove {
                 System.EventHandler<FiletoClszipCompletedEventArgs> handler = this.FiletoClszipCompletedHandler;
@@ -177,7 +177,7 @@ namespace FenraTo.ReportDataProxy {
                     // value, unless value was subscribed more than once.
                     handler = System.Threading.Interlocked.CompareExchange(ref this.FiletoClszipCompletedHandler, handler3, handler2);
                 }
-                while ((handler != handler2));
+                while (!object.ReferenceEquals(handler, handler2));
             }
         }
     }
