@@ -35,7 +35,7 @@ namespace FenraTo.DuplexProxy {
                     System.ComponentModel.PropertyChangedEventHandler combined = ((System.ComponentModel.PropertyChangedEventHandler) (System.Delegate.Combine(original, value)));
                     PropertyChangedHandler = System.Threading.Interlocked.CompareExchange(ref this.PropertyChangedField, combined, original);
                 }
-                    while ((PropertyChangedHandler != original));
+                    while (!object.ReferenceEquals(PropertyChangedHandler, original));
             }
             remove {
                 System.ComponentModel.PropertyChangedEventHandler PropertyChangedHandler = this.PropertyChangedField;
@@ -45,7 +45,7 @@ namespace FenraTo.DuplexProxy {
                     System.ComponentModel.PropertyChangedEventHandler reduced = ((System.ComponentModel.PropertyChangedEventHandler) (System.Delegate.Remove(original, value)));
                     PropertyChangedHandler = System.Threading.Interlocked.CompareExchange(ref this.PropertyChangedField, reduced, original);
                 }
-                    while ((PropertyChangedHandler != original));
+                    while (!object.ReferenceEquals(PropertyChangedHandler, original));
             }
         }
 
