@@ -17,7 +17,7 @@ namespace FenraTo.MasterProxy {
                 // from; otherwise another thread changed it, and the loop retries with the value
                 // CompareExchange returned.
                 current = System.Threading.Interlocked.CompareExchange(ref handler, combined, previous);
-            } while (current != previous);
+            } while (!object.ReferenceEquals(current, previous));
         }
 
         /// <summary>
@@ -35,7 +35,7 @@ namespace FenraTo.MasterProxy {
                 // Same retry rule as the add path: a concurrent add or remove between the read and
                 // the swap forces another pass, so neither change is lost.
                 current = System.Threading.Interlocked.CompareExchange(ref handler, remaining, previous);
-            } while (current != previous);
+            } while (!object.ReferenceEquals(current, previous));
         }
 
         /// <summary>
