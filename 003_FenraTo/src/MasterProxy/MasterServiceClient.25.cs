@@ -52,7 +52,7 @@ namespace FenraTo.MasterProxy {
                 // comparison is by reference, because delegate lists are immutable and every
                 // change produces a new instance.
                 current = System.Threading.Interlocked.CompareExchange(ref handlerField, updated, previous);
-            } while (current != previous);
+            } while (!object.ReferenceEquals(current, previous));
         }
     }
 }
