@@ -23,7 +23,7 @@ namespace FenraTo.UtilityServiceProxy {
                 // another thread changed the field in between, and the loop retries with that
                 // newer value instead of overwriting it.
                 current = System.Threading.Interlocked.CompareExchange(ref handlers, combined, expected);
-            } while (current != expected);
+            } while (!object.ReferenceEquals(current, expected));
         }
 
         /// <summary>
@@ -40,7 +40,7 @@ namespace FenraTo.UtilityServiceProxy {
                 // removing the only handler sets the field back to null.
                 System.EventHandler<TArgs> remaining = (System.EventHandler<TArgs>)System.Delegate.Remove(expected, value);
                 current = System.Threading.Interlocked.CompareExchange(ref handlers, remaining, expected);
-            } while (current != expected);
+            } while (!object.ReferenceEquals(current, expected));
         }
         
         /// <summary>
