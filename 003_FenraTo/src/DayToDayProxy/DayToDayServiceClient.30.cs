@@ -154,6 +154,7 @@ namespace FenraTo.DayToDayProxy {
                         else
                         {
                             DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
+                            mResult = client.getClientlist1();
                         }
                     }
                     catch (System.Exception ex)
