@@ -295,8 +295,11 @@ namespace FenraTo.ClientMasterInst
                 // cased URL is left unchanged.
                 UploadProgressBar.WebHandlerUri = new Uri(((App)Application.Current).Current_Url.Replace("/service1.svc", "/Handler/ImportHairCut.ashx"));
 
-                // These handlers are added on every upload, so after two uploads each event fires
-                // twice.
+                // These handlers are added on every upload, after any earlier attachment is
+                // removed, so each event fires once.
+                UploadProgressBar.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(UploadProgressBar_UploadError);
+                UploadProgressBar.FileUploadCompleted -= new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(UploadProgressBar_FileUploadCompleted);
+                UploadProgressBar.TotalUploadCompleted -= new EventHandler(UploadProgressBar_TotalUploadCompleted);
                 UploadProgressBar.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(UploadProgressBar_UploadError);
 
                 UploadProgressBar.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(UploadProgressBar_FileUploadCompleted);
