@@ -225,9 +225,9 @@ namespace FenraTo.ClientMaster
                 var loturncode = DeCompressor.Execute<List<BrokCodeMasterSC>>(resultList[9].ListItem);
                 var loextracode = DeCompressor.Execute<List<BrokCodeMasterSC>>(resultList[10].ListItem);
 
-                // Jobbing and delivery codes are checked first, because each default row takes
-                // element [0] of its list. If either list is empty, only a message is shown and
-                // the grids keep their current rows.
+                // The code lists are checked first, because each default row takes element [0]
+                // of its list. If any list is empty, only a message is shown and the grids keep
+                // their current rows.
                 if (lojobbcode.Count == 0)
                 {
                     MessageHelper.Show("Jobbing Brokerage Details not found in the Database");
@@ -235,6 +235,14 @@ namespace FenraTo.ClientMaster
                 else if (lodelcode.Count == 0)
                 {
                     MessageHelper.Show("Delivery Brokerage Details not found in the Database");
+                }
+                else if (loturncode.Count == 0)
+                {
+                    MessageHelper.Show("Turnover Brokerage Details not found in the Database");
+                }
+                else if (loextracode.Count == 0)
+                {
+                    MessageHelper.Show("Extra Levies Details not found in the Database");
                 }
                 else
                 {
@@ -485,10 +493,6 @@ namespace FenraTo.ClientMaster
                 // position differs from its Rowid. SingleOrDefault throws if more than one row
                 // matches.
                 loMatchExist = GridDelList.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcDelBookCd && i.NProductcode == lnDelProdCode && i.BrokCode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtdelvalidupto == lcGridValue && (GridDelList.IndexOf(i) != i.Rowid));
-                // The edited row's transaction number is set to 0. The new open-ended row added
-                // below takes the previous number.
-                item.NBroktransno = 0;
-                grdDelivery.RefreshRow(grVwDelivery.FocusedRowHandle);
                 if (loMatchExist != null)
                 {
                     MessageHelper.Show("Record Already Exist");
@@ -512,6 +516,10 @@ namespace FenraTo.ClientMaster
                     }
                     else
                     {
+                        // The edited row's transaction number is set to 0. The new open-ended row
+                        // added below takes the previous number.
+                        item.NBroktransno = 0;
+                        grdDelivery.RefreshRow(grVwDelivery.FocusedRowHandle);
                         lodelbrok.Add(new DeliveryBrokSC
                         {
                             Cexchange = (string)grdDelivery.GetCellValue(grVwDelivery.FocusedRowHandle, "Cexchange"),
@@ -568,8 +576,6 @@ namespace FenraTo.ClientMaster
 
                 JobbingBrokSC item = grdJobbing.SelectedItem as JobbingBrokSC;
                 loMatchExist = GridBrokList.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcJobBookCode && i.NProductcode == lnProdCode && i.BrokCode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtjobvalidupto == lcGridValue && (GridBrokList.IndexOf(i) != i.Rowid));
-                item.NBroktransno = 0;
-                grdJobbing.RefreshRow(grVwJobbing.FocusedRowHandle);
                 if (loMatchExist != null)
                 {
                     MessageHelper.Show("Record Already Exist");
@@ -590,6 +596,8 @@ namespace FenraTo.ClientMaster
                     }
                     else
                     {
+                        item.NBroktransno = 0;
+                        grdJobbing.RefreshRow(grVwJobbing.FocusedRowHandle);
                         lojobbrok.Add(new JobbingBrokSC
                         {
                             Cexchange = (string)grdJobbing.GetCellValue(grVwJobbing.FocusedRowHandle, "Cexchange"),
@@ -640,8 +648,6 @@ namespace FenraTo.ClientMaster
 
                 TurnoverBrokSC item = grdTurnover.SelectedItem as TurnoverBrokSC;
                 loMatchExist = GridTurnList.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcTurnBookCd && i.NProductcode == lnTurnProdCode && i.Cturnbrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtturnvalidupto == lcGridValue && (GridTurnList.IndexOf(i) != i.Rowid));
-                item.NBroktransno = 0;
-                grdTurnover.RefreshRow(grvwTurnover.FocusedRowHandle);
                 if (loMatchExist != null)
                 {
                     MessageHelper.Show("Record Already Exist");
@@ -660,6 +666,8 @@ namespace FenraTo.ClientMaster
                     }
                     else
                     {
+                        item.NBroktransno = 0;
+                        grdTurnover.RefreshRow(grvwTurnover.FocusedRowHandle);
                          loTurnBrok.Add(new TurnoverBrokSC
                         {
                             Cexchange = (string)grdTurnover.GetCellValue(grvwTurnover.FocusedRowHandle, "Cexchange"),
@@ -710,8 +718,6 @@ namespace FenraTo.ClientMaster
 
                 ExtraLeviesChargesSC item = grdExtraLevies.SelectedItem as ExtraLeviesChargesSC;
                 loMatchExist = GridBrokIIList.SingleOrDefault(i => i.Cexchange == lcExchBrok && i.Cbooktype == lcJobBrok && i.Cbooktypecode == lcExtraBookCd && i.Nproductcode == lnExtraProdCode && i.Clientextrabrokcode == lcBrokCode && i.Cproddesc == lcProdDesc && i.Dtclientextravalidupto == lcGridValue && (GridBrokIIList.IndexOf(i) != i.Rowid));
-                item.NBroktransno = 0;
-                grdExtraLevies.RefreshRow(grvwExtraLevies.FocusedRowHandle);
                 if (loMatchExist != null)
                 {
                     MessageHelper.Show("Record Already Exist");
@@ -730,6 +736,8 @@ namespace FenraTo.ClientMaster
                     }
                     else
                     {
+                        item.NBroktransno = 0;
+                        grdExtraLevies.RefreshRow(grvwExtraLevies.FocusedRowHandle);
                         loExtra.Add(new ExtraLeviesChargesSC
                         {
                             Cexchange = (string)grdExtraLevies.GetCellValue(grvwExtraLevies.FocusedRowHandle, "Cexchange"),
