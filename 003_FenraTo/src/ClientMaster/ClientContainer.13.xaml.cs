@@ -168,9 +168,9 @@ namespace FenraTo.ClientMaster
         {
             try
             {
-                // Only Key.CrSel arms the zoom shortcuts here; each zoom case clears the flag once
-                // it fires, so one arming gives one zoom.
-                if (e.Key == Key.CrSel) _CtrlPressed = true;
+                // Ctrl arms the zoom shortcuts here; each zoom case clears the flag once it fires,
+                // so one arming gives one zoom.
+                if (e.Key == Key.LeftCtrl || e.Key == Key.RightCtrl) _CtrlPressed = true;
                 if (e.Key == Key.F6)
                 {
                     ClientMasterDetails.IsExpanded = true;
