@@ -60,7 +60,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deliveryrate1", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate1) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate1"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate11)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate1").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate1")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype1", _RemissierDetails1 != null
@@ -71,7 +71,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futuresrate1", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate1) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate1"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate11)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate1").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate1")) : string.Empty);
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype1", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype1.Text)
@@ -81,7 +81,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Optionrate1", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate1) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate1"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate11)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate1").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate1")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype1", _RemissierDetails1 != null
@@ -96,7 +96,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "cvolbrok1", _RemissierDetails1 != null
                         ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode1) == Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok1"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode11)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok1").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok1")) : string.Empty);
 
 
 
@@ -123,7 +123,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deliveryrate2", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate2) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate2"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate12)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate2").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate2")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype2", _RemissierDetails1 != null
@@ -134,7 +134,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futuresrate2", _RemissierDetails1 != null
                        ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate2) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate2"))
                            ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate12)
-                           : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate2").ToString() : string.Empty);
+                           : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate2")) : string.Empty);
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype2", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype2.Text)
@@ -144,7 +144,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Optionrate2", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate2) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate2"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate12)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate2").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate2")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype2", _RemissierDetails1 != null
@@ -155,7 +155,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "cvolbrok2", _RemissierDetails1 != null
                         ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode2) == Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok2"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode12)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok2").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok2")) : string.Empty);
 
                     // From slot 3 on, the code column is named Subrok rather than Csubrok; these
                     // names must match the grid's field names exactly.
@@ -176,7 +176,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deliveryrate3", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate3) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate3"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate13)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate3").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate3")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype3", _RemissierDetails1 != null
@@ -187,7 +187,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futuresrate3", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate3) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate3"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate13)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate3").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate3")) : string.Empty);
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype3", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype3.Text)
@@ -197,7 +197,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Optionrate3", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate3) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate3"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate13)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate3").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate3")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype3", _RemissierDetails1 != null
@@ -208,7 +208,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "cvolbrok3", _RemissierDetails1 != null
                         ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode3) == Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok3"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode13)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok3").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok3")) : string.Empty);
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Subrok4", _RemissierDetails1 != null
                         ? _RemissierDetails1.RemissierDetail1Context.Subrok14
@@ -228,7 +228,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deliveryrate4", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldDeliveryrate4) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate4"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Deliveryrate14)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate4").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Deliveryrate4")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Deltype4", _RemissierDetails1 != null
@@ -239,7 +239,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futuresrate4", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldFuturerate4) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate4"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Futuresrate14)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate4").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Futuresrate4")) : string.Empty);
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Futtype4", _RemissierDetails1 != null
                         ? string.IsNullOrWhiteSpace(_RemissierDetails1.cbcfuttype4.Text)
@@ -249,7 +249,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Optionrate4", _RemissierDetails1 != null
                         ? Convert.ToDouble(_RemissierDetails1.RemissierDetail1Context.OldOptionrate4) == Convert.ToDouble(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate4"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.Optionrate14)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate4").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "Optionrate4")) : string.Empty);
 
 
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "Opttype4", _RemissierDetails1 != null
@@ -260,7 +260,7 @@ namespace FenraTo.ClientMaster
                     _RemissierDetails.grdSubBrok.SetCellValue(i, "cvolbrok4", _RemissierDetails1 != null
                         ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode4) == Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok4"))
                             ? Convert.ToString(_RemissierDetails1.RemissierDetail1Context.OldcVolBrokCode14)
-                            : _RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok4").ToString() : string.Empty);
+                            : Convert.ToString(_RemissierDetails.grdSubBrok.GetCellValue(i, "cvolbrok4")) : string.Empty);
                 }
 
                 // This must run after the row loop. The loop compares each cell against the
