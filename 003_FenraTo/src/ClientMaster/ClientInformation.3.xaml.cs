@@ -536,7 +536,7 @@ namespace FenraTo.ClientMaster
                                     MessageHelper.Show("Invalid GST Number", "Error", ctxtGstNumber);
                                     return;
                                 }
-                                else if (ctxtGstNumber.Text.Substring(2, 10) != txtPanCard.Text)
+                                else if (!string.Equals(ctxtGstNumber.Text.Substring(2, 10), txtPanCard.Text.IndexOf("**") > 0 ? ClientInformationContext.Pancardno : txtPanCard.Text, StringComparison.OrdinalIgnoreCase))
                                 {
                                     MessageHelper.Show("Invalid GST Number", "Error", ctxtGstNumber);
                                     return;
