@@ -87,6 +87,11 @@ namespace FenraTo.ClientMaster
                 KRADetailsIIContext = new Model.KraClientDetailsIISC();
                 // A new proxy is created for every request, and the completion handler is attached
                 // to that instance. Dispose aborts and detaches only the latest one.
+                if (_MasterProxy != null)
+                {
+                    _MasterProxy.getKRADetailsIICompleted -= _MasterProxy_getKRADetailsIICompleted;
+                    _MasterProxy.Abort();
+                }
                 _MasterProxy = ServiceFactory.CreateMasterClient();
                 _MasterProxy.getKRADetailsIICompleted += new EventHandler<FenraTo.MasterProxy.getKRADetailsIICompletedEventArgs>(_MasterProxy_getKRADetailsIICompleted);
                 _MasterProxy.getKRADetailsIIAsync(RecordNo,Clientcode);
@@ -102,7 +107,7 @@ namespace FenraTo.ClientMaster
             // context set in getRecord stays bound.
             if (DeCompressor.ErrorHandle(e.Error))
             {
-                if (DeCompressor.Execute(e.Result, out clientChecklist))
+                if (DeCompressor.Execute(e.Result, out clientChecklist) && clientChecklist != null && clientChecklist.Count > 0)
                 {
                     // Only the first record of the returned list is bound to the screen.
                     KRADetailsIIContext = clientChecklist[0];
