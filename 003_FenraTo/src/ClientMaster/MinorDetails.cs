@@ -127,6 +127,7 @@ namespace FenraTo.ClientMaster
                 // This subscription runs on every completed lookup load. If the load repeats,
                 // dtdob_LostFocus is attached again and runs once per subscription on each
                 // validation.
+                dtdob.Validate -= dtdob_LostFocus;
                 dtdob.Validate += dtdob_LostFocus;
 
                 if (UserAction.CrudState != null)
