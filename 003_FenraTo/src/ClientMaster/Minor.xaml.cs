@@ -373,6 +373,7 @@ namespace FenraTo.ClientMaster
                     // Unticking the other box raises its own Checked handler, which sets the flag
                     // again and applies its own unticked branch before the copy below runs.
                     this.chkCorrNomAddress.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 // The second argument chooses the nominee or minor-guardian block, and the third
                 // chooses which of the three nominees it belongs to.
@@ -396,6 +397,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkCorrNomAddress2.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 PerManentAddress(true, "Nominee", "Nominee_2");
             }
@@ -418,6 +420,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkCorrNomAddress3.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 PerManentAddress(true, "Nominee", "Nominee_3");
             }
@@ -465,6 +468,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkCorrMinorAddress.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 PerManentAddress(true, "Minor", "Nominee_1");
             }
@@ -488,6 +492,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkCorrMinorAddress2.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 PerManentAddress(true, "Minor", "Nominee_2");
             }
@@ -511,6 +516,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkCorrMinorAddress3.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 PerManentAddress(true, "Minor", "Nominee_3");
             }
@@ -537,6 +543,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkSameMinorPermanent.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 // The correspondence copy for the first nominee passes an empty string as the
                 // nominee key, while the second and third pass Nominee_2 and Nominee_3.
@@ -559,6 +566,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkSameMinorPermanent2.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 CorresPondenceAddress(true, "Minor", "Nominee_2");
             }
@@ -580,6 +588,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkSameMinorPermanent3.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 CorresPondenceAddress(true, "Minor", "Nominee_3");
             }
@@ -599,6 +608,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkSameNomPermanent.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 CorresPondenceAddress(true, "Nominee", "");
             }
@@ -619,6 +629,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkSameNomPermanent2.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 CorresPondenceAddress(true, "Nominee", "Nominee_2");
             }
@@ -638,6 +649,7 @@ namespace FenraTo.ClientMaster
                 {
                     _chkSelectedindex = true;
                     this.chkSameNomPermanent3.IsChecked = false;
+                    _chkSelectedindex = true;
                 }
                 CorresPondenceAddress(true, "Nominee", "Nominee_3");
             }
