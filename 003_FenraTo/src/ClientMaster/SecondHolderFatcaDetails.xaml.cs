@@ -91,11 +91,9 @@ namespace FenraTo.ClientMaster
                                 // is written back as the editor text so the box shows text, not
                                 // the code.
                                 var data = ((LookUpEditBase)leIDProof1).ItemsSource as List<getKraIDProofSC>;
-                                var _s = data.Where(j => j.Cidproofcode == e.EditValue.ToString());
-                                // Where returns a sequence even with no match, so this check never
-                                // fails; a code missing from the list makes FirstOrDefault null
-                                // and the next access throws.
-                                if (_s != null) ((TextEditBase)leIDProof1).Text = _s.FirstOrDefault().Cidproofdesc;
+                                var _s = data != null ? data.FirstOrDefault(j => j.Cidproofcode == e.EditValue.ToString()) : null;
+                                // The text is set only when the list is loaded and holds the code.
+                                if (_s != null) ((TextEditBase)leIDProof1).Text = _s.Cidproofdesc;
                             }
                         }
                     }
@@ -197,7 +195,7 @@ namespace FenraTo.ClientMaster
                                 // Source of wealth codes are matched on CCode and shown as
                                 // CSWealth.
                                 var _s = data.Where(j => j.CCode == e.EditValue.ToString());
-                                if (_s != null) ((TextEditBase)leSourceWealth).Text = _s.FirstOrDefault().CSWealth;
+                                if (_s.FirstOrDefault() != null) ((TextEditBase)leSourceWealth).Text = _s.FirstOrDefault().CSWealth;
                             }
                         }
                     }
@@ -224,7 +222,7 @@ namespace FenraTo.ClientMaster
                                 // Tax residence entries are keyed by Ccountry and shown by
                                 // Cdescription.
                                 var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s != null) ((TextEditBase)cbcTaxResi1).Text = _s.FirstOrDefault().Cdescription;
+                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi1).Text = _s.FirstOrDefault().Cdescription;
                             }
                         }
                     }
@@ -249,7 +247,7 @@ namespace FenraTo.ClientMaster
                             {
                                 var data = ((LookUpEditBase)cbcTaxResi2).ItemsSource as List<getKraCityStateLookupSC>;
                                 var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s != null) ((TextEditBase)cbcTaxResi2).Text = _s.FirstOrDefault().Cdescription;
+                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi2).Text = _s.FirstOrDefault().Cdescription;
                             }
                         }
                     }
@@ -274,7 +272,7 @@ namespace FenraTo.ClientMaster
                             {
                                 var data = ((LookUpEditBase)cbcTaxResi3).ItemsSource as List<getKraCityStateLookupSC>;
                                 var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s != null) ((TextEditBase)cbcTaxResi3).Text = _s.FirstOrDefault().Cdescription;
+                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi3).Text = _s.FirstOrDefault().Cdescription;
                             }
                         }
                     }
@@ -299,7 +297,7 @@ namespace FenraTo.ClientMaster
                             {
                                 var data = ((LookUpEditBase)cbcTaxResi4).ItemsSource as List<getKraCityStateLookupSC>;
                                 var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s != null) ((TextEditBase)cbcTaxResi4).Text = _s.FirstOrDefault().Cdescription;
+                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi4).Text = _s.FirstOrDefault().Cdescription;
                             }
                         }
                     }
@@ -323,10 +321,10 @@ namespace FenraTo.ClientMaster
                             if (leTaxExmptCode != null)
                             {
                                 // Exemption codes are matched on CTaxCode; with no match the
-                                // description access throws.
+                                // text is left as it is.
                                 var data = ((LookUpEditBase)leTaxExmptCode).ItemsSource as List<getTaxExemptionSC>;
                                 var _s = data.Where(j => j.CTaxCode == e.EditValue.ToString());
-                                ((TextEditBase)leTaxExmptCode).Text = _s.FirstOrDefault().CTaxDescription;
+                                if (_s.FirstOrDefault() != null) ((TextEditBase)leTaxExmptCode).Text = _s.FirstOrDefault().CTaxDescription;
                             }
                         }
                     }
