@@ -465,8 +465,8 @@ namespace FenraTo.ClientMaster
                 {
                     if (UserAction.CrudState.ToString() == "Inserted" | UserAction.CrudState.ToString() == "Updated")
                     {
-                        // Skipped while _CheckDateFlag is set. Passing this check leaves the flag
-                        // clear, so later closure and reactivation checks still run.
+                        // Skipped while _CheckDateFlag is set; passing this check does not set it, so
+                        // later closure and reactivation checks still run.
                         if (dtClosureDate != null && !_CheckDateFlag && !string.IsNullOrWhiteSpace(dtAgreementDate.DisplayText))
                         {
                             System.DateTime closureDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtClosureDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
@@ -481,8 +481,6 @@ namespace FenraTo.ClientMaster
                                 MessageHelper.Show("Closure Date cannot be less than Agreement Date", "Message Box", dtClosureDate);
                                 return;
                             }
-                            else
-                                _CheckDateFlag = false;
                         }
                     }
                 }
@@ -509,8 +507,6 @@ namespace FenraTo.ClientMaster
                                 MessageHelper.Show("Re-Activation Date cannot be less than Agreement Date", "Message Box", dtReactivationDate);
                                 return;
                             }
-                            else
-                                _CheckDateFlag = false;
                         }
                     }
                 }

@@ -395,9 +395,6 @@ namespace FenraTo.ClientMasterInst
                             MessageHelper.Show("Closure Date cannot be less than Agreement Date", "Message Box", dtClosureDate);
                             return;
                         }
-                        // A successful check leaves the flag clear, so further closure edits are
-                        // validated again.
-                        _CheckDateFlag = false;
                     }
                 }
             }
