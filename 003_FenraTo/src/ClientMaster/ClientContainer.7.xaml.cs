@@ -30,8 +30,8 @@ namespace FenraTo.ClientMaster
                 #region _FatcaCategory
                 if (_ActiveForm.ToString() == "FenraTo.ClientMaster.FatcaDetails")
                 {
-                    var objUccCategory = _ClientInformation.ClientInformationContext.Uccclientcategory;
-                    if (!string.IsNullOrWhiteSpace(this._ClientInformation.ClientInformationContext.UccCategory))
+                    var objUccCategory = _ClientInformation.ClientInformationContext.UccCategory;
+                    if (!string.IsNullOrWhiteSpace(objUccCategory))
                     {                      
                         // The category list is filtered on the first character of the chosen UCC
                         // category, matched against CompanyFlag. For example, a category text
@@ -53,8 +53,8 @@ namespace FenraTo.ClientMaster
 
                 if (_ActiveForm.ToString() == "FenraTo.ClientMaster.SecondHolderFatcaDetails")
                 {
-                    var objUccCategory = _ClientInformation.ClientInformationContext.Uccclientcategory;
-                    if (!string.IsNullOrWhiteSpace(this._ClientInformation.ClientInformationContext.UccCategory))
+                    var objUccCategory = _ClientInformation.ClientInformationContext.UccCategory;
+                    if (!string.IsNullOrWhiteSpace(objUccCategory))
                     {                   
                         var _list = _ClientInformation._fatcaCategory.Where(u => u.CompanyFlag == this._ClientInformation.ClientInformationContext.UccCategory.Substring(0,1).ToString()).ToList();
                         var _newList = new List<ClientUccCategoryMasterSC>();
@@ -68,8 +68,8 @@ namespace FenraTo.ClientMaster
 
                 if (_ActiveForm.ToString() == "FenraTo.ClientMaster.ThirdHolderFatcaDetails")
                 {
-                    var objUccCategory = _ClientInformation.ClientInformationContext.Uccclientcategory;
-                    if (!string.IsNullOrWhiteSpace(this._ClientInformation.ClientInformationContext.UccCategory))
+                    var objUccCategory = _ClientInformation.ClientInformationContext.UccCategory;
+                    if (!string.IsNullOrWhiteSpace(objUccCategory))
                     {
                        
                         var _list = _ClientInformation._fatcaCategory.Where(u => u.CompanyFlag == this._ClientInformation.ClientInformationContext.UccCategory.Substring(0, 1).ToString()).ToList();         
