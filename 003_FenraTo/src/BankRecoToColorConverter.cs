@@ -14,13 +14,9 @@ namespace FenraTo
             b = new SolidColorBrush(Colors.White);
             c = new SolidColorBrush(Colors.Black);
 
-            string[] paraval;
-
             // The value must be "number|code". For example "0|PY123" is highlighted. A missing "|"
             // or a code shorter than two characters cannot match.
-            paraval = System.Convert.ToString(value).Split('|');
-            int _flag;
-            bool _isReco = paraval.Length > 1 && paraval[1].Length >= 2 && int.TryParse(paraval[0], out _flag) && _flag == 0 && (paraval[1].Substring(0, 2) == "PY" || paraval[1].Substring(0, 2) == "RE");
+            bool _isReco = Common.BankRecoToColorConverter.IsReco(value);
 
             // Only rows where the first part is zero and the code starts with PY or RE get the
             // green background.

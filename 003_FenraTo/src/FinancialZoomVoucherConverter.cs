@@ -20,13 +20,9 @@ namespace FenraTo
             b = new SolidColorBrush(Colors.White);
             c = new SolidColorBrush(Colors.Black);
 
-            string[] paraval;
-
             // Expects the same "number|code" format as the bank reconciliation converter; malformed
             // input cannot match.
-            paraval = System.Convert.ToString(value).Split('|');
-            int _flag;
-            bool _isReco = paraval.Length > 1 && paraval[1].Length >= 2 && int.TryParse(paraval[0], out _flag) && _flag == 0 && (paraval[1].Substring(0, 2) == "PY" || paraval[1].Substring(0, 2) == "RE");
+            bool _isReco = Common.BankRecoToColorConverter.IsReco(value);
 
             // Green background only when the first part is zero and the code begins with PY or RE.
             if (_isReco && parameter != null && parameter.ToString() == "BackGr")

@@ -13,12 +13,7 @@ namespace FenraTo.Common
                 SolidColorBrush white = new SolidColorBrush(System.Windows.Media.Colors.White);
                 SolidColorBrush black = new SolidColorBrush(System.Windows.Media.Colors.Black);
 
-                // The bound value is expected as "flag|voucherType", for example "0|PY123". With
-                // no '|' there is no second element, and a type shorter than two characters cannot
-                // match.
-                string[] _recoData = System.Convert.ToString(value).Split('|');
-                int _flag;
-                bool _isReco = _recoData.Length > 1 && _recoData[1].Length >= 2 && int.TryParse(_recoData[0], out _flag) && _flag == 0 && (_recoData[1].Substring(0, 2) == "PY" || _recoData[1].Substring(0, 2) == "RE");
+                bool _isReco = IsReco(value);
                 
                 // Green background only when the flag is 0 and the type starts with PY or RE, and
                 // only if the parameter is "BackGr".
@@ -44,6 +39,18 @@ namespace FenraTo.Common
 
 
 
+            }
+
+            /// <summary>
+            /// The bound value is expected as "flag|voucherType", for example "0|PY123"; it is a
+            /// reconciled row when the flag is 0 and the type starts with PY or RE. With no '|'
+            /// there is no second element, and a type shorter than two characters cannot match.
+            /// </summary>
+            internal static bool IsReco(object value)
+            {
+                string[] _recoData = System.Convert.ToString(value).Split('|');
+                int _flag;
+                return _recoData.Length > 1 && _recoData[1].Length >= 2 && int.TryParse(_recoData[0], out _flag) && _flag == 0 && (_recoData[1].Substring(0, 2) == "PY" || _recoData[1].Substring(0, 2) == "RE");
             }
 
             public object ConvertBack(object value, Type targetType, object parameter, System.Globalization.CultureInfo culture)

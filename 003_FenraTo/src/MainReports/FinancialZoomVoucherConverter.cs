@@ -20,9 +20,7 @@ namespace FenraTo.MainReports
             SolidColorBrush EditedVoucher = new System.Windows.Media.SolidColorBrush(System.Windows.Media.Color.FromArgb(255, 0, 255, 0));
             SolidColorBrush WhiteColor = new System.Windows.Media.SolidColorBrush(System.Windows.Media.Colors.White);
             SolidColorBrush BlackColor = new System.Windows.Media.SolidColorBrush(System.Windows.Media.Colors.Black);
-            string[] strmain = System.Convert.ToString(value).Split('|');
-            int _flag;
-            bool _isReco = strmain.Length > 1 && strmain[1].Length >= 2 && int.TryParse(strmain[0], out _flag) && _flag == 0 && (strmain[1].Substring(0, 2) == "PY" || strmain[1].Substring(0, 2) == "RE");
+            bool _isReco = Common.BankRecoToColorConverter.IsReco(value);
             // Value is expected as "lockcount|voucherno". Green is returned only when the lock
             // count parses to 0, the voucher starts with PY or RE, and the parameter is "BackGr".
             // A value with no '|' or a voucher shorter than two characters cannot match.
