@@ -300,13 +300,13 @@ namespace FenraTo
         {
             if (vColumns.Contains(vColumnName))
             {
-                if (vDataRow.GetType() == typeof(string))
+                if (vDataRow.Table.Columns[vColumnName].DataType == typeof(string))
                 {
-                    return ModelConverters.DateTime(Convert.ToString(vDataRow[vColumnName]));
+                    return ModelConverters.NullableDateTime(Convert.ToString(vDataRow[vColumnName]));
                 }
                 else
                 {
-                    return ModelConverters.DateTime((vDataRow[vColumnName]));
+                    return ModelConverters.NullableDateTime((vDataRow[vColumnName]));
                 }
             }
             return null;
@@ -354,9 +354,10 @@ namespace FenraTo
     {
         public static string PathCombine(string FullPath, string FileName)
         {
-            // Backslashes are removed from the file name so that it cannot add folders below
-            // FullPath.
-            return System.IO.Path.Combine(FullPath, FileName.Replace(@"\", ""));
+            // Backslashes and forward slashes are removed from the file name, and a bare ".." is
+            // dropped, so that it cannot add folders below or leave FullPath.
+            string name = FileName.Replace(@"\", "").Replace("/", "");
+            return System.IO.Path.Combine(FullPath, name == ".." ? "" : name);
         }
 
         public static void FileWrite(string _File, string Message)
