@@ -51,7 +51,7 @@ namespace FenraTo
                             storyboardSecond.Begin();
                     }
                 }
-                this.DisplayMinute = Minutes - 1 < 0 ? 0 : Minutes - 1;
+                this.DisplayMinute = value - 1 < 0 ? 0 : value - 1;
                 SetValue(MinutesProperty, value);
             }
         }
@@ -162,6 +162,7 @@ namespace FenraTo
         }
         void IDisposable.Dispose()
         {
+            this.StopCounter();
             this.Counter_Compelete = null;
             this.DataContext = null;
             if (this.storyboardSecond != null)
