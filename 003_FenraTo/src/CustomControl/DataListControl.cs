@@ -199,11 +199,12 @@ namespace FenraTo.CustomControl
 
 
 
-            // The frame takes this group as its content, and it is built before Header is set, so
-            // the copied header is the default value.
+            // The frame holds this group as its content only during setup, and it is built before
+            // Header is set, so the copied header is the default value.
             myFrame.Content = this;
             myFrame.Header = this.Header;
             myFrame.Background = new SolidColorBrush() { Color = Colors.Red };
+            myFrame.Content = null;
 
         }
 
