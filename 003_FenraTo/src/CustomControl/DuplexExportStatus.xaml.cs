@@ -182,7 +182,7 @@ namespace FenraTo.CustomControl
             }
 
 
-            // The busy indicator is cleared in the upload error handler, or once the user confirms
+            // The busy indicator is cleared in the upload error handler, or once the user answers
             // the save prompt.
             bsyIndctr.IsBusy = true;
 
@@ -216,6 +216,7 @@ namespace FenraTo.CustomControl
         {
             AppControls.ErrorWindow.Result result = MessageHelper.Show("PDF Zip File Generated Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OkCancel);
 
+            bsyIndctr.IsBusy = false;
             if (result == ErrorWindow.Result.btnOK)
             {
                 try
