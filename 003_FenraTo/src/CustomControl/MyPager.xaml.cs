@@ -151,8 +151,9 @@ namespace FenraTo.CustomControl
         /// </summary>
         public void Add(object vNewItem)
         {
-            IList list = ListSource;
+            IList list = new ArrayList(_ListSource ?? ListSource);
             list.Add(vNewItem);
+            _ListSource = list;
             PagedCollectionView pgcView = new PagedCollectionView(list);
             PagedCollectionView = pgcView;
             MoveToPage(vNewItem);
@@ -164,9 +165,10 @@ namespace FenraTo.CustomControl
         /// </summary>
         public void Delete(object vOldItem)
         {
-            IList list = ListSource;
+            IList list = new ArrayList(_ListSource ?? ListSource);
             int i = list.IndexOf(vOldItem);
             list.Remove(vOldItem);
+            _ListSource = list;
             PagedCollectionView pgcView = new PagedCollectionView(list);
             PagedCollectionView = pgcView;
             MoveToPage(i);
@@ -324,16 +326,16 @@ namespace FenraTo.CustomControl
             }
         }
         /// <summary>
-        /// The pager holds one item per page (PageSize="1"), so the page number is the item's list
-        /// position plus one. For example, an item at index 0 moves to page 1. If the item is not
-        /// in the list, IndexOf gives -1 and the call is for page 0.
+        /// The pager holds one item per page (PageSize="1"), so the zero-based page index is the
+        /// item's list position. For example, an item at index 0 moves to page 0. If the item is not
+        /// in the list, IndexOf gives -1 and the call is for page -1.
         /// </summary>
         public void MoveToPage(object vItem)
         {
             if (vItem == null) return;
-            int _index = ListSource.IndexOf(vItem);
+            int _index = (_ListSource ?? ListSource).IndexOf(vItem);
             ImmediateIndexChange = true;
-            Navigator.MoveToPage(_index + 1); // when newly added so rec = 0+1
+            Navigator.MoveToPage(_index); // page indexes start at zero
             ImmediateIndexChange = false; 
         }
         /// <summary>
@@ -374,7 +376,7 @@ namespace FenraTo.CustomControl
                 case Key.Up: //Up-Arrow
                     if (_CurrRec == 1)
                         _CurrRec = 1;
-                    else
+                    else if (_CurrRec > 1)
                     {
                         TxtTop.Text = Convert.ToString(_CurrRec - 1);
                         _CurrRec--;
