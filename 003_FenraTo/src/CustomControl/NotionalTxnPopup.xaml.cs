@@ -157,7 +157,10 @@ namespace FenraTo.CustomControl
         #region NavButtonCllick
         private void RefreshClick()
         {
-            FillGrid();
+            if (!string.IsNullOrEmpty(tcExchangeBookType))
+                FillNormalRegGrid();
+            else
+                FillGrid();
         }
 
         private string GetExcelHeader(string _TypeName, string _FormName)
