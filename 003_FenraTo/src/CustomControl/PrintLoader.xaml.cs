@@ -9,6 +9,7 @@ namespace FenraTo.CustomControl
     public partial class PrintLoader : UserControl
     {
         private MyReportTabHeader _ReportTabHeader;
+        private EventHandler _driveOutCompleted;
         public MyReportTabHeader ReportTabHeader
         {
             get {return _ReportTabHeader; }
@@ -46,7 +47,10 @@ namespace FenraTo.CustomControl
                       // drive-out. Because the default is true, nothing plays until the value
                       // first changes.
                       mPrintLoader.ProgressBar.TruckExit();
-                      mPrintLoader.ProgressBar.driveOutAnim.Completed += (object source, EventArgs complt) => { if (mPrintLoader.PrintCompleted != null) mPrintLoader.PrintCompleted(source, new RoutedEventArgs()); };
+                      if (mPrintLoader._driveOutCompleted == null)
+                          mPrintLoader._driveOutCompleted = (object source, EventArgs complt) => { if (mPrintLoader.PrintCompleted != null) mPrintLoader.PrintCompleted(source, new RoutedEventArgs()); };
+                      mPrintLoader.ProgressBar.driveOutAnim.Completed -= mPrintLoader._driveOutCompleted;
+                      mPrintLoader.ProgressBar.driveOutAnim.Completed += mPrintLoader._driveOutCompleted;
                   }
               ))
             );
