@@ -28,8 +28,16 @@ namespace FenraTo.CustomControl
         bool IsOkClick = false;
         List<getSettlementMaster> _listSettlementEntity = null;
         public List<getClientlisttable> listClients = null;
-        public static readonly DependencyProperty ShowOperatorCriteriaProp = DependencyProperty.Register("IsShowOperatorCriteria", typeof(bool), typeof(SettlementWiseCodes), new PropertyMetadata(false));
-        public static readonly DependencyProperty ShowSortingProp = DependencyProperty.Register("IsShowSorting", typeof(bool), typeof(SettlementWiseCodes), new PropertyMetadata(false));
+        public static readonly DependencyProperty ShowOperatorCriteriaProp = DependencyProperty.Register("IsShowOperatorCriteria", typeof(bool), typeof(SettlementWiseCodes), new PropertyMetadata(false,
+         (sender, e) =>
+         {
+             ((SettlementWiseCodes)sender).lcOperatorCriteria.Visibility = Convert.ToBoolean(e.NewValue) ? Visibility.Visible : Visibility.Collapsed;
+         }));
+        public static readonly DependencyProperty ShowSortingProp = DependencyProperty.Register("IsShowSorting", typeof(bool), typeof(SettlementWiseCodes), new PropertyMetadata(false,
+         (sender, e) =>
+         {
+             ((SettlementWiseCodes)sender).lcSortingBy.Visibility = Convert.ToBoolean(e.NewValue) ? Visibility.Visible : Visibility.Collapsed;
+         }));
         public static readonly DependencyProperty ShowSelectCriteria = DependencyProperty.Register("IsShowSelection", typeof(bool), typeof(SettlementWiseCodes), new PropertyMetadata(true,
          (sender, e) =>
          {
@@ -72,10 +80,45 @@ namespace FenraTo.CustomControl
 
 
 
+        private FormTypeName _FormType;
         /// <summary>
         /// Get or Set the Form Type
         /// </summary>
-        public FormTypeName FormType { get; set; }
+        public FormTypeName FormType
+        {
+            get { return _FormType; }
+            set
+            {
+                _FormType = value;
+                if ((value == FormTypeName.PROFILOSSVIEW || value == FormTypeName.EXTENDEDSETTLEMENTWISE) && !_listFinancialSorting.Any(p => p.SortingField == "BRCODE"))
+                {
+                    _listFinancialSorting = new List<FinancialSorting>(_listFinancialSorting) { new FinancialSorting() { SortingBy = "Branchwise", SortingField = "BRCODE" } };
+                    cboSorting.ItemsSource = _listFinancialSorting;
+                }
+                if (value == FormTypeName.FRMSETTLEMENTWISECODES && cboallmarkets.ItemsSource == null)
+                {
+                    ShowMarkets();
+                }
+            }
+        }
+
+        /// <summary>
+        /// Shows the market selection, filled with its four markets and set to "All Market".
+        /// </summary>
+        private void ShowMarkets()
+        {
+            lcallmarkets.Visibility = Visibility.Visible;
+            cboallmarkets.KeyDown += new KeyEventHandler(cboallmarkets_KeyDown);
+            this._Selectioncrit = new List<tblld>();
+            this._Selectioncrit.Add(new tblld() { Str1 = "All Market" });
+            this._Selectioncrit.Add(new tblld() { Str1 = "Cash Market" });
+            this._Selectioncrit.Add(new tblld() { Str1 = "Derivatives Market" });
+            this._Selectioncrit.Add(new tblld() { Str1 = "Currency Market" });
+            this.cboallmarkets.DisplayMember = "Str1";
+            this.cboallmarkets.ValueMember = "Str1";
+            this.cboallmarkets.ItemsSource = this._Selectioncrit;
+            this.cboallmarkets.SelectedIndex = 0;
+        }
         /// <summary>
         /// Get or Set Exchange Book Type Text
         /// </summary>
@@ -204,18 +247,7 @@ namespace FenraTo.CustomControl
             InitializeComponent();
             if (this.FormType == FormTypeName.FRMSETTLEMENTWISECODES)
             {
-                lcallmarkets.Visibility = Visibility.Visible;
-                cboallmarkets.KeyDown += new KeyEventHandler(cboallmarkets_KeyDown);
-                this._Selectioncrit = new List<tblld>();
-                this._Selectioncrit.Add(new tblld() { Str1 = "All Market" });
-                this._Selectioncrit.Add(new tblld() { Str1 = "Cash Market" });
-                this._Selectioncrit.Add(new tblld() { Str1 = "Derivatives Market" });
-                this._Selectioncrit.Add(new tblld() { Str1 = "Currency Market" });
-                this.cboallmarkets.DisplayMember = "Str1";
-                this.cboallmarkets.ValueMember = "Str1";
-                this.cboallmarkets.ItemsSource = this._Selectioncrit;
-                this.cboallmarkets.SelectedIndex = 0;
-
+                ShowMarkets();
             }
 
             navCrudOK.OkFunc = () => { OkClicked(); return true; };
@@ -302,7 +334,7 @@ namespace FenraTo.CustomControl
                 navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                 EnableButtons(true);
                 listClients = new List<getClientlisttable>();
-                if (FenraTo.DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) & FenraTo.DeCompressor.Execute(e.Result, out listClients, false, string.Empty, string.Empty))
+                if (FenraTo.DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && FenraTo.DeCompressor.Execute(e.Result, out listClients, false, string.Empty, string.Empty))
                 {
                     if (listClients != null && listClients.Count > 0)
                     {
@@ -363,7 +395,7 @@ namespace FenraTo.CustomControl
                 EnableButtons(true);
 
                 listClients = new List<getClientlisttable>();
-                if (FenraTo.DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) & FenraTo.DeCompressor.Execute(e.Result, out listClients, false, string.Empty, string.Empty))
+                if (FenraTo.DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && FenraTo.DeCompressor.Execute(e.Result, out listClients, false, string.Empty, string.Empty))
                 {
                     if (listClients.Count != 0)
                     {
@@ -968,7 +1000,7 @@ namespace FenraTo.CustomControl
                         {
                             tcMainstring = string.Format(" and Ldfibs.OOWNCODE ='{0}' ", ctxtAccCode.Text.Replace("'", "''"));
                             objservice.getClientListDetailsCompleted += new EventHandler<QueryDataProxy.getClientListDetailsCompletedEventArgs>(objservice_getClientListDetailsCompleted);
-                            objservice.getClientListDetailsAsync(tcMainstring, cboSorting.Text, tnformtype, tnMarkettype);
+                            objservice.getClientListDetailsAsync(tcMainstring, cboSorting.Text == "Codewise" ? "OOWNCODE" : (cboSorting.Text == "Alphabetical" ? "FIBSACCT" : "BRCODE"), tnformtype, tnMarkettype);
                         }
                     }
                 }
