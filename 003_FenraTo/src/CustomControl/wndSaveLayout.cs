@@ -405,6 +405,7 @@ namespace FenraTo.CustomControl
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
             }
             pbsProgress.Visibility = Visibility.Collapsed;
+            EnableDisableSaveLayoutButtons(true);
         }
 
         #endregion
