@@ -124,7 +124,7 @@ namespace FenraTo
                 if (objMyTileClass.ProgressMaxValue == 0)
                 {
                     objMyTileClass.Percentage = 0;
-                    return 0;
+                    return 0.0;
                 }
                 else
                 {
@@ -140,7 +140,7 @@ namespace FenraTo
 
 
             }
-            return 0;
+            return 0.0;
         }
 
         /// <summary>
