@@ -34,6 +34,7 @@ namespace FenraTo
                     var SelectedScrip = _Scrip.Where(item => item.NSelect == 1);
                     string SelectedScripCOde = "";
 
+                    var _DataSource = leScrip.ItemsSource as List<instsumscriplist>;
                     leScrip.ItemsSource = "";
 
                     foreach (var Scrip in SelectedScrip)
@@ -49,7 +50,7 @@ namespace FenraTo
                     else
                     {
                         leScrip.ClosePopup();
-                        var _DataSource = leScrip.ItemsSource as List<instsumscriplist>;
+                        leScrip.ItemsSource = _DataSource;
                         leScrip.Text = _DataSource.ElementAt(0).SCRIPCODE;
 
                     }
@@ -411,6 +412,7 @@ namespace FenraTo
                     var SelectedClient = _client.Where(item => item.NSelect);
                     string SelectedClientCode = "";
 
+                    var _DataSource = leClient.ItemsSource as List<getClientlisttable>;
                     leClient.ItemsSource = "";
 
                     foreach (var Client in SelectedClient)
@@ -424,7 +426,7 @@ namespace FenraTo
                     else
                     {
                         leClient.ClosePopup();
-                        var _DataSource = leClient.ItemsSource as List<getClientlisttable>;
+                        leClient.ItemsSource = _DataSource;
                         leClient.Text = _DataSource.ElementAt(0).OOWNCODE;
                     }
                 }
