@@ -47,9 +47,9 @@ namespace FenraTo.DayToDay
                 // FocusedRowData.Row is null and reading NQUANTITY throws.
                 var fqty = (vwAutoBrTransTrf.FocusedRowData.Row as ModAutoBrTransTransfer).NQUANTITY;
 
-                // Only a shortfall is rejected: focused quantity 100 against split rows of 60 and
-                // 30 (total 90) stops the save, while a total above 100 passes this check.
-                if (fqty > sqty)
+                // Any mismatch is rejected: focused quantity 100 (or -100 for a sell) against split
+                // rows of 60 and 30 (total 90) stops the save, as does a total above 100.
+                if (Math.Abs(fqty) != sqty)
                 {
                     MessageHelper.Show("Split Quantity " + fqty + " doesnot match with splitted Quantity " + sqty, "Transfer Transaction", grdAutoBrTransTrf);
                     return;
@@ -166,7 +166,7 @@ namespace FenraTo.DayToDay
                             #region Branch Transfer
                             // Only rows marked "U" or "R" are sent, so untouched rows from the
                             // refresh are left out of the upload.
-                            var transfersavlist = ((List<ModAutoBrTransTransfer>)grdAutoBrTransTrf.ItemsSource).Where(row => row.RowState == "U" || row.RowState == "R").ToList();
+                            var transfersavlist = ((List<ModAutoBrTransTransfer>)grdAutoBrTransTrf.ItemsSource ?? new List<ModAutoBrTransTransfer>()).Where(row => row.RowState == "U" || row.RowState == "R").ToList();
 
                             List<ModBrUpdate> lstTransFEdit = new List<ModBrUpdate>();
 
