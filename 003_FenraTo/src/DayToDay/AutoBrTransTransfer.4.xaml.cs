@@ -372,17 +372,17 @@ namespace FenraTo.DayToDay
                         else if (OptionName == "brDailyPurch87")
                         {
                             List<ModAutoBrTransTransfer> lsDatasource = grdAutoBrTransTrf.ItemsSource as List<ModAutoBrTransTransfer>;
-                            // Taking element [0] assumes at least one row is marked "U"; with no
-                            // edited row this throws, and with several only the first supplies the
-                            // fallback client code.
-                            ModAutoBrTransTransfer lFinal = lsDatasource.Where(p => p.RowState.Equals("U")).ToList()[0];
+                            // The first row marked "U" supplies the fallback client code; with no
+                            // edited row there is no fallback, and with several only the first is
+                            // used.
+                            ModAutoBrTransTransfer lFinal = lsDatasource.Where(p => p.RowState.Equals("U")).FirstOrDefault();
 
                             if (nchkReCal.IsChecked == true)
                             {
                                 // With recalculation on, an empty client account falls back to the
                                 // client of the first edited row; with it off the trade code stays
                                 // empty.
-                                lcTradeCode = String.IsNullOrEmpty(leClAccount.Text) ? lFinal.CCLIENTCODE : leClAccount.Text;
+                                lcTradeCode = String.IsNullOrEmpty(leClAccount.Text) && lFinal != null ? lFinal.CCLIENTCODE : leClAccount.Text;
                             }
                         }
                         else
