@@ -68,13 +68,15 @@ namespace FenraTo.DayToDay
                 string ClientFilterlist = this.ldsBrTransFetch.Tables.Count == 0 ? "''" : new ProxyConn().toConString(this.ldsBrTransFetch.Tables["dt_BrTransClient"], 4);
                 string ScripFilterlist = this.ldsBrTransFetch.Tables.Count == 0 ? "''" : new ProxyConn().toConString(this.ldsBrTransFetch.Tables["dt_BrTransScrip"], 4);
 
-                string Transaction = !string.IsNullOrEmpty(this.cboTransType.EditValue.ToString()) ? this.cboTransType.EditValue.ToString() : string.Empty;
+                string Transaction = this.cboTransType.EditValue != null && !string.IsNullOrEmpty(this.cboTransType.EditValue.ToString()) ? this.cboTransType.EditValue.ToString() : string.Empty;
                 // An empty product category becomes an empty string, so the product filter is sent
                 // as blank.
                 string ProdcutList = this.cboProductCat.EditValue != null ? this.cboProductCat.EditValue.ToString() : string.Empty;
                 IsLoading = false;
-                this.loWebSrv.CheckActiveInactiveClientsCompleted -= delegate (object src, FenraTo.DayToDayProxy.CheckActiveInactiveClientsCompletedEventArgs eE)
+                EventHandler<FenraTo.DayToDayProxy.CheckActiveInactiveClientsCompletedEventArgs> loCheckHandler = null;
+                loCheckHandler = delegate (object src, FenraTo.DayToDayProxy.CheckActiveInactiveClientsCompletedEventArgs eE)
                 {
+                    this.loWebSrv.CheckActiveInactiveClientsCompleted -= loCheckHandler;
                     this.IsLoading = false;
                     if (DeCompressor.ErrorHandle(eE.Error, string.Empty))
                     {
@@ -83,6 +85,7 @@ namespace FenraTo.DayToDay
                         this.loWebSrv.GetBrTransAsync(this.CashString, this.FoString, this.dtTransDt.DateTime, this.dtTransDt.DateTime, ClientFilterlist, ScripFilterlist, this.cTxtTerminalNo.Text, tnInstitutionalMarker, ProdcutList, Transaction, this.cTxtTerminalCode.Text, this.tcTempSettlement, this.cTxtTerminalOrderNo.Text, this.cboTradeSorce.Text, this.cTxtCPCode.Text, null);
                     }
                 };
+                this.loWebSrv.CheckActiveInactiveClientsCompleted += loCheckHandler;
                 // The date is sent as yyyy-MM-dd text, and BRTRANSSEARCH tells the service which
                 // check to run. Every other filter is sent as its edit value's text.
                 this.loWebSrv.CheckActiveInactiveClientsAsync(this.cmbSettlement.EditValue.ToString(), dtTransDt.DateTime.ToString("yyyy-MM-dd"), ClientFilterlist, ScripFilterlist, Transaction, tnInstitutionalMarker, cTxtTerminalNo.EditValue.ToString(), "BRTRANSSEARCH", cTxtTerminalCode.EditValue.ToString(), cTxtTerminalOrderNo.EditValue.ToString(), cboTradeSorce.EditValue.ToString(), cTxtCPCode.EditValue.ToString(), ProdcutList);
