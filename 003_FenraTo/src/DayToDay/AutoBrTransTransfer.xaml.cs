@@ -323,6 +323,8 @@ namespace FenraTo.DayToDay
 						// has already been marked "U" above.
 						if (modAutoBrTransTransfer.CCLIENTCODE.Trim().Equals("SYS75") || modAutoBrTransTransfer.CCLIENTCODE.Trim().Equals("SYS72"))
 						{
+							modAutoBrTransTransfer.RowState = "A";
+							this.grdCliTrnEdit.ItemsSource = null;
 							MessageHelper.Show("Stock Exchange Code cannot be selected for Edition", "Stock Exchange Problem");
 						}
 						else
@@ -370,7 +372,7 @@ namespace FenraTo.DayToDay
 								CPRODUCTDESCRIPTION = modAutoBrTransTransfer.CPRODUCTDESCRIPTION,
 								CBRANCHCODE = modAutoBrTransTransfer.CBRANCHCODE,
 								cParent = modAutoBrTransTransfer.cParent,
-								nLotQuantity = modAutoBrTransTransfer.nLotQuantity,
+								nLotQuantity = Math.Abs(modAutoBrTransTransfer.nLotQuantity),
 								RowState = "U"
 							});
 							this.grdCliTrnEdit.ItemsSource = null;
