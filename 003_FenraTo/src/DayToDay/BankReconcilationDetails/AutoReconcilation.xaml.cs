@@ -30,9 +30,11 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
         private MISReportsServiceClient _MISReportProxy = null;
         [SuppressMessage("Microsoft.Performance", "CA1805:DoNotInitializeUnnecessarily", Justification = "Not Required")]
         double summary = 0;
+        double summaryCredit = 0;
         Uploader oUpload = null;
         private string mode = "";
         private bool lbfortest = false;
+        private bool lbSettingsLoaded = false;
         private benoperation _benoperation = new benoperation();
         private FenraTo.AddonProxy.AddonServiceClient mOptionHistory = null;
 
@@ -61,6 +63,7 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
             if (lcListData[4].ListItem != null && lcListData[4].ListItem.Length > 0)
             {
                 _benoperation = ServerSerialization.Client.Deserialize(lcListData[4].ListItem) as benoperation;
+                lbSettingsLoaded = true;
                 AssignSetting();
             }
         }
@@ -544,9 +547,8 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
 
                     // Rows are kept only if they still fit in the remaining balance, or already
                     // belong to this entry. For a line of 1000 with 700 matched, a 250 row stays
-                    // and a 400 row drops out; since the test is an "or", a row that fits on
-                    // either side is kept.
-                    filterr = filterr.Where(x => x.nCreditamt <= selectedBankStatement.nCreditamount - sumRecieptAmount ||
+                    // and a 400 row drops out; a row must fit on both sides to be kept.
+                    filterr = filterr.Where(x => x.nCreditamt <= selectedBankStatement.nCreditamount - sumRecieptAmount &&
                                                                  Convert.ToDecimal(x.nDebitamt) <= Convert.ToDecimal(selectedBankStatement.nDebitamount) - Convert.ToDecimal(sumPaymentAmount) ||
                                                                  x.nEntrynumber == selectedBankStatement.nEntrynumber).ToList();
                     filterr.ForEach(x =>
@@ -662,21 +664,27 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
             if (((GridSummaryItem)e.Item).FieldName != "nDebitamt" && ((GridSummaryItem)e.Item).FieldName != "nCreditamt") return;
             if (e.SummaryProcess == DevExpress.Data.CustomSummaryProcess.Start)
             {
-                summary = 0;
+                if (((GridSummaryItem)e.Item).FieldName == "nDebitamt")
+                    summary = 0;
+                else
+                    summaryCredit = 0;
             }
             if (e.SummaryProcess == DevExpress.Data.CustomSummaryProcess.Calculate)
             {
                 // The footer totals include only rows that are both ticked and enabled, which on a
-                // matched line means its own matched rows. The one shared accumulator is reset at
-                // Start for each summary item.
+                // matched line means its own matched rows. Each column keeps its own accumulator,
+                // reset at Start.
                 if (Convert.ToBoolean(e.GetValue("isSelected")) && Convert.ToBoolean(e.GetValue("isEnabled")))
                 {
-                    summary += ((GridSummaryItem)e.Item).FieldName == "nDebitamt" ? Convert.ToDouble(e.GetValue("nDebitamt")) : Convert.ToDouble(e.GetValue("nCreditamt"));
+                    if (((GridSummaryItem)e.Item).FieldName == "nDebitamt")
+                        summary += Convert.ToDouble(e.GetValue("nDebitamt"));
+                    else
+                        summaryCredit += Convert.ToDouble(e.GetValue("nCreditamt"));
                 }
             }
             if (e.SummaryProcess == DevExpress.Data.CustomSummaryProcess.Finalize)
             {
-                e.TotalValue = summary;
+                e.TotalValue = ((GridSummaryItem)e.Item).FieldName == "nDebitamt" ? summary : summaryCredit;
             }
         }
 
@@ -719,6 +727,11 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
                     return false;
                 }
                 AutoBankStatement focusedRow = grviewBankStatement.FocusedRowData.Row as AutoBankStatement;
+                if (focusedRow == null)
+                {
+                    myreader.Close();
+                    return false;
+                }
                 do
                 {
                     var lcStr = storereadline.Split(new string[] { "|" }, StringSplitOptions.None);
@@ -830,6 +843,8 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
                 (layoutRoot.DataContext) = null;
                 if (lcBankCode != null && lcBankCode.Count > 0)
                     (layoutRoot.DataContext) = new AutoBankRecoParam { cashBankCode = lcBankCode.FirstOrDefault().OOWNCODE, bankRecoDate = DateTime.Now.Date };
+                if (lbSettingsLoaded)
+                    AssignSetting();
             }
 
         }
@@ -869,7 +884,7 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
             if (_benoperation != null)
             {
                 cboFilter.Text = _benoperation.ccboOutputFormat;
-                if (!string.IsNullOrWhiteSpace(_benoperation.listselection))
+                if (!string.IsNullOrWhiteSpace(_benoperation.listselection) && layoutRoot.DataContext is AutoBankRecoParam)
                 {
                     string lcselection = _benoperation.listselection;
                     if (lcselection.Contains("Date Check"))
