@@ -134,7 +134,7 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
             try
             {
                 // The handler is detached first so that it runs only once for this proxy.
-                _MasterProxy.GetcompanylisttblCompleted -= new EventHandler<FenraTo.MasterProxy.GetcompanylisttblCompletedEventArgs>(_MasterProxy_GetcompanylisttblCompleted);
+                ((MasterServiceClient)sender).GetcompanylisttblCompleted -= new EventHandler<FenraTo.MasterProxy.GetcompanylisttblCompletedEventArgs>(_MasterProxy_GetcompanylisttblCompleted);
                 List<ListContainer> container = null;
                 // ErrorHandle is checked before Execute, so a failed call never tries to
                 // decompress a result. Only the first container item holds the company list.
