@@ -241,7 +241,7 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
                 grviewBankStatement.CommitEditing();
                 // Only rows whose mark changed since loading are sent. If nothing changed, an
                 // empty list is still compressed and uploaded.
-                List<MannualBankReco> _Selected = _BankReco.Where(j => j.NBANKRECO != j.NOLDBANKRECO).ToList();
+                List<MannualBankReco> _Selected = (_EntireBank ?? _BankReco).Where(j => j.NBANKRECO != j.NOLDBANKRECO).ToList();
                 byte[] fileContent = DeCompressor.ExecuteCompressInByte<List<MannualBankReco>>(_Selected.ToList());
                 // A GUID in the name keeps concurrent saves from overwriting each other's upload
                 // file.
@@ -334,12 +334,12 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
             mOptionHistory.OptionHistoryCompleted -= new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
         }
         /// <summary>
-        /// The upload stops here. The save call is never made, and the loading state is left as the
-        /// upload set it.
+        /// The upload stops here. The save call is never made, and the loading state is cleared.
         /// </summary>
         void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
             MessageHelper.Show(e.Message);
 
         }
@@ -482,7 +482,7 @@ namespace FenraTo.DayToDay.BankReconcilationDetails
                 DateTime dtFINEndDate = Convert.ToDateTime(FenraTo.CurrentCompany.FinEnddate);
 
                 DateTime dtEntryDate = DateTime.ParseExact(Helper.year4Dig(dtxtClearDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                if ((((dtEntryDate - dtFINStartDate).Days) < 0) && (((dtEntryDate - dtFINEndDate).Days) > 0))
+                if ((((dtEntryDate - dtFINStartDate).Days) < 0) || (((dtEntryDate - dtFINEndDate).Days) > 0))
                 {
                     MessageHelper.Show("Bank Reconciliation Date has to be between dates Specified in Setup Parameters", "Date Problem", dtxtClearDate);
                     return;
