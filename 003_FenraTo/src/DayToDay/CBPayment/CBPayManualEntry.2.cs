@@ -322,7 +322,7 @@ namespace FenraTo.DayToDay.CBPayment
                 colAcCode.AllowEditing = colAcName.AllowEditing = colDrCr.AllowEditing = colDrAmount.AllowEditing = colCrAmount.AllowEditing
                     = colNarration.AllowEditing = colNarrat2.AllowEditing = colNarrat3.AllowEditing = colNarrat4.AllowEditing = DefaultBoolean.False;
 
-                if (!string.IsNullOrWhiteSpace(e.CheckerMaker))
+                if (e.Error == null && !string.IsNullOrWhiteSpace(e.CheckerMaker))
                 {
                     if (!ZoomFlag)
                         BtnEnableDissable(false, false, false, true, true);
@@ -343,8 +343,7 @@ namespace FenraTo.DayToDay.CBPayment
             if (loData == null || loData.Count == 0 || loData[0].bImage == null)
                 return;
 
-            // Path.GetExtension on a null bpdf gives null, and ToUpper would then throw.
-            if (Path.GetExtension(loData[0].bpdf) == ".pdf" || Path.GetExtension(loData[0].bpdf).ToUpper() == ".PDF")
+            if (Path.GetExtension(loData[0].bpdf) == ".pdf" || (Path.GetExtension(loData[0].bpdf) ?? "").ToUpper() == ".PDF")
             {
                 lcFileName = bllBase.getFileName() + lcExtension;
                 File.WriteAllBytes(bllBase.getDownloadPath() + lcFileName, loData[0].bImage);
