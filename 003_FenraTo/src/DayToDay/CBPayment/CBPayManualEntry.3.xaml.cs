@@ -120,7 +120,6 @@ namespace FenraTo.DayToDay.CBPayment
 
         private void grvwAutoCashBank_KeyDown(object sender, KeyEventArgs e)
         {
-            grvwAutoCashBank.KeyDown -= grvwAutoCashBank_KeyDown;
             try
             {
                 if (!ZoomFlag && e.Key == Key.Delete) DeleteRow();            
@@ -128,7 +127,7 @@ namespace FenraTo.DayToDay.CBPayment
             if (!ZoomFlag && e.Key == Key.Return)
             
                                           {
-                                              if (txtPrchs.Content != txtSale.Content) CreateRow();
+                                              if (!object.Equals(txtPrchs.Content, txtSale.Content)) CreateRow();
                                           }
                                       
 
@@ -198,9 +197,9 @@ namespace FenraTo.DayToDay.CBPayment
             try
             {
                 String Text1 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION1").ToString();
-                String Text2 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION2").ToString();
-                String Text3 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION3").ToString();
-                String Text4 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION4").ToString();
+                String Text2 = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION2"));
+                String Text3 = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION3"));
+                String Text4 = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION4"));
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narration"], Text1);
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narrat2"], Text2);
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narrat3"], Text3);
