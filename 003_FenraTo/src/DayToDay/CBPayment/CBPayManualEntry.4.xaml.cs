@@ -158,7 +158,7 @@ namespace FenraTo.DayToDay.CBPayment
           textEditSettings.MaskType = MaskType.RegEx;
           // Narrations are limited to 1–45 characters of upper-case letters, digits, spaces and
           // the listed symbols.
-          textEditSettings.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,45}";
+          textEditSettings.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,45}";
           this.colNarration.EditSettings = (BaseEditSettings) textEditSettings;
           this.colNarrat2.EditSettings = (BaseEditSettings) textEditSettings;
           this.colNarrat3.EditSettings = (BaseEditSettings) textEditSettings;
