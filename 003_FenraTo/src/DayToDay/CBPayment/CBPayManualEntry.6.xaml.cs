@@ -124,7 +124,7 @@ namespace FenraTo.DayToDay.CBPayment
                 }
                 else if (e.Column.FieldName == "DrCr")
                 {
-                    if (e.Value.Equals("Dr"))
+                    if ("Dr".Equals(e.Value))
                     {
                         colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                         colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
@@ -139,7 +139,7 @@ namespace FenraTo.DayToDay.CBPayment
                             return;
                         }
                     }
-                    else if (e.Value.Equals("Cr"))
+                    else if ("Cr".Equals(e.Value))
                     {
                         colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                         colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
@@ -161,6 +161,8 @@ namespace FenraTo.DayToDay.CBPayment
                     {
                         loBrowse22[e.RowHandle].DrAmount = 0;
                         e.Column.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        CalcSummary();
+                        return;
                     }
                     // Totals are recalculated only when the other side is 0. Otherwise the other
                     // side is cleared first, so both columns never hold amounts at once.
@@ -175,6 +177,8 @@ namespace FenraTo.DayToDay.CBPayment
                     {
                         loBrowse22[e.RowHandle].CrAmount = 0;
                         e.Column.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        CalcSummary();
+                        return;
                     }
                     if (Convert.ToDouble(grAutoCashBank.GetCellValue(e.RowHandle, "DrAmount")) == 0)
                         CalcSummary();
