@@ -362,7 +362,7 @@ namespace FenraTo.DayToDay.CBPayment.NBFCFundTransfer
 
         private void Excel()
         {
-            if (grvNBFCtoSecurity.ItemsSource != null)
+            if ((this.OptionType.Equals("SECURITY") ? grvSecuritytoNBFC : grvNBFCtoSecurity).ItemsSource != null)
             {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 if (this.OptionType.Equals("SECURITY"))
@@ -370,7 +370,7 @@ namespace FenraTo.DayToDay.CBPayment.NBFCFundTransfer
                 else
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "CASH BANK PAYMENTS - NBFC FUNDS TRANSFER - NBFC to Securities - Excel Click", 1513);
                 this.Cursor = Cursors.Wait;
-                DevExpress.Xpf.Grid.GridControl print = this.grvNBFCtoSecurity;
+                DevExpress.Xpf.Grid.GridControl print = this.OptionType.Equals("SECURITY") ? this.grvSecuritytoNBFC : this.grvNBFCtoSecurity;
                 String reportHeader = "NBFC Funds Movement for Payin For Financial Year : " + CurrentCompany.FinancialYear + "|Dates : " + _Nbfctosecurity.TransactionDate.ToString() + " Financial Date : " + _Nbfctosecurity.FinancialUpto.ToString() + "|";
                 String reportFooter = "clientName";
                 String fontcolor = "Cyan";
@@ -531,6 +531,7 @@ namespace FenraTo.DayToDay.CBPayment.NBFCFundTransfer
         void upload_UploadError(object sender, UploadErrorEventArgs e)
         {
             upload.UploadError -= new EventHandler<UploadErrorEventArgs>(upload_UploadError);
+            IsLoading = false;
             MessageBox.Show(e.Message);
         }
         /// <summary>
