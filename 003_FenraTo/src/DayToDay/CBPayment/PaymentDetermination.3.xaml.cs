@@ -57,11 +57,11 @@ namespace FenraTo.DayToDay.CBPayment
                 if (e.Error == null && e.Result != null)
                 {
                     if (!string.IsNullOrWhiteSpace(e.Result))
-                        if (dtxtFOPayindate != null)
-                            dtxtFOPayindate.DateTime = DateTime.ParseExact(e.Result, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                    if (!string.IsNullOrWhiteSpace(e.FOPayindate))
                         if (dtxtCashPayindate != null)
-                            dtxtCashPayindate.DateTime = DateTime.ParseExact(e.FOPayindate, "dd/MM/yyyy", new CultureInfo("en-GB"));
+                            dtxtCashPayindate.DateTime = DateTime.ParseExact(e.Result, "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    if (!string.IsNullOrWhiteSpace(e.FOPayindate))
+                        if (dtxtFOPayindate != null)
+                            dtxtFOPayindate.DateTime = DateTime.ParseExact(e.FOPayindate, "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
             }
             catch (Exception ex)
