@@ -479,12 +479,10 @@ namespace FenraTo.DayToDay.CBPayment
 
                 loTaxes = new List<MarRiskMonitor.tblOssettle>();
                 // Only tblOssettle rows whose CSCRIPCODE starts with "*" are kept. Ossettle maps
-                // the same element name without this filter. A row with no CSCRIPCODE element
-                // throws NullReferenceException, and an empty CSCRIPCODE makes Substring(0, 1)
-                // throw ArgumentOutOfRangeException. Either one discards the whole tax list and
-                // returns null.
+                // the same element name without this filter. A row with a missing or empty
+                // CSCRIPCODE element is skipped.
                 loTaxes = (from xmldata in lxElementSummaryInfo.Descendants("tblOssettle").
-                           Where(xmldata => Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Substring(0, 1) == "*")
+                           Where(xmldata => ((string)xmldata.Element("CSCRIPCODE") ?? "").StartsWith("*", StringComparison.Ordinal))
                            select new MarRiskMonitor.tblOssettle()
                            {
                                ClientCode = (string)xmldata.Element("CCLIENTCODE") ?? "Default Name",
