@@ -107,10 +107,10 @@ namespace FenraTo.DayToDay.CBPayment
                 loOsSettlement = new List<MarRiskMonitor.tblOssettle>();
 
                 // Rows whose scrip code starts with "*" and the PCSPAN row are left out, so PCSPAN
-                // is counted only in PCSpanTotal. The "*" test is not trimmed. An empty CSCRIPCODE
-                // makes Substring throw, and the catch returns null.
+                // is counted only in PCSpanTotal. The "*" test is not trimmed. A missing or empty
+                // CSCRIPCODE is kept.
                 loOsSettlement = (from xmldata in root.Descendants("tblOssettle")
-                                  where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Substring(0,1) != "*" && Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Trim() != "PCSPAN"
+                                  where !((string)xmldata.Element("CSCRIPCODE") ?? "").StartsWith("*", StringComparison.Ordinal) && ((string)xmldata.Element("CSCRIPCODE") ?? "").Trim() != "PCSPAN"
                                   select new MarRiskMonitor.tblOssettle
                                   {
                                       ClientCode = (string)xmldata.Element("CCLIENTCODE") ?? "Default Name",
@@ -240,7 +240,7 @@ namespace FenraTo.DayToDay.CBPayment
                         DefaultBankDetails ldlookitem = lclookBank.Where(lookup => lookup.CNAME == item.CNAME).FirstOrDefault();
                         if (ldlookitem != null)
                         {
-                            item.ChangeFlag = true;
+                            ldlookitem.ChangeFlag = true;
                         }
 
                     }
@@ -298,7 +298,6 @@ namespace FenraTo.DayToDay.CBPayment
             if (Result == ErrorWindow.Result.Yes)
             {
 
-                base.IsLoading = true;
                 // These fields must hold numeric text. Convert throws FormatException for empty or
                 // non-numeric text, and this method has no catch.
                 _benoperation.tntxtlosspercentage = Convert.ToDouble(this.ntxtlosspercentage.Text);
@@ -358,6 +357,7 @@ namespace FenraTo.DayToDay.CBPayment
 
                 string userField = this.lePurpose.Text;
                 _benoperation.tcPenPercent1 = userField;
+                base.IsLoading = true;
 
 
                 // The layout is keyed by user, software type "AS", report code 1 and the name
