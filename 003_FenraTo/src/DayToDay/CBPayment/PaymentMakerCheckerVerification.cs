@@ -714,6 +714,7 @@ namespace FenraTo.DayToDay.CBPayment
         private void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
 
