@@ -292,6 +292,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             catch (Exception ex)
             {
+                lcErrorOccured = true;
                 LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
@@ -383,7 +384,7 @@ namespace FenraTo.DayToDay.CBReceipt
                                 if (lcMode == EnumList.LDMode.EDIT.ToString() && loBrowse22[j].DrAmount==0 && loBrowse22[j].CrAmount==0) loBrowse22[j].CBGCOLOR = "A";
                                 // Only rows with an amount, or rows marked "A" in edit mode,
                                 // become entries. Any other row falls to the else branch, where
-                                // the checks below it only fire on positive amounts, so an empty
+                                // the checks below it only fire on negative amounts, so an empty
                                 // row is skipped.
                                 if (loBrowse22[j].DrAmount > 0 || loBrowse22[j].CrAmount > 0 || (lcMode == EnumList.LDMode.EDIT.ToString() && loBrowse22[j].CBGCOLOR == "A"))
                                 {
@@ -443,13 +444,13 @@ namespace FenraTo.DayToDay.CBReceipt
                                 }
                                 else
                                 {
-                                    if (loBrowse22[j].DrAmount > 0)
+                                    if (loBrowse22[j].DrAmount < 0)
                                     {
                                         MessageHelper.Show("Debit Amount can not be less than or equal to zero", "Message", true, grAutoCashBank, grAutoCashBank.Columns["DrAmount"]);
                                         lcErrorOccured = true;
                                         return false;
                                     }
-                                    if (loBrowse22[j].CrAmount > 0)
+                                    if (loBrowse22[j].CrAmount < 0)
                                     {
                                         MessageHelper.Show("Credit Amount can not be less than or equal to zero", "Message", true, grAutoCashBank, grAutoCashBank.Columns["CrAmount"]);
                                         lcErrorOccured = true;
