@@ -197,7 +197,7 @@ namespace FenraTo.DayToDay.CBReceipt
                 {
                     // The extension test is case-insensitive through ToUpper. Any other extension
                     // is treated as an image.
-                    if (Path.GetExtension(lists[0].bpdf) == ".pdf" || Path.GetExtension(lists[0].bpdf).ToUpper() == ".PDF")
+                    if (Path.GetExtension(lists[0].bpdf) == ".pdf" || (Path.GetExtension(lists[0].bpdf) ?? "").ToUpper() == ".PDF")
                     {
                         // The PDF is written under a generated name in the download folder because
                         // the viewer is given a file URI, not the bytes.
@@ -306,7 +306,7 @@ namespace FenraTo.DayToDay.CBReceipt
                     ImageCtrl = new ImageCtrl();
                     if (lists != null && lists.Count > 0 && lists[0].bImage != null)
                     {
-                        if (Path.GetExtension(lists[0].bpdf) == ".pdf" || Path.GetExtension(lists[0].bpdf).ToUpper() == ".PDF")
+                        if (Path.GetExtension(lists[0].bpdf) == ".pdf" || (Path.GetExtension(lists[0].bpdf) ?? "").ToUpper() == ".PDF")
                         {
                             this.lcPdfFile = bllBase.getFileName() + ".PDF";
                             File.WriteAllBytes(bllBase.getDownloadPath() + lcPdfFile, lists[0].bImage);
@@ -353,7 +353,7 @@ namespace FenraTo.DayToDay.CBReceipt
 
                 if (lists != null && lists.Count > 0 && lists[0].bImage != null)
                 {
-                    if (Path.GetExtension(lists[0].bpdf) == ".pdf" || Path.GetExtension(lists[0].bpdf).ToUpper() == ".PDF")
+                    if (Path.GetExtension(lists[0].bpdf) == ".pdf" || (Path.GetExtension(lists[0].bpdf) ?? "").ToUpper() == ".PDF")
                     {
                         this.lcPdfFile = bllBase.getFileName() + ".pdf";
                         File.WriteAllBytes(bllBase.getDownloadPath() + lcPdfFile, lists[0].bImage);
