@@ -286,7 +286,7 @@ namespace FenraTo.DayToDay.CBReceipt
                         te.MaskType = DevExpress.Xpf.Editors.MaskType.RegEx; 
                         // Narration input is limited to 1 to 45 upper-case letters, digits, spaces
                         // and the listed symbols.
-                        te.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,45}";
+                        te.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,45}";
                         colNarration.EditSettings = te; 
                         colNarrat2.EditSettings = te;
                         colNarrat3.EditSettings = te;
@@ -519,7 +519,7 @@ namespace FenraTo.DayToDay.CBReceipt
             {
                 if (((TableView)sender).Grid.CurrentColumn.FieldName != "Bankcode")
                 {
-                    if (txtPrchs.Content != txtSale.Content)
+                    if (!object.Equals(txtPrchs.Content, txtSale.Content))
                     {
                         CreateRow();
                     }
