@@ -166,12 +166,12 @@ namespace FenraTo.DayToDay.CBReceipt
         {
             try
             {
-                // ToString throws on a null narration cell. The exception is logged and no
+                // ToString throws on a null first narration cell. The exception is logged and no
                 // narration is copied.
                 string Narration1 = ((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION1").ToString();
-                string Narration2 = ((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION2").ToString();
-                string Narration3 = ((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION3").ToString();
-                string Narration4 = ((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION4").ToString();
+                string Narration2 = Convert.ToString(((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION2"));
+                string Narration3 = Convert.ToString(((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION3"));
+                string Narration4 = Convert.ToString(((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION4"));
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narration"], Narration1);
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narrat2"], Narration2);
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narrat3"], Narration3);
@@ -498,10 +498,10 @@ namespace FenraTo.DayToDay.CBReceipt
                     grcon.CurrentColumn = colNarrat4;
                 grcon.View.ShowEditor();
             }
-            // Rows are added only while not zoomed and with no validation error. The reference
-            // check on the totals holds only while the two labels hold different content objects.
+            // Rows are added only while not zoomed and with no validation error. The check on the
+            // totals holds only while the two labels show different text.
             if (!ZoomFlag && ShouldCreateNewRow(grcon, loTableView, e.KeyEventArgs) && !(loTableView.ValidationError != null)
-                && txtPrchs.Content != txtSale.Content)
+                && Convert.ToString(txtPrchs.Content) != Convert.ToString(txtSale.Content))
             {
                 CreateRow();
             }
