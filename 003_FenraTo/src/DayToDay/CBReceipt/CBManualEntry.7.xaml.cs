@@ -126,7 +126,10 @@ namespace FenraTo.DayToDay.CBReceipt
             if (e.RowHandle == 0 && e.Column.Name == "colAcCode")
             {
                 if (SaveCheck())
+                {
+                    e.Cancel = true;
                     return;
+                }
             }
 
             if (!string.IsNullOrWhiteSpace(loBrowse22[e.RowHandle].AcName))
@@ -220,8 +223,8 @@ namespace FenraTo.DayToDay.CBReceipt
             if (e.Column == null)
                 return;
 
-            // e.Value.Equals throws when the new value is null.
-            if (e.Column.Name == "colDrCr" && e.Value.Equals("Dr"))
+            // The literal is compared against the new value, which may be null.
+            if (e.Column.Name == "colDrCr" && "Dr".Equals(e.Value))
             {
                 colDrAmount.TabStop = true;
                 colDrAmount.AllowFocus = true;
@@ -231,7 +234,7 @@ namespace FenraTo.DayToDay.CBReceipt
 
             }
 
-            if (e.Column.Name == "colDrCr" && e.Value.Equals("Cr"))
+            if (e.Column.Name == "colDrCr" && "Cr".Equals(e.Value))
             {
                 colDrAmount.TabStop = false;
                 colCrAmount.TabStop = true;
@@ -253,8 +256,8 @@ namespace FenraTo.DayToDay.CBReceipt
 
                 // An account code is sent for validation only when focus leaves the AcCode column
                 // with a non-empty value. Imported, reconcile, view-only and in-progress changes
-                // are skipped. GetCellValue returning null would throw at ToString.
-                if (nImportFrom == 0 && !ReconcileEntry && !lShowDtls && !CellValChanged && (e.OldColumn != null && e.OldColumn.FieldName == "AcCode" && !String.IsNullOrWhiteSpace(grAutoCashBank.GetCellValue(grvwAutoCashBank.FocusedRowHandle, "AcCode").ToString())))
+                // are skipped. A null value from GetCellValue counts as empty.
+                if (nImportFrom == 0 && !ReconcileEntry && !lShowDtls && !CellValChanged && (e.OldColumn != null && e.OldColumn.FieldName == "AcCode" && !String.IsNullOrWhiteSpace(Convert.ToString(grAutoCashBank.GetCellValue(grvwAutoCashBank.FocusedRowHandle, "AcCode")))))
                 {
                     CallfnVoucherClient(grvwAutoCashBank.FocusedRowHandle, grAutoCashBank.GetCellValue(grvwAutoCashBank.FocusedRowHandle, "AcCode").ToString());
                 }
