@@ -462,7 +462,7 @@ namespace FenraTo.DayToDay.CBReceipt
                // flag, width, alignment and fixed flag all describe the same column, so the lists
                // must stay in step. There are eight columns here.
                string tSearch = "Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Dealer Code|Sub Code";
-               string tVisible = "AccountCode|AccountName|BranchCode|TerminalCode|Family|SubFamily|DealerCode|SubCode";
+               string tVisible = "AccountCode|AccountName|BranchCode|TerminalCode|SubFamily|Family|DealerCode|SubCode";
                string cAllowEdit = "Y|Y|Y|Y|Y|Y|Y|Y";
                string cColWidth = "100|250|90|90|90|90|90|90";
                string cAlignment = "C|C|C|C|C|C|C|C|";
