@@ -239,7 +239,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
 
             if (OptionName.Equals("brCommodityD1200"))
             {
-                int count = _listClient.Where(p => p.CLIENTCODE.Equals(ccboScripCodeClient.Text)).Select(p => p.CLIENTCODE).Count();
+                int count = _listClient == null ? 0 : _listClient.Where(p => p.CLIENTCODE.Equals(ccboScripCodeClient.Text)).Select(p => p.CLIENTCODE).Count();
                 if (count <= 0)
                 {
                     IsLoading = false;
@@ -247,6 +247,12 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                     return;
                 }
                 getSettlementMaster loSelectedCaltatra = cboExchangeBooktype.SelectedItem as getSettlementMaster;
+                if (loSelectedCaltatra == null)
+                {
+                    IsLoading = false;
+                    MessageHelper.Show("Settlement cannot be Left Empty", "Settlement Problem", cboExchangeBooktype);
+                    return;
+                }
                 string Cs_for_excp = loSelectedCaltatra.EXCHCODE + "," + loSelectedCaltatra.GROUPCODE + "," + loSelectedCaltatra.VALLAN;
                 loWebSrv = ServiceFactory.CreateDayToDayClient();
                 loWebSrv.getNoDeliveryInformationCompleted +=new EventHandler<getNoDeliveryInformationCompletedEventArgs>(loWebSrv_getNoDeliveryInformationCompleted);
@@ -255,7 +261,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
             }
             else 
             {
-                int count = _listScrip.Where(p => p.SCRIPCODE.Equals(ccboScripCode.Text)).Select(p => p.SCRIPCODE).Count();
+                int count = _listScrip == null ? 0 : _listScrip.Where(p => p.SCRIPCODE.Equals(ccboScripCode.Text)).Select(p => p.SCRIPCODE).Count();
                 if (count <= 0)
                 {
                     IsLoading = false;
@@ -264,6 +270,12 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                     return;
                 }
                 getSettlementMaster loSelectedCaltatra = cboExchangeBooktype.SelectedItem as getSettlementMaster;
+                if (loSelectedCaltatra == null)
+                {
+                    IsLoading = false;
+                    MessageHelper.Show("Settlement cannot be Left Empty", "Settlement Problem", cboExchangeBooktype);
+                    return;
+                }
                 string Cs_for_excp = loSelectedCaltatra.EXCHCODE + "," + loSelectedCaltatra.GROUPCODE + "," + loSelectedCaltatra.VALLAN;
                 loWebSrv = ServiceFactory.CreateDayToDayClient();
                 loWebSrv.getNoDeliveryInformationCompleted += new EventHandler<getNoDeliveryInformationCompletedEventArgs>(loWebSrv_getNoDeliveryInformationCompleted);
@@ -357,16 +369,18 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
         }
         private void SaveClick()
         {
+            if (grdScripWsie.ItemsSource == null)
+                return;
             List<NotionalProfitLossDerEntity> loEnt = ((List<NotionalProfitLossDerEntity>)grdScripWsie.ItemsSource).Select(p => p).ToList();
             List<NotionalProfitLossDerEntity> toDT1 = loEnt.Where(p => p.NetQty < p.Delivery).ToList();
             toDT1 = toDT1.Where(p => p.Delivery != 0).ToList();
 
             List<NotionalProfitLossDerEntity> toDT = loEnt.Where(p => p.NetQty > p.Delivery).ToList();
-            if(toDT1.Count > 0)
+            foreach (NotionalProfitLossDerEntity row in toDT1)
             {
-                string name = OptionName.Equals("brCommodityD1200") ? toDT1[0].ScripName : toDT1[0].ClientName;
-                double NetQty = toDT1[0].NetQty;
-                double Delivery = toDT1[0].Delivery;
+                string name = OptionName.Equals("brCommodityD1200") ? row.ScripName : row.ClientName;
+                double NetQty = row.NetQty;
+                double Delivery = row.Delivery;
                 if(Delivery > 0)
                 {
                     MessageHelper.Show("Quantity for Delivery cannot be Greater than O/s Quantity for " + name);
@@ -376,50 +390,39 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
                 {
                     if (NetQty < 0)
                     {
-                        NetQty = toDT1[0].NetQty * -1;
+                        NetQty = row.NetQty * -1;
                     }
                     if (Delivery < 0)
                     {
-                        Delivery = toDT1[0].Delivery * -1;
+                        Delivery = row.Delivery * -1;
                     }
-                    if (NetQty > Delivery)
-                    {
-                        Proceed();
-                    }
-                    else
+                    if (NetQty <= Delivery)
                     {
                         MessageHelper.Show("Quantity for Delivery cannot be Greater than O/s Quantity for " + name);
                         return;
                     }
                 }
             }
-            else if(toDT.Count > 0)
+            foreach (NotionalProfitLossDerEntity row in toDT)
             {
-                string name = OptionName.Equals("brCommodityD1200") ? toDT[0].ScripName : toDT[0].ClientName;
-                double NetQty = toDT[0].NetQty;
-                double Delivery = toDT[0].Delivery;
+                string name = OptionName.Equals("brCommodityD1200") ? row.ScripName : row.ClientName;
+                double NetQty = row.NetQty;
+                double Delivery = row.Delivery;
                 if (NetQty < 0)
                 {
-                    NetQty = toDT[0].NetQty * -1;
+                    NetQty = row.NetQty * -1;
                 }
                 if (Delivery < 0)
                 {
-                    Delivery = toDT[0].Delivery * -1;
+                    Delivery = row.Delivery * -1;
                 }
-                if (NetQty > Delivery)
-                {
-                    Proceed();
-                }
-                else
+                if (NetQty <= Delivery)
                 {
                     MessageHelper.Show("Quantity for Delivery cannot be Greater than O/s Quantity for " + name);
                     return;
                 }
             }
-            else
-            {
-                Proceed();
-            }
+            Proceed();
         }
         private void Proceed()
         {
@@ -484,7 +487,7 @@ namespace FenraTo.DayToDay.CF_Value_Markup.Commodities_Delivery
         }
         private void cboExchangeBooktype_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
-            IsLoading = true;
+            IsLoading = !string.IsNullOrEmpty(cboExchangeBooktype.Text);
             CallChangedFocus();
         }
         private void dtTransactionDate_LostFocus(object sender, RoutedEventArgs e)
