@@ -633,6 +633,7 @@ namespace FenraTo.DayToDay.DailyPurchaseSale
         private void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
 
@@ -1596,8 +1597,7 @@ namespace FenraTo.DayToDay.DailyPurchaseSale
                 if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
                 {
                     int lnLockStatus = Convert.ToInt32(e.Result);
-                    if (lnLockStatus == 0)
-                        lSettleLock = true;
+                    lSettleLock = (lnLockStatus == 0);
                 }
             }
             catch (Exception ex)
