@@ -180,6 +180,8 @@ namespace FenraTo.DayToDay
             // client.
             mClient.getClientdefaulterCompleted -= new EventHandler<getClientdefaulterCompletedEventArgs>(mClient_getClientdefaulterCompleted);
             lstDefaulterClient = new List<DefaulterTagSC>();
+            grConDefaulter.ItemsSource = null;
+            ActControl.EnableButton(ButtonType.Save, false);
             if (DeCompressor.ErrorHandle(e.Error))
             {
                 if (DeCompressor.Execute<List<DefaulterTagSC>>(e.Result, out lstDefaulterClient))
