@@ -376,7 +376,7 @@ namespace FenraTo.DayToDay.DematShInOutward
             strDemaMethod = (cboDematOption.SelectedItem as tblld).Str1;
             strDematTransType = (cboTransType.SelectedItem as tblld).Str1;
 
-            if (e.Column.FieldName.Equals("CDPCODE") && !string.IsNullOrWhiteSpace(e.Value.ToString().Trim()) && strDemaMethod!="Mark Direct Transfer")
+            if (e.Column.FieldName.Equals("CDPCODE") && !string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && strDemaMethod!="Mark Direct Transfer")
             {
                 string lcAllocCode = Convert.ToString(grdAutoBrTransTrf.GetFocusedRowCellValue("CINTERNALCODE")).Trim();
                 string lcDPCode = ((string)grdAutoBrTransTrf.GetFocusedRowCellValue("CDPCODE")).ToString().Trim();
@@ -477,7 +477,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                     }
                 });
             }
-            else if (e.Column.FieldName.Equals("CDIRCLINT"))
+            else if (e.Column.FieldName.Equals("CDIRCLINT") && !string.IsNullOrWhiteSpace(Convert.ToString(e.Value)))
             {
                 string lcClientCode = ((string)grdAutoBrTransTrf.GetFocusedRowCellValue("CCLIENTCODE")).ToString().Trim();
                 string lcDirClInt = ((string)grdAutoBrTransTrf.GetFocusedRowCellValue("CDIRCLINT")).ToString().Trim();
@@ -488,7 +488,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 {
                     IsLoading = false;
                     List<ModADMDircClient> lstClient = null;
-                    if (DeCompressor.ErrorHandle(we.Error) && DeCompressor.Execute<List<ModADMDircClient>>(we.Result, out lstClient))
+                    if (DeCompressor.ErrorHandle(we.Error) && DeCompressor.Execute<List<ModADMDircClient>>(we.Result, out lstClient) && lstClient != null && lstClient.Count > 0)
                     {
                         grdAutoBrTransTrf.SetFocusedRowCellValue("CDPCODE", lstClient[0].CDPCODE);
                         grdAutoBrTransTrf.SetFocusedRowCellValue("CDPID", lstClient[0].CDPID);
@@ -497,7 +497,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 });
                 loWebSrv.getDirectClientAsync(lcClientCode, lcDirClInt);
             }
-            else if (e.Column.FieldName.Equals("NPRODUCTCODE") && !string.IsNullOrWhiteSpace(e.Value.ToString().Trim()) && strDemaMethod == "Change Demat ID")
+            else if (e.Column.FieldName.Equals("NPRODUCTCODE") && !string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && strDemaMethod == "Change Demat ID")
             {
                 int lnProduct=Convert .ToInt32 ( grdAutoBrTransTrf.GetFocusedRowCellValue("NPRODUCTCODE"));
                 List<ProductMaster> abc = lstProduct.Where(p => p.NPRODUCTCODE.Equals(lnProduct)).ToList();
@@ -937,6 +937,11 @@ namespace FenraTo.DayToDay.DematShInOutward
         {
             if (vListDpCode != null && vListDpCode.Count > 0)
             {
+                if (vListDpCode.Any(x => !x.DTRANSFERDATE.HasValue))
+                {
+                    MessageHelper.Show("Transfer Date cannot be left Blank", "Auto Demat Modification", grdAutoBrTransTrf);
+                    return;
+                }
                 foreach (ModAutoDematModification row in vListDpCode)
                 {
                     row.CTRANSFERFLAG = "Y";
