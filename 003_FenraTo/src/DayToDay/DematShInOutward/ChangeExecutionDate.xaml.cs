@@ -128,10 +128,10 @@ namespace FenraTo.DayToDay.DematShInOutward
                     MessageHelper.Show("You cannot select both Normal Pledge & Exchange Pledge");
                 }
             }
-            // This also runs when the previous text held "Mark All". Unticking it therefore flips
+            // This runs only when "Mark All" was ticked or unticked since the last close. Unticking it therefore flips
             // every visible row back as well. lcOldVal is only updated inside this branch, which
             // is what lets the untick be detected.
-            if (cboSelec.Text.Contains("Mark All") || lcOldVal.Contains("Mark All"))
+            if (cboSelec.Text.Contains("Mark All") != lcOldVal.Contains("Mark All"))
             {
                 lcOldVal = cboSelec.Text;
                 // Only rows that pass the grid's current filter are toggled. Each visible row
