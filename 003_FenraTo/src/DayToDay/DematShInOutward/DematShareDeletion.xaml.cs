@@ -99,7 +99,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 if (OptionTyp.Equals("brDematStock856"))
                 {
                     lytCmbp.Visibility = Visibility.Visible;
-                    txtMarket.Mask = @"[A-Z 0-9'~!@#$%^*()_-+={}:;.,-]{1,2}";
+                    txtMarket.Mask = @"[A-Z 0-9'~!@#$%^*()_\-+={}:;.,-]{1,2}";
                 }
             }
             else if(OptionTyp.Equals("brshphysic127"))
@@ -444,7 +444,6 @@ namespace FenraTo.DayToDay.DematShInOutward
                     string lcTransType = ((tblld)cboTransType.SelectedItem).Str1;
                     string lcTransDepository = ((tblld)cboDepository.SelectedItem).Str1;
                     string lcTmpSt = CashString.Contains("Sauda") ? CashString.Replace("Sauda", "Demat") : CashString;
-                    CashString = CashString + FoString;
                     DateTime lcPayoutDate = ((List<getSettlementMaster>)(leExchBookType.ItemsSource as List<getSettlementMaster>)).Where(m1 => m1.NSelect == true).Select(m1 => m1.PAYOUT_DATE_S).ToList().Max();
                     loWebSrv = ServiceFactory.CreateDayToDayClient();
                     if (OptionTyp.Equals("brshphysic127"))
