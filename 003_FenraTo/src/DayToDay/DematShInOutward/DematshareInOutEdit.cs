@@ -1474,7 +1474,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                         string clcode = String.Empty, clname = String.Empty;
                         for (int i = 0; i < gridAllocateDetails.VisibleRowCount; i++)
                         {
-                            tcBQty = tcBQty + (double?)gridAllocateDetails.GetCellValue(i, "NGIVQTY");
+                            tcBQty = tcBQty + ((double?)gridAllocateDetails.GetCellValue(i, "NGIVQTY") ?? 0);
                         }
                         if (tcBQty > param.Qty)
                         {
