@@ -1902,6 +1902,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                         this.gTdDate.AllowEditing = this.ghldr1.AllowEditing = this.ghldr2.AllowEditing = 
                             this.ghldr3.AllowEditing = this.gCertifcte.AllowEditing =
                             this.gFolio.AllowEditing = this.gIntroCd.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                        viwDistinctiveDet.FocusedColumnChanged -= new FocusedColumnChangedEventHandler(viwDistinctiveDet_FocusedColumnChanged);
                         viwDistinctiveDet.FocusedColumnChanged += new FocusedColumnChangedEventHandler(viwDistinctiveDet_FocusedColumnChanged);
                         this.txtQty2.IsEnabled = true;
                         Dispatcher.BeginInvoke(() => this.grdDistinctiveDet.Focus());
@@ -2128,7 +2129,8 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 Qty = param.MrktLot,
                                 StartDist = listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].EndDist + 1,
                                 EndDist = listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].StartDist + listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].Qty - 1,
-                                Certificate = listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].Certificate.Any(char.IsLetter) ?
+                                Certificate = string.IsNullOrWhiteSpace(listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].Certificate) ||
+                                                      listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].Certificate.Any(char.IsLetter) ?
                                                       "1" :
                                                       (Convert.ToInt32(listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].Certificate) + 1).ToString(),
                                 Folio = listDistinctiveDet[grdDistinctiveDet.VisibleRowCount - 1].Folio,
