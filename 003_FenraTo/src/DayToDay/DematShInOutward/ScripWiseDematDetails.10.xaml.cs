@@ -69,7 +69,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                             // Keeps only rows for the first returned client code whose pay-out,
                             // restriction and default fields are set. If all rows are dropped, the
                             // [0] accesses below throw and end up in the catch.
-                            ahuq.listgridclients = ahuq.listgridclients.Where(p => p.Clientcode.Equals(ahuq.listgridclients[0].Clientcode.Trim()) &&
+                            ahuq.listgridclients = ahuq.listgridclients.Where(p => p.Clientcode.Trim().Equals(ahuq.listgridclients[0].Clientcode.Trim()) &&
                                                                                    p.cPayoutstatusquo != null &&
                                                                                    p.cRestrict != null &&
                                                                                    p.cDefault != null).ToList();
