@@ -84,13 +84,12 @@ namespace FenraTo.DayToDay.DematShInOutward
                         double? totqty = 0.0;
                         for (int i = 0; i < gridAllocateDetails.VisibleRowCount; i++)
                         {
-                            // GetCellValue is cast to double?, so a row with an empty quantity
-                            // makes the running total null, and every later addition leaves it
-                            // null.
-                            totqty = totqty + (double?)gridAllocateDetails.GetCellValue(i, "NQTY");
+                            // GetCellValue is cast to double?, and a row with an empty quantity
+                            // counts as zero in the running total.
+                            totqty = totqty + ((double?)gridAllocateDetails.GetCellValue(i, "NQTY") ?? 0);
                         }
-                        // A null total or a null received quantity makes this comparison false, so
-                        // over-allocation is only reported when both values are present. Example:
+                        // A null received quantity makes this comparison false, so over-allocation
+                        // is only reported when it is present. Example:
                         // rows of 40 and 70 against 100 received give 110 and stop the save.
                         if (totqty > param.Qty && totqty != null && param.Qty != null)
                         {
@@ -105,6 +104,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                         if (gridcomplistDelSharesDtls.Count > 0 && param.ChkDlvry)
                         {
                             //Check for delivery because delivery has to be validated.
+                            double? clientqty = 0;
                             for (int i = 0; i < gridAllocateDetails.VisibleRowCount; i++)
                             {
                                 client_code = (string)gridAllocateDetails.GetCellValue(i, "CCLIENTCODE");
@@ -113,9 +113,11 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 double? mismatch = Math.Abs(Convert.ToDouble(gridcomplistDelSharesDtls[0].Mismatch));
                                 // Only the first pending delivery row is compared, and only grid
                                 // rows with that row's client code are checked. Example: a
-                                // mismatch of -30 becomes 30, so that client is limited to 30 per
-                                // row, while other clients are not checked here.
-                                if (gridcomplistDelSharesDtls[0].ClientCode.Trim() == client_code.Trim() && qty > mismatch && qty != null && mismatch != null)
+                                // mismatch of -30 becomes 30, so that client is limited to 30 in
+                                // total across its rows, while other clients are not checked here.
+                                if (gridcomplistDelSharesDtls[0].ClientCode.Trim() == client_code.Trim())
+                                    clientqty = clientqty + (qty ?? 0);
+                                if (gridcomplistDelSharesDtls[0].ClientCode.Trim() == client_code.Trim() && clientqty > mismatch && qty != null && mismatch != null)
                                 {
                                     viewAllocateDetails.FocusedRowHandle = i;
                                     MessageHelper.Show(string.Format("Total shares Delivery exceeds the actual delivery for {0}", client_name), "Qty Exceeded", gridAllocateDetails, gridAllocateDetails.Columns["NQTY"]);
@@ -205,6 +207,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                     if (res == ErrorWindow.Result.No)
                     {
                         gridAllocateDetails.ItemsSource = null;
+                        listallocategrid.Clear();
                         listgridclients = null;
                         listgridclients = new List<CLDetMasterSC>();
                     }
