@@ -271,7 +271,8 @@ namespace FenraTo.DayToDay.DematShInOutward {
 				_Addonproxy.getstockexhcangecodeCompleted += (src, eE) => {
 					// ExchType is filled in asynchronously. Anything that reads it before this
 					// callback runs will see the previous value.
-					param.ExchType = eE.Result.ToString().Trim() ;
+					if (eE.Error == null && !eE.Cancelled)
+						param.ExchType = eE.Result.ToString().Trim() ;
 				};
 				_Addonproxy.getstockexhcangecodeAsync(param.SelectedBseEXchItem.OPERATION, null);
 				_proxy = ServiceFactory.CreateDayToDayClient();
@@ -496,6 +497,7 @@ namespace FenraTo.DayToDay.DematShInOutward {
 				// A fresh client is created on every call, so this completion handler is attached
 				// only once for each request.
 				mClient.SearchCashCompanyMasterCompleted += (src, eE) => {
+					IsLoading = false;
 					if (DeCompressor.ErrorHandle(eE.Error, "", null, ""))
 					{
 						if (DeCompressor.Execute(eE.Result, out mListContainer, true, "", "")) {
