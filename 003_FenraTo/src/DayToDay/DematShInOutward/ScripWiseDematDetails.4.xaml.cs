@@ -258,6 +258,7 @@ namespace FenraTo.DayToDay.DematShInOutward
         {
             // The DP code column stays locked until the nested lookup succeeds.
             gDpCode.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+            int gridrowhandle = gridAllocateDetails.View.FocusedRowHandle;
 
             mClient = ServiceFactory.CreateMasterClient();
             if (!string.IsNullOrWhiteSpace(maincode) && !string.IsNullOrWhiteSpace(directcode))
@@ -268,6 +269,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 {
                     mClient.getDirectClCodedetCompleted += (s, results) =>
                         {
+                            IsLoading = false;
                             if (results.Error == null)
                             {
                                 List<CLDetMasterSC> lcRows = ClientRows(results.Result);
@@ -277,10 +279,10 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 {
                                     if (cmbaccntselctn.SelectedIndex == 0)
                                     {
-                                        // The handler is added to _ClientProxy, the proxy last
-                                        // created by ClientvalidFun. That proxy is assumed to
-                                        // exist, and handlers added by earlier calls on the same
-                                        // proxy also fire.
+                                        // The handler is added to a newly created _ClientProxy, so
+                                        // handlers added by earlier calls on other proxies do not
+                                        // fire.
+                                        _ClientProxy = ServiceFactory.CreateMasterClient();
                                         _ClientProxy.getClientSearchbyClientCodeCompleted += (s1, results1) =>
                                         {
                                             try
@@ -291,13 +293,12 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                     List<CLDetMasterSC> lcRows1 = ClientRows(results1.Result);
                                                     if (lcRows1.Count > 0)
                                                     {
-                                                        // The row is read at completion time through
-                                                        // FocusedRowHandle, unlike ClientvalidFun, which
-                                                        // captures it beforehand.
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCCODE = lcRows1[0].DPCode;
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCNAME = lcRows1[0].Clientname;
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CBrCd = lcRows1[0].BrCd;
-                                                        listallocategrid[gridAllocateDetails.View.FocusedRowHandle].NProdCd = lcRows1[0].ProdCd;
+                                                        // The row is the one focused when the lookup
+                                                        // started, as in ClientvalidFun.
+                                                        listallocategrid[gridrowhandle].CDCCODE = lcRows1[0].DPCode;
+                                                        listallocategrid[gridrowhandle].CDCNAME = lcRows1[0].Clientname;
+                                                        listallocategrid[gridrowhandle].CBrCd = lcRows1[0].BrCd;
+                                                        listallocategrid[gridrowhandle].NProdCd = lcRows1[0].ProdCd;
                                                         gDpCode.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                                                         gDpCode.AllowFocus = true;
                                                     }
@@ -310,7 +311,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                         }
                                                         else
                                                         {
-                                                            listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CCLIENTNAME = " ";
+                                                            listallocategrid[gridrowhandle].CCLIENTNAME = " ";
                                                             MessageHelper.Show("No client with the code", "No Client", gridAllocateDetails, this.gridAllocateDetails.Columns["CDCCODE"]);
                                                         }
                                                     }
@@ -339,7 +340,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                     ClientvalidFun("grid", listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CCLIENTCODE.ToString());
                                 }
                             }
-                            else { throw results.Error; }
+                            else { FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(results.Error.Message, results.Error.StackTrace, MethodBase.GetCurrentMethod().Name); }
                         };
 
                     IsLoading = true;
