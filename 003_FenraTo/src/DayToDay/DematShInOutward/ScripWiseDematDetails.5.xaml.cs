@@ -292,6 +292,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                             #region AutoAllocation For Particular Client
                             _ClientProxy = ServiceFactory.CreateMasterClient();
                             i++;
+                            int rowIndex = listallocategrid.Count - 1;
                             // A new proxy and a new handler are created per client, so each reply
                             // fires only the handler attached to its own proxy.
                             _ClientProxy.getClientSearchbyClientCodeCompleted +=
@@ -319,10 +320,9 @@ namespace FenraTo.DayToDay.DematShInOutward
                                                    lcdpcode == "1203320000024640") &&
                                                    lcFlag == "P"));
 
-                                        // lnProduct is declared outside the loop and is never
-                                        // reset to 0, so once any reply sets it to 1, later
-                                        // replies keep their DP details even when they match no
-                                        // rule.
+                                        // lnProduct is reset to 0 for each reply, so a reply that
+                                        // matches no rule does not keep its DP details.
+                                        lnProduct = 0;
                                         if (chkrowToAutoAllctn)
                                             lnProduct = 1;
                                         else if ((lcdpcode == "12036000" ||
@@ -334,15 +334,12 @@ namespace FenraTo.DayToDay.DematShInOutward
                                             lnProduct = 1;
 
                                         #region Map CDPCode adn CDPId Continues
-                                        // Each reply carries the counter value i as its user
-                                        // state, but the handler reads the shared variable i,
-                                        // which the loop has already advanced, so every reply
-                                        // targets the row at the grid handle for the loop's final
-                                        // i.
+                                        // Each handler captures the list index of the row added
+                                        // for its own client, so every reply targets that row.
                                         listallocategrid[
-                                         this.viewAllocateDetails.DataControl.GetHandleByListIndex(i)].CDPCode = lcdpcode;
+                                         this.viewAllocateDetails.DataControl.GetHandleByListIndex(rowIndex)].CDPCode = lcdpcode;
                                         listallocategrid[
-                                        this.viewAllocateDetails.DataControl.GetHandleByListIndex(i)].CDPID = lcDpid;
+                                        this.viewAllocateDetails.DataControl.GetHandleByListIndex(rowIndex)].CDPID = lcDpid;
                                         #endregion
                                         // When the client qualifies, the depository is inferred
                                         // from the DP ID prefix: an ID starting with "IN" maps to
@@ -351,16 +348,16 @@ namespace FenraTo.DayToDay.DematShInOutward
                                         if (lnProduct == 1)
                                         {
                                             listallocategrid[
-                                              this.viewAllocateDetails.DataControl.GetHandleByListIndex(i)].gvnDepository = lcDpid.StartsWith("IN") ? "NSDL" : "CDSL";
+                                              this.viewAllocateDetails.DataControl.GetHandleByListIndex(rowIndex)].gvnDepository = lcDpid.StartsWith("IN") ? "NSDL" : "CDSL";
                                         }
                                         else
                                         {
                                             listallocategrid[
-                                          this.viewAllocateDetails.DataControl.GetHandleByListIndex(i)].CDPCode = "";
+                                          this.viewAllocateDetails.DataControl.GetHandleByListIndex(rowIndex)].CDPCode = "";
                                             listallocategrid[
-                                            this.viewAllocateDetails.DataControl.GetHandleByListIndex(i)].CDPID = "";
+                                            this.viewAllocateDetails.DataControl.GetHandleByListIndex(rowIndex)].CDPID = "";
                                             listallocategrid[
-                                                this.viewAllocateDetails.DataControl.GetHandleByListIndex(i)].gvnDepository = "";
+                                                this.viewAllocateDetails.DataControl.GetHandleByListIndex(rowIndex)].gvnDepository = "";
                                         }
                                     }
                                 };
