@@ -92,7 +92,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                     // With no ISIN for this scrip, the DP code is cleared so a
                                     // stale code from an earlier scrip is not kept.
                                     param.DPCode = null;
-                                    txtDpCd.ItemsSource = null;
+                                    txtisincd2.ItemsSource = null;
                                 }
                             }
                             else
@@ -215,7 +215,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                     string code;
                     // A blank entry is accepted, and the code falls back to the row's stored
                     // ClCode. IsLoading is set again, and no lookup is made.
-                    if (e.Value.ToString().Trim() == "") { blank = true; code = this.viewAllocateDetails.GetFocusedRowCellValue("ClCode").ToString(); e.IsValid = true;  IsLoading = true; }
+                    if (e.Value.ToString().Trim() == "") { blank = true; code = Convert.ToString(this.viewAllocateDetails.GetFocusedRowCellValue("ClCode")); e.IsValid = true;  IsLoading = true; }
                     else { code = e.Value.ToString().Trim(); }
 
                     if (!blank)
