@@ -226,14 +226,23 @@ namespace FenraTo.DayToDay.DematShInOutward
 
                             // For the searched client, entries with no cFirmBen value are dropped.
                             // These include the entries rebuilt from grid rows above.
-                            listgridclients.RemoveAll(x => x.cFirmBen == null && x.Clientcode == clcode.Trim());
+                            listgridclients.RemoveAll(x => x.cFirmBen == null && x.Clientcode?.Trim() == clcode.Trim());
                             // Only rows whose payout, restrict and default flags are all present
-                            // can be picked. If none match, searchclients[0] throws, and the catch
-                            // only logs it.
-                            searchclients = listgridclients.Where(p => p.Clientcode.Equals(clcode.Trim()) && p.cPayoutstatusquo != null && p.cRestrict != null && p.cDefault != null).ToList();
+                            // can be picked. If none match, the client is treated as not found.
+                            searchclients = listgridclients.Where(p => p.Clientcode.Trim().Equals(clcode.Trim()) && p.cPayoutstatusquo != null && p.cRestrict != null && p.cDefault != null).ToList();
+                            if (searchclients.Count == 0)
+                            {
+                                btnbasic.EnableButton(ButtonType.SearchButton, false);
+                                CheckingClCd = "";
+                                MessageHelper.Show("Client Code Does Not Exist in the Client Master", "No Data", gridAllocateDetails, (ColumnBase)gridAllocateDetails.Columns["CCLIENTCODE"]);
+                                listallocategrid[gridrowhandle].CCLIENTNAME = listallocategrid[gridrowhandle].CDPCode = listallocategrid[gridrowhandle].CDPID = listallocategrid[gridrowhandle].CBrCd = listallocategrid[gridrowhandle].CODE = null;
+                                listallocategrid[gridrowhandle].NProdCd = null;
+                                gQty.AllowEditing = gflag.AllowEditing = gDpCode.AllowEditing = gDCCode.AllowEditing = DefaultBoolean.True;
+                                return;
+                            }
 
                             // Client codes starting with "Br-" get no depository auto-pick, so
-                            // dpid stays empty and cflag becomes "N" below.
+                            // dpid stays empty and cflag becomes "2" (N) below.
                             if (!searchclients[0].Code.StartsWith("Br-"))
                             {
                                 // The payout status of the first candidate decides which filter
@@ -262,10 +271,10 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 }
                             }
 
-                            // If no account was picked, the flag is forced to "N". Otherwise the
+                            // If no account was picked, the flag is forced to "2" (N). Otherwise the
                             // focused grid row's CFLAG cell is kept. A null cell there makes
                             // ToString throw.
-                            cflag = string.IsNullOrEmpty(dpid.Trim()) ? "N" : gridAllocateDetails.GetCellValue(gridAllocateDetails.View.FocusedRowHandle, "CFLAG").ToString();
+                            cflag = string.IsNullOrEmpty(dpid.Trim()) ? "2" : gridAllocateDetails.GetCellValue(gridAllocateDetails.View.FocusedRowHandle, "CFLAG").ToString();
                         }
                         else
                         {
@@ -359,9 +368,8 @@ namespace FenraTo.DayToDay.DematShInOutward
                             }
                             else if (code != "Error" && calledfrom == "grid")
                             {
-                                // This reads listgridclients, which the RemoveAll above may
-                                // already have emptied. In that case the index throws and the
-                                // catch only logs it.
+                                // This reads listgridclients, which is not empty here because
+                                // searchclients was drawn from it.
                                 CheckingClCd = listgridclients[0].Clientcode;
                                 listallocategrid[gridrowhandle].CCLIENTNAME = searchclients[0].Clientname;
                                 listallocategrid[gridrowhandle].CDPCode = dpid;
@@ -419,10 +427,8 @@ namespace FenraTo.DayToDay.DematShInOutward
 
                                 if (code != "Error" && calledfrom == "grid")
                                 {
-                                    // This reads listclients even though this is a grid lookup.
-                                    // The header list from an earlier lookup supplies the value,
-                                    // and if that list is null or empty this throws.
-                                    CheckingClCd = listclients[0].Clientcode;
+                                    // The validated code is taken from the matched grid client.
+                                    CheckingClCd = searchclients[0].Clientcode;
                                     listallocategrid[gridrowhandle].CCLIENTNAME = searchclients[0].Clientname;
                                     listallocategrid[gridrowhandle].CDPCode = dpid;
                                     listallocategrid[gridrowhandle].CDPID = DpNAme;
