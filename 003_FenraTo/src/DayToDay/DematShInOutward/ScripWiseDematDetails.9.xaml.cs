@@ -32,6 +32,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                 IsLoading = true;
                 ListContainer lclist = new ListContainer();
                 lclist.ClientCode = txtDirectCl.Text;
+                int focusedRow = gridAllocateDetails.View.FocusedRowHandle;
                 clsHelper.getDirectClCode(lclist, (o, eE) =>
                 {
                     IsLoading = false;
@@ -67,14 +68,14 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 else
                                 {
                                     checkingdirectcl = listmaster[0].Clientcode;
-                                    // Every write uses the row focused when the reply arrives,
-                                    // which may differ from the row that started the lookup.
-                                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCNAME = listmaster[0].Clientname;
-                                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPCode = listmaster[0].DPCode;
-                                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPID = listmaster[0].DPID;
+                                    // Every write uses the row that was focused when the lookup
+                                    // started.
+                                    listallocategrid[focusedRow].CDCNAME = listmaster[0].Clientname;
+                                    listallocategrid[focusedRow].CDPCode = listmaster[0].DPCode;
+                                    listallocategrid[focusedRow].CDPID = listmaster[0].DPID;
                                     // A depository ID starting with "IN" maps to NSDL. Any other
                                     // value, including a lowercase "in", maps to CDSL.
-                                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].gvnDepository = listmaster[0].DPID.StartsWith("IN") ? "NSDL" : "CDSL";
+                                    listallocategrid[focusedRow].gvnDepository = listmaster[0].DPID.StartsWith("IN") ? "NSDL" : "CDSL";
                                     // Moves focus to the column at index 6 and opens its editor,
                                     // so entry continues past the filled client fields.
                                     gridAllocateDetails.CurrentColumn = gridAllocateDetails.Columns[6];
@@ -95,7 +96,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 else
                                 {
                                     MessageHelper.Show("Direct Client Code Does Not Exist in the Direct Client Master", "No Data", gridAllocateDetails, gridAllocateDetails.Columns["CDCCODE"]);
-                                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDCNAME = listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPCode = listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPID = null;
+                                    listallocategrid[focusedRow].CDCNAME = listallocategrid[focusedRow].CDPCode = listallocategrid[focusedRow].CDPID = null;
                                 }
                                 // Returns before the loading panel is hidden, so on a miss that
                                 // panel stays as it was.
