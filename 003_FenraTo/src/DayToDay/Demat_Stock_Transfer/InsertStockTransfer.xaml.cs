@@ -422,9 +422,15 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 {
                     // The received quantity may be stored signed, so its absolute value is the
                     // upper bound. For example, NGIVQTY -500 allows up to 500.
+                    if (rowdoubleclickeditem == null)
+                    {
+                        this.txtqty.Focus();
+                        e.SetError("Please select the record");
+                        return;
+                    }
                     var qty = new double?(Math.Abs(Convert.ToDouble(rowdoubleclickeditem.NGIVQTY)));
                     // rowdoubleclickeditem must be set by a double-click first. After Refresh it
-                    // is null, and this line throws.
+                    // is null, so a record must be selected again.
                     var name = rowdoubleclickeditem.CCLIENTNAME.Trim();
                     if (param.Qty.GetValueOrDefault() > qty.GetValueOrDefault() && param.Qty.HasValue && qty.HasValue)
                     {
@@ -779,12 +785,10 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                         }
                         double? tqty = 0;
                         int icount = 0;
-                        // Every visible row's quantity is summed. One null quantity makes the
-                        // total null, and the comparison below is then false, so the excess check
-                        // is silently skipped.
+                        // Every visible row's quantity is summed; a null quantity counts as zero.
                         while (icount < this.gridAllocateDetails.VisibleRowCount)
                         {
-                            tqty = tqty + (double?)gridAllocateDetails.GetCellValue(icount, "NGIVQTY");
+                            tqty = tqty + ((double?)gridAllocateDetails.GetCellValue(icount, "NGIVQTY") ?? 0);
                             icount++;
                         }
                         if (tqty > param.Qty)
@@ -852,6 +856,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     if (result == ErrorWindow.Result.No)
                     {
                         this.gridAllocateDetails.ItemsSource = null;
+                        this.listallocategrid.Clear();
                         this.listgridclients = null;
                         this.listgridclients = new List<CLDetMasterSC>();
                     }
@@ -1683,7 +1688,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                                         // with a DP account keeps whatever Transfer choice the
                                         // user made.
                                         var lcFlag = string.IsNullOrEmpty(lcDpCode.Trim())
-                                            ? "N"
+                                            ? "2"
                                             : this.gridAllocateDetails.GetCellValue(this.gridAllocateDetails.View.FocusedRowHandle, "CFLAG").ToString();
                                         // A DP ID starting with "IN" is taken as NSDL and anything
                                         // else as CDSL. The same rule is used wherever a DP ID is
