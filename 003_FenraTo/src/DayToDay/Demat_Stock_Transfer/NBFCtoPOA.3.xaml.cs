@@ -360,7 +360,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 bformatstring = "N|N|N|N|N|N|N|N|N|N|N|N|N|Y|Y|Y|N|N|N|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y";
                 generateCol.Generate(bcaption, bfieldname, breadonly, bwidth, bdatatype, bformatstring, gdexp);
             }
-            // These two form types already generated their columns with the existing view; the
+            // These two form types generate their columns with the existing view; the
             // others get a fresh table view before generation.
             if (FormType != "brDematStock2889" && FormType != "brDematStock2893")
             {
@@ -369,6 +369,10 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 generateCol.Generate(bcaption, bfieldname, breadonly, bwidth, bdatatype, bformatstring, gdexp);
                 tblview.ShowGroupPanel = false;
                 generateCol.ShowColumnChooser(false);
+            }
+            else if (gdexp.Columns.Count == 0)
+            {
+                generateCol.Generate(bcaption, bfieldname, breadonly, bwidth, bdatatype, bformatstring, gdexp);
             }
         }
 
