@@ -484,7 +484,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                         MessageHelper.Show("Pledgee & Pledgor details cannot be the same ID");
                         return;
                     }
-                    if ((cmbmultislctn.Text.Contains("Only Unpledge") && FormType == "brDematStock2889") && (param.tcFromdpid == param.tcToPledgeedpid && param.tcFromdpcode != param.tcToPledgeedpcode))
+                    if ((cmbmultislctn.Text.Contains("Only Unpledge") && FormType == "brDematStock2889") && (param.tcFromdpid != param.tcToPledgeedpid || param.tcFromdpcode != param.tcToPledgeedpcode))
                     {
                         MessageHelper.Show("Pledgee & Pledgor details should be the same ID");
                         return;
