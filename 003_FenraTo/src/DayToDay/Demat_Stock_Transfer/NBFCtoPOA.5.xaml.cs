@@ -88,9 +88,9 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 Model.GetBenMaster selben = leBenSelctndetails.SelectedItem as GetBenMaster;
 
                 // Only Unpledge is allowed only when the pledgee and pledgor share both the DP
-                // code and the DP id; if either differs the option is removed again. Both lookups
-                // must have a selection here, or the property access throws.
-                if (selcscrp.CBENDPCODE != selben.CBENDPCODE || selcscrp.CBENDPID != selben.CBENDPID)
+                // code and the DP id; if either differs the option is removed again. The check
+                // runs only once both lookups have a selection.
+                if (selcscrp != null && selben != null && (selcscrp.CBENDPCODE != selben.CBENDPCODE || selcscrp.CBENDPID != selben.CBENDPID))
                 {
                     // Items are removed by fixed position in lstOpnType, so these indices have to
                     // stay in step with the order of the option list that is bound to the combo.
@@ -223,9 +223,9 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     }
                 }
 
-                // tnReverseTransfer is not part of this reset, so once it is set to 1 below it
-                // stays 1 for the life of param.
+                // Every flag is reset first and then set again from the current selection.
                 param.tnDonotSquareoff = param.tnIgnoreelm = param.tnSebimtfdisapprovedscrips = param.tnSebimtfcredit = param.tnSebimtfshortageMovement = param.tnSebimtfshortage = 0;
+                param.tnReverseTransfer = 0;
 
                 // SEBI MTF Shortage only counts when Normal Transfer is also chosen; without it
                 // the option is removed.
@@ -611,8 +611,8 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
 
                             // If any selected beneficiary has a product code other than the chosen
                             // transfer product, the save is sent as product-wise.
-                            // tlProductwiseentry is never set back to false here, so once true it
-                            // stays true for later uploads.
+                            // tlProductwiseentry is cleared first, so each upload is judged on its own.
+                            tlProductwiseentry = false;
                             List<GetBenMaster> Benselectd = _Benid.Where(p => p.NSelect.Equals(true)).ToList();
 
                             if (Benselectd.Count > 0)
