@@ -426,7 +426,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                     dtend.Focus();
                     e.SetError("End Date cannot be less than Start date");
                 }
-                else if (param.Enddt > param.Startdt.Value.AddDays(7))
+                else if (param.Startdt.HasValue && param.Enddt > param.Startdt.Value.AddDays(7))
                 {
                     dtend.Focus();
                     e.SetError("End Date cannot be grater than 7 days of Start date");
