@@ -145,6 +145,9 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 if (!Convert.ToBoolean(e.Result[0]))
                 {
                     MessageHelper.Show("You do not have rights to access this option");
+                    CRUD.SetEnable(ButtonType.Save, false);
+                    CRUD.SetEnable(ButtonType.Import, false);
+                    CRUD.SetEnable(ButtonType.Refresh, false);
                 }
                 else
                     RoleButton = Convert.ToBoolean(e.Result[0]);
@@ -326,6 +329,11 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
             try
             {
                 bool status = false;
+                if (!RoleButton)
+                {
+                    MessageHelper.Show("You do not have rights to access this option");
+                    return false;
+                }
                 if (gridPOARequest.ItemsSource != null)
                 {
                     _AddonProxy = ServiceFactory.CreateAddonServiceClient();
