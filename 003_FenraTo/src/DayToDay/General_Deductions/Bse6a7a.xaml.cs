@@ -293,6 +293,12 @@ namespace FenraTo.DayToDay.General_Deductions
                 tcExchangecode = string.Empty;
                 tcBooktype = string.Empty;
                 tnSettlement = 0;
+                tcOddlotbooktypecode = string.Empty;
+                tnOddlotsettlement = 0;
+                tcT1booktypecode = "";
+                tnT1Settlement = 0;
+                tcOddlotT1booktypecode = "";
+                tnT1OddlotSettlement = 0;
 
                 // The lookup text is a ';'-separated list of "Exch-Book-Settle" entries, for
                 // example "BSE-C-123;BSE-NM-123". Each entry needs a third part, or
@@ -543,12 +549,12 @@ namespace FenraTo.DayToDay.General_Deductions
                             // Backslashes are removed so the server-side name can be used as a
                             // plain file name.
                             sfdialog.DefaultFileName = e.vFileDetail.ZipName.Replace(@"\", ""); ;
-                            if (System.IO.File.Exists(sfdialog.DefaultFileName))
-                            {
-                                System.IO.File.Delete(sfdialog.DefaultFileName);
-                            }
                             if (sfdialog.ShowDialog() == true)
                             {
+                                if (System.IO.File.Exists(sfdialog.FileName))
+                                {
+                                    System.IO.File.Delete(sfdialog.FileName);
+                                }
                                 StreamWriter writer = new StreamWriter(sfdialog.OpenFile());
                                 writer.Write(streamReader.ReadToEnd());
                                 writer.Close();
