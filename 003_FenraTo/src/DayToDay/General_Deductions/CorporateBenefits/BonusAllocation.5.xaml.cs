@@ -73,7 +73,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                             generateCol.Generate(FieldHeader, FieldName, ColumnVisible, ColumnWidth, DataType, ColumnSummary, grConScrip);
                         }
                     }
-                    if (tcOption.Equals("brCorporateB2519"))
+                    else if (tcOption.Equals("brCorporateB2519"))
                     {
                         FieldHeader = "Date|Client Code|Client Name|DP Code|DP ID|ISIN Code|Scrip Code|Scrip Name|Product Code|Actual Holding|Rate|Holding with Prev Allocation|Shares Allocated|Family|Sub-Family|Dealer|Team Leader|Introducer|Relationship|Allocation for";
                         FieldName = "dDivdate|CCLIENTCODE|CCLIENTNAME|CBENDPCODE|CBENDPID|CISINCODE|CSCRIPCODE|CSCRIPNAME|NPRODUCTCODE|NACTHOLDINGQTY|NRATE|NDPALLOCATEDSHARES|NCLALLOCATEDSHARES|CFAMILY|CSUBFAMILY|CDEALER|CTEAMLEADER|CINTRODUCER|CRELATIONSHIP|CALLOCATIONFOR";
