@@ -250,7 +250,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
             {
                 // An empty scrip code leaves the name and ISIN cells unchanged; a code with no
                 // match in _DemergScrip also leaves them as they were.
-                if (!e.Value.Equals(string.Empty))
+                if (e.Value != null && !e.Value.Equals(string.Empty))
                 {
                     string ScripCode = e.Value.ToString();
                     BonusallocationSC dsrow = grConDpDetails.SelectedItem as BonusallocationSC;
