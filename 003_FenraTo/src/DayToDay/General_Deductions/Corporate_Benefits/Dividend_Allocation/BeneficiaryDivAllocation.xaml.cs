@@ -374,10 +374,10 @@ namespace FenraTo.DayToDay.General_Deductions.Corporate_Benefits.Dividend_Alloca
                 {
                     lbClientCheck = true;
                     loData = ServiceFactory.CreateDayToDayClient();
-                    string lcClientCheck = " and  trim(Ldfibs.Fibstype)='TDS A/c' and ldfibs.oOwncode='" + cTxtTdsCrAcc.Text + "' ";
+                    string lcClientCheck = " and  trim(Ldfibs.Fibstype)='TDS A/c' and ldfibs.oOwncode='" + cTxtTdsCrAcc.Text.Replace("'", "''") + "' ";
                     cTxtTdsCrAcc.IsEnabled = false;
                     loData.GetsearchtdsClientCompleted += new EventHandler<GetsearchtdsClientCompletedEventArgs>(lodata_GetsearchtdsClientCompleted);
-                    loData.GetsearchtdsClientAsync(CurrentCompany.Firmnumber, "", "", "");
+                    loData.GetsearchtdsClientAsync(CurrentCompany.Firmnumber, "", "", lcClientCheck);
                 }
         }
         #endregion
@@ -662,12 +662,12 @@ namespace FenraTo.DayToDay.General_Deductions.Corporate_Benefits.Dividend_Alloca
         {
             try
             {
-                lbScripimport = true;
                 OpenFileDialog fd = new OpenFileDialog();
                 fd.Filter = "(*.*)|*.*";
                 fd.Multiselect = true;
                 if (fd.ShowDialog() == true)
                 {
+                    lbScripimport = true;
                     IsLoading = true;
                     _ImportScripcode = new List<ScripDataSC>();
                     Stream[] ab = fd.OpenFiles();
