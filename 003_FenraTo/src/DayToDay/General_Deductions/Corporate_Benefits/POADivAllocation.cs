@@ -340,7 +340,6 @@ namespace FenraTo.DayToDay.General_Deductions.Corporate_Benefits
             {
              
 
-                lbScripimport = true;
 
                 OpenFileDialog dlg = new OpenFileDialog();
                 dlg.Filter = "(*.*)|*.*";
@@ -348,6 +347,7 @@ namespace FenraTo.DayToDay.General_Deductions.Corporate_Benefits
 
                 if (dlg.ShowDialog() == true)
                 {
+                    lbScripimport = true;
                     IsLoading = true;
                     _ImportScripcode = new List<ScripDataSC>();
                     foreach (var file in dlg.OpenFiles())
