@@ -234,6 +234,9 @@ namespace FenraTo.DayToDay.General_Deductions
         }
         void objUploader_UploadError(object sender, DevX.Controls.UploadErrorEventArgs e)
         {
+            IsLoading = false;
+            EnableDisableControls(true);
+            EnabledisableButton(true, false, true);
             MessageHelper.Show(e.Message);
         }
         void objUploader_FileUploadCompleted(object sender, DevX.Controls.UploadItemEventArgs e)
@@ -251,6 +254,8 @@ namespace FenraTo.DayToDay.General_Deductions
             catch (Exception ex)
             {
                 IsLoading = false;
+                EnableDisableControls(true);
+                EnabledisableButton(true, false, true);
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
@@ -295,7 +300,11 @@ namespace FenraTo.DayToDay.General_Deductions
                     Close();
                 }
                 else
+                {
+                    EnableDisableControls(true);
+                    EnabledisableButton(true, false, true);
                     MessageHelper.Show(e.Error.Message);
+                }
             }
             catch (Exception Ex)
             {
