@@ -76,7 +76,10 @@ namespace FenraTo.DayToDay.General_Deductions
             if (loWebSrv == null) return;
             // Each request creates a new client and subscribes again. Unsubscribing here keeps the
             // handler attached once per pending call.
-            loWebSrv.getCustodialClientlisttableCompleted -= new EventHandler<getCustodialClientlisttableCompletedEventArgs>(loWebSrv_getCustodialClientlisttableCompleted);
+            DayToDayServiceClient loSender = sender as DayToDayServiceClient;
+            if (loSender != null)
+                loSender.getCustodialClientlisttableCompleted -= new EventHandler<getCustodialClientlisttableCompletedEventArgs>(loWebSrv_getCustodialClientlisttableCompleted);
+            if (loSender != loWebSrv) return;
             try
             {
                 this.IsLoading = false;
@@ -142,6 +145,8 @@ namespace FenraTo.DayToDay.General_Deductions
                 MessageHelper.Show("Custodial Markup is not allowed for Exchange Selected", "Custodial Markup Problem", cboExchangeBooktype);
             else if (string.IsNullOrEmpty(leClAccount.Text))
                 MessageHelper.Show("Client Code cannot be Left Empty", "Client Code Problem", leClAccount);
+            else if (_listClient == null || _listScrip == null)
+                MessageHelper.Show("Client and Security lists are not loaded", "Client Code Problem");
             else
             {
                 // The typed client code must match a loaded CLIENTCODE exactly, including case.
@@ -311,6 +316,8 @@ namespace FenraTo.DayToDay.General_Deductions
 
                 if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out lstScheme))
                 {
+                    cboExchangeBooktype.ItemsSource = leClAccount.ItemsSource = leScrip.ItemsSource = null;
+                    ctxtClientName.Text = ctxtSecurityName.Text = string.Empty;
                     if (lstScheme.Count>0)
                     {
                         // Only these group codes are offered. Other settlements for the date never
