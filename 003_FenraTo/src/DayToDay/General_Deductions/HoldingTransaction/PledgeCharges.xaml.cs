@@ -119,8 +119,8 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
                         param.icnarrationline3 = ctxtNarration3.Text;
                         param.icnarrationline4 = ctxtNarration4.Text;
 
-                        param.icpledgedpcode = (cboDpcode.SelectedItem as Model.SCGetPledgeeMaster).DPID;
-                        param.icpledgedpid = (cboDpcode.SelectedItem as Model.SCGetPledgeeMaster).DPCode;
+                        param.icpledgedpcode = (cboDpcode.SelectedItem as Model.SCGetPledgeeMaster).DPCode;
+                        param.icpledgedpid = (cboDpcode.SelectedItem as Model.SCGetPledgeeMaster).DPID;
 
                         param.infilegeneration = rdPlg.IsChecked == true ? 1 : 2;
                         if (rdRePlg.IsChecked == true)
@@ -263,7 +263,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
                 }
                 if (series.SERIESTYPE == "Daily")
                 {
-                    if (series.SERIESDATE == null || series.SERIESDATE != dtEntry.DateTime)
+                    if (series.SERIESDATE == null || series.SERIESDATE.Value.Date != dtEntry.DateTime.Date)
                     {
                         AppControls.MessageHelper.Show("Series not available for the Series date selected", "Series Selection Problem", cboSeries);
                         return;
@@ -335,6 +335,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
         private void SearchInfo_Click(object sender, RoutedEventArgs e)
         {
             ctxtAccountcode.Text = ctxtAccountname.Text = string.Empty;
+            search.RadioButtonChecked -= new EventHandler(search_RadioButtonChecked);
             search.RadioButtonChecked += new EventHandler(search_RadioButtonChecked);
             GridColumnGenerator();
             search.ShowDialog();
@@ -388,7 +389,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
                 else if (srt == "0-9")
                     sOrder = " And (ascii(substr(fibsacct, 1,1)) < 65 or ascii(substr(fibsacct, 1,1)) > 90) and Ldfibs.Fibstype='Income' )";
                 else
-                    sOrder = sOrder + " and Ldfibs.Fibstype='Income' And fibsacct = '" + srt.Replace("'", "''") + "' ";
+                    sOrder = sOrder + " and Ldfibs.Fibstype='Income' And fibsacct like '" + srt.Replace("'", "''") + "%' ";
                 _AddonService.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(_AddonService_getClientlisttableCompleted);
                 _AddonService.getClientlisttableAsync(iStart, iEnd, sCondition, sParameter, sOrder, sHaving, CurrentCompany.BackEnd, "ClientSearch");
                 search.GridControl.ShowLoadingPanel = true;
