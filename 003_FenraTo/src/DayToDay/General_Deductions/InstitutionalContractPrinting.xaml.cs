@@ -437,6 +437,7 @@ namespace FenraTo.DayToDay.General_Deductions {
         }
 
         void objUploader_UploadError(object sender, UploadErrorEventArgs e) {
+            btnBasic.EnableButton(AppControls.ButtonType.Print, true);
             MessageHelper.Show(e.Message);
         }
 
@@ -474,6 +475,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             }
             catch (Exception ex) {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                btnBasic.EnableButton(AppControls.ButtonType.Print, true);
                 this.IsLoading = false;
             }
         }
@@ -553,6 +555,7 @@ namespace FenraTo.DayToDay.General_Deductions {
                     // the first output entry is printed.
                     int pritnFormat = e.UserState.Equals("File") ? 2 : e.UserState.Equals("Printer") ? 1 : 4;
                     PrintFactory.PrintData(lstOutput[0].lodosfile.ZipName, lstOutput[0].lodosfile.ZipStream, pritnFormat, null, false);
+                    btnBasic.EnableButton(AppControls.ButtonType.Print, true);
 
                     }
 
@@ -646,6 +649,7 @@ namespace FenraTo.DayToDay.General_Deductions {
         private void proxy_GeneratePdfCompleted(object sender, AsyncCompletedEventArgs e) {
             _ReportProgressDuplexProxy.GeneratePdfCompleted -= proxy_GeneratePdfCompleted;
             this.IsLoading = false;
+            btnBasic.EnableButton(AppControls.ButtonType.Print, true);
             DeCompressor.ErrorHandle(e.Error, "", null, "");
         }
         /// <summary>
@@ -720,6 +724,7 @@ namespace FenraTo.DayToDay.General_Deductions {
             if (tnReportCount.Equals(0)) {
                 loContract.DownloadFileCompleted -= loContract_DownloadFileCompleted;
                 IsLoading = false;
+                btnBasic.EnableButton(AppControls.ButtonType.Print, true);
             }
             if (DeCompressor.ErrorHandle(e.Error, "", null, "")) {
 
