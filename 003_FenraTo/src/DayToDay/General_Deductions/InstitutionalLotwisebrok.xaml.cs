@@ -187,9 +187,16 @@ namespace FenraTo.DayToDay.General_Deductions
                     idToken = "icExchCode|icBooktype|inVallan|icClientcode|icClientname|icScripcode|icScripname|inStrikeprice|icOptiontype|inQuantity|inMarketrat|inTotbrok|nRevisedtotbrok|inFinalrate|nRevisedNetrate|nBrokpshar|icBuysell|nLotquantity|cOptcontractbroke|cFutcontractbrok|icNet4|nLotquantity";
                 }
             }
-            // The grid columns are rebuilt on every call. A search call switches the grid to
-            // client columns, and the trade list is then set back as the source.
-            grdColumnGenerate.Generate(captToken, idToken, fixedToken, widthToken, displayFormatter, DummyCol, grConBrok, "", false, "", "");
+            // The grid columns are rebuilt on every call. A search call puts client columns on
+            // the popup grid, and the trade list is then set back as the trade grid's source.
+            if (lbSearch)
+            {
+                grdColumnGenerate.Generate(captToken, idToken, fixedToken, widthToken, displayFormatter, DummyCol, gcSearch.GridControl, "", false, "", "");
+            }
+            else
+            {
+                grdColumnGenerate.Generate(captToken, idToken, fixedToken, widthToken, displayFormatter, DummyCol, grConBrok, "", false, "", "");
+            }
             grConBrok.ItemsSource = _listClient;
         }
         #endregion
@@ -265,6 +272,7 @@ namespace FenraTo.DayToDay.General_Deductions
         private void searchMethod()
         {
             gcSearch.IsRefreshClick = false;
+            gcSearch.RadioButtonChecked -= new EventHandler(gc_RadioButtonChecked);
             gcSearch.RadioButtonChecked += new EventHandler(gc_RadioButtonChecked);
             GridColumngenerator(true);
             gcSearch.ShowDialog();
@@ -394,6 +402,10 @@ namespace FenraTo.DayToDay.General_Deductions
             else
             #endregion
             {
+                if (string.IsNullOrEmpty(ntxtAmount.Text))
+                {
+                    MessageHelper.Show("Enter Brokerage amount", "Validation Error", ntxtAmount); return;
+                }
                 if (Convert.ToDouble(ntxtAmount.Text) <= 0 || Convert.ToDouble(ntxtAmount.Text) > 1000)
                 {
                     MessageHelper.Show("Brokerage amount cannot be Zero or greater than 1000", "Validation Error", ntxtAmount); return;
@@ -583,7 +595,10 @@ namespace FenraTo.DayToDay.General_Deductions
         #region Upload events
         void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
+            base.IsLoading = false;
             MessageHelper.Show(e.Message);
+            btnBasic.EnableButton(ButtonType.Basic, lbOkclick != true);
+            btnBasic.EnableButton(ButtonType.Final, lbOkclick == true);
         }
 
         void objUploader_FileUploadCompleted(object sender, UploadItemEventArgs e)
@@ -685,6 +700,12 @@ namespace FenraTo.DayToDay.General_Deductions
                         dxZoom.Close();
                     }
                 }
+                else
+                {
+                    MessageHelper.Show(e.Error.Message);
+                    btnBasic.EnableButton(ButtonType.Basic, false);
+                    btnBasic.EnableButton(ButtonType.Final, true);
+                }
             }
             catch (Exception ex)
             {
@@ -731,8 +752,8 @@ namespace FenraTo.DayToDay.General_Deductions
             loInstsumm.setLotbrokCompleted -= new EventHandler<setLotbrokCompletedEventArgs>(loInstsumm_setLotbrokCompleted);
             try
             {
-                // When the call returns an error, nothing is shown and the loading state is simply
-                // cleared.
+                // When the call returns an error, the message is shown and Final is turned back on
+                // so the save can be retried.
                 if (e.Error == null)
                 {
                     var loTemp = MessageHelper.Show("Lot-wise Brokerage updated Successfully");
@@ -740,6 +761,12 @@ namespace FenraTo.DayToDay.General_Deductions
                     {
                         dxZoom.Close();
                     }
+                }
+                else
+                {
+                    MessageHelper.Show(e.Error.Message);
+                    btnBasic.EnableButton(ButtonType.Basic, false);
+                    btnBasic.EnableButton(ButtonType.Final, true);
                 }
             }
             catch (Exception ex)
@@ -760,6 +787,11 @@ namespace FenraTo.DayToDay.General_Deductions
                     grConBrok.ItemsSource = _listRevClient;
                     btnBasic.EnableButton(ButtonType.Basic, false);
                     btnBasic.EnableButton(ButtonType.Final, true);
+                }
+                else
+                {
+                    btnBasic.EnableButton(ButtonType.Basic, true);
+                    btnBasic.EnableButton(ButtonType.Final, false);
                 }
             }
             catch (Exception ex)
