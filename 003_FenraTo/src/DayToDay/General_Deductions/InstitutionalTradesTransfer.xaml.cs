@@ -290,10 +290,12 @@ namespace FenraTo.DayToDay.General_Deductions
             if (grConClientCumulative.View.FocusedRowHandle >= 0)
             {
                 gcUds.ItemsSource = null;
+                gcUds.RadioButtonChecked -= new EventHandler(gcUds_RadioButtonChecked);
                 gcUds.RadioButtonChecked += new EventHandler(gcUds_RadioButtonChecked);
                 gcUds.Title = "Client Search";
                 GridColumnGenerator("Search");
                 gcUds.ShowDialog();
+                lbcalledfromsearch = false;
             }
         }
 
@@ -1437,7 +1439,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     }
                     lnbroklimit = tnActualbrokerage;
 
-                    if (lnbroklimit < tnlowBrokerage || lnbroklimit > tnlowBrokerage)
+                    if (lnbroklimit < tnlowBrokerage || lnbroklimit > tnHighBrokerage)
                     {
                         ErrorWindow.Result loResult2 = MessageHelper.Show("Brokerage is greater than Acceptable Limit. Do you wish to Accept ?", "Confirm", MsgBoxBtnType.YesNo);
                         if (loResult2 == ErrorWindow.Result.Yes)
@@ -1623,7 +1625,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 {
                     foreach (OrderTradeDet item in _listClientcumulative)
                     {
-                        if (!prevclientcode.Equals(item.cClientcode) && !lnInstmark.Equals(item.InstMark))
+                        if (!prevclientcode.Equals(item.cClientcode))
                         {
                             mCashrest.Add(new OrderTradeDet
                             {
@@ -1631,7 +1633,6 @@ namespace FenraTo.DayToDay.General_Deductions
                                 InstMark = item.InstMark
                             });
                             prevclientcode = item.cClientcode;
-                            lnInstmark.Add(item.InstMark);
                         }
                     }
                 }
@@ -1880,6 +1881,8 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 if (Fillgrid1 != null)
                 {
+                    tnQtytosplit = 0;
+                    lbAllquantity = false;
                     for (int counter = 0; counter <= Fillgrid1.Count - 1; counter++)
                     {
                         if (Fillgrid1[counter].NSelect == 1)
@@ -2105,7 +2108,7 @@ namespace FenraTo.DayToDay.General_Deductions
                         // The per-contract part is whatever the typed amount exceeds the
                         // rate-based brokerage by. Example: 520 typed against 500 computed gives
                         // 20.
-                        tnBrokpercont = Convert.ToDouble(ntxtValuebrok.Text) - Math.Round(totalbrok1, 4);
+                        tnBrokpercont = Convert.ToDouble(ntxtValuebrok.Text) - Math.Round(totalbrok * quantity, 4);
                     }
 
                     if (Convert.ToDouble(ntxtTotalbroker.Text) > 0)
@@ -2518,11 +2521,12 @@ namespace FenraTo.DayToDay.General_Deductions
                         if (grConClientCumulative.ItemsSource != null)
                         {
                             grConClientCumulative.Columns["Productname"].EditSettings = lcdpidcond;
-                            // The product code has to exist in the product master loaded earlier,
-                            // because the name is read from element 0.
+                            // The name is taken from the product master when the product code is
+                            // found there.
                             List<ProductMasterDetailSC> lproduct = _getProductDetails.Where(p => p.Productcode.Equals(Fillgrid2[0].inProduct)).ToList();
 
-                            Fillgrid2[0].Productname = lproduct[0].Productname;
+                            if (lproduct.Count > 0)
+                                Fillgrid2[0].Productname = lproduct[0].Productname;
                             grConClientCumulative.ItemsSource = Fillgrid2;
                         }
                         _listClientcumulative = new ObservableCollection<OrderTradeDet>(Fillgrid2);
