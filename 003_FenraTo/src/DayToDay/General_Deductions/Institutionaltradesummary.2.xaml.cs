@@ -248,9 +248,8 @@ namespace FenraTo.DayToDay.General_Deductions {
                     case Key.Space:
                         if (loRowSelt != null)
                         {
-                            // EditValue is compared without a null check. If no zoom option is
-                            // chosen, this throws, and this handler has no try/catch.
-                            if (ccbozoomin.EditValue.Equals("Lotwise Brokerage"))
+                            // If no zoom option is chosen, the contract selection is opened.
+                            if ("Lotwise Brokerage".Equals(ccbozoomin.EditValue))
                             {
                                 // nPassonlotwise of 0 means lot-wise brokerage is off for the
                                 // client, so no contract selection is opened.
@@ -406,11 +405,11 @@ namespace FenraTo.DayToDay.General_Deductions {
 
                             if (loRowSelt.inQuantity > 0)
                             {
-                                tcBuySell.Equals("B");
+                                tcBuySell = "B";
                             }
                             else
                             {
-                                tcBuySell.Equals("S");
+                                tcBuySell = "S";
                             }
                             // Convert.ToInt16 throws OverflowException for values outside
                             // -32768..32767. The catch below then logs the error, and no procedure
@@ -629,7 +628,7 @@ namespace FenraTo.DayToDay.General_Deductions {
         private void GetOtherSelectionCriteria()
         {
             tndisplayclientwithpartcode = SelectedItem("Display Clients with Participant Code only");
-            tnmanualturnbrokignore = SelectedItem("Manual Turnover Value Brokerage Ignore");
+            tnmanualturnbrokignore = cboSelectionCriteria.Text.Replace("Hot Key Manual Turnover Value Brokerage Ignore", string.Empty).Contains("Manual Turnover Value Brokerage Ignore") ? 1 : 0;
             tnseldeselallclientsforcontprint = SelectedItem("Select-Deselect all Clients for Contract Printing");
             tnmultiplescripsele = SelectedItem("Multiple Scrip Selection");
             tnseldeselallclientsfordirstp = SelectedItem("Select-Deselect all Clients for Direct STP");
@@ -686,11 +685,11 @@ namespace FenraTo.DayToDay.General_Deductions {
             {
                 dxZoom = new BaseDXWindow { Top = 0, Left = 0, KeepPosition = false, Height = 1000, HorizontalAlignment = HorizontalAlignment.Left, Title = "Total Brokerage Truncation", AnimationType = WindowAnimationType.FromTop };
                 List<getSettlementMaster> loListsettlements = _listSettlementEntity.Where(p => p.GROUPCODE.Equals("FU") || p.GROUPCODE.Equals("YF")
-                        || p.GROUPCODE.Equals("YE") || p.GROUPCODE.Equals("FB")).ToList();
+                        || p.GROUPCODE.Equals("YE") || p.GROUPCODE.Equals("FB")).OrderByDescending(p => p.NSelect).ToList();
 
-                // This takes the first settlement with one of the four group codes, whether it is
-                // ticked or not. If none exists, indexing [0] throws, the catch logs it, and no
-                // window opens.
+                // This takes the first ticked settlement with one of the four group codes, or the
+                // first such settlement when none is ticked. If none exists, indexing [0] throws,
+                // the catch logs it, and no window opens.
                 int lnExchangeid = loListsettlements[0].VALLAN;
 
                 bool lbodccheck = tcOptionname == "britsmbreak1435" ? true : false;
