@@ -79,6 +79,12 @@ namespace FenraTo.DayToDay.General_Deductions
 
                 mlist = loInstSumm.Where(p => p.RowState.Equals("U")).ToList();
 
+                if (mlist.Count == 0)
+                {
+                    MessageHelper.Show("No records selected");
+                    return;
+                }
+
                 if (mlist != null && mlist.Count > 0)
                 {
                     // Only selected rows with nPassonlotwise equal to 1 go on to the lot-wise
@@ -270,7 +276,8 @@ namespace FenraTo.DayToDay.General_Deductions
                 }
 
                 if (string.IsNullOrWhiteSpace(mcClause))
-                    locontract = ServiceFactory.CreateDayToDayClient();
+                    return;
+                locontract = ServiceFactory.CreateDayToDayClient();
                 locontract.GetOmgeoLevelrecdetCompleted += new EventHandler<GetOmgeoLevelrecdetCompletedEventArgs>(locontract_GetOmgeoLevelrecdetCompleted);
                 // The whole clause is wrapped in one more pair of parentheses, so the service can
                 // place it after its own conditions without the "or" groups leaking out.
