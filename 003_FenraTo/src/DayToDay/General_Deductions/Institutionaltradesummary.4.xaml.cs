@@ -81,7 +81,7 @@ namespace FenraTo.DayToDay.General_Deductions
                         }
                     }
                 }
-                else if (tnmultiplescripsele == 1 || loGridrow.cContpagebreak == "N")
+                else if (tnmultiplescripsele == 1)
                 {
                     if (lcoption.Equals("Contract"))
                     {
