@@ -365,14 +365,15 @@ namespace FenraTo.DayToDay.General_Deductions
 
                         foreach (Institutionalsumm loRow in loRes)
                         {
-                            // loFilter is not cleared between groups, so it collects matching rows
-                            // from every group visited so far.
+                            // loFilter is cleared for each group, so it holds only the matching rows
+                            // of the group being visited.
+                            loFilter.Clear();
                             loFilter.AddRange(loOmgeodist.Where(p => p.icExchCode.Equals(loRow.icExchCode) && p.icBooktypecode.Equals(loRow.icBooktypecode) && p.inVallan.Equals(loRow.inVallan) && p.icClientcode.Equals(loRow.icClientcode) &&
                                 p.icScripcode.Equals(loRow.icScripcode)).ToList());
 
                             // The flag is reassigned on each pass, so it ends with the value
-                            // computed for the last group. Because rows accumulate, the count can
-                            // exceed one once two groups of one row each have been added.
+                            // computed for the last group. The count exceeds one only when that
+                            // group has more than one row.
                             tbOmgeoBreak = (loFilter.Count > 1) ? true : false;
                         }
 
@@ -486,9 +487,9 @@ namespace FenraTo.DayToDay.General_Deductions
                 }
                 else
                 {
-                    // The server's error text is shown only when there is an error and the result
-                    // is 0. Every other outcome shows the generic message.
-                    if (e.Error != null && e.Result == 0)
+                    // The server's error text is shown whenever there is an error. Every other
+                    // outcome shows the generic message.
+                    if (e.Error != null)
                     {
                         MessageHelper.Show(e.Error.Message);
                     }
