@@ -496,8 +496,8 @@ namespace FenraTo.DayToDay.General_Deductions
                    // (|quantity| × market rate), rounded to 6 places. For example, brokerage 150
                    // on a sell of −1000 at rate 50 gives 150 × 100 ÷ 50000 = 0.3. Math.Abs is
                    // needed because sell rows carry a negative quantity. A zero quantity or zero
-                   // market rate makes the divisor zero.
-                   ntxtBrokrate.Text = Convert.ToString(Math.Round((liInstsum.inTotbrok*100)/(Math.Abs(liInstsum.inQuantity) * liInstsum.inMarketrat),6));
+                   // market rate makes the divisor zero, and the rate is then shown as 0.
+                   ntxtBrokrate.Text = (Math.Abs(liInstsum.inQuantity) * liInstsum.inMarketrat) == 0 ? "0" : Convert.ToString(Math.Round((liInstsum.inTotbrok*100)/(Math.Abs(liInstsum.inQuantity) * liInstsum.inMarketrat),6));
                 }
             }
             lnRec = 0;
