@@ -66,6 +66,7 @@ namespace FenraTo.DayToDay.General_Deductions
             navCrud.EnableButton(ButtonType.Sms, false);
             navCrud.EnableButton(ButtonType.Mail, false);
             dtTxnDt.DateTime = DateTime.Now;
+            loExportData.ItemClick += loExportData_ItemClick;
 
             mClientSearch = new LDSearchWindow();
             mClientSearch.Closed += new EventHandler(mClientSearch_Closed);
@@ -111,10 +112,8 @@ namespace FenraTo.DayToDay.General_Deductions
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
-            loExchSettDtl = leExchBookType.ItemsSource as List<getSettlementMaster>;
-
-            string abc1 = " and ( ";
-            string abc2 = " and ( ";
+            string abc1, abc2;
+            SettlementFilters(out abc1, out abc2);
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
@@ -125,6 +124,25 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 lcclientCode = " and Ldfibs.Family='" + ctxtFamilyCode.Text.Replace("'", "''") + "' ";
             }
+
+            gcClientDetail.ShowLoadingPanel = true;
+
+            mDayToDay = ServiceFactory.CreateDayToDayClient();
+            mDayToDay.InstXLSGetClientCompleted += new EventHandler<InstXLSGetClientCompletedEventArgs>(mDayToDay_InstXLSGetClientCompleted);
+            mDayToDay.InstXLSGetClientAsync(lcclientCode, dtTxnDt.DateTime, lnReportType, lcbranchcode, abc1, abc2, "InstXLSGetClient");
+
+        }
+
+        /// <summary>
+        /// Builds the cash (Sauda) and F&amp;O (FoSauda) settlement clauses from the ticked
+        /// settlements; a side with none ticked gets an empty clause.
+        /// </summary>
+        void SettlementFilters(out string abc1, out string abc2)
+        {
+            loExchSettDtl = leExchBookType.ItemsSource as List<getSettlementMaster> ?? new List<getSettlementMaster>();
+
+            abc1 = " and ( ";
+            abc2 = " and ( ";
 
             foreach (getSettlementMaster loExchSetDtl in loExchSettDtl)
             {
@@ -157,13 +175,6 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 abc2 = "";
             }
-
-            gcClientDetail.ShowLoadingPanel = true;
-
-            mDayToDay = ServiceFactory.CreateDayToDayClient();
-            mDayToDay.InstXLSGetClientCompleted += new EventHandler<InstXLSGetClientCompletedEventArgs>(mDayToDay_InstXLSGetClientCompleted);
-            mDayToDay.InstXLSGetClientAsync(lcclientCode, dtTxnDt.DateTime, lnReportType, lcbranchcode, abc1, abc2, "InstXLSGetClient");
-
         }
 
         void mDayToDay_InstXLSGetClientCompleted(object sender, InstXLSGetClientCompletedEventArgs e)
@@ -200,10 +211,8 @@ namespace FenraTo.DayToDay.General_Deductions
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
-            loExchSettDtl = leExchBookType.ItemsSource as List<getSettlementMaster>;
-
-            string abc1 = " and ( ";
-            string abc2 = " and ( ";
+            string abc1, abc2;
+            SettlementFilters(out abc1, out abc2);
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
@@ -293,7 +302,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             else
             {
-                MessageHelper.Show(e.Error.Message);
+                if (e.Error != null) MessageHelper.Show(e.Error.Message);
             }
         }
 
@@ -486,6 +495,7 @@ namespace FenraTo.DayToDay.General_Deductions
         private void ctxtClientCode_DefaultButtonClick(object sender, RoutedEventArgs e)
         {
             AddEditBtn = 1;
+            mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
             mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
             mClientSearch.Columns.Clear();
             ClientGridColumnGenerator();
@@ -498,6 +508,7 @@ namespace FenraTo.DayToDay.General_Deductions
         private void ctxtFamily_DefaultButtonClick(object sender, RoutedEventArgs e)
         {
             AddEditBtn = 2;
+            mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
             mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
             mClientSearch.Columns.Clear();
             FamilyGridColumnGenerator();
@@ -511,6 +522,7 @@ namespace FenraTo.DayToDay.General_Deductions
         void mClientSearch_RadioButtonChecked(object sender, EventArgs e)
         {
             mAddon = ServiceFactory.CreateAddonServiceClient();
+            mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
             mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
             int tableID = 41;
             int tmpbutton;
@@ -583,6 +595,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     if (buttonstate == "All")
                         contain = "";
 
+                    mClient = ServiceFactory.CreateMasterClient();
                     mClient.getClientScripCompanyCompleted += new EventHandler<getClientScripCompanyCompletedEventArgs>(mClient_getClientScripCompanyCompleted);
                     mClient.getClientScripCompanyAsync(contain, string.Empty, "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
@@ -658,6 +671,7 @@ namespace FenraTo.DayToDay.General_Deductions
                                 MessageHelper.Show("No data found", "Data");
                             }
                             mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
+                            mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
                             mClientSearch.GridControl.ShowLoadingPanel = false;
                         }
                     }
@@ -683,6 +697,7 @@ namespace FenraTo.DayToDay.General_Deductions
                                 MessageHelper.Show("No data found", "Data");
                             }
                             mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
+                            mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
                             mClientSearch.GridControl.ShowLoadingPanel = false;
                         }
                     }
@@ -727,6 +742,7 @@ namespace FenraTo.DayToDay.General_Deductions
                             MessageHelper.Show("No data found", "Data");
                         }
                         mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
+                        mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
                         mClientSearch.GridControl.ShowLoadingPanel = false;
                     }
                 }
