@@ -208,6 +208,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     Cursor = Cursors.Arrow;
                     IsLoading = false;
                 }
+                IsLoading = false;
             }
             else
             {
@@ -397,8 +398,7 @@ namespace FenraTo.DayToDay.General_Deductions
                                     #region check StrikePrice
                                     // This checks the strike list already held in the field,
                                     // before it is reloaded from the grid below. A new strike
-                                    // price of exactly zero passes, even though the message says
-                                    // zero is not allowed.
+                                    // price of zero or less is rejected.
                                     if (_listStrikePrice != null && _listStrikePrice.Count > 0)
                                     {
                                         for (int i = 0; i <= _listStrikePrice.Count - 1; i++)
@@ -406,7 +406,7 @@ namespace FenraTo.DayToDay.General_Deductions
                                             double lnOldStrikePrice = Convert.ToDouble(_listStrikePrice[i].NOLDSTRIKEPRICE);
                                             double lnNewStrikePrice = Convert.ToDouble(_listStrikePrice[i].NNEWSTRIKEPRICE);
 
-                                            if (lnNewStrikePrice < 0)
+                                            if (lnNewStrikePrice <= 0)
                                             {
                                                 MessageHelper.Show("Strike Price cannot be Less than or Equal to Zero", "Strike Price Problem", grdStrikePrice);
                                                 return;
@@ -604,7 +604,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     IsLoading = true;
 
                     // The grid is cleared before the selections are validated. The early returns
-                    // below leave it empty and leave IsLoading set.
+                    // below leave it empty and clear IsLoading.
                     grNBFCVal.ItemsSource = null;
 
                     int Nsq2 = chkFullCr.IsChecked == true ? 1 : 0;
@@ -613,11 +613,13 @@ namespace FenraTo.DayToDay.General_Deductions
                     if (cboExchangeBooktype2 == null || cboExchangeBooktype2.SelectedIndex < 0)
                     {
                         MessageHelper.Show("Main Exchange Bootype has not been selected");
+                        IsLoading = false;
                         return;
                     }
                     if (cboSquareOffExch == null || cboSquareOffExch.SelectedIndex < 0)
                     {
                         MessageHelper.Show("Sq. Off Exchange Bootype has not been selected");
+                        IsLoading = false;
                         return;
                     }
 
@@ -678,9 +680,10 @@ namespace FenraTo.DayToDay.General_Deductions
                         groupcode = string.Empty;
                         Operation = string.Empty;
                         tcBookType = string.Empty;
+                        tnSettlement = 0;
                         // Group codes, book types and operations are built as comma-separated
-                        // lists with a trailing comma. tnSettlement is not reset first, so its
-                        // values add to the one from the previous refresh.
+                        // lists with a trailing comma. tnSettlement is reset first, so only
+                        // this refresh's values are added.
                         foreach (var rpt in _listselected)
                         {
                             tcExchange = tcExchange + rpt.EXCHCODE;
