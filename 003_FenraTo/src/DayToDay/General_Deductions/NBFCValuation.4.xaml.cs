@@ -50,12 +50,12 @@ namespace FenraTo.DayToDay.General_Deductions
 					{
 						'-'
 					});
-					bool flag2 = array3.Length > 1;
+					bool flag2 = array3.Length > 2;
 					if (flag2)
 					{
 						if (_Alias.ToUpperInvariant() == "SAUDA")
 						{
-							bool flag3 = array3[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && array3[1].Trim().ToUpperInvariant() != "YF" && array3[2].Trim().ToUpperInvariant() != "YE" && array3[2].Trim().ToUpperInvariant() != "FB";
+							bool flag3 = array3[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && array3[1].Trim().ToUpperInvariant() != "YF" && array3[1].Trim().ToUpperInvariant() != "YE" && array3[1].Trim().ToUpperInvariant() != "FB";
 							int vallan;
 							if (flag3 && int.TryParse(array3[2].Trim(), out vallan))
 							{
@@ -72,7 +72,7 @@ namespace FenraTo.DayToDay.General_Deductions
 						}
 						else
 						{
-							bool flag4 = array3[1].Trim().ToUpperInvariant() == "FU" || array3[1].Trim().ToUpperInvariant() == "YF" || array3[2].Trim().ToUpperInvariant() == "YE" || array3[2].Trim().ToUpperInvariant() == "FB";
+							bool flag4 = array3[1].Trim().ToUpperInvariant() == "FU" || array3[1].Trim().ToUpperInvariant() == "YF" || array3[1].Trim().ToUpperInvariant() == "YE" || array3[1].Trim().ToUpperInvariant() == "FB";
 							int vallan;
 							if (flag4 && int.TryParse(array3[2].Trim(), out vallan))
 							{
