@@ -331,6 +331,11 @@ namespace FenraTo.DayToDay.General_Deductions
             IsLoading = false;
             AddonSrv.SaveMarketRateCompleted -= new EventHandler<SaveMarketRateCompletedEventArgs>(AddonSrv_SaveMarketRateCompleted);
 
+            if (e.Error != null)
+            {
+                MyMessageHelper.ShowError(e.Error);
+                return;
+            }
             MessageHelper.Show("Market Rate Saved Successfully", "Market Rate Insert");
             RefreshClick();
         }
@@ -342,13 +347,13 @@ namespace FenraTo.DayToDay.General_Deductions
 
             List<clsZipFile> LcTemp = null;
 
-            // The save permission is read from the first role flag before the error check, so
-            // RoleButton must have an entry even when the call failed.
-            btnSaveEnabled = Convert.ToBoolean(e.RoleButton[0]);
-            BtnEnableDisable(true, true, btnSaveEnabled);
-
             if (DeCompressor.ErrorHandle(e.Error, string.Empty))
             {
+                // The save permission is read from the first role flag once the call has
+                // succeeded.
+                btnSaveEnabled = Convert.ToBoolean(e.RoleButton[0]);
+                BtnEnableDisable(true, true, btnSaveEnabled);
+
                 if (DeCompressor.Execute(e.Result, e.Error, out LcTemp))
                 {
                     lstMisMarketRate = DeCompressor.DeSerializeLarge<NBFCValData>(LcTemp);
@@ -445,7 +450,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 // Nothing is sent without a first exchange and book type. The product, however, is
                 // read before this check.
                 if (cboExchangeBooktype.SelectedItem == null)
-                { AppControls.MessageHelper.Show("Exchange Booktype has not been selected"); return; }
+                { IsLoading = false; AppControls.MessageHelper.Show("Exchange Booktype has not been selected"); return; }
 
                 string lcExcBkSet = cboExchangeBooktype.Text;
                 //Buyer Details of Selected Data
@@ -466,14 +471,21 @@ namespace FenraTo.DayToDay.General_Deductions
 
                     // The other side's exchange comes from the second selector when it differs
                     // from the first. Otherwise it comes from the square-off selector.
-                    string lcExchangeRight = (lcExchange != (cboExchangeBooktype2.SelectedItem as getSettlementMaster).EXCHCODE) ? (cboExchangeBooktype2.SelectedItem as getSettlementMaster).EXCHCODE : (cboSquareOffExch.SelectedItem as getSettlementMaster).EXCHCODE;
+                    getSettlementMaster lcSecond = cboExchangeBooktype2.SelectedItem as getSettlementMaster;
+                    if (lcSecond == null && cboExchangeBooktype2.ItemsSource != null)
+                        lcSecond = ((List<getSettlementMaster>)(cboExchangeBooktype2.ItemsSource)).FirstOrDefault(p => p.NSelect.Equals(true));
+                    string lcExchangeRight = (lcSecond != null && lcExchange != lcSecond.EXCHCODE) ? lcSecond.EXCHCODE : (cboSquareOffExch.SelectedItem as getSettlementMaster).EXCHCODE;
 
                     // The operation is chosen by the same rule as the exchange, comparing against
                     // the first selector's operation.
-                    string lcoperation = (tcOperation != (cboExchangeBooktype2.SelectedItem as getSettlementMaster).OPERATION) ? (cboExchangeBooktype2.SelectedItem as getSettlementMaster).OPERATION : (cboSquareOffExch.SelectedItem as getSettlementMaster).OPERATION;
+                    string lcoperation = (lcSecond != null && tcOperation != lcSecond.OPERATION) ? lcSecond.OPERATION : (cboSquareOffExch.SelectedItem as getSettlementMaster).OPERATION;
                     DaytoDaySrv.setSebiMtfSqrOffCompleted += new EventHandler<setSebiMtfSqrOffCompletedEventArgs>(DaytoDaySrv_setSebiMtfSqrOffCompleted);
                     DaytoDaySrv.setSebiMtfSqrOffAsync(lcXmlFileName, lcExchange, lcBooktype, tcOperation, tcBookTypeName, lcInstType,
                         tdTransactiondate, lnsettno, lnProductCode, lcExchangeRight, lcoperation, null);
+                }
+                else
+                {
+                    IsLoading = false;
                 }
             }
         }
@@ -510,6 +522,11 @@ namespace FenraTo.DayToDay.General_Deductions
         {
             IsLoading = false;
             DaytoDaySrv.NBFCDataSaveCompleted -= new EventHandler<NBFCDataSaveCompletedEventArgs>(DaytoDaySrv_NBFCDataSaveCompleted);
+            if (e.Error != null)
+            {
+                MyMessageHelper.ShowError(e.Error);
+                return;
+            }
             MessageHelper.Show("Value Factors Updated Successfully", "NBFC Value Factor");
         }
 
