@@ -243,9 +243,7 @@ namespace FenraTo.DayToDay.General_Deductions
             SysSupportSrv.getProductMasterCompleted -= new EventHandler<getProductMasterCompletedEventArgs>(SysSupportSrv_getProductMasterCompleted);
             try
             {
-                // The non-short-circuit & always runs Execute, even when ErrorHandle has already
-                // reported an error.
-                if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out _ProdMast))
+                if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out _ProdMast))
                 {
                     cboProduct.ItemsSource = _ProdMast;
                     cboProduct.DisplayMember = "CPRODUCTDESCRIPTION";
@@ -274,7 +272,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             try
             {
-                if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out listClients))
+                if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients))
                 {
                     // Rows with segment "EQUITY" are dropped. If nothing remains, focus goes back
                     // to leScrip and the method returns without moving on to ntxtBonusMulti.
@@ -374,7 +372,7 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 MessageHelper.Show("No Data found for criteria selected by you.");
             }
-            if (!string.IsNullOrWhiteSpace(e.tcOutputfile.ToString()))
+            if (e.Error == null && !e.Cancelled && !string.IsNullOrWhiteSpace(e.tcOutputfile))
             {
                 var sfd = new SaveFileDialog
                 {
@@ -394,13 +392,12 @@ namespace FenraTo.DayToDay.General_Deductions
                 if (sfd.ShowDialog() == true)
                 {
                     var writer = new System.IO.StreamWriter(sfd.OpenFile());
-                    writer.Write(e.tcOutputfile, sfd.FileName, true);
-                    // Ok opens the saved file through UnZipFileOpen. Cancel only closes the
-                    // writer.
+                    writer.Write(e.tcOutputfile);
+                    writer.Close();
+                    // Ok opens the saved file through UnZipFileOpen. Cancel does nothing more.
                     ErrorWindow.Result _res = MessageHelper.Show("File Downloaded Successfully ", "Download Completed", MsgBoxBtnType.OkCancel);
                     if (_res == ErrorWindow.Result.Ok)
                         DeCompressor.UnZipFileOpen(sfd.FileName);
-                    writer.Close();
 
                 }
             }
