@@ -116,6 +116,7 @@ namespace FenraTo.DayToDay.General_Deductions
             // The busy indicator stays on until a completion handler or an early return clears it.
             btnbasic.IsBusy = true;
             ServiceParameters objSrvParam = new ServiceParameters();
+            int _selTab = tbControl.SelectedIndex;
             tbControl.SelectedIndex = 0;
             #region DeductionParamater
 
@@ -150,7 +151,7 @@ namespace FenraTo.DayToDay.General_Deductions
             //
             if (grVwSebiMTF.IsEditing) grVwSebiMTF.PostEditor();
 
-            if (tbControl.SelectedIndex != 0)
+            if (_selTab != 0)
             {
                 if (this.dtLedger.DateTime.Date > this.dtFinanceDt.DateTime.Date)
                 {
@@ -175,7 +176,7 @@ namespace FenraTo.DayToDay.General_Deductions
             // sends "NSE".
             objSrvParam.ExchBooktypeSEBIMTF = cboExchBkSebimtf.EditValue != null && cboExchBkSebimtf.Visibility == System.Windows.Visibility.Visible ? cboExchBkSebimtf.EditValue.ToString() : "NSE";
 
-            objSrvParam.Scrip = this.leScrip.EditValue.ToString().Trim();
+            objSrvParam.Scrip = Convert.ToString(this.leScrip.EditValue).Trim();
             objSrvParam.BonusMul = this.ntxtBonusMulti.EditValue.ToString().Trim();
             objSrvParam.Reduction = this.ntxtReduction.EditValue.ToString().Trim();
             objSrvParam.FutHawalaRate = this.ntxtFutHawalaRt.EditValue.ToString().Trim();
@@ -224,9 +225,9 @@ namespace FenraTo.DayToDay.General_Deductions
 
             if (grVwSebiMTF.DataController.ItemsSource != null)
             {
-                // The columns are removed from the table bound to the grid itself, before the copy
-                // is taken. After this, the grid's source no longer has these columns.
-                DataTable _dtMTF = (DataTable)grVwSebiMTF.DataController.ItemsSource;
+                // The columns are removed from a copy of the table bound to the grid, so the
+                // grid's source keeps these columns.
+                DataTable _dtMTF = ((DataTable)grVwSebiMTF.DataController.ItemsSource).Copy();
                 // The service receives this table under the name tblLedger.
                 _dtMTF.TableName = "tblLedger";
                 _dtMTF.Columns.Remove("ExchCode");
@@ -495,7 +496,6 @@ namespace FenraTo.DayToDay.General_Deductions
                     int _row = 1;
                     while (textreader.Peek() != -1)
                     {
-                        four:
                         a = Convert.ToString(textreader.ReadLine());
                      
                         String[] sa = a.Split(',');
@@ -524,13 +524,12 @@ namespace FenraTo.DayToDay.General_Deductions
                                         // field at the header's column position.
                                         _dtSusAcc.Rows.Add(_row, sb[j].ToString());
                                         _row = _row + 1;
-                                        // The goto returns to the outer read with _row now above
-                                        // 1. Later lines then go to the branch that adds empty
-                                        // rows.
-                                        goto four;
+                                        // The loop goes on to the next account line.
+                                        continue;
                                         }
                                         catch (Exception ex) { MessageBox.Show("File is empty"); }
                                     }
+                                    return _dtSusAcc;
                                 }
                             }
                             else
