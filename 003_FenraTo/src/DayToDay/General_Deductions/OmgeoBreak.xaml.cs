@@ -135,6 +135,11 @@ namespace FenraTo.DayToDay.General_Deductions
                     loOmgeo.GetOmgeoBreakupAsync(tcExchangecode, tcBooktypename, tcBooktypecode, tnSettlement, tdTransandate, lcOmgeobrkFile,
                         null);
                 }
+                else
+                {
+                    IsLoading = false;
+                    btnBasic.EnableButton(ButtonType.OK, true);
+                }
             }
             catch (Exception ex)
             {
@@ -258,6 +263,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     {
                         MessageHelper.Show(filename, "Excel");
                     }
+                    IsLoading = false;
                 }
                 else
                 {
@@ -317,13 +323,14 @@ namespace FenraTo.DayToDay.General_Deductions
                 // call it again on later requests.
                 loOmgeo.GetOmgeoBreakupCompleted -= new EventHandler<GetOmgeoBreakupCompletedEventArgs>(loOmgeo_GetOmgeoBreakupCompleted);
                 grConOmgeo.ShowLoadingPanel = false;
+                IsLoading = false;
                 List<Institutionalsumm> tlOmgeo;
                 // Rows are only taken when the call reports no error and the compressed result
                 // unpacks into a list of Institutionalsumm.
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out tlOmgeo,true))
                 {
                     _Institutionalsumm.AddRange(tlOmgeo);
-                    // An empty result leaves the grid and buttons as they were.
+                    // An empty result leaves the grid as it was.
                     if (_Institutionalsumm.Count > 0)
                     {
                         grConOmgeo.ItemsSource = _Institutionalsumm;
@@ -335,6 +342,8 @@ namespace FenraTo.DayToDay.General_Deductions
                             dxZoom.Close();
                     }
                 }
+                if (_Institutionalsumm.Count == 0)
+                    btnBasic.EnableButton(ButtonType.OK, true);
             }
             catch (Exception ex)
             {
