@@ -179,6 +179,10 @@ namespace FenraTo.DayToDay.General_Deductions
                     {
                         Createfilter();
                     }
+                    else
+                    {
+                        this.IsLoading = false;
+                    }
                 }
             }
             catch (Exception ex)
@@ -563,10 +567,10 @@ namespace FenraTo.DayToDay.General_Deductions
                                 _Stream = new StreamWriter(sfDialog.OpenFile());
                                 _Stream.Write(_FileStream.ReadToEnd());
                                 _Stream.Close();
+                                loOmgeo = ServiceFactory.CreateDayToDayClient();
+                                loOmgeo.UpdateOmgeoBlCompleted += new EventHandler<UpdateOmgeoBlCompletedEventArgs>(loOmgeo_UpdateOmgeoBlCompleted);
+                                loOmgeo.UpdateOmgeoBlAsync(_Institutionalsumm, tdTransandate, _MenuUniqueID,null);
                             }
-                            loOmgeo = ServiceFactory.CreateDayToDayClient();
-                            loOmgeo.UpdateOmgeoBlCompleted += new EventHandler<UpdateOmgeoBlCompletedEventArgs>(loOmgeo_UpdateOmgeoBlCompleted);
-                            loOmgeo.UpdateOmgeoBlAsync(_Institutionalsumm, tdTransandate, _MenuUniqueID,null);
                         }
 
                     }
