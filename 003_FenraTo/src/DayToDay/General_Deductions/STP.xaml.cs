@@ -141,6 +141,7 @@ namespace FenraTo.DayToDay.General_Deductions
             chkNewFormat.IsChecked = true;
             ThemeManager.ApplicationThemeChanged += ThemeManager_ApplicationThemeChanged;
             tcOption = lcOption;
+            tcMenuOption = lcMenuoption;
             tbContractplusstp = lbcontractplusstp;
             FormInitialize(lcOption, _listsettle, tdTransactiondate, _listSTPCl);
             Setrecord();
@@ -148,6 +149,8 @@ namespace FenraTo.DayToDay.General_Deductions
             GetFilepath(CurrentCompany.FinancialYear);
             Gridcolumngenerator();
             grConSelectioncriteria.ItemsSource = _MainSTPClient;
+            if (tcMenuOption == "brexpindfl2348")
+                CheckRole();
         }
         #endregion
 
@@ -207,11 +210,16 @@ namespace FenraTo.DayToDay.General_Deductions
                     DisableControls(false);
                     tcUseraction = "R";
                     // With no settlement selected, no request is sent, and the loading state set
-                    // above stays on.
+                    // above is cleared again.
                     mselectedsettle = _Settle.Where(p => p.NSelect.Equals(true)).ToList();
                     if (mselectedsettle.Count > 0)
                     {
                         Createfilter();
+                    }
+                    else
+                    {
+                        IsLoading = false;
+                        DisableControls(true);
                     }
                 }
             }
@@ -639,6 +647,12 @@ namespace FenraTo.DayToDay.General_Deductions
                             GetRefreshclickdate();
                         }
                     }
+                    if (LnReccount == 0)
+                    {
+                        IsLoading = false;
+                        Enabledisablebuttons(false, true, false);
+                        DisableControls(true);
+                    }
                 }
             }
             #endregion
@@ -685,6 +699,7 @@ namespace FenraTo.DayToDay.General_Deductions
             catch (Exception ex)
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LnReccount--;
             }
             #endregion
         }
