@@ -118,8 +118,9 @@ namespace FenraTo.DayToDay.General_Deductions
         {
             frmSearch.Title = "Account Search";
             CreateSearchWindow();
-            frmSearch.ShowDialog();
+            frmSearch.RadioButtonChecked -= new EventHandler(frmSearch_RadioButtonChecked);
             frmSearch.RadioButtonChecked += new EventHandler(frmSearch_RadioButtonChecked);
+            frmSearch.ShowDialog();
         }
 
         private void OkClick()
@@ -128,6 +129,13 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 MessageHelper.Show("Client A/c Code can not be left empty");
                 Dispatcher.BeginInvoke(new Action(() => { ctxtCreditAcCode.Focus(); }));
+                return;
+            }
+
+            if ((leExchBookType.SelectedItem as getSettlementMaster) == null)
+            {
+                MessageHelper.Show("Exchange / Book Type is not Selected", "Exchange / Book Type", leExchBookType);
+                Dispatcher.BeginInvoke(new Action(() => { leExchBookType.Focus(); }));
                 return;
             }
 
@@ -342,6 +350,11 @@ namespace FenraTo.DayToDay.General_Deductions
                         leExchBookType.ItemsSource = _listSettlementEntity;
                         IsLoading = false;
                         
+                    }
+                    else
+                    {
+                        leExchBookType.ItemsSource = null;
+                        IsLoading = false;
                     }
                 }
                 else
