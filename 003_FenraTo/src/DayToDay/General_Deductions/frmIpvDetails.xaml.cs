@@ -71,6 +71,7 @@ namespace FenraTo.DayToDay.General_Deductions
         }
 
         List<tbllds> lstShortcutInfo = new List<tbllds>();
+        bool _IsSaveAllowed = false;
 
         #endregion
 
@@ -604,6 +605,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
 
             if (_ImgKycDoc == null) _ImgKycDoc = new Image();
+            if (_ImgClientDoc == null) _ImgClientDoc = new Image();
 
             DevExpress.Xpf.PdfViewer.PdfOutlinesViewerSettings viewerSettings = new DevExpress.Xpf.PdfViewer.PdfOutlinesViewerSettings();
             viewerSettings.OutlinesViewerState = DevExpress.Xpf.PdfViewer.PdfOutlinesViewerState.Expanded;
@@ -636,14 +638,17 @@ namespace FenraTo.DayToDay.General_Deductions
                 {
                     Visibility = Visibility.Collapsed
                 };
+                _ClientImageContainer.Children.Add(_ImgClientDoc);
 
                 _MainGroup.Children.Add(_ClientPdfContainer);
+                _MainGroup.Children.Add(_ClientImageContainer);
 
                 _LytMain.Children.Add(_MainGroup);
 
                 DevExpress.Xpf.LayoutControl.LayoutGroup _KycDocument = new DevExpress.Xpf.LayoutControl.LayoutGroup();
                 _KycDocument.Header = "Client KYC document";
                 _KycDocument.View = DevExpress.Xpf.LayoutControl.LayoutGroupView.GroupBox;
+                _KycDocument.Children.Add(_ImgKycDoc);
                 _LytMain.Children.Add(_KycDocument);
                 _KycDocWindow.Content = _LytMain;
             }
@@ -748,7 +753,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 {
                     this.grdIpvDetails.Columns["cStatus"].AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                     this.grdIpvDetails.Columns["cCheckerRemarks"].AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                    this.btnBasic.EnableButton(ButtonType.Save, true);
+                    this.btnBasic.EnableButton(ButtonType.Save, _IsSaveAllowed);
                     this.grdQuestions.ItemsSource = lstIpvDetails[0].cQuestions;
                 }
             }
@@ -925,7 +930,8 @@ namespace FenraTo.DayToDay.General_Deductions
             if (e.Error != null) MessageHelper.Show(e.Error);
             else if (e.Result != null && e.Result.Count > 0)
             {
-                this.btnBasic.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]));
+                _IsSaveAllowed = Convert.ToBoolean(e.Result[0]);
+                this.btnBasic.EnableButton(ButtonType.Save, _IsSaveAllowed);
             }
         }
 
