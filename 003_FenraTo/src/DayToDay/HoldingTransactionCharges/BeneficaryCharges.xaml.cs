@@ -685,7 +685,7 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
             String tLdDate = dtEntryDt.DateTime.ToString("MM");
 
             DateTime? lDate1 = (DateTime?)((Model.getSeriesmaster)cboSeriesCode.SelectedItem).SERIESDATE;
-            String tcDate1 = Convert.ToString(lDate1);
+            String tcDate1 = lDate1.HasValue ? lDate1.Value.ToString("dd/MM/yyyy") : string.Empty;
             String tcDate = dtEntryDt.DateTime.ToString("dd/MM/yyyy");
             if (SpType == "Monthly")
             {
@@ -1021,29 +1021,30 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                 {
 
 
+                    bBenToPool = bOffMkt = bIntSettle = false;
                     if (txtBenToPool.Text != "")
                     {
                         ltnBentopoolcharges = Convert.ToDouble(txtBenToPool.Text);
-                        if ((txtBenToPool.EditValue != "0") & (txtBenToPool.EditValue != "0.00"))
+                        if ((Convert.ToString(txtBenToPool.EditValue) != "0") & (Convert.ToString(txtBenToPool.EditValue) != "0.00"))
                             bBenToPool = true;
                     }
 
                     if (txtOffmarket.Text != "")
                     {
                         ltnOffmarketcharges = Convert.ToDouble(txtOffmarket.Text);
-                        if ((txtOffmarket.EditValue != "0") & (txtOffmarket.EditValue != "0.00"))
+                        if ((Convert.ToString(txtOffmarket.EditValue) != "0") & (Convert.ToString(txtOffmarket.EditValue) != "0.00"))
                             bOffMkt = true;
                     }
 
                     if (txtInterSettle.Text != "")
                     {
                         ltnIntercharges = Convert.ToDouble(txtInterSettle.Text);
-                        if ((txtInterSettle.EditValue != "0") & (txtInterSettle.EditValue != "0.00"))
+                        if ((Convert.ToString(txtInterSettle.EditValue) != "0") & (Convert.ToString(txtInterSettle.EditValue) != "0.00"))
                             bIntSettle = true;
                     }
 
                     // A valuation entry coded "V" sends 1; any other entry sends 0.
-                    if (((Model.tblld)cboValutaion.SelectedItemValue).Str1 == "V")
+                    if (((Model.tblld)cboValutaion.SelectedItem).Str1 == "V")
                         tnValuation = 1;
 
                     tdMarketrtdate = Convert.ToDateTime(dtMktRateDt.EditValue);
@@ -1344,6 +1345,30 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                                     string Uproperties = "Cyan";
 
                                     string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesI, "SpanLatePay.xml", "SpanLatePay", UHeader, CurrentCompany.Telnofen,Uheaders, Uproperties, AppResources.XLVersion);
+
+                                    if (!string.IsNullOrWhiteSpace(errMsg))
+                                    {
+                                        MessageHelper.Show(errMsg, "Excel");
+                                    }
+
+                                    this.Cursor = Cursors.Arrow;
+                                }
+
+                                else
+                                {
+                                    MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
+                                }
+                            }
+
+                            else if (OptionName == "GeneralDed2719")
+                            {
+                                if (grDpChargesI.ItemsSource != null)
+                                {
+                                    string UHeader = "Additional Surveillance Margin for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
+                                    string Uheaders = "CCLIENTNAME";
+                                    string Uproperties = "Cyan";
+
+                                    string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesI, "Additional Surveillance Margin.xml", "ASM", UHeader, CurrentCompany.Telnofen, Uheaders, Uproperties, AppResources.XLVersion);
 
                                     if (!string.IsNullOrWhiteSpace(errMsg))
                                     {
@@ -1689,11 +1714,12 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                     _loWebSrv.GetBenificiaryClientPDFCompleted += new EventHandler<ReportDataProxy.GetBenificiaryClientPDFCompletedEventArgs>(_loWebSrv_GetBenificiaryClientPDFCompleted);
                     int IsCmpEntire = Convert.ToInt32(_PrintOptionsSC.IsCompanyEntire);
                     cBothSide = ((Model.tblld)cboBothSide.SelectedItem).Str1;
-                    if ((txtBenToPool.EditValue != "0") & (txtBenToPool.EditValue != "0.00"))
+                    bBenToPool = bOffMkt = bIntSettle = false;
+                    if ((Convert.ToString(txtBenToPool.EditValue) != "0") & (Convert.ToString(txtBenToPool.EditValue) != "0.00"))
                         bBenToPool = true;
-                    if ((txtOffmarket.EditValue != "0") & (txtOffmarket.EditValue != "0.00"))
+                    if ((Convert.ToString(txtOffmarket.EditValue) != "0") & (Convert.ToString(txtOffmarket.EditValue) != "0.00"))
                         bOffMkt = true;
-                    if ((txtInterSettle.EditValue != "0") & (txtInterSettle.EditValue != "0.00"))
+                    if ((Convert.ToString(txtInterSettle.EditValue) != "0") & (Convert.ToString(txtInterSettle.EditValue) != "0.00"))
                         bIntSettle = true;
                     // With the entire-client option nothing is added to the list, so the server
                     // gets an empty client list and RangeName unchanged.
@@ -2079,15 +2105,15 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
 
                                         if (ldesult7 == ErrorWindow.Result.Ok)
                                         {
-                                            if (e.jvSaveFileMsg.Substring(0, 2) == "99" && e.dpSaveFileMsg.Substring(0, 2) == "99")
+                                            if (e.jvSaveFileMsg.StartsWith("99") && e.dpSaveFileMsg.StartsWith("99"))
                                             {
                                                 MessageHelper.Show("Journal Voucher & DP Charges File Saved Successfully to Database");
                                             }
-                                            else if (e.jvSaveFileMsg.Substring(0, 2) == "" && e.dpSaveFileMsg.Substring(0, 2) == "99")
+                                            else if (e.jvSaveFileMsg == "" && e.dpSaveFileMsg.StartsWith("99"))
                                             {
                                                 MessageHelper.Show("DP Charges File Saved Successfully to Database");
                                             }
-                                            else if (e.jvSaveFileMsg.Substring(0, 2) == "99" && e.dpSaveFileMsg.Substring(0, 2) == "")
+                                            else if (e.jvSaveFileMsg.StartsWith("99") && e.dpSaveFileMsg == "")
                                             {
                                                 MessageHelper.Show("Journal Voucher File Saved Successfully to Database");
                                             }
@@ -2097,15 +2123,15 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                             }
                             else
                             {
-                                if (e.jvSaveFileMsg.Substring(0, 2) == "99" && e.dpSaveFileMsg.Substring(0, 2) == "99")
+                                if (e.jvSaveFileMsg.StartsWith("99") && e.dpSaveFileMsg.StartsWith("99"))
                                 {
                                     MessageHelper.Show("Journal Voucher & DP Charges File Saved Successfully to Database");
                                 }
-                                else if (e.jvSaveFileMsg.Substring(0, 2) == "" && e.dpSaveFileMsg.Substring(0, 2) == "99")
+                                else if (e.jvSaveFileMsg == "" && e.dpSaveFileMsg.StartsWith("99"))
                                 {
                                     MessageHelper.Show("DP Charges File Saved Successfully to Database");
                                 }
-                                else if (e.jvSaveFileMsg.Substring(0, 2) == "99" && e.dpSaveFileMsg.Substring(0, 2) == "")
+                                else if (e.jvSaveFileMsg.StartsWith("99") && e.dpSaveFileMsg == "")
                                 {
                                     MessageHelper.Show("Journal Voucher File Saved Successfully to Database");
                                 }
