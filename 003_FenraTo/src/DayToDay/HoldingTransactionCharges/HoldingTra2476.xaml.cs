@@ -578,9 +578,9 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                     else
                         refundAmt = string.IsNullOrWhiteSpace(txtMktRateAmt.Text) ? 0 : Convert.ToInt32(txtMktRateAmt.Text);
                     // For these two options the refund field is taken from Charge Amount instead,
-                    // and it must also be a whole number.
+                    // and it is parsed as a double.
                     if (OptionType == "GeneralDed2708" || OptionType == "peradd22999")
-                        refundAmt = string.IsNullOrWhiteSpace(txtChargeAmt.Text) ? 0 : Convert.ToInt32(txtChargeAmt.Text);
+                        refundAmt = string.IsNullOrWhiteSpace(txtChargeAmt.Text) ? 0 : Convert.ToDouble(txtChargeAmt.Text);
                     getTurnChargesRefund loInfo = new getTurnChargesRefund()
                     {
                         tdStartdate = Convert.ToDateTime(dtStartDt.EditValue),
@@ -768,7 +768,7 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                 else
                     refundAmt = string.IsNullOrWhiteSpace(txtMktRateAmt.Text) ? 0 : Convert.ToInt32(txtMktRateAmt.Text);
                 if (OptionType == "GeneralDed2708" || OptionType == "peradd22999")
-                    refundAmt = string.IsNullOrWhiteSpace(txtChargeAmt.Text) ? 0 : Convert.ToInt32(txtChargeAmt.Text);
+                    refundAmt = string.IsNullOrWhiteSpace(txtChargeAmt.Text) ? 0 : Convert.ToDouble(txtChargeAmt.Text);
                 getTurnChargesRefund loInfo = new getTurnChargesRefund()
                 {
                     tdStartdate = Convert.ToDateTime(dtStartDt.EditValue),
