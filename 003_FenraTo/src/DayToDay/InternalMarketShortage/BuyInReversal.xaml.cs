@@ -290,8 +290,11 @@ namespace FenraTo.DayToDay.InternalMarketShortage
 
         private void _proxyday_getBuyInBookTypeCompleted(object sender, getBuyInBookTypeCompletedEventArgs e)
         {
+            DayToDayServiceClient loClient = sender as DayToDayServiceClient;
+            if (loClient != null)
+                loClient.getBuyInBookTypeCompleted -= new EventHandler<getBuyInBookTypeCompletedEventArgs>(_proxyday_getBuyInBookTypeCompleted);
+            if (sender != _proxyday) return;
             IsLoading = false;
-            _proxyday.getBuyInBookTypeCompleted -= new EventHandler<getBuyInBookTypeCompletedEventArgs>(_proxyday_getBuyInBookTypeCompleted);
             try
             {
                 var MsgMode = string.Empty;
