@@ -397,6 +397,11 @@ namespace FenraTo.DayToDay.InternalMarketShortage
         {
             List<Model.ShortageAllocation> _listT = (List<Model.ShortageAllocation>)this.grdTop.ItemsSource;
             List<Model.ShortageAllocation> lsShortAlloc = (List<Model.ShortageAllocation>)this.grdBottom.ItemsSource;
+            if (lsShortAlloc == null)
+            {
+                MessageHelper.Show("No Data found for Save", "No Data");
+                return false;
+            }
             // Reads the settlement list from the lookup; a null ItemsSource throws here, since
             // Where is called before any null check.
             List<Model.getSettlementMaster> _listSettlement = ((List<Model.getSettlementMaster>)this.cboExchangeBooktype.ItemsSource).Where(p => p.NSelect.Equals(true)).ToList();
@@ -458,11 +463,11 @@ namespace FenraTo.DayToDay.InternalMarketShortage
                                 }
                                 else if (Math.Abs((iMktSell + iIntSell) - (iMktBuy + iIntBuy)) != Math.Abs(_listT[i].MisMatch))
                                 {
-                                    // Reaching here with a zero net returns success immediately,
-                                    // skipping the checks for all later rows.
+                                    // A zero net passes this row and the checks go on with the
+                                    // later rows.
                                     if (Math.Abs((iMktSell + iIntSell) - (iMktBuy + iIntBuy)) == 0)
                                     {
-                                        return true;
+                                        continue;
                                     }
                                     else
                                     {
@@ -758,8 +763,9 @@ namespace FenraTo.DayToDay.InternalMarketShortage
                     {
                         IsLoading = true;
                         loWebSrv.ShortageAllocationCompleted += new EventHandler<ShortageAllocationCompletedEventArgs>(loWebSrv_ShortageAllocationCompleted);
-                        // tdPayoutdate is not refreshed on this path, so save and export use the
-                        // value set by any earlier load.
+                        // tdPayoutdate is taken from the first selected settlement for save and
+                        // export.
+                        tdPayoutdate = lisTemp[0].PAYOUT_DATE_S;
                         loWebSrv.ShortageAllocationAsync(strToPass, lisTemp[0].EXCHCODE, lisTemp[0].GROUPCODE, lisTemp[0].VALLAN, Convert.ToInt32(chkReduction.IsChecked), ctxtInternalCD.Text, string.Empty, System.DateTime.Now, null);
                     }
                 }
@@ -1102,6 +1108,8 @@ namespace FenraTo.DayToDay.InternalMarketShortage
                         if (iCount == 0)
                             CallSettlementDetails();
                     }
+                    else
+                        CallSettlementDetails();
                 }
                 else
                     CallSettlementDetails();
