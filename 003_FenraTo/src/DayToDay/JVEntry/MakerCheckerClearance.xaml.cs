@@ -338,8 +338,10 @@ namespace FenraTo.DayToDay.JVEntry
                 if (objBillSum.CJVNUMBER.StartsWith("JV"))
                 {
                     // Only numbers starting with "JV" open the manual entry screen. The settlement
-                    // passed is taken from the first detail row that carries the same JV number.
-                    JVManualEntry auto = new JVManualEntry(objBillSum.CJVNUMBER, (from x in listjournaldetailsall where x.CJVNUMBER == objBillSum.CJVNUMBER select x).FirstOrDefault().NSETTLEMENT, "");
+                    // passed is taken from the first detail row that carries the same JV number,
+                    // or 0 when no detail row carries it.
+                    modJVJournaldetails objDetail = (from x in listjournaldetailsall where x.CJVNUMBER == objBillSum.CJVNUMBER select x).FirstOrDefault();
+                    JVManualEntry auto = new JVManualEntry(objBillSum.CJVNUMBER, objDetail == null ? 0 : objDetail.NSETTLEMENT, "");
                     auto.grAutoCashBank.VerticalAlignment = System.Windows.VerticalAlignment.Stretch;
                     auto.grAutoCashBank.HorizontalAlignment = System.Windows.HorizontalAlignment.Stretch;
                     AddTabItem(auto, "JV Manual Entry");
