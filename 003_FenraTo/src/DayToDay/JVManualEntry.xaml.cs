@@ -630,12 +630,12 @@ namespace FenraTo.DayToDay
             {
                 if (OptionName == "brJournalDrC2765")
                 {
-                    loBrowse22 = new ObservableCollection<CashBankFillGrid>(loBrowse22.Where(x => x.NSelect == true).ToList());
-                    List<String> voucher =  loBrowse22.Select(y => y.VoucherNumber).Distinct().ToList();
+                    List<CashBankFillGrid> loSelRows = loBrowse22.Where(x => x.NSelect == true).ToList();
+                    List<String> voucher =  loSelRows.Select(y => y.VoucherNumber).Distinct().ToList();
                     foreach (var item in voucher)
                     {                        
-                        if(loBrowse22.Where(y => y.VoucherNumber.Trim() == Convert.ToString(item).Trim()).Sum(x=>x.DrAmount) != 
-                            loBrowse22.Where(y => y.VoucherNumber.Trim() == Convert.ToString(item).Trim()).Sum(x => x.CrAmount))
+                        if(loSelRows.Where(y => y.VoucherNumber.Trim() == Convert.ToString(item).Trim()).Sum(x=>x.DrAmount) != 
+                            loSelRows.Where(y => y.VoucherNumber.Trim() == Convert.ToString(item).Trim()).Sum(x => x.CrAmount))
                         {
                             MessageHelper.Show("Voucher wise Debit Credit total had not been tally", "Message", grAutoCashBank, colAcCode);
                             return false;
@@ -645,6 +645,7 @@ namespace FenraTo.DayToDay
 
                 for (int i = 0; i <= loBrowse22.Count - 1; i++)
                 {
+                    if (OptionName == "brJournalDrC2765" && loBrowse22[i].NSelect != true) continue;
                     if (loBrowse22[i].CBGCOLOR != "A" && (string.IsNullOrWhiteSpace(loBrowse22[i].AcCode) || string.IsNullOrWhiteSpace(loBrowse22[i].AcName)))
                     {
                         MessageHelper.Show("Account Code does not exist in the Master", "Message", grAutoCashBank, colAcCode);
@@ -1401,6 +1402,7 @@ namespace FenraTo.DayToDay
                         if(chkGST.IsChecked == true && !string.IsNullOrWhiteSpace(lcGSTDet) && lcRowId >= 1)
                         {
                             var ssss = lcGSTDet.Split(',');
+                            double lnTotRate = ssss.Sum(s => Convert.ToDouble(s.Split('~')[1]));
                             double sum = 0;
                             for(int i =0 ; i<ssss.Count();i++)
                             {
@@ -1409,8 +1411,8 @@ namespace FenraTo.DayToDay
                                 var dd = ssss[i].Split('~');
                                 loBrowse22[rowCount].AcCode = dd[0];
                                 loBrowse22[rowCount].DrCr = "Cr";
-                                if (chkInclGST.IsChecked == false) loBrowse22[rowCount].CrAmount = lnGSTDrAmt * (Convert.ToInt16(dd[1]) * 0.01);
-                                else loBrowse22[rowCount].CrAmount = Math.Round(lnGSTDrAmt * Convert.ToDouble(dd[1]) / 118,2);                                
+                                if (chkInclGST.IsChecked == false) loBrowse22[rowCount].CrAmount = lnGSTDrAmt * (Convert.ToDouble(dd[1]) * 0.01);
+                                else loBrowse22[rowCount].CrAmount = Math.Round(lnGSTDrAmt * Convert.ToDouble(dd[1]) / (100 + lnTotRate),2);                                
                                 sum += loBrowse22[rowCount].CrAmount;
 
                                 if (chkInclGST.IsChecked == false) loBrowse22[0].DrAmount = loBrowse22.Sum(x => x.CrAmount);
@@ -1985,7 +1987,7 @@ namespace FenraTo.DayToDay
             try
             {
                 if (e.RowHandle < 0 || leSeries == null) return;
-                int n = Convert.ToInt32(grAutoCashBank.GetCellValue(e.RowHandle, "RowCount"));
+                int n = loBrowse22.IndexOf(grAutoCashBank.GetRow(e.RowHandle) as CashBankFillGrid);
                 if (OptionName == "brJournalDrC2765"  &&
                     e.Column.FieldName != "NSelect" &&
                     e.Column.FieldName != "DrAmount" &&
