@@ -35,6 +35,7 @@ namespace FenraTo.DayToDay.NBFC_Letters
         MyServiceClient objservice = null;
         string FileName = string.Empty;
         GridControl grd = new GridControl();
+        bool _importAllowed = true;
         #endregion
         List<modNbfcLetters> _listNBFC = new List<modNbfcLetters>();
         #region Constructor
@@ -290,9 +291,8 @@ namespace FenraTo.DayToDay.NBFC_Letters
                     navCrud.EnableButton(ButtonType.Export, true);
                     navCrud.EnableButton(ButtonType.ExportToExcel, true);
                     // Import here is the regulator-format Excel export, not an import; this
-                    // enables it after any successful load, even when the role check earlier
-                    // turned it off.
-                    navCrud.EnableButton(ButtonType.Import, true);
+                    // enables it after a successful load unless the role check turned it off.
+                    navCrud.EnableButton(ButtonType.Import, _importAllowed);
 
                 }
 
@@ -350,7 +350,8 @@ namespace FenraTo.DayToDay.NBFC_Letters
                 // The first element of the role result decides whether the regulator-format export
                 // is allowed; Convert.ToBoolean throws if that element is not a boolean or a
                 // parsable "True"/"False" value.
-                navCrud.EnableButton(ButtonType.Import, Convert.ToBoolean(e.Result[0]));
+                _importAllowed = Convert.ToBoolean(e.Result[0]);
+                navCrud.EnableButton(ButtonType.Import, _importAllowed);
                 if (!Convert.ToBoolean(e.Result[0]))
                 {
                     MessageHelper.Show("You do not have rights to access this option");
