@@ -363,7 +363,7 @@ namespace FenraTo.DayToDay.NoDelivery
                     {
                         double lnBuyMary = Convert.ToDouble(e.Value);
                         double lnHavalMargin = Convert.ToDouble(grdNoDelMark.GetCellValue(e.RowHandle, "NHAVALARATE"));
-                        if (lnHavalMargin < lnBuyMary)
+                        if (lnBuyMary < lnHavalMargin)
                         {
                             MessageHelper.Show("Buyer Margin cannot be less than Havala Rate");
                             return;
