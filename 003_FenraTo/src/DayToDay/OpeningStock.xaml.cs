@@ -152,6 +152,18 @@ namespace FenraTo.DayToDay
                 GridColumnGenerator();
                 EnableButtons(false);
                 this.Loaded += OpeningStock_Loaded;
+                if (_OptionType == "brOpeningSto80")
+                {
+                    txtclCode.IsEnabled = false;
+                    FillStockCategory();
+                    viewScripDetails.FocusedColumnChanged += viewScripDetails_FocusedColumnChanged;
+                    viewScripDetails.PreviewKeyPressed += viewScripDetails_PreviewKeyPressed;
+                    viewScripDetails.CellValueChanged += viewScripDetails_CellValueChanged;
+                    IsLoading = true;
+                    _proxy = ServiceFactory.CreateDayToDayClient();
+                    _proxy.CheckRoleOpeningBooksCompleted += new EventHandler<CheckRoleOpeningBooksCompletedEventArgs>(_proxy_CheckRoleOpeningBooksCompleted);
+                    _proxy.CheckRoleOpeningBooksAsync(null);
+                }
                 if (_OptionType == "brOpeningSto80") TabHeader = "Opening Stock";
                 else if (_OptionType == "brPersonalAd2707") { TabHeader = "Receipt Entries Movement"; }  
             }                         
@@ -405,7 +417,7 @@ namespace FenraTo.DayToDay
                 viewScripDetails.CellValueChanged -= viewScripDetails_CellValueChanged;
                 viewScripDetails.FocusedColumnChanged -= viewScripDetails_FocusedColumnChanged;
                 rowhandle = gridScripDetails.View.FocusedRowHandle;
-                scripvalidcd(listgridscripdetails[gridScripDetails.View.FocusedRowHandle].CSCRIPCODE.ToString());
+                scripvalidcd(listgridscripdetails[gridScripDetails.View.FocusedRowHandle].CSCRIPCODE);
             }
         }
 
@@ -549,6 +561,7 @@ namespace FenraTo.DayToDay
                 }
                 else
                 {
+                    gridScripDetails.ShowLoadingPanel = false;
                     MessageHelper.Show("No Download File Selected by You", "Download File Selection");
                 }
             }
