@@ -234,8 +234,9 @@ namespace FenraTo.DayToDay {
                                 AppControls.MessageHelper.Show("New Status cannot be left Blank. Please check Line No. " + currLine.ToString());
                                 return;
                             }
-                            var CheckAlpha = "And (ascii(lcStr[6]) < 65 or ascii(lcStr[6]) > 90)";
-                            if ((System.Convert.ToString(StrArray[6].Trim()) == CheckAlpha) || (System.Convert.ToString(StrArray[6].Trim()) == null)) {
+                            var CheckAlpha = StrArray[6].Trim();
+                            double lnModeValue;
+                            if (string.IsNullOrEmpty(CheckAlpha) || double.TryParse(CheckAlpha, out lnModeValue)) {
                                 this.IsLoading = false;
                                 AppControls.MessageHelper.Show("Accepted Mode cannot be left Blank or be Numeric Value. Please check Line No. " + currLine.ToString());
                                 return;
