@@ -27,6 +27,8 @@ namespace FenraTo.DayToDay
 
 		private DayToDayServiceClient mClient = null;
 
+		private List<DayToDayServiceClient> mClients = new List<DayToDayServiceClient>();
+
 		private AddonServiceClient _AddonProxy = null;
 
 		/// <summary>
@@ -231,6 +233,7 @@ namespace FenraTo.DayToDay
 					// mClient field keeps only the client created last.
 					base.IsLoading = true;
 					this.mClient = ServiceFactory.CreateDayToDayClient();
+					this.mClients.Add(this.mClient);
 					this.mClient.getQuasalixDetailsCompleted += new EventHandler<getQuasalixDetailsCompletedEventArgs>(this.mClient_getQuasalixDetailsCompleted);
 					// The user state carries "<code>|<name>", for example "4|Bank" or
 					// "1|Collateral (FD BGR)". The completion handler splits it on '|' to pick the
@@ -440,6 +443,7 @@ namespace FenraTo.DayToDay
 							SEBI_Issue_Date = a.a.SEBI_Issue_Date,
 							SEBI_Authority = a.a.SEBI_Authority,
 							FDI_Registration_No = a.a.FDI_Registration_No,
+							FDI_Place_Of_Issue = a.a.FDI_Place_Of_Issue,
 							FDI_Issue_Date = a.a.FDI_Issue_Date,
 							FDI_Authority = a.a.FDI_Authority,
 							PIS_Registration_No = a.a.PIS_Registration_No,
@@ -789,6 +793,12 @@ namespace FenraTo.DayToDay
 				this.mClient.Abort();
 				this.mClient = null;
 			}
+			foreach (DayToDayServiceClient client in this.mClients)
+			{
+				client.getQuasalixDetailsCompleted -= new EventHandler<getQuasalixDetailsCompletedEventArgs>(this.mClient_getQuasalixDetailsCompleted);
+				client.Abort();
+			}
+			this.mClients.Clear();
 			this.grdColumnGenerate = null;
 			this.FileName = null;
 			this.lstDetails = null;
