@@ -249,7 +249,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 }
 
                 if (_benoperation.tcccboFirm != null)
-                    ccboFirm.Text = _benoperation.tcccboFirm.ToString();
+                    ccboFirm.Text = string.Join(";", _benoperation.tcccboFirm.Select(x => x.CUSERFIRMCODE.ToString().Trim()));
 
                 // Saved numbers are restored only when they are zero or more, so a negative stored
                 // value leaves the box as it is.
@@ -1208,19 +1208,17 @@ namespace FenraTo.DayToDay.ShareIODemat
                     // rounding here.
                     double tnValue = Convert.ToDouble(string.Format("{0:0.00}", e.Value.ToString().Replace("-", "")));
 
-                    // A value is corrected only when it is larger than both the delivery quantity
-                    // and the Hold + To Be Given + Beneficiary total. The outer test already
-                    // requires it to be above that total, so the inner branch always runs. The
-                    // cell therefore ends up at the total, and the message names the total. For
-                    // example, with delivery 100 and a total of 40+10+20=70, an entry of 120
-                    // becomes 70. An entry of 80 is left as typed, because it does not exceed the
-                    // delivery quantity.
-                    if (tnValue > tnPqty && tnValue > tnHold)
+                    // A value is corrected when it is larger than either the delivery quantity
+                    // or the Hold + To Be Given + Beneficiary total. The cell ends up at the
+                    // smaller limit that was exceeded, and the message names that limit. For
+                    // example, with delivery 100 and a total of 40+10+20=70, an entry of 120 or
+                    // 80 becomes 70.
+                    if (tnValue > tnPqty || tnValue > tnHold)
                     {
                         grdAutoBen.SetCellValue(e.RowHandle, this.grdAutoBen.Columns["PERMITQTY"], tnPqty);
                         string TexTValue = "Delivery";
 
-                        if (tnValue > tnHold)
+                        if (tnValue > tnHold && tnHold < tnPqty)
                         {
                             TexTValue = "total of Hold, To Be Given and Beneficiary";
                             grdAutoBen.SetCellValue(e.RowHandle, this.grdAutoBen.Columns["PERMITQTY"], tnHold);
