@@ -34,7 +34,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                         where obj.CBENACCNO == item.CBENACCNO
                                         select obj).FirstOrDefault();
                         if (_objSelc != null)
-                            _objSelc.CBENIDCode = item.CBENIDCode;
+                            _objSelc.NSelect = item.NSelect;
                     }
                 }
 
@@ -51,6 +51,17 @@ namespace FenraTo.DayToDay.ShareIODemat
                     }
                 }
                 var _firms = ccboFirm.ItemsSource as List<GetFirmMaster>;
+                if (_benoperation.TCFIRMNO != null && _firms != null)
+                {
+                    foreach (GetFirmMaster item in _benoperation.TCFIRMNO)
+                    {
+                        var _objSelc = (from obj in _firms
+                                        where obj.CUSERFIRMCODE == item.CUSERFIRMCODE
+                                        select obj).FirstOrDefault();
+                        if (_objSelc != null)
+                            _objSelc.NSelect = item.NSelect;
+                    }
+                }
                 var tags = (System.Collections.IList)ccboFirm.SelectedItems;
                 string firms = string.Empty;
                 foreach (GetFirmMaster firm in tags)
@@ -84,8 +95,8 @@ namespace FenraTo.DayToDay.ShareIODemat
                 chkTrnModeClr.IsChecked = _benoperation.TCTRNMODECLR;
                 txtIgAmt.Text = _benoperation.tnignoreamt.ToString();
                 cboStatus.Text = _benoperation.tcstatus;
-                txtStkHoldLedDr.Text = !string.IsNullOrWhiteSpace(txtStkHoldLedDr.Text) ? _benoperation.tnStkHoldLedDr.ToString() : " ";
-                txtHairCut.Text = !string.IsNullOrWhiteSpace(txtHairCut.Text) ? _benoperation.tnHairCut.ToString() : " ";
+                txtStkHoldLedDr.Text = _benoperation.tnStkHoldLedDr.ToString();
+                txtHairCut.Text = _benoperation.tnHairCut.ToString();
                 chkShortAcc.IsChecked = _benoperation.tnShortAcc;
 
                 // DateSetting is a pipe-separated list that CommandSaveSetting writes as eleven
@@ -188,12 +199,21 @@ namespace FenraTo.DayToDay.ShareIODemat
                 _benoperation.tcstatus = cboStatus.Text;
                 // Going through double accepts decimal input such as "12.5". Convert.ToInt32 then
                 // rounds half to even, so 2.5 becomes 2 and 3.5 becomes 4. Text that is empty or
-                // not numeric throws a FormatException here.
-                _benoperation.tnignoreamt = Convert.ToInt32(Convert.ToDouble(txtIgAmt.Text));
-                _benoperation.tnStkHoldLedDr = Convert.ToDouble(txtStkHoldLedDr.Text);
-                // The same double-then-int rounding applies as for the ignore amount. The haircut
-                // keeps only whole numbers.
-                _benoperation.tnHairCut = Convert.ToInt32(Convert.ToDouble(txtHairCut.Text));
+                // not numeric throws a FormatException, which the catch below reports.
+                try
+                {
+                    _benoperation.tnignoreamt = Convert.ToInt32(Convert.ToDouble(txtIgAmt.Text));
+                    _benoperation.tnStkHoldLedDr = Convert.ToDouble(txtStkHoldLedDr.Text);
+                    // The same double-then-int rounding applies as for the ignore amount. The haircut
+                    // keeps only whole numbers.
+                    _benoperation.tnHairCut = Convert.ToInt32(Convert.ToDouble(txtHairCut.Text));
+                }
+                catch (FormatException)
+                {
+                    IsLoading = false;
+                    MessageHelper.Show("Please enter a valid number.", "Layout Window");
+                    return false;
+                }
                 _benoperation.tnShortAcc = chkShortAcc.IsChecked == true;
 
                 // The field order here must match the indexes read back in AssignSetting. Changing
