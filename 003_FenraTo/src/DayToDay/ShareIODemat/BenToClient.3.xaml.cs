@@ -317,10 +317,10 @@ namespace FenraTo.DayToDay.ShareIODemat
         {
             DateTime DIS_LEDBAL_DT = (DateTime)dtpEffLedBalDt.DateTime;
             DateTime FIN_DRCR_DT = (DateTime)dtpFinDrCr.DateTime;
-            // The ignore-amount and haircut boxes are parsed as whole numbers. Text that is empty
-            // or has decimals throws here, and FillDetails seeds both boxes with "0".
+            // The ignore-amount box is parsed as a whole number and the haircut box as a decimal.
+            // Text that is empty or not a valid number throws here, and FillDetails seeds both boxes with "0".
             int IG_PLEDGE_AMT = Convert.ToInt32(txtIgAmt.Text);
-            double HAIRCUT = Convert.ToInt32(txtHairCut.Text);
+            double HAIRCUT = Convert.ToDouble(txtHairCut.Text);
             DateTime TRFER_REQDT = (DateTime)dtpTransferDt.DateTime;
             DateTime LAST_PAYDT = (DateTime)dtpLastPayDt.DateTime;
             DateTime ActualExecdt = DateTime.Now;
@@ -504,9 +504,9 @@ namespace FenraTo.DayToDay.ShareIODemat
                         if (DeCompressor.ErrorHandle(e.Error, string.Empty) && DeCompressor.Execute<List<ListContainer>>(e.Result, out oList))
                         {
                             List<GetBenMaster> oGetBenMaster = DeCompressor.Execute<List<GetBenMaster>>(oList[0].ListItem, String.Empty);
-                            // The first DP is preselected. An empty DP list from the server makes
-                            // this index throw inside the callback.
-                            oGetBenMaster[0].NSelect = true;
+                            // The first DP is preselected when the server returns any DP.
+                            if (oGetBenMaster != null && oGetBenMaster.Count > 0)
+                                oGetBenMaster[0].NSelect = true;
                             leBenDp.ItemsSource = oGetBenMaster;
                             leBenDp.ValueMember = "CBENDPCODE";
                             leBenDp.DisplayMember = "CBENDPCODE";
