@@ -126,7 +126,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     // Settlement and Tran. Date are shown as well. It keeps the same fifty-entry
                     // layout, so only the visibility changes, not the column order.
                     if (((App)System.Windows.Application.Current).lcLicVal == "CSL-000001" || Helper.MyCondition())
-                        lcGridColumnVisibility = "Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
+                        lcGridColumnVisibility = "Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
                     // This read-only string has fifty entries for the fifty columns. Its trailing
                     // "|" leaves the last entry, "DP In Active", as an empty value rather than
                     // "N", so that column gets whatever SearchBox.Generate does with an empty
