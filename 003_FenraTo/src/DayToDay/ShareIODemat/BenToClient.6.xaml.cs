@@ -397,8 +397,9 @@ namespace FenraTo.DayToDay.ShareIODemat
 
 
                             // A 12-field line puts the product code at 11 and has no client DP
-                            // fields; every other accepted length reads the CM book type and
-                            // settlement from 11 and 12 when lbCMAccount is set.
+                            // fields; an 11-field line reads the CM book type and settlement from
+                            // 9 and 10, every other accepted length from 11 and 12, when
+                            // lbCMAccount is set.
                             if (lcStr.Length == 12)
                             {
                                 loitem.Add(new Model.GrossNotionalDel
@@ -430,15 +431,16 @@ namespace FenraTo.DayToDay.ShareIODemat
                                     NRELEASEQUANTITY = Convert.ToDouble(lcStr[6]),
                                     CBENDPCODE = lcStr[7].Trim(),
                                     CBENDPID = lcStr[8].Trim(),
-                                    cCusaBooktypecode = lbCMAccount ? lcStr[11] : " ",
-                                    nCusaVallan = lbCMAccount ? Convert.ToInt32(lcStr[12]) : 0,
+                                    cCusaBooktypecode = lbCMAccount ? lcStr[lcStr.Length == 11 ? 9 : 11] : " ",
+                                    nCusaVallan = lbCMAccount ? Convert.ToInt32(lcStr[lcStr.Length == 11 ? 10 : 12]) : 0,
                                 });
 
                                 // Client DP code, DP id and product code are optional trailing
-                                // fields, filled only when the line is long enough.
-                                if (lcStr.Length >= 10)
+                                // fields, filled only when the line is long enough. An 11-field
+                                // CM line holds the book type and settlement there instead.
+                                if (lcStr.Length >= 10 && !(lbCMAccount && lcStr.Length == 11))
                                     loitem[loitem.Count - 1].CCLIENTDPCODE = lcStr[9].Trim();
-                                if (lcStr.Length >= 11)
+                                if (lcStr.Length >= 11 && !(lbCMAccount && lcStr.Length == 11))
                                     loitem[loitem.Count - 1].CCLIENTDPID = lcStr[10].Trim();
                                 if (lcStr.Length >= 14)
                                     loitem[loitem.Count - 1].NPRODUCTCODE = Convert.ToInt32(lcStr[13]);
