@@ -283,7 +283,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         // fields. A 9-field line is rejected as a non-CUSA file, and an empty book
                         // type or a zero settlement in fields 9 and 10 stops the whole import.
                         if (lbCMAccount)
-                            if (lcStr.Length == 9)
+                            if (lcStr.Length < 11)
                             {
                                 MessageHelper.Show("Invalid Client file for CUSA account ");
                                 return;
