@@ -252,10 +252,10 @@ namespace FenraTo.DayToDay.ShareIODemat
                         // The SMS text carries the quantity as text. It swaps out the last edited
                         // value if there is one, otherwise the shortage. Example: shortage 150 and
                         // entry 100 turn "150" into "100"; a later entry of 80 replaces "100".
-                        double num3 = lcPrevValue;
-                        if (num3 != 0.0 && lcPrevValue != num2)
+                        double num3 = Convert.ToDouble(e.OldValue);
+                        if (num3 != 0.0 && num3 != num2)
                         {
-                            value3 = text.Replace(Convert.ToString(lcPrevValue), Convert.ToString(num2));
+                            value3 = text.Replace(Convert.ToString(num3), Convert.ToString(num2));
                         }
                         else
                         {
@@ -1054,7 +1054,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                                                 select y)
                             {
                                 // A quantity up to the absolute shortage is taken as given; a
-                                // larger one is replaced by NTOTALSHORTAGE as stored.
+                                // larger one is replaced by the absolute shortage.
                                 bool flag6 = Convert.ToDouble(lcStr[5]) <= Math.Abs(item.NTOTALSHORTAGE);
                                 if (flag6)
                                 {
@@ -1062,7 +1062,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                 }
                                 else
                                 {
-                                    item.NSTKPICKUP = item.NTOTALSHORTAGE;
+                                    item.NSTKPICKUP = Math.Abs(item.NTOTALSHORTAGE);
                                 }
                             }
                         }
@@ -2091,7 +2091,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     if (flag4)
                     {
                         List<POAPayinGridEntity> lscls = null;
-                        DeCompressor.Execute<List<POAPayinGridEntity>>(e.Result, out lscls, true);
+                        DeCompressor.Execute<List<POAPayinGridEntity>>(e.loGrid, out lscls, true);
                         grdAutoBen.ItemsSource = lscls;
                         grdAutoBen.Columns["Status"].Visible = true;
                         MessageHelper.Show("Data Uploaded successfully thru DP Secure API Please check the status Column");
