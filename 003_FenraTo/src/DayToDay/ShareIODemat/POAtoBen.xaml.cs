@@ -166,7 +166,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 _MyData.Add(new MyData { DISPLAYMEMBER = "Ignore SEBI MTF", VALUEMEMBER = 18, ENABLE = true });
                 _MyData.Add(new MyData { DISPLAYMEMBER = "Only Approved Scrips", VALUEMEMBER = 19, ENABLE = true });
                 _MyData.Add(new MyData { DISPLAYMEMBER = "Mark as Pledge", VALUEMEMBER = 20, ENABLE = true });
-                _MyData.Add(new MyData { DISPLAYMEMBER = "Peak Shortage", VALUEMEMBER = 20, ENABLE = true });
+                _MyData.Add(new MyData { DISPLAYMEMBER = "Peak Shortage", VALUEMEMBER = 22, ENABLE = true });
 
                 listOther.ItemsSource = _MyData;
                 listOther.SelectedItems.Add(_MyData[12]);
@@ -524,6 +524,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     _POAtoBen.cSeries = txtSeries.Text;
 
                 ObservableCollection<object> collSelectedItems = listOther.SelectedItems;
+                _POAtoBen.cSelectionCriteriaFinal = string.Empty;
                 foreach (MyData item in listOther.SelectedItems)
                 {
                     _POAtoBen.cSelectionCriteriaFinal += item.DISPLAYMEMBER.ToString() + ",";
@@ -1573,7 +1574,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     leBenDp.ShowTemplate = MyLookUp.TemplateList.PledgeDpCode;
                     leBenDp.ItemsSource = _GetPledgeMaster;
                 }
-                else if (lblBenDp.Label != "Beneficiary selection")
+                else if (lblBenDp.Label != "Beneficiary selection" && ListBoxSelectedItem(listOther, "Mark as Pledge") == 0)
                 {
                     lblBenDp.Label = "Beneficiary selection";
                     leBenDp.ShowTemplate = MyLookUp.TemplateList.DpCode;
