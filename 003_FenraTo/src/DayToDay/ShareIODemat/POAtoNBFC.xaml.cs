@@ -431,9 +431,9 @@ namespace FenraTo.DayToDay.ShareIODemat
                 return true;
             }
             // The Transfer Date must lie between the opening date and payout date of the
-            // settlement last picked in the Exchange / Book Type list. Both bounds are set only in
-            // the popup handler, so until a settlement is picked they stay at DateTime.MinValue
-            // and this check rejects every date.
+            // settlement last picked in the Exchange / Book Type list. Both bounds are set by the
+            // popup handler or by the settlement pre-selected when the list loads. Until then they
+            // stay at DateTime.MinValue and this check rejects every date.
             if (dtTransDate < dtOp_Date || dtTransDate > dtPayout_Date_S)
             {
                 MessageHelper.Show("Transfer Date should fall between the Opening and Payout Date", "Transfer Date Problem", dtTransferDate);
@@ -748,14 +748,17 @@ namespace FenraTo.DayToDay.ShareIODemat
                         if (lstExchange.Count > 0)
                         {
                             // The first returned settlement is pre-selected. It sets the exchange,
-                            // book type and settlement but not the opening and payout dates, which
-                            // come only from picking in the popup.
+                            // book type, settlement and the opening and payout dates.
                             cboExchangeBooktype.ItemsSource = null;
                             cboExchangeBooktype.ItemsSource = lstExchange;
                             strExch = lstExchange[0].CEXCHCODE;
                             strBooktypeName = lstExchange[0].CGROUPNAME;
                             strBooktype = lstExchange[0].CGROUPCODE;
                             strSettlement = lstExchange[0].CVALLAN;
+                            strOp_Date = lstExchange[0].OP_DATE.ToString("dd/MM/yyyy");
+                            strCl_Date = Convert.ToDateTime(lstExchange[0].CL_DATE).ToString("dd/MM/yyyy");
+                            dtOp_Date = lstExchange[0].OP_DATE;
+                            dtPayout_Date_S = lstExchange[0].PAYOUT_DATE_S;
                             cboExchangeBooktype.Text = strExch + "-" + strBooktypeName + "-" + strSettlement;
                             ToolTipService.SetToolTip(cboExchangeBooktype, cboExchangeBooktype.Text.Trim());
                             cboExchangeBooktype.Focus();
