@@ -139,7 +139,7 @@ namespace FenraTo.DayToDay
         void mClient_getShortMarginCliCompleted(object sender, getShortMarginCliCompletedEventArgs e)
         {
             IsLoading = false;
-            mClient.getShortMarginCliCompleted -= new EventHandler<getShortMarginCliCompletedEventArgs>(mClient_getShortMarginCliCompleted);
+            ((DayToDayServiceClient)sender).getShortMarginCliCompleted -= new EventHandler<getShortMarginCliCompletedEventArgs>(mClient_getShortMarginCliCompleted);
             // lstClient is reset before decoding, so a failed fetch leaves the field as an empty
             // list while the grid keeps its previous rows.
             lstClient = new List<ShortMarginClientSC>();
