@@ -120,6 +120,7 @@ namespace FenraTo.DayToDay.CBPayment
             }
             catch (Exception loEx)
             {
+                lcErrorOccured = true;
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loEx.Message, loEx.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
@@ -266,13 +267,13 @@ namespace FenraTo.DayToDay.CBPayment
 
                 else
                 {
-                    if (loBrowse22[i].DrAmount > 0)
+                    if (loBrowse22[i].DrAmount < 0)
                     {
                         MessageHelper.Show("Debit Amount can not be less than or equal to zero", "Message", true, grAutoCashBank, grAutoCashBank.Columns["DrAmount"]);
                         lcErrorOccured = true;
                         return false;
                     }
-                    if (loBrowse22[i].CrAmount > 0)
+                    if (loBrowse22[i].CrAmount < 0)
                     {
                         MessageHelper.Show("Credit Amount can not be less than or equal to zero", "Message", true, grAutoCashBank, grAutoCashBank.Columns["CrAmount"]);
                         lcErrorOccured = true;
