@@ -54,7 +54,7 @@ namespace FenraTo.DayToDay.CBPayment
                 // A new row is added and focused only outside zoom mode and only while the view
                 // reports no validation error. Otherwise the key may move focus to AcCode on the
                 // next row.
-                if (!ZoomFlag && ShouldCreateNewRow(grid, tv, e.KeyEventArgs) && tv.ValidationError == null && txtPrchs.Content!= txtSale.Content)
+                if (!ZoomFlag && ShouldCreateNewRow(grid, tv, e.KeyEventArgs) && tv.ValidationError == null && !object.Equals(txtPrchs.Content, txtSale.Content))
                 {
                     CreateRow();
                     tv.MoveLastRow();
@@ -209,11 +209,14 @@ namespace FenraTo.DayToDay.CBPayment
                     e.Cancel = true;
                 }
                 // Opening AcCode on the first row runs SaveCheck. If it returns true, the
-                // remaining checks for this cell are skipped.
+                // editor is cancelled and the remaining checks for this cell are skipped.
                 if (e.RowHandle == 0 && e.Column.Name == "colAcCode")
                 {
                     if (SaveCheck())
+                    {
+                        e.Cancel = true;
                         return;
+                    }
                 }
                 // Which amount column can take focus and tab is set only when the row has an
                 // account name and a Dr/Cr value.
