@@ -109,7 +109,7 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             else if (e.Column.FieldName == "DrCr")
             {
-                if (e.Value.Equals("Dr"))
+                if ("Dr".Equals(e.Value))
                 {
                     colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                     colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
@@ -125,7 +125,7 @@ namespace FenraTo.DayToDay.CBReceipt
                     }
                     //Assign Cr as Dr case - cell value changed not fired so wrote it separately
                 }
-                else if (e.Value.Equals("Cr"))
+                else if ("Cr".Equals(e.Value))
                 {
                     colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                     colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
@@ -146,6 +146,8 @@ namespace FenraTo.DayToDay.CBReceipt
                 {
                     loBrowse22[e.RowHandle].DrAmount = 0;
                     e.Column.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    CalcSummary();
+                    return;
                 }
                 // Totals are recomputed only when the opposite column is already zero. Otherwise
                 // the opposite amount is cleared first, so a line never carries both a debit and a
@@ -164,6 +166,8 @@ namespace FenraTo.DayToDay.CBReceipt
                 {
                     loBrowse22[e.RowHandle].CrAmount = 0;
                     e.Column.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    CalcSummary();
+                    return;
                 }
                 // This is the same one-side rule as for DrAmount, applied to the credit column.
                 if (Convert.ToDouble(grAutoCashBank.GetCellValue(e.RowHandle, "DrAmount")) == 0)
