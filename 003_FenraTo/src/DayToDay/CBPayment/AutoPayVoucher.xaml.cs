@@ -286,7 +286,7 @@ namespace FenraTo.DayToDay.CBPayment
                 tSettings.MaskType = DevExpress.Xpf.Editors.MaskType.RegEx;
                 // Narration cells take up to 45 characters from this set of upper-case letters,
                 // digits, space and the listed symbols.
-                tSettings.Mask = @"[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,45}";
+                tSettings.Mask = @"[A-Z 0-9'~!@#$%^*()_\-+={}:;./?]{1,45}";
                 tSettings.MaxLength = 45;
 
                 // All four narration columns share one settings instance, so changing the mask or
