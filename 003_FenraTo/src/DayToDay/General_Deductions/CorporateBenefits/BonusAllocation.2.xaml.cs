@@ -44,10 +44,6 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 if (tcOption.Equals("brCorporateB1310"))
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "General Deduction - Corporate Benefits - Split Shares - Import Click", 1310);
 
-                // This is set as soon as the import starts, before the user picks or cancels a
-                // file.
-                lbScripimport = true;
-
                 var btnFileNameclick = new OpenFileDialog
                 {
                     Filter = "(*.*)|*.*",
@@ -55,6 +51,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                 };
                 if ((bool)btnFileNameclick.ShowDialog())
                 {
+                    lbScripimport = true;
                     IsLoading = true;
                     // Fresh lists on each confirmed import mean results from a previous import are
                     // replaced, never merged.
