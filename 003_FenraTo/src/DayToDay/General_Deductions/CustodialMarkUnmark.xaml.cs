@@ -1090,6 +1090,7 @@ namespace FenraTo.DayToDay.General_Deductions
             mScripUDSSearchBox.Title = "Account Search";
             mScripUDSSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(mScripUDSSearchBox_SearchDone);
             mScripUDSSearchBox.Closed += new EventHandler(mScripUDSSearchBox_Closed);
+            mScripUDSSearchBox.RadioButtonChecked -= mScripUDSSearchBox_RadioButtonChecked;
             mScripUDSSearchBox.RadioButtonChecked += new EventHandler(mScripUDSSearchBox_RadioButtonChecked);
             mScripUDSSearchBox.ShowDialog();
         }
