@@ -154,11 +154,11 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                 foreach (string strExchange in _Exchanges)
                 {
                     _Values = strExchange.Split('-');
-                    if (_Values.Length > 1)
+                    if (_Values.Length > 2)
                     {
                         if (_Alias.ToUpperInvariant() == "SAUDA")
                         {
-                            if (_Values[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && _Values[1].Trim().ToUpperInvariant() != "YF" && _Values[2].Trim().ToUpperInvariant() != "YE" && _Values[2].Trim().ToUpperInvariant() != "FB")
+                            if (_Values[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && _Values[1].Trim().ToUpperInvariant() != "YF" && _Values[1].Trim().ToUpperInvariant() != "YE" && _Values[1].Trim().ToUpperInvariant() != "FB")
                             {
                                 strInnerQuery += String.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or",
                                     _Alias, _Values[0].Trim().ToUpperInvariant(), _Alias, _Values[1].Trim().ToUpperInvariant(), _Alias, _Values[2]);
@@ -166,7 +166,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                         }
                         else
                         {
-                            if (_Values[1].Trim().ToUpperInvariant() == "FU" || _Values[1].Trim().ToUpperInvariant() == "YF" || _Values[2].Trim().ToUpperInvariant() == "YE" || _Values[2].Trim().ToUpperInvariant() == "FB")
+                            if (_Values[1].Trim().ToUpperInvariant() == "FU" || _Values[1].Trim().ToUpperInvariant() == "YF" || _Values[1].Trim().ToUpperInvariant() == "YE" || _Values[1].Trim().ToUpperInvariant() == "FB")
                             {
                                 strInnerQuery += String.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or",
                                   _Alias, _Values[0].Trim().ToUpperInvariant(), _Alias, _Values[1].Trim().ToUpperInvariant(), _Alias, _Values[2]);
