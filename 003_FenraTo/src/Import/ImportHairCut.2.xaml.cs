@@ -483,10 +483,9 @@ namespace FenraTo.Import
                 // branch too.
                 if (_Alias.ToUpperInvariant() == "SAUDA")
                 {
-                    // For the SAUDA alias a clause is added only when the group is neither FU nor
-                    // YF and the Vallan is neither YE nor FB. Any of those four values leaves the
-                    // result empty.
-                    if (loArray[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && loArray[1].Trim().ToUpperInvariant() != "YF" && loArray[2].Trim().ToUpperInvariant() != "YE" && loArray[2].Trim().ToUpperInvariant() != "FB")
+                    // For the SAUDA alias a clause is added only when the group is none of FU, YF,
+                    // YE and FB. Any of those four groups leaves the result empty.
+                    if (loArray[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && loArray[1].Trim().ToUpperInvariant() != "YF" && loArray[1].Trim().ToUpperInvariant() != "YE" && loArray[1].Trim().ToUpperInvariant() != "FB")
                     {
                         lcReturn += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = '{5}' ) or", _Alias, lcExchcode, _Alias, lcEgroup, _Alias, lcVallan);
                     }
@@ -494,9 +493,9 @@ namespace FenraTo.Import
                 else
                 {
                     // This is the exact complement of the SAUDA test: every other alias gets a
-                    // clause only for FU/YF groups or YE/FB Vallans. For a given combo text,
+                    // clause only for FU/YF/YE/FB groups. For a given combo text,
                     // exactly one of the two branches can produce a clause.
-                    if (loArray[1].Trim().ToUpperInvariant() == "FU" || loArray[1].Trim().ToUpperInvariant()=="YF" || loArray[2].Trim().ToUpperInvariant() == "YE" || loArray[2].Trim().ToUpperInvariant() == "FB")
+                    if (loArray[1].Trim().ToUpperInvariant() == "FU" || loArray[1].Trim().ToUpperInvariant()=="YF" || loArray[1].Trim().ToUpperInvariant() == "YE" || loArray[1].Trim().ToUpperInvariant() == "FB")
                     {
                         lcReturn += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = '{5}' ) or", _Alias, lcExchcode, _Alias, lcEgroup, _Alias, lcVallan);
                     }
