@@ -1175,8 +1175,9 @@ namespace FenraTo.QueryData.ScripwiseDetails {
         private void SearchClick()
         {
             frmSearch.Title = "Account Search";
-            frmSearch.ShowDialog();
+            frmSearch.RadioButtonChecked -= new EventHandler(frmSearch_RadioButtonChecked);
             frmSearch.RadioButtonChecked += new EventHandler(frmSearch_RadioButtonChecked);
+            frmSearch.ShowDialog();
         }
         #region Combobox Filling Methods
         private void FillCombo()
