@@ -195,8 +195,9 @@ namespace FenraTo.QuanevoData.DpPool_Details
             mSearchBox.Title = "Account Search";
             mSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
             mSearchBox.Closed += new EventHandler(UdsSearch_Closed);
-            mSearchBox.ShowDialog();
+            mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
+            mSearchBox.ShowDialog();
         }
 
         void mSearchBox_SearchDone(bool completedWork)
