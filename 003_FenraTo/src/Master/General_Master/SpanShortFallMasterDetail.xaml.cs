@@ -187,8 +187,9 @@ namespace FenraTo.Master.General_Master
 		{
 			mSearchBox.ItemsSource = null;
 			mSearchBox.Title = "Account Search";
-			mSearchBox.ShowDialog();
+			mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
 			mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
+			mSearchBox.ShowDialog();
 		}
 		/// <summary>
 		/// To fetch span shortfall detail records
