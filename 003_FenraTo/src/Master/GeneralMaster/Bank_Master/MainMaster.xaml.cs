@@ -1059,8 +1059,9 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
                             ctxtNameFrom.Text = ctxtNameTo.Text = string.Empty;
 
                         UdsSearchGridColumnGenerator();
-                        UDSSelect.ShowDialog();
+                        UDSSelect.RadioButtonChecked -= new EventHandler(UDSSelect_RadioButtonChecked);
                         UDSSelect.RadioButtonChecked += new EventHandler(UDSSelect_RadioButtonChecked);
+                        UDSSelect.ShowDialog();
                     }
                 }
                 else
@@ -1071,8 +1072,9 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
                             ctxtAlphaSelFrom.Text = ctxtAlphaSelTo.Text = string.Empty;
 
                         UdsSearchGridColumnGenerator();
-                        UDSSelect.ShowDialog();
+                        UDSSelect.RadioButtonChecked -= new EventHandler(UDSSelect_RadioButtonChecked);
                         UDSSelect.RadioButtonChecked += new EventHandler(UDSSelect_RadioButtonChecked);
+                        UDSSelect.ShowDialog();
                     }
                 }
             }
