@@ -1424,7 +1424,7 @@ namespace FenraTo
                             colCheque.EditSettings = Cheque;
                             TextEditSettings Narration = new TextEditSettings();
                             Narration.MaskType = DevExpress.Xpf.Editors.MaskType.RegEx;
-                            Narration.Mask = "[A-Z 0-9'!@#$%^*()_-+={}:;./?]{1,45}";
+                            Narration.Mask = "[A-Z 0-9'!@#$%^*()_\\-+={}:;./?]{1,45}";
                             Narration.MaxLength = 45;
                             colNarration.EditSettings = Narration;
                             List<Model.tblClDetails> FillClBrgs = DeCompressor.Execute<List<Model.tblClDetails>>(loService[0].ListItem, "");
