@@ -59,7 +59,7 @@ namespace FenraTo.MainReport.ContractNote
                         // The mask allows 1 to 200 characters, and MaxLength matches the upper
                         // bound. If one is changed without the other, the editor either refuses
                         // input the mask would accept or cuts it off.
-                        ContractRegTex.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,200}";
+                        ContractRegTex.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,200}";
                         ContractRegTex.MaxLength = 200;
                         grdContractReg.Columns["CREASONFORREJECTION"].EditSettings = ContractRegTex;
 
@@ -67,7 +67,7 @@ namespace FenraTo.MainReport.ContractNote
                         ContractRegTex.MaskType = MaskType.RegEx;
                         // Same character set as the rejection reason, capped at 10 characters to
                         // match MaxLength.
-                        ContractRegTex.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,10}";
+                        ContractRegTex.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,10}";
                         ContractRegTex.MaxLength = 10;
                         grdContractReg.Columns["CDIPDISNUMBER"].EditSettings = ContractRegTex;
                         grdContractReg.Columns["CDIPDISNUMBER"].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
