@@ -230,7 +230,7 @@ namespace FenraTo.MainReport.DematReconcilation
                 usrCourierReport.rdUds.IsChecked = true;
                 usrCourierReport.ctxtUdsSel.IsEnabled = true;
                 usrCourierReport.ctxtUdsSel.MaxLength = 1000;
-                usrCourierReport.ctxtUdsSel.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;.,-\\/?&quot;&lt;&gt;&amp;([)]{1,1000}";
+                usrCourierReport.ctxtUdsSel.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;.,-\\/?&quot;&lt;&gt;&amp;([)]{1,1000}";
                 usrCourierReport.lytItemClientAlpha.Visibility = Visibility.Hidden;
                 usrCourierReport.lytGrpClient.Visibility = Visibility.Hidden;
                 usrCourierReport.lytItemEntAcc.Visibility = Visibility.Hidden;
