@@ -329,7 +329,7 @@ namespace FenraTo.MainReport
                 usrPrintOption.rdUds.IsChecked = true;
                 usrPrintOption.ctxtUdsSel.IsEnabled = true;
                 usrPrintOption.ctxtUdsSel.MaxLength = 1000;
-                usrPrintOption.ctxtUdsSel.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;.,-\\/?&quot;&lt;&gt;&amp;([)]{1,1000}";
+                usrPrintOption.ctxtUdsSel.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;.,-\\/?&quot;&lt;&gt;&amp;([)]{1,1000}";
                 usrPrintOption.lytItemClientAlpha.Visibility = Visibility.Collapsed;
                 usrPrintOption.lytGrpClient.Visibility = Visibility.Visible;
                 usrPrintOption.lytItemEntAcc.Visibility = Visibility.Collapsed;
