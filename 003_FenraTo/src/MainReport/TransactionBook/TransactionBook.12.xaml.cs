@@ -161,7 +161,7 @@ namespace FenraTo.MainReport.TransactionBook
                         txtDouble = new TextEditSettings();
                         txtDouble.MaskType = MaskType.RegEx;
                         // The pattern caps entry at twenty characters, matching MaxLength.
-                        txtDouble.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,20}";
+                        txtDouble.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,20}";
                         txtDouble.MaxLength = 20;
                         txtDouble.MaskUseAsDisplayFormat =true;
                         grdTrnBook.Columns["CGSTNUMBER"].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
@@ -171,7 +171,7 @@ namespace FenraTo.MainReport.TransactionBook
                         {
                             txtDouble = new TextEditSettings();
                             txtDouble.MaskType = MaskType.RegEx;
-                            txtDouble.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,155}";
+                            txtDouble.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,155}";
                             txtDouble.MaxLength = 155;
                             txtDouble.MaskUseAsDisplayFormat =true;
                             grdTrnBook.Columns["CGSTSTATEADDRESS"].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
