@@ -90,7 +90,7 @@ namespace FenraTo.MainReport.TransactionBook
                         grdTrnBook.Columns[28].EditSettings = new TextEditSettings();
                         ((TextEditSettings)(grdTrnBook.Columns[28]).EditSettings).MaxLength = 300;
                         ((TextEditSettings)(grdTrnBook.Columns[28]).EditSettings).MaskType = DevExpress.Xpf.Editors.MaskType.RegEx;
-                        ((TextEditSettings)(grdTrnBook.Columns[28]).EditSettings).Mask = @"[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,300}";
+                        ((TextEditSettings)(grdTrnBook.Columns[28]).EditSettings).Mask = @"[A-Z 0-9'~!@#$%^*()_\-+={}:;./?]{1,300}";
                         grdTrnBook.Columns[29].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                         // The cast below works because combo edit settings derive from
                         // TextEditSettings. MaxLength and the mask are therefore set on the shared
@@ -99,7 +99,7 @@ namespace FenraTo.MainReport.TransactionBook
                         grdTrnBook.Columns[29].EditSettings = StatusCombo;
                         ((TextEditSettings)(grdTrnBook.Columns[29]).EditSettings).MaxLength = 15;
                         ((TextEditSettings)(grdTrnBook.Columns[29]).EditSettings).MaskType = DevExpress.Xpf.Editors.MaskType.RegEx;
-                        ((TextEditSettings)(grdTrnBook.Columns[29]).EditSettings).Mask = @"[A-Z 0-9'~!@#$%^*()_-+={}:;./?]{1,15}"; 
+                        ((TextEditSettings)(grdTrnBook.Columns[29]).EditSettings).Mask = @"[A-Z 0-9'~!@#$%^*()_\-+={}:;./?]{1,15}"; 
                         
                         grdTrnBook.Columns[9].EditSettings = new TextEditSettings();
                         grdTrnBook.Columns[9].EditSettings.DisplayFormat = "dd/MM/yyyy";
