@@ -298,7 +298,7 @@ namespace FenraTo.Master.General_Master
             usrPrintOption.rdUds.IsChecked = true;
             usrPrintOption.ctxtUdsSel.IsEnabled = true;
             usrPrintOption.ctxtUdsSel.MaxLength = 1000;
-            usrPrintOption.ctxtUdsSel.Mask = "[A-Z 0-9'~!@#$%^*()_-+={}:;.,-\\/?&quot;&lt;&gt;&amp;([)]{1,1000}";
+            usrPrintOption.ctxtUdsSel.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;.,-\\/?&quot;&lt;&gt;&amp;([)]{1,1000}";
             usrPrintOption.lytItemClientAlpha.Visibility = Visibility.Collapsed;
             usrPrintOption.lytGrpClient.Visibility = Visibility.Visible;
             usrPrintOption.lytItemEntAcc.Visibility = Visibility.Collapsed;
