@@ -254,10 +254,9 @@ namespace FenraTo
                 lcStreamReader = new System.IO.StreamReader(lcStream);
                 XElement loXmlElement = XDocument.Load(lcStreamReader).Root;
                 loTaxes = new List<tblOssettle>();
-                // Rows whose scrip code starts with '*' are treated as tax lines. Substring(0, 1)
-                // throws on an empty CSCRIPCODE, and .Value throws when the element is missing, so
-                // one such row fails the whole load.
-                loTaxes = (from xmldata in loXmlElement.Descendants("tblOssettle") where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Substring(0, 1) == "*"
+                // Rows whose scrip code starts with '*' are treated as tax lines. A row with a
+                // missing or empty CSCRIPCODE is not one.
+                loTaxes = (from xmldata in loXmlElement.Descendants("tblOssettle") where ((string)xmldata.Element("CSCRIPCODE") ?? "").StartsWith("*", StringComparison.Ordinal)
                            select new tblOssettle
                            {
                                ClientCode = xmldata.Element("CCLIENTCODE") == null ? "Default Name" : (string)xmldata.Element("CCLIENTCODE"),
@@ -305,7 +304,7 @@ namespace FenraTo
                 loPCSpanTotal = new List<tblOssettle>();
                 // The PCSPAN rows are matched after trimming, so a padded code such as "PCSPAN  "
                 // still counts.
-                loPCSpanTotal = (from xmldata in loXmlElement.Descendants("tblOssettle") where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Trim() == "PCSPAN"
+                loPCSpanTotal = (from xmldata in loXmlElement.Descendants("tblOssettle") where ((string)xmldata.Element("CSCRIPCODE") ?? "").Trim() == "PCSPAN"
                                  select new tblOssettle
                                  {
                                      ClientCode = xmldata.Element("CCLIENTCODE") == null ? "Default Name" : (string)xmldata.Element("CCLIENTCODE"),
@@ -352,10 +351,9 @@ namespace FenraTo
                 loOsSettlement = new List<tblOssettle>();
                 // These are the rows left after taking out the tax rows ('*' prefix) and the
                 // PCSPAN rows, so each tblOssettle row falls into exactly one of Taxes,
-                // PCSpanTotal or OsSettlement. The empty-code case throws here in the same way as
-                // in Taxes.
-                loOsSettlement = (from xmldata in loXmlElement.Descendants("tblOssettle") where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Substring(0, 1) != "*"
-                                  && Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Trim() != "PCSPAN"
+                // PCSpanTotal or OsSettlement. A missing or empty CSCRIPCODE is kept here.
+                loOsSettlement = (from xmldata in loXmlElement.Descendants("tblOssettle") where !((string)xmldata.Element("CSCRIPCODE") ?? "").StartsWith("*", StringComparison.Ordinal)
+                                  && ((string)xmldata.Element("CSCRIPCODE") ?? "").Trim() != "PCSPAN"
                                   select new tblOssettle
                                   {
                                       ClientCode = xmldata.Element("CCLIENTCODE") == null ? "Default Name" : (string)xmldata.Element("CCLIENTCODE"),
