@@ -796,7 +796,7 @@ namespace FenraTo
                 XElement doc = XDocument.Load(XmlReader.Create(lcStreamReader, new XmlReaderSettings() { DtdProcessing = DtdProcessing.Prohibit })).Root;
                 loTaxes = new List<tblOssettle>();
                 loTaxes = (from xmldata in doc.Descendants("tblOssettle")
-                           where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Substring(0, 1) == "*"
+                           where ((string)xmldata.Element("CSCRIPCODE") ?? "").StartsWith("*", StringComparison.Ordinal)
                            select new tblOssettle()
                            {
 
@@ -837,7 +837,7 @@ namespace FenraTo
                 XElement doc = XDocument.Load(XmlReader.Create(lcStreamReader, new XmlReaderSettings() { DtdProcessing = DtdProcessing.Prohibit })).Root;
                 loPCSpanTotal = new List<tblOssettle>();
                 loPCSpanTotal = (from xmldata in doc.Descendants("tblOssettle")
-                           where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Trim() == "PCSPAN"
+                           where ((string)xmldata.Element("CSCRIPCODE") ?? "").Trim() == "PCSPAN"
                            select new tblOssettle()
                            {
 
@@ -878,8 +878,8 @@ namespace FenraTo
                 XElement doc = XDocument.Load(XmlReader.Create(lcStreamReader, new XmlReaderSettings() { DtdProcessing = DtdProcessing.Prohibit })).Root;
                 loOsSettlement = new List<tblOssettle>();
                 loOsSettlement = (from xmldata in doc.Descendants("tblOssettle")
-                                  where Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Substring(0, 1) != "*"
-                                      && Convert.ToString(xmldata.Element("CSCRIPCODE").Value).Trim() != "PCSPAN"
+                                  where !((string)xmldata.Element("CSCRIPCODE") ?? "").StartsWith("*", StringComparison.Ordinal)
+                                      && ((string)xmldata.Element("CSCRIPCODE") ?? "").Trim() != "PCSPAN"
                               select new tblOssettle()
                               {
 
