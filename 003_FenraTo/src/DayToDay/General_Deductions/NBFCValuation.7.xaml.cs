@@ -485,9 +485,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 if (e.UserState as string == "LostFocus")
                 {
                     IsLoading = false;
-                    // The non-short-circuit & makes both the error check and the result decoding
-                    // run, so listClients is always set before it is used.
-                    if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) & DeCompressor.Execute(e.Result, out listClients, true, string.Empty, string.Empty))
+                    if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && DeCompressor.Execute(e.Result, out listClients, true, string.Empty, string.Empty))
                     {
                         if (listClients.Count > 0)
                         {
@@ -515,7 +513,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     // The loading panel turned on at the button click is turned off here before
                     // any message appears.
                     mSearchBox.GridControl.ShowLoadingPanel = false;
-                    if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) & DeCompressor.Execute(e.Result, out listClients, false, string.Empty, string.Empty))
+                    if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && DeCompressor.Execute(e.Result, out listClients, false, string.Empty, string.Empty))
                     {
                         if (listClients.Count > 0)
                         {
