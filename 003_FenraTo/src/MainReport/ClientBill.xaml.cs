@@ -2262,7 +2262,7 @@ namespace FenraTo.MainReport
                     grConClientBillOption1.ItemsSource = _listGetClientBillDerEntity = new List<NotionalProfitLossDerEntity>();
                 }
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, "", null, "") & DeCompressor.Execute<List<getClientlisttable>>(e.Result, out listClients, false, "", ""))
+                if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<getClientlisttable>>(e.Result, out listClients, false, "", ""))
                 {
                     if (listClients != null && listClients.Count > 0)
                     {
@@ -2419,7 +2419,7 @@ namespace FenraTo.MainReport
                     grConClientBillOption.ItemsSource = _listGetClientBillDerEntity = new List<NotionalProfitLossDerEntity>();
                 }
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, "", null, "") & DeCompressor.Execute<List<getClientlisttable>>(e.Result, out listClients, false, "", ""))
+                if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<getClientlisttable>>(e.Result, out listClients, false, "", ""))
                 {
                     if (listClients != null && listClients.Count > 0)
                     {
