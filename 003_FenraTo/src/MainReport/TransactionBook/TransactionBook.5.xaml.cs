@@ -92,10 +92,8 @@ namespace FenraTo.MainReport.TransactionBook
             this.SysSupportSrv.getProductMasterCompleted -= new EventHandler<getProductMasterCompletedEventArgs>(this.SysSupportSrv_getProductMasterCompleted);
             try
             {
-                // The single & evaluates both calls, so Execute runs and assigns _ProdMast even
-                // when ErrorHandle reports an error. The combo is bound only when both return
-                // true.
-                if (DeCompressor.ErrorHandle(e.Error, string.Empty) & DeCompressor.Execute<List<GetProductMaster>>(e.Result, out this._ProdMast))
+                // The combo is bound only when both calls return true.
+                if (DeCompressor.ErrorHandle(e.Error, string.Empty) && DeCompressor.Execute<List<GetProductMaster>>(e.Result, out this._ProdMast))
                 {
                     this.cboProduct.ItemsSource = this._ProdMast;
                     this.cboProduct.DisplayMember = "CPRODUCTDESCRIPTION";
