@@ -844,8 +844,7 @@ namespace FenraTo.Master.GeneralMaster
         {
             prgrBar.Visibility = System.Windows.Visibility.Collapsed;
             mclient.getWholeChequeBookCompleted -= new EventHandler<getWholeChequeBookCompletedEventArgs>(mclient_getWholeChequeBookCompleted);
-            // The non-short-circuit & means Execute still runs after ErrorHandle reports an error.
-            if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute<List<GetChequeBookMaster>>(e.Result, out _listCHQ))
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<GetChequeBookMaster>>(e.Result, out _listCHQ))
             {
                 if (_listCHQ.Count == 0)
                 {
