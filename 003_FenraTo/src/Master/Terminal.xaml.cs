@@ -358,7 +358,7 @@ namespace FenraTo.Master
         void objMaster_getWholeTerminalListCompleted(object sender, getWholeTerminalListCompletedEventArgs e)
         {
             objMaster.getWholeTerminalListCompleted -= new EventHandler<getWholeTerminalListCompletedEventArgs>(objMaster_getWholeTerminalListCompleted);
-            if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute<List<TerminalEntity>>(e.Result, out _listWholeTerminal))
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<TerminalEntity>>(e.Result, out _listWholeTerminal))
             {
                 IsLoading = false;
                 if (crud.CurrButtonState == ButtonType.Browse)
@@ -409,7 +409,7 @@ namespace FenraTo.Master
             {
 
 
-                if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute<List<TerminalEntity>>(e.Result, out _listTerminalGeneral))
+                if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<TerminalEntity>>(e.Result, out _listTerminalGeneral))
                 {
                     Helper.RoleButton(crud, e.RoleButton);
                     IsLoading = false;
