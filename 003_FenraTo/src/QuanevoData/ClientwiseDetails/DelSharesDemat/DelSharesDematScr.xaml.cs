@@ -265,7 +265,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat
                 navCrudOK.EnableButton(ButtonType.OK, true);
                 grdDelSharesDemat.ItemsSource = this._listDelSharesDtls = new List<NotionalProfitLossDerEntity>();
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error, "", null) & DeCompressor.Execute<List<getClientlisttable>>(e.Result, out listClients, false, string.Empty, string.Empty))
+                if (DeCompressor.ErrorHandle(e.Error, "", null) && DeCompressor.Execute<List<getClientlisttable>>(e.Result, out listClients, false, string.Empty, string.Empty))
                 {
                     if (listClients.Count > 0)
                     {
