@@ -232,7 +232,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             objQuanevo.getDelSharesClListCompleted -= new EventHandler<QueryDataProxy.getDelSharesClListCompletedEventArgs>(objQuanevo_getDelSharesClListCompleted);
             try
             {
-                if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out listClients))
+                if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients))
                 {
                     leAccCode.ItemsSource = listClients;
                     navCrud.TotalCount = listClients.Count;
