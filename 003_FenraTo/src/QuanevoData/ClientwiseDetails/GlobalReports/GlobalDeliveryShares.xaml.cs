@@ -1087,7 +1087,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                 listClients = new List<getClientlisttable>();
 
                 IsLoading = false;
-                if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out listClients))
+                if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients))
                 {
 
                     if (IsOkClick)
