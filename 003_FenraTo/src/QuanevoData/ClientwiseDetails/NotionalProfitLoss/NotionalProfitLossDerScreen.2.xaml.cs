@@ -48,9 +48,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
                 if ((e.UserState as string) == "LostFocus") // part for calling when acc no lost focus to calculate acc name and setting obj and if acc nem None then blank grid
                 {
                     IsLoading = false;
-                    // Using & instead of && means both sides always run, so Execute is called even
-                    // when ErrorHandle reports an error.
-                    if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out listClients, true)) {
+                    if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients, true)) {
                         if (listClients.Count > 0) {
                             txtAccName.Text = listClients[0].FIBSACCT;
 
@@ -79,7 +77,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
                     gridNationalProfitLossDer.ItemsSource = _listNotionalProfitLossDerEntity = new List<NotionalProfitLossDerEntity>();
                     IsLoading = false;
 
-                    if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out listClients, false)) {
+                    if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients, false)) {
                         if (listClients.Count > 0) {
                             // ISOkClick chooses between loading the list for navigation and going
                             // straight to printing.
@@ -130,7 +128,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
                     }
                 } else {
                     IsLoading = false;
-                    if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out listClients, false) && listClients != null && listClients.Count > 0) {
+                    if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients, false) && listClients != null && listClients.Count > 0) {
                         txtAccName.Text = listClients[0].FIBSACCT;
 
                         objNotPrfLossFilterCriteria.OOWNCODE = listClients[0].OOWNCODE;
@@ -155,7 +153,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss {
         private void objQuanevo_getScripMasterCompleted(object sender, getScripMasterCompletedEventArgs e) {
             IsLoading = false;
             objQuanevo.getScripMasterCompleted -= new EventHandler<getScripMasterCompletedEventArgs>(objQuanevo_getScripMasterCompleted);
-            if (DeCompressor.ErrorHandle(e.Error) & DeCompressor.Execute(e.Result, out listClients, false) && listClients != null && listClients.Count > 0) {
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out listClients, false) && listClients != null && listClients.Count > 0) {
                 txtAccName.Text = listClients[0].FIBSACCT;
                 objNotPrfLossFilterCriteria.OOWNCODE = listClients[0].OOWNCODE;
                 objNotPrfLossFilterCriteria.FIBSACCT = listClients[0].FIBSACCT;
