@@ -16,11 +16,12 @@ namespace AppControls
            
             LayoutGroup gr = new LayoutGroup();
             
-            // Setting this group as the content of a frame that is never shown does not add it to
-            // any visual tree.
+            // The frame holds this group as its content only during setup, so the group can still
+            // be added to a layout.
             g.Content = this;
             g.Header = this.Header;
             g.Background = new SolidColorBrush(Colors.Red);
+            g.Content = null;
         }
         #endregion
         
