@@ -377,6 +377,9 @@ namespace Model
         public string FDI_Issue_Date { get; set; }
 
         [DataMember]
+        public string FDI_Place_Of_Issue { get; set; }
+
+        [DataMember]
         public string FDI_Registration_No { get; set; }
 
         [DataMember]
