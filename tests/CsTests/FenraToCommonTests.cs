@@ -4,6 +4,10 @@ using FenraTo.AuditReport;
 using FenraTo.DraleVik;
 using Xunit;
 
+// Mono now and then fails to load a method of FenraTo.exe ("Method has zero rva") when test classes
+// load it on several threads at once; the tests run one class after another.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace CsTests
 {
     // WPF-free helpers of 003's small folders (AuditReport, Common, ...).
