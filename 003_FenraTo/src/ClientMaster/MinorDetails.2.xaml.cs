@@ -217,23 +217,32 @@ namespace FenraTo.ClientMaster
                     }
                     else
                     {
-                        MinorGuardianContext.Cguardianaddress1 = null;
-                        MinorGuardianContext.Cguardianaddress2 = null;
-                        MinorGuardianContext.Cguardianaddress3 = null;
-                        MinorGuardianContext.Cguardianpincode = 0;
-                        MinorGuardianContext.Cguardiancity = null;
-                        MinorGuardianContext.Cguardiancountry = null;
-                        MinorGuardianContext.Cguardianstate = null;
-                        MinorGuardianContext.Cguardiantel1 = null;
-                        MinorGuardianContext.Cguardiantel2 = null;
-                        MinorGuardianContext.Cguardiantel3 = null;
-                        MinorGuardianContext.Cguardianmobile1 = null;
-                        MinorGuardianContext.Cguardianfaxno = null;
+                        ClearMinorGuardian();
                     }
                     _chkSelectedindex = false;
                 }
             }
 
+        }
+
+        /// <summary>
+        /// Clears the first guardian's address. The pincode is reset to 0, while the other
+        /// guardian fields become null.
+        /// </summary>
+        private void ClearMinorGuardian()
+        {
+            MinorGuardianContext.Cguardianaddress1 = null;
+            MinorGuardianContext.Cguardianaddress2 = null;
+            MinorGuardianContext.Cguardianaddress3 = null;
+            MinorGuardianContext.Cguardianpincode = 0;
+            MinorGuardianContext.Cguardiancity = null;
+            MinorGuardianContext.Cguardiancountry = null;
+            MinorGuardianContext.Cguardianstate = null;
+            MinorGuardianContext.Cguardiantel1 = null;
+            MinorGuardianContext.Cguardiantel2 = null;
+            MinorGuardianContext.Cguardiantel3 = null;
+            MinorGuardianContext.Cguardianmobile1 = null;
+            MinorGuardianContext.Cguardianfaxno = null;
         }
 
         /// <summary>
@@ -425,19 +434,7 @@ namespace FenraTo.ClientMaster
                     }
                     else
                     {
-                        MinorGuardianContext.Cguardianaddress1 = null;
-                        MinorGuardianContext.Cguardianaddress2 = null;
-                        MinorGuardianContext.Cguardianaddress3 = null;
-                        // The pincode is reset to 0, while the other guardian fields become null.
-                        MinorGuardianContext.Cguardianpincode = 0;
-                        MinorGuardianContext.Cguardiancity = null;
-                        MinorGuardianContext.Cguardiancountry = null;
-                        MinorGuardianContext.Cguardianstate = null;
-                        MinorGuardianContext.Cguardiantel1 = null;
-                        MinorGuardianContext.Cguardiantel2 = null;
-                        MinorGuardianContext.Cguardiantel3 = null;
-                        MinorGuardianContext.Cguardianmobile1 = null;
-                        MinorGuardianContext.Cguardianfaxno = null;
+                        ClearMinorGuardian();
                     }
                     _chkSelectedindex = false;
                 }
