@@ -102,13 +102,7 @@ namespace FenraTo.DayToDay
             FillStockCategory();
             EnableButtons(false);
             this.Loaded += OpeningStock_Loaded;            
-            viewScripDetails.FocusedColumnChanged += viewScripDetails_FocusedColumnChanged;
-            viewScripDetails.PreviewKeyPressed += viewScripDetails_PreviewKeyPressed;
-            viewScripDetails.CellValueChanged += viewScripDetails_CellValueChanged;
-            IsLoading = true;           
-            _proxy = ServiceFactory.CreateDayToDayClient();
-            _proxy.CheckRoleOpeningBooksCompleted += new EventHandler<CheckRoleOpeningBooksCompletedEventArgs>(_proxy_CheckRoleOpeningBooksCompleted);
-            _proxy.CheckRoleOpeningBooksAsync(null);
+            StartOpeningStock();
             _OptionType = "brOpeningSto80";
             viewScripDetails.ReportCode = "895";                                
         }
@@ -156,18 +150,27 @@ namespace FenraTo.DayToDay
                 {
                     txtclCode.IsEnabled = false;
                     FillStockCategory();
-                    viewScripDetails.FocusedColumnChanged += viewScripDetails_FocusedColumnChanged;
-                    viewScripDetails.PreviewKeyPressed += viewScripDetails_PreviewKeyPressed;
-                    viewScripDetails.CellValueChanged += viewScripDetails_CellValueChanged;
-                    IsLoading = true;
-                    _proxy = ServiceFactory.CreateDayToDayClient();
-                    _proxy.CheckRoleOpeningBooksCompleted += new EventHandler<CheckRoleOpeningBooksCompletedEventArgs>(_proxy_CheckRoleOpeningBooksCompleted);
-                    _proxy.CheckRoleOpeningBooksAsync(null);
+                    StartOpeningStock();
                 }
                 if (_OptionType == "brOpeningSto80") TabHeader = "Opening Stock";
                 else if (_OptionType == "brPersonalAd2707") { TabHeader = "Receipt Entries Movement"; }  
             }                         
         }              
+
+        /// <summary>
+        /// Hooks the opening-stock grid handlers and asks the server for the user's opening-books
+        /// role; the screen stays busy until the reply.
+        /// </summary>
+        private void StartOpeningStock()
+        {
+            viewScripDetails.FocusedColumnChanged += viewScripDetails_FocusedColumnChanged;
+            viewScripDetails.PreviewKeyPressed += viewScripDetails_PreviewKeyPressed;
+            viewScripDetails.CellValueChanged += viewScripDetails_CellValueChanged;
+            IsLoading = true;
+            _proxy = ServiceFactory.CreateDayToDayClient();
+            _proxy.CheckRoleOpeningBooksCompleted += new EventHandler<CheckRoleOpeningBooksCompletedEventArgs>(_proxy_CheckRoleOpeningBooksCompleted);
+            _proxy.CheckRoleOpeningBooksAsync(null);
+        }
 
         #endregion
 
