@@ -11,6 +11,7 @@ using DevExpress.Xpf.Editors.Settings;
 using FenraTo.LDErrorWriter;
 using Model;
 using System.IO;
+using System.Globalization;
 using FenraTo.Import;
 
 
@@ -271,7 +272,8 @@ namespace FenraTo.DayToDay
         private void leNarrationCode_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
             getNarrationmaster currentrecord = this.leNarrationCode.SelectedItem as getNarrationmaster;
-            // When the selection is cleared, SelectedItem is null and this dereference throws.
+            // When the selection is cleared, SelectedItem is null and the narrations are left as they are.
+            if (currentrecord == null) return;
             cTxtNarr1.Text = currentrecord.NARRATION1;
             cTxtNarr2.Text = currentrecord.NARRATION2;
             cTxtNarr3.Text = currentrecord.NARRATION3;
@@ -1071,33 +1073,30 @@ namespace FenraTo.DayToDay
                                         if (ImageExtensions.Contains(fi.Extension.ToUpperInvariant()))
                                         {
                                             lcVarFile = UploadFile(fi, "test", UploadVar);
-                                            string[] varSplitData = lcVarFile.Split('_');
-                                            // The image file name is split on '_' and read as
+                                            string[] varSplitData = Path.GetFileNameWithoutExtension(lcVarFile).Split('_');
+                                            // The image file name, without its extension, is split on '_' and read as
                                             // cheque number, then amount, then deposit date in
                                             // MMddyyyy form, so a name with fewer than three parts
                                             // throws here and the whole import stops in the outer
-                                            // catch. Convert.ToInt32 also means a cheque number
-                                            // with leading zeros loses them before it is compared
-                                            // with CCHEQUENO as text.
-                                            var chequeno = Convert.ToInt32(varSplitData[0]);
+                                            // catch. The cheque number is kept as text, so leading
+                                            // zeros remain when it is compared with CCHEQUENO.
+                                            var chequeno = varSplitData[0];
                                             var amounttemp = varSplitData[1];
 
                                             string val, val1; val = val1 = string.Empty;
                                             double Amount = 0;
                                             // An amount segment with both '.' and 'E' is read as
-                                            // scientific notation, keeping only the digits before
-                                            // the dot and multiplying them by 100000. For example
-                                            // "5.0E5" gives 5 * 100000 = 500000. When that parse
-                                            // fails, Amount stays 0 and the file matches no row.
+                                            // scientific notation in paise, like the plain form
+                                            // below. For example "1.5E7" gives 15000000 / 100 =
+                                            // 150000. When that parse fails, Amount stays 0 and
+                                            // the file matches no row.
                                             if (amounttemp.Contains('.') && amounttemp.Contains('E'))
                                             {
                                                 string str = amounttemp;
-                                                char[] del = { '.' };
-                                                string[] sub = str.Split(del);
 
                                                 try
                                                 {
-                                                    Amount = Convert.ToDouble(Convert.ToInt32(sub[0]) * 100000);
+                                                    Amount = Convert.ToDouble(str, CultureInfo.InvariantCulture) / 100;
                                                 }
                                                 catch (Exception ex)
                                                 {
@@ -1109,11 +1108,12 @@ namespace FenraTo.DayToDay
                                             {
                                                 // In the plain form the last two characters of the
                                                 // amount segment are dropped first, and the
-                                                // remaining digits are then joined back with a
-                                                // decimal point before the conversion.
+                                                // remaining digits, in paise, are then joined back
+                                                // with a decimal point before their last two, so
+                                                // "150050.0" gives 1500.50.
                                                 int i = varSplitData[1].Length;
                                                 amounttemp = varSplitData[1].Substring(0, i - 2);
-                                                val = amounttemp.Substring(amounttemp.Length - 3, amounttemp.Length - 5);
+                                                val = amounttemp.Substring(amounttemp.Length - 2);
                                                 val1 = amounttemp.Substring(0, amounttemp.Length - 2);
                                                 val1 = val1 + "." + val;
                                                 Amount = Convert.ToDouble(val1);
