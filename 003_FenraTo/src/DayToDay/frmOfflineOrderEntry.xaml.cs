@@ -295,9 +295,7 @@ namespace FenraTo.DayToDay
         {
             try
             {
-                objOffline.BatchNumber = Convert.ToInt32(txtBatchNo.Text);
                 objOffline.Fluctuation = Convert.ToDouble(txtFluctuation.Text);
-                objOffline.tradedPrice = Convert.ToInt32(txtTradedPrice.Text);
                 objOffline.FinancialDate = Convert.ToDateTime(dtFinancialDate.EditValue);
                 objOffline.POADate = Convert.ToDateTime(dtPoadate.EditValue);
                 objOffline.TransactionDate = Convert.ToDateTime(dtTransactionDate.EditValue);
@@ -315,6 +313,8 @@ namespace FenraTo.DayToDay
                     objOffline.BookType = GrpID.GROUPCODE;
                     string str = string.Concat(GrpID.EXCHCODE, ",", GrpID.GROUPCODE, ",", GrpID.VALLAN);
                 }
+                objOffline.BatchNumber = Convert.ToInt32(txtBatchNo.Text);
+                objOffline.tradedPrice = Convert.ToInt32(txtTradedPrice.Text);
             }
             catch (Exception ex)
             {
@@ -482,6 +482,7 @@ namespace FenraTo.DayToDay
                         }
                         Alltext = reader.ReadLine();
                     }
+                    grdCashEquil.ItemsSource = null;
                     grdCashEquil.ItemsSource = _CashEquilItemSource;
                 }
             }
@@ -1046,6 +1047,7 @@ namespace FenraTo.DayToDay
                     day = ServiceFactory.CreateDayToDayClient();
                     day.getExchnageAndClosingMarketCompleted += (src, e2) =>
                     {
+                        this.IsLoading = false;
                         if (DeCompressor.ErrorHandle(e2.Error))//For Handing Any Error
                         {
                             grdCashEquil.SetCellValue(tblCashEquil.FocusedRowHandle, grdCashEquil.Columns["Market"], Convert.ToDouble(e2.Result.ToString()));
