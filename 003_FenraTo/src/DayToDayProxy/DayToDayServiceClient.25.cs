@@ -7,8 +7,8 @@ namespace FenraTo.DayToDayProxy
     {
         /// <summary>
         /// Each Async method here queues the service call on a thread-pool task and returns at
-        /// once, before the call has started. Nothing is handed back, so the caller cannot wait on
-        /// the call, read its result or tell when it has finished.
+        /// once, before the call has started. This one raises PoatoBenSaveCompleted when the call
+        /// ends, with any failure in Error.
         /// </summary>
         public void PoatoBenSaveAsync(string tcPoaxmlfile, System.DateTime tdPoadate, string tcPledgeeDpcode, string tcPledgeeDpid, string tcMarginreqfile, string tcMachineIP, string tcEntryDoneAt, System.DateTime tdExecutiondate, object userState = null)
         {
@@ -17,19 +17,23 @@ namespace FenraTo.DayToDayProxy
             // sequenced by the caller.
             System.Threading.Tasks.Task.Factory.StartNew(delegate
             {
+                System.Exception _Exception = null;
                 try
                 {
                     // The call uses the channel owned by this client. If the client is closed or
-                    // aborted before the task runs, the call fails inside the task, not at the
-                    // call site.
+                    // aborted before the task runs, the call fails inside the task and the failure
+                    // reaches the handler through Error.
                     base.Channel.PoatoBenSave(tcPoaxmlfile, tdPoadate, tcPledgeeDpcode, tcPledgeeDpid, tcMarginreqfile, tcMachineIP, tcEntryDoneAt, tdExecutiondate);
                 }
                 catch (System.Exception e)
                 {
-                    // Only the message text is carried into the FaultException. The original
-                    // exception type, inner exception and stack trace are dropped here.
-                    throw new System.ServiceModel.FaultException(e.Message);
+                    _Exception = e;
                 }
+                System.Windows.Application.Current.Dispatcher.BeginInvoke(new System.Action(() => {
+                    if (this.PoatoBenSaveCompleted != null) {
+                        this.PoatoBenSaveCompleted(this, new System.ComponentModel.AsyncCompletedEventArgs(_Exception, false, userState));
+                    }
+                }));
             });
         }
         
