@@ -566,8 +566,8 @@ namespace FenraTo.DayToDayProxy {
 
         /// <summary>
         /// Account number lookup that also reports role buttons. In the in-process branch the ref
-        /// array is filled but RoleButton is not rebuilt from it, unlike the other role-button
-        /// calls. The value reported at line 509 is therefore whatever RoleButton already held.
+        /// array is filled and RoleButton is then rebuilt from it, as in the other role-button
+        /// calls.
         /// </summary>
         public void getAccountNumberAsync(string ClientCode, string AccountNumber, string tcOptionType, object userState = null) {
             System.Threading.ThreadPool.QueueUserWorkItem(delegate
@@ -581,6 +581,7 @@ namespace FenraTo.DayToDayProxy {
                     {
                         BLL.bllYesBankReceipt objbllYesBankReceipt = new BLL.bllYesBankReceipt(CurrentUserObj);
                         mResult = objbllYesBankReceipt.GetAccountNumber(ClientCode, AccountNumber, tcOptionType, ref RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
                     }
                     else
                     {
