@@ -520,10 +520,10 @@ namespace FenraTo.DayToDayProxy {
                 completion.mResult = null;
                 try {
                     if (client.TwoTier) {
-                        // The ref argument fills RoleButtonArrey, but this path does not copy it
-                        // into RoleButton, so in two-tier mode the event reports whatever
-                        // RoleButton held before this call.
+                        // The ref argument fills RoleButtonArrey; the next line copies it into
+                        // RoleButton so that the event reports the role buttons of this call.
                         completion.mResult = new BLL.bllPledgeCharges(client.CurrentUserObj).getPledgeChargesDetail(ref client.RoleButtonArrey);
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
                     } else {
                         DayToDayServiceClient remote = ServiceFactory.CreateDayToDayClient();
                         // In remote mode the out parameter writes RoleButton directly, and Raise
