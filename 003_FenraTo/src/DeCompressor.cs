@@ -34,7 +34,10 @@ namespace FenraTo
                 return false;
             }
 
-            vXElement = XDocument.Load(UnZipFile(vZipFile)).Root;
+            StreamReader vReader = UnZipFile(vZipFile);
+            if (vReader == null)
+                return false;
+            vXElement = XDocument.Load(vReader).Root;
 
             return true;
         }
@@ -309,7 +312,10 @@ namespace FenraTo
 
         public static byte[] UnZipData(clsZipFile oZipClass)
         {
-            MemoryStream ms = new MemoryStream(UnZip(oZipClass, true, ".xml"));
+            byte[] unzipped = UnZip(oZipClass, true, ".xml");
+            if (unzipped == null)
+                return null;
+            MemoryStream ms = new MemoryStream(unzipped);
             StreamReader reader = new StreamReader(ms);
             byte[] oBytes = null;
             using (var inStream = new MemoryStream())
@@ -321,7 +327,10 @@ namespace FenraTo
         }
         public static StreamReader UnZipFile(clsZipFile oZipClass)
         {
-            MemoryStream ms = new MemoryStream(UnZip(oZipClass, true, ".xml"));
+            byte[] unzipped = UnZip(oZipClass, true, ".xml");
+            if (unzipped == null)
+                return null;
+            MemoryStream ms = new MemoryStream(unzipped);
             StreamReader reader = new StreamReader(ms);
             return reader;
         }
