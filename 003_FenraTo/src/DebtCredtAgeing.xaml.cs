@@ -460,7 +460,8 @@ namespace FenraTo
                 if (emp != null)
                     emp.NSelect = true;
 
-                leBranch.SelectedItems.Add(emp);
+                if (emp != null)
+                    leBranch.SelectedItems.Add(emp);
 
             }
 
