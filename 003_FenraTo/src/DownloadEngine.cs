@@ -23,7 +23,7 @@ namespace FenraTo
         private MISReportsServiceClient _Proxy = null;
         private MyServiceClient _ReportDataProxy = null;
         /// <summary>
-        /// Chunks keep being requested until the offset reaches this bound.
+        /// Chunks keep being requested until a short chunk arrives or the offset reaches this bound.
         /// </summary>
         private  long fileSize =  6147483647;
 
@@ -40,7 +40,8 @@ namespace FenraTo
             this.LocalFilePath = LocalFilePath;
             _Proxy = ServiceFactory.CreateMISReportsClient();
             // The completion handler is attached after the first request has been started.
-            // I64Offset is only reset to 0 when a download finishes.
+            // I64Offset is reset to 0 before each download starts.
+            I64Offset = 0;
             _Proxy.DownloadPDFAsync(DocURI, I64Offset, i32ChunkSize, null);
             _Proxy.DownloadPDFCompleted += new EventHandler<FenraTo.MISReportProxy.DownloadPDFCompletedEventArgs>(_Proxy_DownloadPDFCompleted);
         }
@@ -50,6 +51,7 @@ namespace FenraTo
             _DocURI = DocURI;
             this.LocalFilePath = LocalFilePath;
             _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
+            I64Offset = 0;
             _ReportDataProxy.DownloadPDFAsync(DocURI, I64Offset, i32ChunkSize, null);
             _ReportDataProxy.DownloadPDFCompleted += new EventHandler<FenraTo.ReportDataProxy.DownloadPDFCompletedEventArgs>(_ReportDataProxy_DownloadPDFCompleted);
         }
@@ -66,7 +68,7 @@ namespace FenraTo
                 WriteIntoFile(FileContent);
                 I64Offset += i32ChunkSize;
 
-                if (I64Offset < fileSize)
+                if (FileContent != null && FileContent.Length == i32ChunkSize && I64Offset < fileSize)
                 {
                     if (SiteName == "Web")
                         _Proxy.DownloadPDFAsync(_DocURI, I64Offset, i32ChunkSize, null);
@@ -77,7 +79,8 @@ namespace FenraTo
                 {
                     // The offset is reset so that the next download starts from the beginning.
                     I64Offset = 0;
-                    fileStream.Close();
+                    if (fileStream != null)
+                        fileStream.Close();
 
                     DownloadFileCompleted(LocalFilePath);
                 }
@@ -105,17 +108,25 @@ namespace FenraTo
         {
             try
             {
-                // Nothing is written when no stream was opened. Write failures are caught and
-                // ignored, and the chunk loop carries on.
-                if (fileStream != null)
+                // Nothing is written when no stream was opened or no data came. Write failures
+                // close the stream and are rethrown.
+                if (fileStream != null && data != null)
                 {
                     fileStream.Write(data, 0, data.Length);
                 }
             }
             catch (Exception)
             {
-
+                CloseFileStream();
+                throw;
             }
+        }
+
+        private void CloseFileStream()
+        {
+            if (fileStream != null)
+                fileStream.Close();
+            fileStream = null;
         }
 
         /// <summary>
@@ -174,7 +185,10 @@ namespace FenraTo
                 DownloadContent(FileContent, "Web");
             }
             else
+            {
+                CloseFileStream();
                 throw new Exception(e.Error.Message);
+            }
         }
 
         private void _ReportDataProxy_DownloadPDFCompleted(object sender, FenraTo.ReportDataProxy.DownloadPDFCompletedEventArgs e)
@@ -186,7 +200,10 @@ namespace FenraTo
 
             }
             else
+            {
+                CloseFileStream();
                 throw new Exception(e.Error.Message);
+            }
         }
     }
 }
