@@ -725,6 +725,7 @@ namespace FenraTo.DraleVik
             {
                 _ListBackUp = _listItemsSource;
             }
+            else _ListBackUp = null;
             dxWindow.Closed += new EventHandler(obj_Closed);
             dxWindow.ShowDialog();
         }
@@ -816,6 +817,7 @@ namespace FenraTo.DraleVik
                 if (FieldName.Equals("NSELECT"))
                 {
                     // Reads row handle 0. With an empty grid there is no row 0 to read.
+                    if (grCtclTemplate.GetCellValue(0, FieldName) == null) return;
                     int val = (int)grCtclTemplate.GetCellValue(0, FieldName);
                     for (int i = 0; i < grCtclTemplate.VisibleRowCount; i++)
                     {
@@ -967,6 +969,10 @@ namespace FenraTo.DraleVik
         void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
+            if (CurrCRUDState == "Inserted") { crud.CurrFormState = FormStates.Add; EnabledControls(true); }
+            else if (CurrCRUDState == "Updated") { crud.CurrFormState = FormStates.Edited; txtTemplateName.IsEnabled = ccboType.IsEnabled = true; }
+            crud.CancelTransaction();
             MessageHelper.Show(e.Message);
         }
 
@@ -1200,6 +1206,7 @@ namespace FenraTo.DraleVik
             // The list comes from the dialog grid, which is filled only when GetTempMaster
             // completes. Clicking Apply before that leaves it null.
             lstTempMaster = objInstruTempMaster.grdTemplateMaster.ItemsSource as List<getCTCLTemplateMaster>;
+            if (lstTempMaster == null) return;
             strTempList = new System.Text.StringBuilder();
             foreach (var item in lstTempMaster)
             {
