@@ -101,7 +101,7 @@ namespace FenraTo.DraleVik
 
             // Only rows with NSelect set are sent. If none are ticked, no save request is made and
             // no loading state is shown.
-            _DigitalContract = ((from tr in (leContract.ItemsSource as List<DigitalContract>) where tr.NSelect select tr)).ToList();
+            _DigitalContract = ((from tr in ((leContract.ItemsSource as List<DigitalContract>) ?? new List<DigitalContract>()) where tr.NSelect select tr)).ToList();
 
             if (_DigitalContract != null && _DigitalContract.Count>0)
             {
@@ -319,7 +319,9 @@ namespace FenraTo.DraleVik
         {
             // The account name box follows the lookup selection. The name is taken from FIBSACCT
             // of the selected row.
-            txtAccName.Text = (leAccCode.SelectedItem as getClientlisttable).FIBSACCT;
+            var selAcc = leAccCode.SelectedItem as getClientlisttable;
+            txtAccName.Text = selAcc != null ? selAcc.FIBSACCT : string.Empty;
+            if (selAcc == null) return;
             // The pager handler updates CurrentPos before it sets SelectedIndex, and that raises
             // this event again. The comparison stops a second load for the same account. A pick
             // made directly in the lookup still triggers a load.
