@@ -60,7 +60,7 @@ namespace FenraTo.DraleVik
         {
             biPrintPropertiesView.IsBusy = false;
             // Detach first so this client raises the handler only once per request.
-            _mClient.LoadExpiryDateCompleted -= new EventHandler<LoadExpiryDateCompletedEventArgs>(_mClient_LoadExpiryDateCompleted);
+            ((AddonServiceClient)sender).LoadExpiryDateCompleted -= new EventHandler<LoadExpiryDateCompletedEventArgs>(_mClient_LoadExpiryDateCompleted);
             List<ListContainer> L = new List<ListContainer>();
             // The result must hold at least two lists: index 0 fills the expiry dates and index 1
             // the option types.
@@ -100,7 +100,7 @@ namespace FenraTo.DraleVik
         private void btnSearch_Click(object sender, RoutedEventArgs e)
         {
             // Both busy flags are cleared in _mClient_LoadEquateDataCompleted, on success and on
-            // failure alike.
+            // failure alike, or below when a strike field cannot be read.
             biPrintPropertiesView.IsBusy = true;
             grCtcl.ShowLoadingPanel = true;
             grCtcl.ItemsSource = null;
@@ -108,7 +108,25 @@ namespace FenraTo.DraleVik
             _mClient.LoadEquateDataCompleted += new EventHandler<LoadEquateDataCompletedEventArgs>(_mClient_LoadEquateDataCompleted);
             // An empty strike field is sent as 0 ("" -> 0, "150" -> 150). Non-numeric text throws
             // FormatException, and a value beyond int range throws OverflowException.
-            _mClient.LoadEquateDataAsync(cmbSegment.Text, cmbCode.Text, cmbSymbol.Text, ctxtSeries.Text, ctxtName.Text, cmbExpiryDate.Text, cmbOptionType.Text, string.IsNullOrEmpty(ctxtFrom.Text) ? 0 :Convert.ToInt32(ctxtFrom.Text), string.IsNullOrEmpty(ctxtTo.Text) ? 0 : Convert.ToInt32(ctxtTo.Text), DateChange);
+            try
+            {
+                _mClient.LoadEquateDataAsync(cmbSegment.Text, cmbCode.Text, cmbSymbol.Text, ctxtSeries.Text, ctxtName.Text, cmbExpiryDate.Text, cmbOptionType.Text, string.IsNullOrEmpty(ctxtFrom.Text) ? 0 :Convert.ToInt32(ctxtFrom.Text), string.IsNullOrEmpty(ctxtTo.Text) ? 0 : Convert.ToInt32(ctxtTo.Text), DateChange);
+            }
+            catch (FormatException)
+            {
+                ResetSearchBusy();
+            }
+            catch (OverflowException)
+            {
+                ResetSearchBusy();
+            }
+        }
+
+        private void ResetSearchBusy()
+        {
+            _mClient.LoadEquateDataCompleted -= new EventHandler<LoadEquateDataCompletedEventArgs>(_mClient_LoadEquateDataCompleted);
+            biPrintPropertiesView.IsBusy = false;
+            grCtcl.ShowLoadingPanel = false;
         }
 
         private void cmbSegment_SelectedIndexChanged(object sender, RoutedEventArgs e)
