@@ -242,8 +242,8 @@ namespace FenraTo.DraleVik
                             Source = _clientList.Where(x => x.clientName.StartsWith(lcFilter)).OrderBy(x => x.clientName).ToList();
                             gcUds.GridControl.ItemsSource = Source;
                         }
-                        gcUds.GridControl.ShowLoadingPanel = false;
                     }
+                    gcUds.GridControl.ShowLoadingPanel = false;
                 }
             }
             catch (Exception SearchException)
@@ -930,7 +930,7 @@ namespace FenraTo.DraleVik
                 cboPayMode.Visibility = Visibility.Collapsed;
                 MessageHelper.Show(lcProceedVal);
             }
-            else if (e.Error.Message != null)
+            else
             {
                 IsActive(true);
                 CRUDD.CancelTransaction();
