@@ -557,9 +557,9 @@ namespace FenraTo.DraleVik
                     base.AddTabItem(objpaymentDetails, "Cheque Printout");
                 }
             }
-            else if (e.Error.Message != null)
+            else
             {
-                // Here e.Error is read directly. This branch is reached when the error check fails
+                // This branch is reached when the error check fails
                 // or the result is null.
                 CRUDD.CancelTransaction();
             }
