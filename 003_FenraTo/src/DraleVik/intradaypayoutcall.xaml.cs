@@ -41,8 +41,10 @@ namespace FenraTo.DraleVik
 
         public void OkClick()
         {
-            // Throws if no exchange is selected, because the selected item is cast and then read.
-            string sExch = ((Model.getExchangemaster)cboExchange.SelectedItem).CODE;
+            // Nothing is handed on until an exchange is selected.
+            Model.getExchangemaster oExch = cboExchange.SelectedItem as Model.getExchangemaster;
+            if (oExch == null) return;
+            string sExch = oExch.CODE;
             // The grid rows edit these same list objects, so series changes the user makes in the
             // popups are what gets handed on.
             System.Collections.Generic.List<Model.DefaultBankDetails> lstBank = (List<Model.DefaultBankDetails>)leBank.ItemsSource;
