@@ -73,7 +73,10 @@ namespace FenraTo.Export
                 mClient.GetFTBrokerageExportCompleted += (src, e) =>
                     {
                         // Runs when the service replies, success or error; the Save button and the
-                        // filter controls are re-enabled on every path.
+                        // filter controls are re-enabled on every path. A reply after Dispose
+                        // is ignored.
+                        if (navCrud == null)
+                            return;
                         IsLoading = false;
                         navCrud.EnableButton(AppControls.ButtonType.SaveType, true);
                         List<ListContainer> collOutputContainer = null;
