@@ -38,7 +38,7 @@ namespace FenraTo
             string uri = string.Format("{0}LDReportService.svc", CurrentCompany.ReportURI);
             if (uri.Contains("https"))
             {
-                System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3 | System.Net.SecurityProtocolType.Tls | System.Net.SecurityProtocolType.Tls11 | System.Net.SecurityProtocolType.Tls12;
+                System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls | System.Net.SecurityProtocolType.Tls11 | System.Net.SecurityProtocolType.Tls12;
                 binding.Security.Mode = BasicHttpSecurityMode.Transport;
             }
             var address = new EndpointAddress(uri);
