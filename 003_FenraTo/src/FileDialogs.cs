@@ -52,7 +52,16 @@ namespace FenraTo
         {
             // Multiselect may be set after the constructor copied it, so it is passed on here.
             _OpenFileDialog.Multiselect = Multiselect;
-            return _OpenFileDialog.ShowDialog();
+            Boolean? result = _OpenFileDialog.ShowDialog();
+            if (result == true)
+            {
+                File = new FileInfo(_OpenFileDialog.FileName);
+                List<FileInfo> files = new List<FileInfo>();
+                foreach (String name in _OpenFileDialog.FileNames)
+                    files.Add(new FileInfo(name));
+                Files = files;
+            }
+            return result;
         }
 
         /// <summary>
@@ -196,7 +205,10 @@ namespace FenraTo
 
         public Boolean? ShowDialog()
         {
-            return _SaveFileDialog.ShowDialog();
+            Boolean? result = _SaveFileDialog.ShowDialog();
+            if (result == true)
+                SafeFileName = _SaveFileDialog.SafeFileName;
+            return result;
         }
 
         /// <summary>
