@@ -52,7 +52,8 @@ namespace FenraTo
                     else
                     {
                         txtRePassword.IsEnabled = txtPassword.IsEnabled = false;
-                        AppControls.MyMessageHelper.ShowMessage("Verification Code not matching.", null);
+                        if (txtOtp.Text.Length >= this.VerificationCode.Length)
+                            AppControls.MyMessageHelper.ShowMessage("Verification Code not matching.", null);
                     }
                 }
                 else
