@@ -192,6 +192,14 @@ namespace FenraTo
                     file.FileStoreUrl = e.Result.FileStoreUrl;
                 }
             }
+            else
+            {
+                _files.Clear();
+                if (UploadCompleted != null)
+                {
+                    UploadCompleted(false, new UploadEventArgs(false, e.Error.Message));
+                }
+            }
         }
         #endregion
     }
