@@ -156,7 +156,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
         {                
             btnBasic.IsEnabled = true;
             base.IsLoading = false;
-            System.Collections.Generic.List<Model.clsZipFile>  values = e.Result;
+            System.Collections.Generic.List<Model.clsZipFile>  values = e.Error == null ? e.Result : null;
             if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
             {
                 if (e.lstError != null && e.lstError.Count > 0)
@@ -581,7 +581,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesI
 
             if (seriesobj.SERIESTYPE == "Daily")
             {
-                if (seriesobj.SERIESDATE == null || seriesobj.SERIESDATE != dtxtTransactiondate.DateTime)
+                if (seriesobj.SERIESDATE == null || seriesobj.SERIESDATE.Value.Date != dtxtTransactiondate.DateTime.Date)
                 {
                     MessageHelper.Show("Series not available for the Series date selected", "Series Selection Problem", ccboSeries);
                     return true;
