@@ -27,6 +27,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesII
         Uploader UploadVar = null;
         List<Model.GetFirmMaster> mFirmdetails;
         int tnfirmcount = new int();
+        Exception mTransferError = null;
         private App app = (App)System.Windows.Application.Current;
         #endregion
         /// <summary>
@@ -250,6 +251,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesII
                         // example, ticking "A,B,C" sets it to 3, and the UI comes back after the
                         // third reply.
                         tnfirmcount = lcFirmNumber.Count();
+                        mTransferError = null;
                     }
                     // The handler is attached once, before the loop, so one handler receives every
                     // firm's reply.
@@ -404,14 +406,16 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesII
                 // The count is decremented before anything else, so a reply that later throws
                 // still counts toward completion.
                 tnfirmcount--;
+                if (e.Error != null)
+                    mTransferError = e.Error;
                 if (tnfirmcount == 0)
                 {
                     base.IsLoading = false;
                     btnbasic.EnableButton(ButtonType.Import, true);
                     EnableDisable(true);
-                    // Only the last reply's error is checked, and its UserState is null here
+                    // An error from any reply is kept and checked here, and UserState is null
                     // because the calls pass null state.
-                    if (DeCompressor.ErrorHandle(e.Error))
+                    if (DeCompressor.ErrorHandle(mTransferError))
                     {
                         MessageHelper.Show(e.UserState + " Uploaded Successfully", "Import");
                     }
