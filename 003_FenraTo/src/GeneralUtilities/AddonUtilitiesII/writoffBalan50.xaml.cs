@@ -204,7 +204,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilitiesII
         {
             try
             {
-                mWriteoff.getClientlisttableCompleted -= new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
+                ((AddonProxy.AddonServiceClient)sender).getClientlisttableCompleted -= new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
                 search.GridControl.ShowLoadingPanel = false;
                 List<Model.ListContainer> taskList = null;
                 IsLoading = false;
