@@ -109,7 +109,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
         private bool CommandSampleFile()
         {
             mAddonProxy = ServiceFactory.CreateAddonServiceClient();
-            mAddonProxy.getSampleFilesAsync("'BulkInterestRate", "Pipe Delimited", this);
+            mAddonProxy.getSampleFilesAsync("BulkInterestRate", "Pipe Delimited", this);
             return true;
         }
 
