@@ -676,7 +676,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                     }
 
                     // Inside this block OptionName is either 2778 or 32807, so the 2818 test never
-                    // matches here. For 2818 the role check happens nowhere in the shown branches.
+                    // matches here. For 2818 the role check runs at the end of this branch.
                     if (OptionName == "brPersonalAd2778" || OptionName == "brImpindfile2818" || OptionName == "braddon32807")
                     {
                         CheckTradeRole();
@@ -731,7 +731,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                 // and 32807, which show the crud layout.
                 _CurrActionControl = btnbasic;
 
-                if (OptionName == "brAddonUtili2438") CheckTradeRole();
+                if (OptionName == "brAddonUtili2438" || OptionName == "brImpindfile2818") CheckTradeRole();
             }
             else if (OptionName == "brSystemSupp2608" || OptionName == "brSEBIInspec2641")
             {
