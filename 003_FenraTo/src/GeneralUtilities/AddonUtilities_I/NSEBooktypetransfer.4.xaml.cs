@@ -147,7 +147,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                 lcFormatType = "Pipe Delimited";
 
             // This second chain runs after the first, so options handled here override the values
-            // chosen above. Every branch in it except the two below ends with a sample request.
+            // chosen above. Every branch in it ends with a sample request except where noted.
             if (OptionName == "braddon32950")
             {
                 lcFormatType = "Comma Seperated";
@@ -172,6 +172,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             {
                 lcFileTyp = "POA Margin Shortfall";
                 lcFormatType = "Pipe Delimited";
+                mOptionHistory = ServiceFactory.CreateAddonServiceClient();
+                mOptionHistory.getSampleFilesAsync(lcFileTyp, lcFormatType, this,null);
             }
             else if (OptionName == "braddonpart21783")
             {
@@ -197,8 +199,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.OptionHistoryAsync("General Utilities", "Addon Utilies III - Import CC Repledge Valuation - Sample File Clicked", 32987, null);
-                // Assumes an exchange is selected and that it is an ExchSpanMarginSC. With no
-                // selection the cast yields null and the dereference throws.
+                if (!IsSpanExchangeSelected()) return false;
                 string Exchange = (cbcExchange.SelectedItem as ExchSpanMarginSC).EXCHCODE.Trim().ToUpper();
                 string Exchsegment = (cbcExchange.SelectedItem as ExchSpanMarginSC).OPERATION.Trim().ToUpper();             
                 lcFormatType = "Comma Seperated";
@@ -222,8 +223,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                 }
                 else
                 {
-                    // Unmapped operations stop here without a server call. This is the only path
-                    // that returns false.
+                    // Unmapped operations stop here without a server call. This path also
+                    // returns false.
                     MessageHelper.Show("Sample File Not Available for This Exchange Operation", "Sample File Problem");
                     return false;
                 }
@@ -232,16 +233,26 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
             else
             {
-                // Options from the first chain, and braddon32989 via the previous branch, reach
-                // this request with whatever file type and delimiter were set above, even when the
-                // file type is empty.
+                // Options from the first chain reach this request with whatever file type and
+                // delimiter were set above, even when the file type is empty.
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.getSampleFilesAsync(lcFileTyp, lcFormatType, this,null);
             }            
 
-            // True only means no unmapped exchange operation was hit. The sample arrives later
+            // True only means no exchange check stopped the request. The sample arrives later
             // through the async callback, so a request may still fail.
             return true;
+        }
+
+        /// <summary>
+        /// Returns false, after asking the user to select one, when no ExchSpanMarginSC exchange
+        /// is selected.
+        /// </summary>
+        private bool IsSpanExchangeSelected()
+        {
+            if (cbcExchange.SelectedItem is ExchSpanMarginSC) return true;
+            MessageHelper.Show("Please Select Exchange");
+            return false;
         }
 
         /// <summary>
