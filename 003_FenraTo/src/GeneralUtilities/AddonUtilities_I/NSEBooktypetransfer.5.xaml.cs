@@ -199,6 +199,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                     loUtilitySrv = ServiceFactory.CreateUtilityServiceClient();
                     loUtilitySrv.importSegregationalloresponseCompleted += new EventHandler<FenraTo.UtilityServiceProxy.importSegregationalloresponseCompletedEventArgs>(loUtilitySrv_importSegregationalloresponseCompleted);
                     loUtilitySrv.importSegregationalloresponseAsync(CboCCLookup.Text, dtTransDate1.DateTime, lcSegresponsefile);
+                    return;
                 }
                 // These three options fetch lien details when no transfer file is chosen. They
                 // pass an empty file name and empty DP id and code, then return so that the
@@ -246,6 +247,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                     loUtilitySrv = ServiceFactory.CreateUtilityServiceClient();
                     loUtilitySrv.TransferNseBooktypeCompleted += new EventHandler<FenraTo.UtilityServiceProxy.TransferNseBooktypeCompletedEventArgs>(lodata_TransferNseBooktypeCompleted);
                     loUtilitySrv.TransferNseBooktypeAsync(lcNseTranferfile, cboClear.Text, "", 0, OptionName, "", DateTime.Now, "");
+                    return;
 
                 }
 
@@ -314,9 +316,12 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                             {
                                 if (this.lePledDpdetails.SelectedItem is null)
                                 {
-                                    // The loading flag is cleared before the message is shown, so
-                                    // the screen does not stay busy after the early return.
+                                    // The loading state and the controls are restored before the
+                                    // message is shown, so the user can retry after the return.
                                     IsLoading = false;
+                                    EnableDisable(true);
+                                    btnbasic.EnableButton(AppControls.ButtonType.STARTIMPORT, true);
+                                    prgrBar.Visibility = System.Windows.Visibility.Collapsed;
 
                                     MessageHelper.Show("Pledge details does not exist");
                                     return;
@@ -437,11 +442,13 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             // The handler unsubscribes itself so that a later import on the same client does not
             // run it twice.
             loUtilitySrv.importSegregationalloresponseCompleted -= new EventHandler<FenraTo.UtilityServiceProxy.importSegregationalloresponseCompletedEventArgs>(loUtilitySrv_importSegregationalloresponseCompleted);
+            if (!DeCompressor.ErrorHandle(e.Error))
+                return;
             // A result starting with "99" means success. Any other result is shown as a message,
             // with "~" separators removed.
-            if (e.Result.Substring(0, 2) != "99")
+            if (e.Result == null || e.Result.Length < 2 || e.Result.Substring(0, 2) != "99")
             {
-                MessageHelper.Show(e.Result.Replace("~", ""), "Message");
+                MessageHelper.Show((e.Result ?? "").Replace("~", ""), "Message");
 
             }
             else
