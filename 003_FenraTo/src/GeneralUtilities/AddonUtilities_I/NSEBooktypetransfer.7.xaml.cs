@@ -136,11 +136,11 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                     lcMainFileName = objDialog.FileName;
                     gridObreTro.ItemsSource = null;
                 }
-                IsLoading = true;
                 FilePaths = objDialog.FileName;
                 // The whole file is read into memory before upload. A missing or locked file
                 // throws to the caller's catch.
                 byte[] lbFileData = System.IO.File.ReadAllBytes(lcFileName);
+                IsLoading = true;
                 UploadVar = new Uploader(FilePaths, lbFileData);
                 UploadVar.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(UploadVar_UploadError);
                 UploadVar.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(UploadVar_FileUploadCompleted);
@@ -196,8 +196,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
             }
             else if (OptionName == "braddon32987")
             {
-                // This assumes the selected exchange is an ExchSpanMarginSC. With no selection,
-                // the cast gives null and this line throws.
+                if (!IsSpanExchangeSelected()) return;
                 string lcexchcode = ((cbcExchange.SelectedItem as ExchSpanMarginSC).EXCHCODE.Trim()).ToUpper();
                 string lcoperation = ((cbcExchange.SelectedItem) as ExchSpanMarginSC).OPERATION.Trim().ToUpper();
                 IsLoading = true;
@@ -269,7 +268,14 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
         }
         private void btnPath3_Click(object sender, RoutedEventArgs e)
         {
-            txtFoObliga.Text = tcFobgfile = this.UploadFile("");
+            try
+            {
+                txtFoObliga.Text = tcFobgfile = this.UploadFile("");
+            }
+            catch (Exception ex)
+            {
+                FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+            }
         }
         private void actCtrl_Loaded(object sender, RoutedEventArgs e)
         {
