@@ -70,7 +70,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                         }
                         else if (OptionName == "brImpindfile2878" || OptionName == "brAddonUtili2438" ||
                                       OptionName == "braddon32986" || OptionName == "brImpindfile2818" || OptionName == "brImpindfile2902" ||
-                                       OptionName == "brImpindfile2916" || OptionName == "brPersonalAd2877" || OptionName == "brImpindfile2901" ||
+                                       OptionName == "brImpindfile2916" || OptionName == "brPersonalAd2877" || OptionName == "brImpindfile2901" || OptionName == "braddon32989" ||
                                        OptionName == "braddon32987" || OptionName == "braddon32951" || OptionName == "braddon33002" || OptionName == "brImpindfile2926")
                         {
                             btnbasic.EnableButton(ButtonType.Save, false);
