@@ -70,7 +70,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
          }
     
     /// <summary>
-    /// A null Result counts as success here. Any non-null Result is ignored with no message, and
+    /// A null Result counts as success here. Any non-null Result is shown as the message, and
     /// the form keeps its values.
     /// </summary>
     void mclient_SetBeneFiciaryIDMapCompleted(object sender, SetBeneFiciaryIDMapCompletedEventArgs e)
@@ -90,6 +90,10 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                     // Focus is deferred through the dispatcher so it runs after the enable and
                     // read-only changes above have been applied.
                     Dispatcher.BeginInvoke(() => ccboExchange.Focus());
+                }
+                else
+                {
+                    MessageHelper.Show(e.Result);
                 }
             }
         }
@@ -230,13 +234,13 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         }
 
         /// <summary>
-        /// Keeps ctxtDPCode in step with the DP selection. This fails if SelectedItem is not an
+        /// Keeps ctxtDPCode in step with the DP selection. It is cleared if SelectedItem is not an
         /// SCBeneficiaryIDMap, for example after the source is cleared.
         /// </summary>
         private void leDpDetails_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
             Model.SCBeneficiaryIDMap lcdp = leDpDetails.SelectedItem as Model.SCBeneficiaryIDMap;
-            ((TextEdit)ctxtDPCode).Text = lcdp.DPCode;
+            ((TextEdit)ctxtDPCode).Text = lcdp != null ? lcdp.DPCode : String.Empty;
                
         }
                 #region IBaseControl Members
