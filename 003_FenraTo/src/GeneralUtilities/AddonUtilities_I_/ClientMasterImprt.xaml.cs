@@ -70,6 +70,10 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         {
             // Detached first because loClient is replaced by a new client on import.
             loClient.GetRolesDetailsCompleted -= loClient_GetRolesDetailsCompleted;
+            if (!DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty))
+            {
+                return;
+            }
             // The first result element, read as a boolean, decides whether Import is allowed.
             btnbasic.EnableButton(ButtonType.Import, Convert.ToBoolean(e.Result[0]));
 
@@ -361,7 +365,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             IsLoading = false;
             mContainer = null;
 
-            // Starts empty so the counts below still work when the call fails or returns nothing;
+            // Starts empty so the counts below still work when the call returns nothing;
             // every record is then counted as a success.
             lstClientMasterImport = new List<Model.ClientMasterImportList>();
             if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && DeCompressor.Execute<List<Model.ListContainer>>(e.Result, e.Error, out mContainer))
@@ -376,6 +380,10 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                     grClientMasterImport.ItemsSource = lstClientMasterImport;
                     grClientMasterImport.Visibility = Visibility.Visible;
                 }
+            }
+            else
+            {
+                return;
             }
 
             int iSuccessTot = lstClientMasterImport.Count;
@@ -531,6 +539,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             _listContainer = null;
             mContainer = null;
             lstClientMasterImport = null;
+            leDpDetails.SelectedIndexChanged -= new RoutedEventHandler(leDpDetails_SelectedIndexChanged);
             leDpDetails.ItemsSource = null;
             lcmaxPosTranferfile = null;
             strDPCode = null;
@@ -541,7 +550,6 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             _Error = null;
             strFind = null;
             btnPath.Click -= new RoutedEventHandler(btnPath_Click);
-            leDpDetails.SelectedIndexChanged -= new RoutedEventHandler(leDpDetails_SelectedIndexChanged);
             UploadedSuccessfully = null;
             UploadVar = null;
             mStream = null;
