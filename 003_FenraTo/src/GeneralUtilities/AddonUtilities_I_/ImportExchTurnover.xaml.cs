@@ -332,6 +332,14 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                     }
                 }
             }
+            else
+            {
+                foreach (ImportExchTurnoverSC aExch in lstImpExch)
+                {
+                    if (aExch.EXCHANGECODE == e.UserState.ToString())
+                        lnCount--;
+                }
+            }
             // Only when every expected reply has arrived is the handler detached and loading
             // cleared; earlier replies leave both in place.
             if (lnCount == 0)
