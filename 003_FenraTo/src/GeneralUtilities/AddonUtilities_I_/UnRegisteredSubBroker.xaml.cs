@@ -176,8 +176,10 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         void _AddonProxy_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
         {
             _AddonProxy.GetRolesDetailsCompleted -= _AddonProxy_GetRolesDetailsCompleted;
-            lOptionEnable = Convert.ToBoolean(e.Result[0]);
-            if (!Convert.ToBoolean(e.Result[0]))
+            if (!DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty))
+                return;
+            lOptionEnable = e.Result != null && e.Result.Any() && Convert.ToBoolean(e.Result[0]);
+            if (!lOptionEnable)
             {
                 MessageHelper.Show("You do not have rights to access this option");
             }
@@ -187,6 +189,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         {
             loWebSrv.SaveUnRegiSubBrokCompleted -= loWebSrv_SaveUnRegiSubBrokCompleted;
             IsLoading = false;
+            if (!DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty))
+                return;
             ErrorWindow.Result liRes = MessageHelper.Show("Do you want to Save ?", "Sub-Brokerage Details", MsgBoxBtnType.YesNoCancel);
 
             if (liRes == ErrorWindow.Result.Yes)
