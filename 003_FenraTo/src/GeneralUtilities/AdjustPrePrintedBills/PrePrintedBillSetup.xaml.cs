@@ -86,12 +86,16 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedBills
         private Boolean Refresh_Click()
         {
            
+            if (lstBranch == null || lstExchange == null)
+                return true;
             List<PrePrintedBillSetupSC> lstBranchSelected = lstBranch.Where(x => x.NSelect == true).ToList();
             List<PrePrintedBillSetupSC> lstExchSelected = lstExchange.Where(x => x.NSelect == true).ToList();
 
             // A branch must be ticked before loading. Only the first ticked exchange is passed on.
             if (lstBranchSelected.Count == 0)
                 MessageHelper.Show("Select at least one Branch", "", leBranch);
+            else if (lstExchSelected.Count == 0)
+                MessageHelper.Show("Select at least one Exchange", "", cbcExchange);
             else
                 getBillSetup(lstExchSelected[0].CExchangeCode, lstBranchSelected[0].BRANCHCODE);
                 
@@ -106,13 +110,16 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedBills
             mClient.getBillSetupCompleted += new EventHandler<getBillSetupCompletedEventArgs>(mClient_getBillSetupCompleted);
             // "Derivatives" picks the bill type to load. This screen only ever loads the
             // derivatives layout.
-            mClient.getBillSetupAsync(tcExchCode, leBranch.Text, "Derivatives");
+            mClient.getBillSetupAsync(tcExchCode, tcBranchCode, "Derivatives");
         }
         #endregion
 
         #region  Save
         private Boolean Save_Click()
         {
+            if (lstBranch == null || lstExchange == null)
+                return true;
+
             List<PrePrintedBillSetupSC> lstExchSelected = lstExchange.Where(x => x.NSelect == true).ToList();
             List<PrePrintedBillSetupSC> lstBranchSelected = lstBranch.Where(x => x.NSelect == true).ToList();
 
