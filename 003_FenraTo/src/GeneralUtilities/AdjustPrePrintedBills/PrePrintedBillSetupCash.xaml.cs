@@ -73,6 +73,9 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedBills
             /// </summary>
             private bool Refresh_Click()
             {
+                if (lstBranch == null || lstExchange == null)
+                    return true;
+
                 List<PrePrintedBillSetupCashSC> lstBranchData = lstBranch.Where(x => x.NSelect == true).ToList();
                 List<PrePrintedBillSetupCashSC> lstExchData = lstExchange.Where(x => x.NSelect == true).ToList();
 
@@ -104,6 +107,9 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedBills
             /// </summary>
             private bool Save_Click()
             {
+                if (lstBranch == null || lstExchange == null)
+                    return true;
+
                 List<PrePrintedBillSetupCashSC> lstExchData = lstExchange.Where(x => x.NSelect == true).ToList();
                 List<PrePrintedBillSetupCashSC> lstBranchData = lstBranch.Where(x => x.NSelect == true).ToList();
                 lstMain = new List<PrePrintedBillSetupCashSC>();
