@@ -199,7 +199,9 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
         bool Refresh_Click()
         {
             // lstExchange and lstBranch are null until mClient_getExchangeBranchCodeCompleted has
-            // run, so invoking Refresh before the first load completes throws.
+            // run, so invoking Refresh before the first load completes does nothing.
+            if (lstExchange == null || lstBranch == null)
+                return true;
             var lstSelectedExchAll = lstExchange.Where(x => x.NSelect == true).ToList();
             var lstSelectedBranchAll = lstBranch.Where(x => x.NSelect == true).ToList();
 
@@ -230,17 +232,18 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
             // and aborts the most recent one.
             mClient = ServiceFactory.CreateUtilityServiceClient();
             mClient.getCommonContractSetupCompleted += new EventHandler<getCommonContractSetupCompletedEventArgs>(mClient_getCommonContractSetupCompleted);
-            // In merge mode the exchange is sent as an empty string and the branch comes from
-            // leBranch.Text, which is the display text built in leBranch_PopupClosed and may read
-            // "(All Selected)" or be a semicolon-joined list such as "B01;B02", not a single code.
+            // In merge mode the exchange is sent as an empty string and the branch is the
+            // selected branch code passed in.
             if(chkMergeContract.IsChecked == false)          
                 mClient.getCommonContractSetupAsync(tcExchCode,tcBranchCode);
             else 
-                mClient.getCommonContractSetupAsync("", leBranch.Text);
+                mClient.getCommonContractSetupAsync("", tcBranchCode);
         }
 
         private bool Save_Click()
         {
+            if (lstExchange == null || lstBranch == null)
+                return true;
             var lstSelectedExchAll = lstExchange.Where(x => x.NSelect == true).ToList();
             var lstSelectedBranchAll = lstBranch.Where(x => x.NSelect == true).ToList();
 
@@ -479,11 +482,11 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
                 if (DeCompressor.Execute<List<ListContainer>>(e.Result, out lstCont, true))
                     if (lstCont != null)
                     {
-                        if (lstCont.Count > 0)
+                        if (lstCont.Count > 1)
                         {
                             // The service result is read by position: element 0 holds the
-                            // exchanges and element 1 holds the branches. The Count > 0 check does
-                            // not cover index 1, so a result with a single element throws here.
+                            // exchanges and element 1 holds the branches. A result with a single
+                            // element loads neither list.
                             lstExchange = DeCompressor.Execute<List<PrePrintedCommonContractSC>>(lstCont[0].ListItem);
                             lstBranch = DeCompressor.Execute<List<PrePrintedCommonContractSC>>(lstCont[1].ListItem);
 
@@ -535,10 +538,12 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
 
             if (DeCompressor.ErrorHandle(e.Error, "Error", chkMergeContract))
             { 
-                // The service reports success with the string "99". Any other result produces no
-                // message at all.
+                // The service reports success with the string "99". Any other result is reported
+                // as a failed save.
                 if (e.Result == "99")
                     MessageHelper.Show("Records Inserted Successfully", "Success", chkMergeContract);
+                else
+                    MessageHelper.Show("Records could not be saved", "Error", chkMergeContract);
             }
         }
     }
