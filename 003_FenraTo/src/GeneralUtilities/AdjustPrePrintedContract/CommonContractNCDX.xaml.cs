@@ -57,7 +57,9 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
         {
             List<Model.PrePrintedCommonContractNCDEXSC> lstTemp = new List<Model.PrePrintedCommonContractNCDEXSC>();
             // Refresh needs the branch list from getExchangeBranchCode. Before that reply arrives,
-            // lstBranch is null and the query throws.
+            // lstBranch is null and Refresh does nothing.
+            if (lstExchange == null || lstBranch == null)
+                return true;
             lstTemp = (from x in lstBranch where x.NSelect == true select x).ToList();
             if (lstTemp.Count == 0)
                 AppControls.MessageHelper.Show("Select at least one Branch", "", leBranch);
@@ -71,13 +73,14 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
             IsLoading = true;
             mClient = ServiceFactory.CreateUtilityServiceClient();
             mClient.getCommonContractSetupCompleted += new EventHandler<UtilityServiceProxy.getCommonContractSetupCompletedEventArgs>(mClient_getCommonContractSetupCompleted);
-            // The request uses the fixed exchange code "NCDX" and the lookup's current text, not
-            // the two parameters. After the popup closes, that text may be a joined list or "(All
-            // Selected)".
-            mClient.getCommonContractSetupAsync("NCDX", leBranch.Text, null);
+            // The request uses the fixed exchange code "NCDX" and the tcBranchCode parameter.
+            // tcExchCode is not used.
+            mClient.getCommonContractSetupAsync("NCDX", tcBranchCode, null);
         }
         private bool Save_Click()
         {
+            if (lstExchange == null || lstBranch == null)
+                return true;
             // Each save appends one more "NCDX" entry to lstExchange, which is built when the
             // branch list loads. So repeated saves in one session send a growing list.
             lstExchange.Add(new Model.PrePrintedCommonContractNCDEXSC()
@@ -282,9 +285,11 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error, "Error", leBranch, ""))
             {
-                // Only the reply "99" produces a message. Any other reply is silent.
+                // The reply "99" means success. Any other reply is reported as a failed save.
                 if (e.Result == "99")
                     AppControls.MessageHelper.Show("Records Inserted Successfully", "Success", leBranch);
+                else
+                    AppControls.MessageHelper.Show("Records could not be saved", "Error", leBranch);
             }
         }
         private void mClient_getCommonContractSetupCompleted(object sender, UtilityServiceProxy.getCommonContractSetupCompletedEventArgs e)
