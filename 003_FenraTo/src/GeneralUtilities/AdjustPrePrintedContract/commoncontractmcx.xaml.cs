@@ -62,6 +62,9 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
 
         private bool Refresh_Click()
         {
+            // Before the branch load completes the lists are null, and Refresh does nothing.
+            if (lstExchange == null || lstBranch == null)
+                return true;
             // Refresh needs at least one ticked branch. Otherwise it shows a message and makes no
             // service call.
             var lstSelected = lstBranch.Where(x => x.NSelect == true).ToList();
@@ -77,14 +80,15 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
             IsLoading = true;
             mClient = ServiceFactory.CreateUtilityServiceClient();
             mClient.getCommonContractSetupCompleted += new EventHandler<getCommonContractSetupCompletedEventArgs>(mClient_getCommonContractSetupCompleted);
-            // The exchange code is fixed as "CALTATRA". The branch sent is whatever leBranch.Text holds
-            // at this moment: a single code, semicolon-joined codes, or the "(All Selected)" and
-            // "(Not Selected)" texts set in leBranch_PopupClosed.
-            mClient.getCommonContractSetupAsync("CALTATRA",leBranch.Text);
+            // The exchange code is fixed as "CALTATRA". The branch sent is the code passed in
+            // tcBranchCode.
+            mClient.getCommonContractSetupAsync("CALTATRA",tcBranchCode);
         }
 
         private bool Save_Click()
         {
+            if (lstExchange == null || lstBranch == null)
+                return true;
             // A new "CALTATRA" entry is appended to the existing lstExchange rather than replacing the
             // list.
             this.lstExchange.Add(new PrePrintedCommonContractMCXSC { cExchCode = "CALTATRA" });
@@ -260,7 +264,7 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
             lstBranch = new List<PrePrintedCommonContractMCXSC>();
             if (DeCompressor.ErrorHandle(e.Error, "Error", leBranch) && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstCont, true))
                 if (lstCont != null)
-                    if (lstCont.Count > 0)
+                    if (lstCont.Count > 1)
                     {
                         // The branch rows come from the second entry of the decompressed container
                         // list, and each entry is decompressed on its own.
@@ -303,9 +307,11 @@ namespace FenraTo.GeneralUtilities.AdjustPrePrintedContract
             if (DeCompressor.ErrorHandle(e.Error, "Error", leBranch))
             {
                 // "99" is the only result reported as success. Any other result, if no error
-                // occurred, shows nothing.
+                // occurred, is reported as a failed save.
                 if (e.Result == "99")
                     MessageHelper.Show("Records Inserted Successfully", "Success", leBranch);
+                else
+                    MessageHelper.Show("Records could not be saved", "Error", leBranch);
             }
         }
 
