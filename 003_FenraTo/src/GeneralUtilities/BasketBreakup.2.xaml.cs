@@ -39,6 +39,7 @@ namespace FenraTo.GeneralUtilities
             {
                 btnbasic.EnableButton(ButtonType.Export, false);
                 btnbasic.EnableButton(ButtonType.Open, false);
+                btnbasic.ShowOk = true;
                 btnbasic.ShowImport = false;
                 gcFilePercSelection.Visible = false;
                 gcFileSelectionBasket.Visible = false;
@@ -67,10 +68,9 @@ namespace FenraTo.GeneralUtilities
                 layoutItem4.Visibility = Visibility.Hidden;
             }
 
-            // This `if` starts a new chain rather than continuing the one above. Option
-            // brexpindfl2358 therefore matches none of the tests below and also runs the final
-            // else block, which turns ShowOk back on and re-hides the date and pick columns.
-            if (OptionName == "brexpindfl2473")
+            // This `else if` continues the chain above, so option brexpindfl2358 does not also
+            // run the final else block, which hides the date and pick columns.
+            else if (OptionName == "brexpindfl2473")
             {
                 btnbasic.EnableButton(ButtonType.Export, false);
                 btnbasic.EnableButton(ButtonType.Open, false);
