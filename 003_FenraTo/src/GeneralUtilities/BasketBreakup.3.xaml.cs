@@ -169,9 +169,9 @@ namespace FenraTo.GeneralUtilities
             lnCopies = (_PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1) ? Convert.ToInt32(_PrintOptionsSC.OutputIndex) : 1;
 
 
-            // Only output index 2 sends a report request. Every other index just makes a client
+            // Output indexes 0 to 3 send a report request. Every other index just makes a client
             // and sets the busy flag, so for those the flag is never cleared here.
-            if (_PrintOptionsSC.OutputIndex == 2)
+            if (_PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1 || _PrintOptionsSC.OutputIndex == 2 || _PrintOptionsSC.OutputIndex == 3)
             {
                 mMainClient = ServiceFactory.CreateMainReportsClient();
                 mWindowRep = ServiceFactory.CreateMyReportsClient();
@@ -392,7 +392,7 @@ namespace FenraTo.GeneralUtilities
         {
             string lcBillno = string.Empty;
             string lccertNo = string.Empty;
-            if (OptionName == "brImpindfile2424")
+            if (OptionName == "brImpindfile2424" && grdBasketBreakup.ItemsSource != null)
             {
                 // Rows that are ticked but have no margin file are unticked and marked with an
                 // error. The grid is then refreshed so the flag shows. If no ticked rows remain,
