@@ -163,6 +163,7 @@ namespace FenraTo.GeneralUtilities
 				bool flag = completedWork;
 				if (flag)
 				{
+					this.search.SearchDone -= this.search_SearchDone;
 					this.search.SearchDone += this.search_SearchDone;
 					getClientlisttable getClientlisttable = this.search.TableView.DataControl.SelectedItem as getClientlisttable;
 					bool flag2 = getClientlisttable != null;
