@@ -142,7 +142,7 @@ namespace FenraTo.GeneralUtilities
             {
                 gcFilePercSelection.AllowEditing = gcFileSelectionBasket.AllowEditing =
                     gcClientCode.AllowEditing = gcClientName.AllowEditing = gcdtOpening.AllowEditing =
-                        gcdtCloseOut.AllowEditing = gcPickLTD.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        gcdtCloseOut.AllowEditing = gcPickLTD.AllowEditing = gcDeliveryFileName.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
 
                 gcSSO3FileName.AllowEditing = gcSSO3FileName1.AllowEditing = gcSSO3FileName2.AllowEditing = gcSSO3FileName3.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
 
@@ -299,7 +299,7 @@ namespace FenraTo.GeneralUtilities
                                 CFILENAME = Path.GetFileName(ExchSpanMar[i].NEWFILENAME),
                                 CNEWFILENAME = Path.GetFileName(ExchSpanMar[i].NEWFILENAME),
                                 CSEGMENTPERMITTED = _ExchSpanMar[0].CSEGMENTPERMITTED,
-                                DTRANDATE = Convert.ToDateTime(objSelected[0].TDCLOSEOUT),
+                                DTRANDATE = objSelected.Count > 0 ? Convert.ToDateTime(objSelected[0].TDCLOSEOUT) : DateTime.MinValue,
                                 OPTIONNAME = "brexpindfl2473",
                                 NSelect = ExchSpanMar[i].Nselect
                             });
