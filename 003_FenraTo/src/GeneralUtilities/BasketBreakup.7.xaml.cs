@@ -170,14 +170,23 @@ namespace FenraTo.GeneralUtilities
 
 
                                 });
-                                // Only the Havala rate import carries the stored margin file and
-                                // product description over; other options leave them unset on the
-                                // copied rows.
+                                // The Havala rate import carries the stored margin file and
+                                // product description over, and the commodity delivery import its
+                                // stored file paths; other options leave them unset on the copied
+                                // rows.
                                 if (OptionName == "brImpindfile2406")
                                 {
                                     // Count - 1 addresses the row added just above.
                                     LstExchspanmargin[LstExchspanmargin.Count - 1].TCEXCHMARGINFILE = itm.TCEXCHMARGINFILE;
                                     LstExchspanmargin[LstExchspanmargin.Count - 1].Cproddesc = itm.Cproddesc;
+                                }
+                                if (OptionName == "brImpindfile2407")
+                                {
+                                    LstExchspanmargin[LstExchspanmargin.Count - 1].TCEXCHMARGINFILE = itm.TCEXCHMARGINFILE;
+                                    LstExchspanmargin[LstExchspanmargin.Count - 1].CCERTIFICATESUB = itm.CCERTIFICATESUB;
+                                    LstExchspanmargin[LstExchspanmargin.Count - 1].CORDERBY = itm.CORDERBY;
+                                    LstExchspanmargin[LstExchspanmargin.Count - 1].CNINERESON = itm.CNINERESON;
+                                    LstExchspanmargin[LstExchspanmargin.Count - 1].CDEPOSITORY = itm.CDEPOSITORY;
                                 }
                             }
                             _ExchSpanMar = null;
@@ -216,11 +225,9 @@ namespace FenraTo.GeneralUtilities
                         }
 
                     }
-                    if (OptionName == "brImpindfile2406" || OptionName == "brImpindfile2424" || OptionName == "brImpindfile2407")
+                    if (_ExchSpanMar != null && (OptionName == "brImpindfile2406" || OptionName == "brImpindfile2424" || OptionName == "brImpindfile2407"))
                     {
-                        // Runs even when the result list is null or empty, so a null _ExchSpanMar
-                        // would throw here; the check above only guards the grid-building
-                        // branches.
+                        // Runs even when the result list is empty; a null _ExchSpanMar skips it.
                         foreach (ExchSpanMarginSC Gitem in _ExchSpanMar)
                         {
                             // A row is pre-selected and its file loaded only when the stored
