@@ -265,6 +265,8 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                 tlCMS = true;
 
             DeleteBankReco(tlCMS);
+            if (lnRecordcount <= 0)
+                lcUseraction = string.Empty;
             return true;
         }
 
