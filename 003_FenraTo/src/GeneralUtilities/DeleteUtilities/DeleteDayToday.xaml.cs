@@ -278,6 +278,8 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                 this.Cursor = Cursors.Arrow;
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 IsLoading = false;
+                EnableDisableControl(false);
+                MessageHelper.Show(ex.Message);
             }
         }
         #endregion
@@ -347,7 +349,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
 
             CcboTransactionType.ValueMember = "TrType"; CcboTransactionType.DisplayMember = "TrType";
             // The combo keeps this list even after SetRecord replaces mTrType.
-            CcboTransactionType.SelectedIndex = 0; CcboTransactionType.ItemsSource = mTrType;
+            CcboTransactionType.ItemsSource = mTrType; CcboTransactionType.SelectedIndex = 0;
         }
         private void Setstatus(string lcExchGrpVallan, string lcError)
         {
@@ -473,9 +475,9 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
             {
                 if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && e.Result != null && e.Result.Count > 0)
                 {
-                    // The grid now shows the returned list, while mTransactionDet still holds the
-                    // list that was sent.
-                    grConTrDetails.ItemsSource = e.Result;
+                    // The grid shows the returned list, and mTransactionDet holds the same rows.
+                    mTransactionDet = e.Result.ToList();
+                    grConTrDetails.ItemsSource = mTransactionDet;
                     MessageHelper.Show("Status column is updated in Grid. Please Check");
                 }
             }
