@@ -334,6 +334,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                             byte[] finalData = DeCompressor.ExecuteCompressInByte<List<ExchSpanMarginSC>>(_Lock);
                             oUpload = new Uploader(string.Empty, finalData);
                             oUpload.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(objUploader_FileUploadCompleted);
+                            oUpload.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
                             oUpload.StartUpload();
                             IsLoading = true;
                         }
@@ -503,8 +504,8 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
         {
             try
             {
-                // The service is only called once the upload state reads "Uploaded". Any other
-                // state returns without a call, and the busy indicator started in Ok stays on.
+                // The service is only called once the upload state reads "Uploaded". A failed
+                // upload is reported through objUploader_UploadError instead.
                 if (e.ItemInfo.State.ToString() == "Uploaded")
                 {
                     mClient = ServiceFactory.CreateUtilityServiceClient();
@@ -522,6 +523,12 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                 IsLoading = false;
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
             }
+        }
+        void objUploader_UploadError(object sender, UploadErrorEventArgs e)
+        {
+            // A failed upload clears the busy indicator started in Ok and tells the user.
+            IsLoading = false;
+            MessageHelper.Show(e.Message, "Upload Problem", dtTransaction);
         }
         void mClient_getDelDematDetailCompleted(object sender, FenraTo.UtilityServiceProxy.getDelDematDetailCompletedEventArgs e)
         {
@@ -991,7 +998,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
         private void nchkSelectAll_EditValueChanged(object sender, EditValueChangedEventArgs e)
         {
             // When the header box is ticked, only rows that are visible now (after filtering) get
-            // selected. Unticking clears Nselect and ErrorFlag on every row of _Lock instead.
+            // selected. Unticking clears the selection on every loaded row instead.
             if ((bool)e.NewValue == true && grdDelDematEntry.ItemsSource != null)
             {
                 if (this.OptionName == "brDeleteUtil799")
@@ -1011,7 +1018,20 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
             }
             else
             {
-                // The clearing loop walks _Lock as ExchSpanMarginSC rows whatever the option is.
+                // Demat mode clears NSelect on _Settelment; the other modes clear Nselect and
+                // ErrorFlag on _Lock.
+                if (this.OptionName == "brDeleteUtil799")
+                {
+                    if (_Settelment != null)
+                    {
+                        foreach (getSettlementMaster row in _Settelment)
+                        {
+                            row.NSelect = false;
+                        }
+                        grdDelDematEntry.RefreshData();
+                    }
+                }
+                else
                 foreach (ExchSpanMarginSC row in _Lock)
                 {
                     row.Nselect = false;
@@ -1091,8 +1111,8 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
             // after Dispose.
             _Title = OptionName = fyearString = null;
             _objShortageDeliveryEntity = null;
-            _Settelment.Clear(); _Settelment = null;
-            _Lock.Clear(); _Lock = null;
+            if (_Settelment != null) _Settelment.Clear(); _Settelment = null;
+            if (_Lock != null) _Lock.Clear(); _Lock = null;
             Ecode.Clear(); Ecode = null;
             dtTransaction = dtEnd = dtCBRec = dtCBPay = dtJouEmtry = null;
             chkLockFin = null;
