@@ -870,7 +870,7 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                 // The selected item's CUSERFIRMCODE identifies the firm to rename. The new name is
                 // checked for empty text only after this line, so a missing selection fails before
                 // that check.
-                OleFirmName = ((GetFirmMaster)ccboExchange.SelectedItemValue).CUSERFIRMCODE.ToString();
+                OleFirmName = ((GetFirmMaster)ccboExchange.SelectedItem).CUSERFIRMCODE.ToString();
                 NewFirmName = txtnewfirm.Text;
                 if (string.IsNullOrEmpty(txtnewfirm.Text))
                 {
@@ -1648,7 +1648,10 @@ namespace FenraTo.GeneralUtilities.DeleteUtilities
                 lyTranDate.Visibility = lyExch.Visibility = Visibility.Collapsed;
 
                 if (cboOptionType.SelectedIndex == 0)
+                {
                     lyExch.Visibility = Visibility.Visible;
+                    GridColumnGeneratorSuntek(0);
+                }
                 else
                     GridColumnGeneratorSuntek(1);
             }
