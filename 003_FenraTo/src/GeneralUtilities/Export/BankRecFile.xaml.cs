@@ -331,7 +331,14 @@ namespace FenraTo.GeneralUtilities.Export
             param.tcReverseline4 = this.cTxtRevNarr4.Text;
             // Purpose must have a selected item here. The details load sets index 0, so this only
             // holds once that load has returned rows.
-            param.tnPurpose = Convert.ToInt32((lePurpose.SelectedItem as Purposecode).NCODE);
+            var loPurpose = lePurpose.SelectedItem as Purposecode;
+            if (loPurpose == null)
+            {
+                IsLoading = false;
+                AppControls.MessageHelper.Show("01~ Purpose cannot be Left Empty");
+                return;
+            }
+            param.tnPurpose = Convert.ToInt32(loPurpose.NCODE);
             loUtility.GetBankReceiptDataCompleted += new EventHandler<GetBankReceiptDataCompletedEventArgs>(loUtility_GetBankReceiptDataCompleted);
             // lcFileName is the short name returned by UploadFile, not the full local path. The
             // server looks the file up under that name.
