@@ -597,9 +597,10 @@ namespace FenraTo.GeneralUtilities.Export
         {
             try
             {
+                btnPath1.IsEnabled = true;
                 if (!string.IsNullOrEmpty(lcDebitfile) || !string.IsNullOrEmpty(lcCreditfile))
                 {
-                    EnableDisablebuttons(true, false, true);
+                    EnableDisablebuttons(lOptionEnable, false, true);
                 }
             }
             catch (Exception ex)
@@ -837,7 +838,7 @@ namespace FenraTo.GeneralUtilities.Export
         void uobj_ImportFinacleresponceCompleted(object sender, ImportFinacleresponceCompletedEventArgs e)
         {
             IsLoading = false;
-            EnableDisablebuttons(true, true, true);
+            EnableDisablebuttons(true, false, true);
             mListContainer = new List<ListContainer>();
             try
             {
@@ -1086,7 +1087,7 @@ namespace FenraTo.GeneralUtilities.Export
                     if (lcOptionType == "brExportUtil2181")
                         this.navCrud.EnableButton(ButtonType.Refresh, Convert.ToBoolean(e.Result[0]));
                     else if (lcOptionType == "UpdateBorrowedFund")
-                        this.navCrud.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]));
+                        this.navCrud.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]) && !string.IsNullOrEmpty(ntxtBorrowAmount.Text) && !string.IsNullOrEmpty(ntxtPledgeAmount.Text));
                     else
                         this.navCrud.EnableButton(ButtonType.Ok, Convert.ToBoolean(e.Result[0]));
 
