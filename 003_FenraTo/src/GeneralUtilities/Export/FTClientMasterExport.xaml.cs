@@ -426,7 +426,7 @@ namespace FenraTo.GeneralUtilities.Export
             else if (OptionName.Equals("brOmnesys1890") || OptionName.Equals("brNOWFrontEn2456"))
             {
                 _proxy.NowclearassignCompleted += new EventHandler<NowclearassignCompletedEventArgs>(_proxy_NowclearassignCompleted);
-                _proxy.NowclearassignAsync("", Convert.ToInt32(chkIgnoreFirmNo.IsChecked), Convert.ToInt32(chkEntireClient.IsChecked), txtClientCode.Text, Convert.ToInt32(chkActiveClientParticipant.IsChecked), Convert.ToInt32(chkTimeSelection.IsChecked), dteStartDate.DateTime, dteEndDate.DateTime, Convert.ToInt32(chkIgnoreFirmNo.IsChecked), tcOptionpath);
+                _proxy.NowclearassignAsync("", Convert.ToInt32(chkIgnoreFirmNo.IsChecked), Convert.ToInt32(chkEntireClient.IsChecked), txtClientCode.Text, Convert.ToInt32(chkActiveClientParticipant.IsChecked), Convert.ToInt32(chkTimeSelection.IsChecked), dteStartDate.DateTime, dteEndDate.DateTime, Convert.ToInt32(chkMapClients.IsChecked), tcOptionpath);
             }
         }
         #endregion OKClicked
