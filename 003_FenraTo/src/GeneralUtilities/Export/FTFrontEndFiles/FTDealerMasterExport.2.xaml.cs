@@ -70,6 +70,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                         }
                     case "brOmnesys1861":
                         {
+                            grdDelMastExport.Columns.Clear();
                             lcFieldHeader = "Clent Code|Terminal Code|Dealer Code|CTCL Dealer Code|Branch Code";
                             lcFieldName = "CCLIENTCODE|CTERMCODE|CDEALERCODE|CCTCLDEALERCODE|CBRCODE";
                             lnColumnWidth = "120|120|120|120|120";
@@ -81,6 +82,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                         }
                     case "brexrupee2826":
                         {
+                            grdDelMastExport.Columns.Clear();
                             lcFieldHeader = "Account ID|Account name|Client Code|Exchange";
                             lcFieldName = "CACCOUNTID|CACCOUNTNAME|CCLIENTCODE|CEXCHANGE";
                             lnColumnWidth = "120|120|120|200";
@@ -146,13 +148,13 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                     case "brNOWFrontEn2449":
                         {
                             grdDelMastExport.Columns.Clear();
-                            lcFieldHeader = "Account ID|Account name|Client Code|Branch ID|Family Code|Term Code|Dealer Id|Client Address|Res.Phone No|E-mail ID|Dp ID1|Exchange|State|Dp ID2|Dp ID3|Bank Acc.No|MICR No.|Bank Name|Bank Address|PAN No.|Cl Status|Client Category|POA Category Code|Client Code1|Depository|Br Code|Date Of Birth|User Defined1|User Defined2|User Defined3|User Defined4|User Defined5|User Defined6|User Defined7|Bank Code1|Bank Code1|Bank Acc.No.1|Bank Address1|Bank Code2|Bank Name2|Bank Acc.No.2|Bank Address2|Bank Code3|Bank Name3|Bank Acc,No.3|Bank Address3|Client Type|UCC Service Required";
+                            lcFieldHeader = "Account ID|Account name|Client Code|Branch ID|Family Code|Term Code|Dealer Id|Client Address|Res.Phone No|E-mail ID|Dp ID1|Exchange|State|Dp ID2|Dp ID3|Bank Acc.No|MICR No.|Bank Name|Bank Address|PAN No.|Cl Status|Client Category|POA Category Code|Client Code1|Depository|Br Code|Date Of Birth|User Defined1|User Defined2|User Defined3|User Defined4|User Defined5|User Defined6|User Defined7|Bank Code1|Bank Acc.No.1|Bank Address1|Bank Code2|Bank Name2|Bank Acc.No.2|Bank Address2|Bank Code3|Bank Name3|Bank Acc,No.3|Bank Address3|Client Type|UCC Service Required";
                             lcFieldName = "CACCOUNTID|CACCOUNTNAME|CCLIENTCODE|CBRANCHID|CFAMILYCODE|CTERMCODE|CDEALERID|CCLIENTADDRESS|CRESPHONENO|CEMAILID|CDPID1|CEXCHANGE|CSTATE|CDPID2|CDPID3|CBANKACCTNO|CMICRNO|CBANKNAME|CBANKADDRESS|CPANNO|CCLSTATUS|CCLIENTCATEGORY|CPOACATEGORYCODE|CCLIENTCODE1|CDEPOSITORY|CBRCODE|DDATEOFBIRTH|CXUSERDEFINED1|CXUSERDEFINED2|CXUSERDEFINED3|CXUSERDEFINED4|CXUSERDEFINED5|CXUSERDEFINED6|CXUSERDEFINED7|CBANKCODE1|CBANKACCOUNTNUMBER1|CBANKADDRESS1|CBANKCODE2|CBANKNAME2|CBANKACCOUNTNUMBER2|CBANKADDRESS2|CBANKCODE3|CBANKNAME3|CBANKACCOUNTNUMBER3|CBANKADDRESS3|CCLIENTTYPE|CUCCSERVICEREQUIRED";
                             lnColumnWidth = "90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90";
                             // The single "D" in this type list marks one column as a date, counted
                             // by position. If fields are added or removed earlier in the lists,
                             // the "D" must move with them.
-                            lcDataType = "C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|D|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
+                            lcDataType = "C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|D|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
                             lcColumnVisible = "Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y";
                             lcColumnSummary = "N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
                             grdColumnGenerate.Generate(lcFieldHeader, lcFieldName, lcColumnVisible, lnColumnWidth, lcDataType, lcColumnSummary, grdDelMastExport);
