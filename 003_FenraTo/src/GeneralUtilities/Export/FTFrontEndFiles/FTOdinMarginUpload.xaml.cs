@@ -399,7 +399,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             listOther.ItemsSource = _Selectioncrit;
             // Default selections are picked by list position, not by caption. Inserting or
             // reordering entries above these positions changes which options start ticked.
-            listOther.SelectedItems.Add(_Selectioncrit[10]); // Ignore Hair-cut
+            listOther.SelectedItems.Add(_Selectioncrit[19]); // Restrict Net Available Margin to 1 in case of Negative Margin
             listOther.SelectedItems.Add(_Selectioncrit[22]); //Ignore Max Position
             listOther.SelectedItems.Add(_Selectioncrit[40]);//Multi Periodicty
 
@@ -845,7 +845,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
         {
             IsLoading = true;
             ErrorWindow.Result ret = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.YesNoCancel);
-            if (ret == ErrorWindow.Result.Ok)
+            if (ret == ErrorWindow.Result.Yes)
             {
                 if (_benoperation != null)
                 {
@@ -2414,6 +2414,9 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
         {
             // Proxies are aborted and handlers detached so completions arriving after close do not
             // touch the disposed controls.
+            ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
+            if (_ReportDataProxy != null)
+                _ReportDataProxy.FiletoClszipCompleted -= _ReportDataProxy_FiletoClszipCompleted;
             if (proxy != null)
             {
                 proxy.getOdinGridDataCompleted -= proxy_getOdinGridDataCompleted;
