@@ -636,6 +636,12 @@ namespace FenraTo.GeneralUtilities.Export
 				this.ExchngCount = list.Count;
 			}
 			vParam.tcClientcode = this.txtClientCode.Text;
+			if (this.cboExportDataFor.SelectedIndex < 0)
+				this.cboExportDataFor.SelectedIndex = 0;
+			if (this.cboWriterExposer.SelectedIndex < 0)
+				this.cboWriterExposer.SelectedIndex = 0;
+			if (this.cboVersionControl.SelectedIndex < 0)
+				this.cboVersionControl.SelectedIndex = 0;
 			if (this.Option == "brAsianCERCF2684" || this.Option == "brOmnesys2690" || this.Option == "brftmenu2706")
 				vParam.tcExportdatafor = string.Empty;
 			else
@@ -951,6 +957,16 @@ namespace FenraTo.GeneralUtilities.Export
 					gridControl.ItemsSource = (((this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source as System.Collections.Generic.List<FTPositionExportGrid>));
 					this.fileName = "FTPositionExport(Actual Position)" + this.exchange + ".xml";
 				}
+				else if (this.exchange.Contains("BSE"))
+				{
+					gridControl.ItemsSource = (((this.Resources["exportViewSource"] as CollectionViewSource).Source as System.Collections.Generic.List<ModSEBIMFTPosition>));
+					this.fileName = "SEBIMTFPosition" + this.exchange + ".xml";
+				}
+				else if (this.exchange.Contains("NSE"))
+				{
+					gridControl.ItemsSource = (((this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source as System.Collections.Generic.List<ModSEBIMFTPosition>));
+					this.fileName = "SEBIMTFPosition" + this.exchange + ".xml";
+				}
 				if (gridControl.ItemsSource != null)
 				{
 					this.Cursor = Cursors.Wait;
@@ -1247,9 +1263,9 @@ namespace FenraTo.GeneralUtilities.Export
 								bool? nullable = this.objSFD.ShowDialog();
 								if (nullable.GetValueOrDefault() && nullable.HasValue)
 								{
-									BinaryWriter binaryWriter = new BinaryWriter((Stream)this.objSFD.OpenFile());
-									binaryWriter.Write(zipFile.ZipStream);
-									binaryWriter.Close();
+									StreamWriter streamWriter = new StreamWriter((Stream)this.objSFD.OpenFile());
+									streamWriter.Write(streamReader.ReadToEnd());
+									streamWriter.Close();
 									AppControls.ErrorWindow.Result saveResult = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.Ok);
 									this.ShowHideExportWindow(false);
 									if (saveResult == AppControls.ErrorWindow.Result.Open)
