@@ -31,6 +31,7 @@ namespace FenraTo.GeneralUtilities.Export
         string lcOptionType = "";
         int CurrentRecordNumber = 1;
         int loadData = 1;
+        object mLedgerBalRequest = null;
 
         string lcClientcode = string.Empty;
         string lcFieldHeader = string.Empty;
@@ -119,9 +120,11 @@ namespace FenraTo.GeneralUtilities.Export
 
                     // The handler is added on every page change and removed in the completed
                     // handler, so each request has exactly one subscription. Another page change
-                    // before the reply arrives adds a second one.
+                    // before the reply arrives replaces the request that the reply must match.
+                    _lodata.ProductwiseledbalCompleted -= new EventHandler<ProductwiseledbalCompletedEventArgs>(_lodata_ProductwiseledbalCompleted);
                     _lodata.ProductwiseledbalCompleted += new EventHandler<ProductwiseledbalCompletedEventArgs>(_lodata_ProductwiseledbalCompleted);
-                    _lodata.ProductwiseledbalAsync(lddate1, lddate2, lcClientcode);
+                    mLedgerBalRequest = new object();
+                    _lodata.ProductwiseledbalAsync(lddate1, lddate2, lcClientcode, mLedgerBalRequest);
 
                 }
             }
@@ -404,7 +407,8 @@ namespace FenraTo.GeneralUtilities.Export
 
 
                             _lodata.ProductwiseledbalCompleted += new EventHandler<ProductwiseledbalCompletedEventArgs>(_lodata_ProductwiseledbalCompleted);
-                            _lodata.ProductwiseledbalAsync(lddate1, lddate2, lcClientcode);
+                            mLedgerBalRequest = new object();
+                            _lodata.ProductwiseledbalAsync(lddate1, lddate2, lcClientcode, mLedgerBalRequest);
                         }
                     }
             }
@@ -477,6 +481,8 @@ namespace FenraTo.GeneralUtilities.Export
 
         void _lodata_ProductwiseledbalCompleted(object sender, ProductwiseledbalCompletedEventArgs e)
         {
+            if (e.UserState != mLedgerBalRequest)
+                return;
             IsLoading = false;
             _lodata.ProductwiseledbalCompleted -= new EventHandler<ProductwiseledbalCompletedEventArgs>(_lodata_ProductwiseledbalCompleted);
 
@@ -525,6 +531,12 @@ namespace FenraTo.GeneralUtilities.Export
                 _lodata.getAgeViolationCompleted -= new EventHandler<getAgeViolationCompletedEventArgs>(_lodata_getAgeViolationCompleted);
                 _lodata.getSaveAgeViolationCompleted -= new EventHandler<getSaveAgeViolationCompletedEventArgs>(_lodata_getSaveAgeViolationCompleted);
                 _lodata = null;
+            }
+
+            if (_AddonProxy != null)
+            {
+                _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
+                _AddonProxy = null;
             }
 
             _mLedgerBal = null;
