@@ -145,8 +145,10 @@ namespace FenraTo.GeneralUtilities.Export.VoucherReinitilization
             mContainer = null;
             lstJournalVoucher = new List<JournalVoucherData>();
             lstTotal = new List<JournalVoucherData>();
+            grdJournalVoucher.ItemsSource = null;
+            iCorrectCount = 0;
             // mContainer[0] is read only when both error handling and decompression succeed. On
-            // failure the grid keeps whatever it last showed, but the total is still fetched.
+            // failure the grid is left empty, but the total is still fetched.
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out mContainer, true))
             {
                 lstJournalVoucher = DeCompressor.Execute<List<JournalVoucherData>>(mContainer[0].ListItem);
@@ -159,8 +161,7 @@ namespace FenraTo.GeneralUtilities.Export.VoucherReinitilization
                     grdJournalVoucher.ItemsSource = lstJournalVoucher;
                     grdJournalVoucher.Visibility = Visibility.Visible;
                     // Set only when the server returns at least one row. On an empty list
-                    // iCorrectCount keeps its value from the previous run, which feeds the
-                    // successful count below.
+                    // iCorrectCount stays 0, which feeds the successful count below.
                     iCorrectCount = lstJournalVoucher.Count;
                 }
             }
