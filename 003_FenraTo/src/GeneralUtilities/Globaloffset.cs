@@ -983,11 +983,6 @@ namespace FenraTo.GeneralUtilities
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.OptionHistoryCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
                 mOptionHistory.OptionHistoryAsync("PersonalAddonII", "Global Offsetting Dr Cr - Excel Click", 2094);
-                sRepHdr = "Global Offset Dr-Cr Parameter Master Details for Year : " + CurrentCompany.FinancialYear;
-                lcStr = ExportToExcel.ExportDataGrid(mSearchBox.GridControl, "GlobalOffset", "GlobalOffset", sRepHdr,
-                                                        CurrentCompany.Telnofen, "FirstExchange|OrderPreference", "Cyan|Yellow", AppResources.XLVersion, 0, null);
-                if (!string.IsNullOrWhiteSpace(lcStr))
-                    MessageHelper.Show(lcStr, "Export Done");
             }
         }
         #endregion ExcelClick
@@ -1151,6 +1146,14 @@ namespace FenraTo.GeneralUtilities
                                     mSearchBox.GridControl.ItemsSource = GlobalOffsetMasterList;
                                     mSearchBox.GridView.ShowFilterPanelMode = ShowFilterPanelMode.Never;
                                     mSearchBox.GridControl.ShowLoadingPanel = false;
+                                    if (cCalledFor == "Excel" && tcOption == "brPersonalAd2094")
+                                    {
+                                        sRepHdr = "Global Offset Dr-Cr Parameter Master Details for Year : " + CurrentCompany.FinancialYear;
+                                        lcStr = ExportToExcel.ExportDataGrid(mSearchBox.GridControl, "GlobalOffset", "GlobalOffset", sRepHdr,
+                                                                                CurrentCompany.Telnofen, "FirstExchange|OrderPreference", "Cyan|Yellow", AppResources.XLVersion, 0, null);
+                                        if (!string.IsNullOrWhiteSpace(lcStr))
+                                            MessageHelper.Show(lcStr, "Export Done");
+                                    }
                                 }
                                 else
                                 {
