@@ -219,9 +219,10 @@ namespace FenraTo.GeneralUtilities
         #region Events
         private void luBankMaster_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
-            // This assumes the sender's selected item is a bank row; the bank name box shows that
-            // row's FIBSACCT value.
-            txeBankName.Text = ((getClientlisttable)((LookUpEditBase)sender).SelectedItem).FIBSACCT;
+            // The bank name box shows the selected bank row's FIBSACCT value, and is cleared when
+            // no row is selected.
+            getClientlisttable selectedBank = ((LookUpEditBase)sender).SelectedItem as getClientlisttable;
+            txeBankName.Text = selectedBank != null ? selectedBank.FIBSACCT : string.Empty;
         }
 
         private void utilityClient_GetCreditDetailsMasterCompleted(object sender, GetCreditDetailsMasterCompletedEventArgs e)
