@@ -113,8 +113,8 @@ namespace FenraTo.GeneralUtilities
 
             objQuanevo = ServiceFactory.CreateQuanevoDataClient();
             objQuanevo.getSettlementDetailsCompleted += new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
-            // This request uses the editor's date before the constructor sets it to today.
-            objQuanevo.getSettlementDetailsAsync(0, 9, string.Empty, string.Empty, 0, dtxtTransactionDate.DateTime, "", true);
+            // This request uses today's date, since the constructor sets the editor to today only afterwards.
+            objQuanevo.getSettlementDetailsAsync(0, 9, string.Empty, string.Empty, 0, DateTime.Today, "", true);
         }
         #endregion
 
