@@ -474,9 +474,8 @@ namespace FenraTo.GeneralUtilities
             strSegmnt = string.Empty;
             lnRecordcount = lstTemp.Count;
             lstTemp = new List<UnMarkBankReconData>();
-            // Focus() returns true when the CALTATRA tab takes focus, so the import goes to the tab
-            // that accepts focus. Both tabs use segment "FU".
-            if (tbExchCALTATRA.Focus())
+            // The import goes to the tab that is currently selected. Both tabs use segment "FU".
+            if (tbExchCALTATRA.IsSelected)
             {
                 FocusTab = "CALTATRA";
                 strSegmnt = "FU";
@@ -642,7 +641,8 @@ namespace FenraTo.GeneralUtilities
                 cboFileType.ItemsSource = lstBank;
                 // The sample file list is read from the tenth container of the same reply.
                 // FindSampleFiles depends on it.
-                loSampleFiles = DeCompressor.Execute<List<Model.SampleFiles>>(mContainer[9].ListItem);
+                if (mContainer != null)
+                    loSampleFiles = DeCompressor.Execute<List<Model.SampleFiles>>(mContainer[9].ListItem);
             }
         }
 
@@ -937,7 +937,6 @@ namespace FenraTo.GeneralUtilities
                 this.grdUnMarkBankRecon.ItemsSource = _ExchCode;
                 selAllExch = !selAllExch;
             }
-            _ExchCode = null;
         }
 
         /// <summary>
@@ -958,7 +957,6 @@ namespace FenraTo.GeneralUtilities
                 this.grdUnMarkBankRecon.ItemsSource = _ExchCode;
                 selAllMF = !selAllMF;
             }
-            _ExchCode = null;
         }
 
         /// <summary>
