@@ -101,6 +101,12 @@ namespace FenraTo.GeneralUtilities
         {
             _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
 
+            if (!DeCompressor.ErrorHandle(e.Error, "", null, "") || e.Cancelled)
+            {
+                navCrud.EnableButton(ButtonType.Save, false);
+                return;
+            }
+
             navCrud.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]));
 
 
