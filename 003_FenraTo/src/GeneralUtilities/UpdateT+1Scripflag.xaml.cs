@@ -204,7 +204,7 @@ namespace FenraTo.GeneralUtilities
         {
             // An empty zip name means the server produced no file, and nothing is offered for
             // download.
-            if (!string.IsNullOrWhiteSpace(e.tcdealerfile.ZipName))
+            if (DeCompressor.ErrorHandle(e.Error) && !string.IsNullOrWhiteSpace(e.tcdealerfile.ZipName))
             {
                 ErrorWindow.Result Result = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.OkCancel);
                 try
@@ -370,10 +370,10 @@ namespace FenraTo.GeneralUtilities
                 if (!(string.IsNullOrWhiteSpace(paraFileName)))
                     objDialog.FileName = paraFileName;
                 filePath = objDialog.FileName;
+                file = File.ReadAllBytes(filePath);
                 // IsLoading is cleared by either the completion handler or the error handler.
                 IsLoading = true;
                 NameFile = objDialog.FileName;
-                file = File.ReadAllBytes(filePath);
                 UploadVar = new Uploader(NameFile, file);
                 UploadVar.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(UploadVar_UploadError);
                 UploadVar.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(UploadVar_FileUploadCompleted);
