@@ -30,8 +30,8 @@ namespace FenraTo.GeneralUtilities
         }
 
         /// <summary>
-        /// tcStatus is passed to every GetRMClientDetailsAsync call and is only ever appended to,
-        /// so ",SendSms" accumulates across successive saves while the control lives.
+        /// tcStatus is passed to every GetRMClientDetailsAsync call; ",SendSms" is added per save
+        /// and is not kept in it.
         /// </summary>
         private string tcStatus = string.Empty, fileName = string.Empty, tcUserstate = string.Empty;
         private List<RMClientResponse> lstRMClient = null;
@@ -137,8 +137,9 @@ namespace FenraTo.GeneralUtilities
         {
             if (e.ItemInfo.State == UploadDataState.Uploaded)
             {
+                string lcStatus = tcStatus;
                 if (chkSMS.IsChecked == true)
-                    tcStatus = tcStatus + ",SendSms";
+                    lcStatus = tcStatus + ",SendSms";
 
                 // Unhooked before the server call so a second completion from the same uploader
                 // cannot trigger a second submit.
@@ -147,7 +148,7 @@ namespace FenraTo.GeneralUtilities
                 mProxy.GetRMClientDetailsCompleted += new EventHandler<GetRMClientDetailsCompletedEventArgs>(mProxy_GetRMClientDetailsCompleted);
                 // The server reads the batch by fileName. tcUserstate is still "Save", so the
                 // completion handler does not reload the grid afterwards.
-                mProxy.GetRMClientDetailsAsync(tcStatus, fileName, null);
+                mProxy.GetRMClientDetailsAsync(lcStatus, fileName, null);
             }
         }
 
@@ -304,8 +305,10 @@ namespace FenraTo.GeneralUtilities
             {
                 mProxy.GetRMClientDetailsCompleted -= new EventHandler<GetRMClientDetailsCompletedEventArgs>(mProxy_GetRMClientDetailsCompleted);
                 IsLoading = false;
-                // Completions from a save reach this handler too and are skipped here, so the
-                // counts are not refreshed after a submit.
+                // Completions from a save reach this handler too; only their error is reported,
+                // so the counts are not refreshed after a submit.
+                if (tcUserstate == "Save")
+                    DeCompressor.ErrorHandle(e.Error, "", null, "");
                 if (tcUserstate == "Refresh")
                 {
                     grdInfo.ItemsSource = null;
