@@ -117,6 +117,7 @@ namespace FenraTo.GeneralUtilities
                 if (_OptionName.Equals("brAddonUtili1398"))
                 {
                     var Lst = (gcNilBrokerage.ItemsSource as List<Model.SettlementBooktype>);
+                    if (Lst == null) { IsLoading = false; return; }
                     foreach (Model.SettlementBooktype item in Lst)
                     {
                         // Only rows with NSelect equal to 1 are packed, each as Code~GroupCode~|.
@@ -124,6 +125,9 @@ namespace FenraTo.GeneralUtilities
                         if (item.NSelect == 1) s = s + item.Code + "~" + item.GroupCode + "~" + "|";
                     }
                     Lst = null;
+                    mClient = ServiceFactory.CreateAddonServiceClient();
+                    mClient.NilBrokerageCompleted += new EventHandler<NilBrokerageCompletedEventArgs>(mClient_NilBrokerageCompleted);
+                    mClient.NilBrokerageAsync(s);
                 }
                 else if (_OptionName == "brPersonalAd2822")
                 {
