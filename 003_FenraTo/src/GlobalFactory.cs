@@ -63,11 +63,11 @@ namespace FenraTo
                 case BaseAction.OptHistory:
                     {
                         string[] vOptNames = vParameter as string[];
-                        if (vOptNames != null && vOptNames.Length > 0 && !string.IsNullOrWhiteSpace(vOptNames[0]))
+                        if (vOptNames != null && vOptNames.Length > 1 && !string.IsNullOrWhiteSpace(vOptNames[0]))
                         {
                             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                            // The guard only checks the first name; an array of length one throws
-                            // here because index 1 is read.
+                            // Both names are needed; an array without a second name records
+                            // nothing.
                             mOptionHistory.OptionHistoryBaseAsync(vOptNames[0], vOptNames[1] );
                         }
                     }
