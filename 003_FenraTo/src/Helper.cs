@@ -85,9 +85,10 @@ namespace FenraTo
                     {
                         if (lnCnt == 0) { Exchange = item.EXCHCODE; Booktype = item.GROUPCODE; settle = item.VALLAN; }
 
-                        // These four group codes switch the table alias to FoSauda. Within this
-                        // method the alias is never set back, so every later row also uses
-                        // FoSauda. With "Delcheck" the alias stays Sauda for all rows.
+                        // These four group codes switch the table alias to FoSauda for that row
+                        // only; each row starts again from Sauda. With "Delcheck" the alias stays
+                        // Sauda for all rows.
+                        str = "Sauda";
                         if (item.GROUPCODE == "FU" || item.GROUPCODE == "YA" || item.GROUPCODE == "YF" || item.GROUPCODE == "FB")
                         {
                             if (lcoption != "Delcheck") str = "FoSauda";
