@@ -388,10 +388,10 @@ namespace FenraTo.Import
                     else
                     {
                         loClientUpdation.cFileName = UploadFile(new FileInfo(objOFD.FileName), objOFD.FileName, UploadVar1, out iTotalRecords);
+                        // One line is taken off for the CSV header row, so a 101-line file reports 100
+                        // records.
+                        iTotalRecords--;
                     }
-                    // One line is taken off for the CSV header row, so a 101-line file reports 100
-                    // records.
-                    iTotalRecords--;
                    
                     IsLoading = false;
                 }
@@ -436,6 +436,8 @@ namespace FenraTo.Import
                     IsLoading = false;
                 }
             }
+            else
+                return;
 
             if (loClientUpdation.cBulkUpdationOption == "HRT Client")
             {
