@@ -104,10 +104,12 @@ namespace FenraTo.Import
                     // rows whose SEGMENTPERMITTED is "D".
                     if (OptionName != "brdemflconv997" && OptionName != "brdemflconv1151" && OptionName != "brdemflconv1960" && OptionName != "brAddonUtili1271")
                     {
-                        // With no rows the filter is skipped and _listFiltered keeps whatever it
-                        // held before, which is then bound below.
+                        // With no rows the filter is skipped and _listFiltered is set to an empty
+                        // list, which is then bound below.
                         if (_listSettlementEntity.Count > 0)
                             _listFiltered = _listSettlementEntity.Where(p => p.SEGMENTPERMITTED.Equals("D")).ToList();
+                        else
+                            _listFiltered = _listSettlementEntity.ToList();
                         this.cboExchangeBooktype.ItemsSource = _listFiltered;
                         if (_listFiltered.Count > 0)
                             this.cboExchangeBooktype.Text = _listFiltered[0].EXCHCODE + ";" + _listFiltered[0].GROUPCODE + ";" + _listFiltered[0].VALLAN;
