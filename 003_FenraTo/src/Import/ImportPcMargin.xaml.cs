@@ -235,7 +235,7 @@ namespace FenraTo.Import
                         // completes.
                         this.tcXmlfile = "Pcmargin" + bllBase.getFileName() + ".txt";
                         selectedMargins = this.clsMargin.Where(p => p.NSelect).ToList();
-                        // When nothing is selected, no upload starts and IsLoading stays true. No
+                        // When nothing is selected, no upload starts and IsLoading is cleared. No
                         // message is shown for this case.
                         if (selectedMargins.Count > 0)
                         {
@@ -252,10 +252,10 @@ namespace FenraTo.Import
                                 List<SpanMarginGrid2> clientSpanlst = new List<SpanMarginGrid2>();
                                 if (this.TabImportPcMargin != null && this.TabImportPcMargin.Items.Count > 0)
                                 {
-                                    // Index 0 is the static "Exchange" tab, so the scan starts at
-                                    // 1. The upper bound Count - 1 still reaches the last exchange
-                                    // tab.
-                                    for (int i = 1; i <= this.TabImportPcMargin.Items.Count - 1; i++)
+                                    // A refresh removes the static "Exchange" tab, so the scan
+                                    // starts at 0; a tab without inner tabs is skipped. The upper
+                                    // bound Count - 1 still reaches the last exchange tab.
+                                    for (int i = 0; i <= this.TabImportPcMargin.Items.Count - 1; i++)
                                     {
                                         DXTabItem exchangeTab = this.TabImportPcMargin.Items[i] as DXTabItem;
                                         if (exchangeTab == null) continue;
@@ -306,6 +306,10 @@ namespace FenraTo.Import
                             this.objUploader.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(this.objUploader_FileUploadCompleted);
                             this.objUploader.StartUpload();
                         }
+                        else
+                        {
+                            base.IsLoading = false;
+                        }
                     }
                 }
             }
@@ -345,8 +349,8 @@ namespace FenraTo.Import
             }
             else
             {
-                // When no row is selected, nothing is requested and IsLoading stays true from the
-                // start of the method.
+                // When no row is selected, nothing is requested and IsLoading is cleared.
+                base.IsLoading = false;
                 this.TbiImportPcMarginExch.Visibility = Visibility.Visible;
             }
         }
@@ -547,10 +551,11 @@ namespace FenraTo.Import
         private void loSrvAddon_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
         {
             this.loSrvAddon.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(this.loSrvAddon_GetRolesDetailsCompleted);
-            // Result[0] is taken as the save right. An empty result would throw inside this async
-            // callback.
-            this.Crud.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]));
-            if (!Convert.ToBoolean(e.Result[0]))
+            // Result[0] is taken as the save right. A failed call or an empty result counts as no
+            // right.
+            bool lbSaveRight = e.Error == null && e.Result != null && e.Result.Count() > 0 && Convert.ToBoolean(e.Result[0]);
+            this.Crud.EnableButton(ButtonType.Save, lbSaveRight);
+            if (!lbSaveRight)
             {
                 MessageHelper.Show("You do not have rights to access this option");
             }
@@ -563,7 +568,7 @@ namespace FenraTo.Import
             try
             {
                 // Editing and all buttons are locked while the server saves. The completion
-                // handler does not unlock them, so only the failure path does.
+                // handler unlocks them, and so does the failure path.
                 this.EnableDisableControl(false);
                 this.EnableDisablebuttons(false, false, false);
                 this.loWebSrv = ServiceFactory.CreateSystemSupportClient();
@@ -650,6 +655,8 @@ namespace FenraTo.Import
         private void loWebSrv_SavepcMarginCompleted(object sender, SavepcMarginCompletedEventArgs e)
         {
             base.IsLoading = false;
+            this.EnableDisableControl(true);
+            this.EnableDisablebuttons(true, true, true);
             if (e.Error == null)
             {
                 MessageHelper.Show("PC Margin saved Successfully", "Save");
