@@ -245,6 +245,9 @@ namespace FenraTo.Import
             // are not run on this path.
             if (e.Key == Key.M && DevExpress.Xpf.Core.Keyboard2.IsControlPressed && DevExpress.Xpf.Core.Keyboard2.IsShiftPressed)
             {
+                if (!lOptionEnable && (tcFormOption.Equals("brPersonalAd2077") || tcFormOption.Equals("brHRTBlockDe2550")
+                    || tcFormOption.Equals("brHRTBlockDe2551") || tcFormOption.Equals("brftmenu2171")
+                    || tcFormOption.Equals("brftmenu2172"))) return;
                 btnBasic.EnableButton(ButtonType.Import, false);
                 ImportClick();
             }
@@ -422,6 +425,8 @@ namespace FenraTo.Import
             }
             catch (Exception loError)
             {
+                IsLoading = false;
+                prgBar.Visibility = Visibility.Collapsed;
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(loError.Message, loError.StackTrace, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
@@ -857,6 +862,8 @@ namespace FenraTo.Import
             // The handler detaches first, so the next export does not call it twice.
             loWebSrv.getOdin2faexportCompleted -= loWebSrv_getOdin2faexportCompleted;
             IsLoading = false;
+            EnableDisable(true);
+            btnBasic.EnableButton(ButtonType.Import, true);
             try
             {
                 mContainer = new List<ListContainer>();
@@ -935,8 +942,8 @@ namespace FenraTo.Import
             {
                 if (DeCompressor.ErrorHandle(e.Error, "") && DeCompressor.Execute<List<ListContainer>>(e.Result, out mContainer, true, "", ""))
                 {
-                    // Container 0 holds the web contact rows. An empty list re-enables the
-                    // controls here, while a non-empty list leaves that to ExporttoCSV.
+                    // Container 0 holds the web contact rows. An empty list or a declined export
+                    // re-enables the controls here, while an accepted export leaves that to ExporttoCSV.
                     ODINlistbyquery = DeCompressor.Execute<List<ODINWebContact>>(mContainer[0].ListItem);
                     if (ODINlistbyquery.Count > 0)
                     {
@@ -944,6 +951,8 @@ namespace FenraTo.Import
                         ErrorWindow.Result loRes = MessageHelper.Show("Do you want to Export the Details? ", "", MsgBoxBtnType.YesNo);
                         if (loRes == ErrorWindow.Result.Yes)
                             ExporttoCSV(ODINlistbyquery);
+                        else
+                            btnBasic.EnableButton(ButtonType.Import, true);
                     }
                     else
                     {
@@ -967,12 +976,12 @@ namespace FenraTo.Import
             try
             {
                 loWebSrv.ImportPhysicalClientCompleted -= loWebSrv_ImportPhysicalClientCompleted;
-                // ErrorHandle returns true when the call had no error. Only then are the buttons
-                // re-enabled and success shown.
+                btnBasic.EnableButton(ButtonType.Import, true);
+                EnableDisable(true);
+                // ErrorHandle returns true when the call had no error. Only then is success
+                // shown.
                 if (DeCompressor.ErrorHandle(e.Error, "") == true)
                 {
-                    btnBasic.EnableButton(ButtonType.Import, true);
-                    EnableDisable(true);
                     MessageHelper.Show("Physical Clients Uploaded Successfully", "Import", "Successful");
                 }
                 IsLoading = false;
