@@ -87,7 +87,8 @@ namespace FenraTo.Import
                         if (!string.IsNullOrWhiteSpace(tmpRead[1]) && File.Exists(tmpRead[1]))
                         {
                             // For the journal option, a voucher number that does not start with
-                            // "JV" gets a CSUCCESS message but is still counted as updated.
+                            // "JV" gets a CSUCCESS message; it is still uploaded but not counted
+                            // as correct below.
                             // Substring(0, 2) throws on a voucher number shorter than two
                             // characters.
                             if (lcOptionName == "JournalDrC2792" && Ret3sts[Ret3sts.Count() - 1].CVOUCHERNUMBER.Substring(0, 2) != "JV")
@@ -268,7 +269,7 @@ namespace FenraTo.Import
                     BtnEnableDissable(true, true, true);
                     grdSign.ItemsSource = Ret3sts;
                     ntxtTotalVouchers.Content = Ret3sts.Count();
-                    ntxtCorrectVouchers.Content = Ret3sts.Where(x => x.SourceUpdate == true).Count();
+                    ntxtCorrectVouchers.Content = Ret3sts.Where(x => x.SourceUpdate == true && x.CSUCCESS == null).Count();
                     ntxtVouchersPer.Content = Convert.ToString((Convert.ToInt32(ntxtCorrectVouchers.Content) * 100) / Convert.ToInt32(ntxtTotalVouchers.Content));
 
                 }
