@@ -109,7 +109,7 @@ namespace FenraTo.Import
                                 // failing check adds a message, so a value has the shape
                                 // dd/MM/yyyy before it is measured.
                                 if (Fields[1].Trim() == string.Empty) { ErrorMsg = ErrorMsg + " Voucher Date cannot be left Blank"; }
-                                else if (Fields[1].Trim().Substring(2, 1) != "/") { ErrorMsg = ErrorMsg + " Voucher Date should be in dd/MM/yyyy Format"; }
+                                else if (Fields[1].Trim().Length < 6 || Fields[1].Trim().Substring(2, 1) != "/") { ErrorMsg = ErrorMsg + " Voucher Date should be in dd/MM/yyyy Format"; }
                                 else if (Fields[1].Trim().Substring(5, 1) != "/") { ErrorMsg = ErrorMsg + " Voucher Date should be in dd/MM/yyyy Format"; }
                                 else if (Fields[1].Trim().Length < 10) { ErrorMsg = ErrorMsg + " Voucher Date length should not be less then 10 Characters"; }
                                 else if (Fields[1].Trim().Length > 10) { ErrorMsg = ErrorMsg + " Voucher Date length should not be greater then 10 Characters"; }
@@ -170,7 +170,7 @@ namespace FenraTo.Import
                         if (Fields[0].Trim() == string.Empty) { ErrorMsg = ErrorMsg + " Journal Voucher Number cannot be left Blank "; }
                         else if (Fields[0].Length > 14) ErrorMsg = ErrorMsg + " Journal Voucher Number cannot be greater then 14 Character";
                         if (Fields[1].Trim() == string.Empty) { ErrorMsg = ErrorMsg + " Voucher Date cannot be left Blank"; }
-                        else if (Fields[1].Trim().Substring(2, 1) != "/") { ErrorMsg = ErrorMsg + " Voucher Date should be in dd/MM/yyyy Format"; }
+                        else if (Fields[1].Trim().Length < 6 || Fields[1].Trim().Substring(2, 1) != "/") { ErrorMsg = ErrorMsg + " Voucher Date should be in dd/MM/yyyy Format"; }
                         else if (Fields[1].Trim().Substring(5, 1) != "/") { ErrorMsg = ErrorMsg + " Voucher Date should be in dd/MM/yyyy Format"; }
                         else if (Fields[1].Trim().Length < 10) { ErrorMsg = ErrorMsg + " Voucher Date length should not be less then 10 Characters"; }
                         else if (Fields[1].Trim().Length > 10) { ErrorMsg = ErrorMsg + " Voucher Date length should not be greater then 10 Characters"; }
