@@ -301,6 +301,8 @@ namespace FenraTo.Import
                 // share a name, and gives null if none matches.
                 var filteredObjects = _Chqbouncemaster.Where(t => t.CREASONNAME == _PaymentImport.ChqBounceDesc).Select( y => y);
                 var CHqBounceDesc = filteredObjects.SingleOrDefault();
+                if (CHqBounceDesc == null)
+                    return;
                 (grdPaymentImport.CurrentItem as Model.SCPaymentImport).icnarration1 = NarrLegend(CHqBounceDesc.CNARRATION1,_PaymentImport);
                 (grdPaymentImport.CurrentItem as Model.SCPaymentImport).icnarration2 = NarrLegend(CHqBounceDesc.CNARRATION2, _PaymentImport);
                 (grdPaymentImport.CurrentItem as Model.SCPaymentImport).icnarration3 = NarrLegend(CHqBounceDesc.CNARRATION3, _PaymentImport);
