@@ -34,6 +34,9 @@ namespace FenraTo.Import
         private ImpMod.ImportServiceClient loWebSrv = null;
         private AddMod.AddonServiceClient mOptionHistory = null;
         private string lcFilePathName = string.Empty;
+        private bool lbImportPending = false;
+        private int lnPendingIgnorepay = 0;
+        private string lcPendingFileName = string.Empty;
         
         /// <summary>
         /// Construction starts three independent async calls: the role lookup (CheckRole) and the
@@ -202,9 +205,10 @@ namespace FenraTo.Import
                         // Only the success grid is cleared here; the failure grid keeps the
                         // previous rows until the new result arrives.
                         grdPaymentReq.ItemsSource = null;
-                        loWebSrv = ServiceFactory.CreateImportClient();
-                        loWebSrv.PaymentReqImportCompleted += new EventHandler<ImpMod.PaymentReqImportCompletedEventArgs>(loWebSrv_PaymentReqImportCompleted);
-                        loWebSrv.PaymentReqImportAsync(lcUploadFile, lnIgnorepay, loOpenFileDialog.FileName, null);
+                        // The service call starts once the upload has completed.
+                        lnPendingIgnorepay = lnIgnorepay;
+                        lcPendingFileName = loOpenFileDialog.FileName;
+                        lbImportPending = true;
                     }
                 }
             }
@@ -380,6 +384,13 @@ namespace FenraTo.Import
 
         void UploadProgressBar_UploadError(object sender, UploadErrorEventArgs e)
         {
+            if (lbImportPending)
+            {
+                lbImportPending = false;
+                this.IsLoading = false;
+                this.navCrud.EnableButton(ButtonType.Import, true);
+                EnableDisable(true);
+            }
             MessageHelper.Show(e.Message);
         }
         public event EventHandler<UploadItemEventArgs> UploadedSuccessfully;
@@ -399,7 +410,8 @@ namespace FenraTo.Import
         }
 
         /// <summary>
-        /// Re-enables Import once the upload finishes, provided an item was queued.
+        /// Re-enables Import once the upload finishes, provided an item was queued. A pending
+        /// import request is sent to the server from here.
         /// </summary>
         void UploadProgressBar_TotalUploadCompleted(object sender, EventArgs e)
         {
@@ -408,6 +420,14 @@ namespace FenraTo.Import
                 if (UploadVar.Items.Count > 0)
                 {
                     this.navCrud.EnableButton(ButtonType.Import, true);
+                }
+                if (lbImportPending)
+                {
+                    lbImportPending = false;
+                    this.navCrud.EnableButton(ButtonType.Import, false);
+                    loWebSrv = ServiceFactory.CreateImportClient();
+                    loWebSrv.PaymentReqImportCompleted += new EventHandler<ImpMod.PaymentReqImportCompletedEventArgs>(loWebSrv_PaymentReqImportCompleted);
+                    loWebSrv.PaymentReqImportAsync(lcVarFile, lnPendingIgnorepay, lcPendingFileName, null);
                 }
             }
             catch (Exception loEx)
