@@ -183,8 +183,8 @@ namespace FenraTo.Import
         {
             try
             {
-                // Save is disabled first so a second click cannot start another upload; it is not
-                // re-enabled in this method.
+                // Save is disabled first so a second click cannot start another upload; it is
+                // re-enabled here when the save is declined or stopped by a check.
                 navCrud.EnableButton(ButtonType.Save, false);
                 if (lcOptionName == "RecReqMIS")
                 {
@@ -271,11 +271,12 @@ namespace FenraTo.Import
                             _SCPaymentImport = grdPaymentImport.ItemsSource as List<Model.SCPaymentImport>;
                             _SCPaymentImport = _SCPaymentImport.Where(x => x.inSelected == 1).ToList();
                             // The description check applies only when the grid shows the
-                            // ChqBounceDesc column; returning here leaves the Save button
-                            // disabled.
+                            // ChqBounceDesc column; the Save button is enabled again before
+                            // returning.
                             if (grdPaymentImport.Columns["ChqBounceDesc"] != null && _SCPaymentImport.Where(x => string.IsNullOrWhiteSpace(x.ChqBounceDesc)).ToList().Count > 0)
                             {
                                 MessageHelper.Show("Cheque Bounce Description cannot left enpty");
+                                navCrud.EnableButton(ButtonType.Save, true);
                                 return;
                             }
  
@@ -341,8 +342,13 @@ namespace FenraTo.Import
                     else if (lcOptionName != "JournalDrC2792" && lcOptionName != "CashBankPa2796" && lcOptionName != "cashrecadd2794")
                     {
                         MessageHelper.Show("Please Select atleast Record to Save Data");
+                        navCrud.EnableButton(ButtonType.Save, true);
                         return;
                     }
+                }
+                else
+                {
+                    navCrud.EnableButton(ButtonType.Save, true);
                 }
             }
             catch (Exception ex)
