@@ -111,6 +111,7 @@ namespace FenraTo.Import
                 bool? returnResult = objDialog.ShowDialog();
                 if (returnResult == true)
                 {
+                    navCrud.EnableButton(ButtonType.Save, false);
                     tcRecpayfile = UploadFile(new FileInfo(objDialog.FileName), objDialog.FileName, UploadVar1, "btnPath1");
                 }
             }
