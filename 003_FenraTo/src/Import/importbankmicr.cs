@@ -149,8 +149,8 @@ namespace FenraTo.Import
             catch (Exception ex)
             {
                 navCrud.EnableButton(ButtonType.Import, true);
-                // After a failure the path button stays disabled while Import is enabled again.
-                btnPath.IsEnabled = false;
+                // After a failure the path button and Import are both enabled again.
+                btnPath.IsEnabled = true;
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
@@ -184,7 +184,7 @@ namespace FenraTo.Import
             {
                 UploadProgressBar.Items.Clear();
                 // Import and the path button stay disabled from the start of the upload until a
-                // completion event turns them back on.
+                // completion event or an error here turns them back on.
                 navCrud.EnableButton(ButtonType.Import, false);
                 btnPath.IsEnabled = false;
                 Stream fs = null;
@@ -209,6 +209,8 @@ namespace FenraTo.Import
             }
             catch (Exception ex)
             {
+                navCrud.EnableButton(ButtonType.Import, true);
+                btnPath.IsEnabled = true;
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
                 return null;
             }
