@@ -144,6 +144,7 @@ namespace FenraTo
 
                 aColNm = "FlBarCd";
                 strQry = "select ' ' as STR1 from dual union select Distinct CFILEBARCODE As STR1 from tblcmcldocimages";
+                loWebSrv = ServiceFactory.CreateService1Client();
                 loWebSrv.LD_KYCDatatableCompleted += new EventHandler<FenraTo.ServiceReference1.LD_KYCDatatableCompletedEventArgs>(loWebSrv_LD_KYCDatatableCompleted);
                 loWebSrv.LD_KYCDatatableAsync(strQry, glUserName, glPass, glDataString, CurrentCompany.Firmnumber, CurrentCompany.FinancialYear, p_error, aColNm);
 
@@ -241,7 +242,7 @@ namespace FenraTo
         void loWebSrv_LD_KYCDatatableCompleted(object sender, FenraTo.ServiceReference1.LD_KYCDatatableCompletedEventArgs e)
         {
             if (loWebSrv == null) return;
-            loWebSrv.LD_KYCDatatableCompleted -= new EventHandler<FenraTo.ServiceReference1.LD_KYCDatatableCompletedEventArgs>(loWebSrv_LD_KYCDatatableCompleted);
+            (sender as Service1Client ?? loWebSrv).LD_KYCDatatableCompleted -= new EventHandler<FenraTo.ServiceReference1.LD_KYCDatatableCompletedEventArgs>(loWebSrv_LD_KYCDatatableCompleted);
             try
             {
                 grdKycSrch.ShowLoadingPanel = false;
