@@ -125,6 +125,7 @@ namespace FenraTo
             crud.EditFunc = () =>
             {
                 CurrCRUDState = "Updated";
+                lDeleteClicked = false;
                 btnLoad_Click();
                 return true;
             };
@@ -264,7 +265,7 @@ namespace FenraTo
                         {
                             // Only the first returned record is used. A null blob cancels the
                             // operation instead of loading empty editors.
-                            if (arrLetterLayout[0].CFOOTERBLOB == null)
+                            if (arrLetterLayout == null || arrLetterLayout.Count == 0 || arrLetterLayout[0].CFOOTERBLOB == null)
                             {
                                 MessageHelper.Show("Layout Format is Empty");
                                 wndLoadLayout.Hide();
@@ -303,6 +304,8 @@ namespace FenraTo
                                     // message from the fourth character on. The reply must be at
                                     // least three characters long, or Substring throws inside the
                                     // callback.
+                                    if (!DeCompressor.ErrorHandle(e2.Error))
+                                        return;
                                     if (e2.Result.Substring(0, 2) == "99")
                                     {
                                         crud.CommitTransaction();
@@ -409,12 +412,13 @@ namespace FenraTo
                             rchFooter.IsEnabled = false;
                             crud.CommitTransaction();
                             lblLayoutName.Text = string.Empty;
-                            wndSaveLayout.Hide();
+                            LetterLayoutPrint.Close();
                             lLoadClicked = false;
                         }
                         // The update path shows the server text from the fourth character on. The
                         // insert path below shows the whole reply on failure.
-                        MessageHelper.Show(e1.Result.Substring(3));
+                        if (e1.Error == null)
+                            MessageHelper.Show(e1.Result.Substring(3));
                     };
                     loWebSrv.UpdateFooterDetailAsync(new Liquidation { CLETTERNAME = txtSaveLayout.Text, CFOOTERBLOB = ByteFinalArray }, null);
                 }
@@ -441,12 +445,12 @@ namespace FenraTo
                             rchHeader.IsEnabled = false;
                             rchFooter.IsEnabled = false;
                             lblLayoutName.Text = string.Empty;
-                            wndSaveLayout.Hide();
+                            LetterLayoutPrint.Close();
                             lLoadClicked = false;
                             crud.CommitTransaction();
                             MessageHelper.Show("Letter Layout Saved Successfully");
                         }
-                        else
+                        else if (e1.Error == null)
                             MessageHelper.Show(e1.Result);
                     };
                     // New layouts are always saved with CDEFAULT set to "N".
@@ -480,8 +484,8 @@ namespace FenraTo
                     DayToDayServiceClient loWebSrv = ServiceFactory.CreateDayToDayClient();
                     loWebSrv.DeleteFooterDetailCompleted += (src, e1) =>
                     {
-                        // This reply is parsed without checking e1.Error, so it relies on Result
-                        // being present.
+                        if (!DeCompressor.ErrorHandle(e1.Error))
+                            return;
                         if (e1.Result.Substring(0, 2) == "99")
                         {
                             rchHeader.HtmlText = "";
@@ -489,6 +493,8 @@ namespace FenraTo
                             rchHeader.IsEnabled = false;
                             rchFooter.IsEnabled = false;
                             lblLayoutName.Text = string.Empty;
+                            crud.CommitTransaction();
+                            lLoadClicked = false;
                         }
                         MessageHelper.Show(e1.Result.Substring(3));
 
