@@ -92,7 +92,7 @@ namespace FenraTo
             string lcHost = ((App)Application.Current).Host.ToLower();
             if (lcHost.Contains("https"))
             {
-                ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 | SecurityProtocolType.Tls | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls12;
+                ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls12;
                 mbinding.Security.Mode = BasicHttpSecurityMode.Transport;
             }
 
@@ -130,7 +130,7 @@ namespace FenraTo
             ((App)Application.Current).Host.ToLower();
             if (lcHost.Contains("https"))
             {
-                ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 | SecurityProtocolType.Tls | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls12;
+                ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls12;
                 mNormalbinding.Security = new NetTcpSecurity
                 {
                     Mode = SecurityMode.Transport,
@@ -286,7 +286,7 @@ namespace FenraTo
             ((App)Application.Current).Host.ToLower();
             if (lcHost.Contains("https"))
             {
-                ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 | SecurityProtocolType.Tls | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls12;
+                ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls | SecurityProtocolType.Tls11 | SecurityProtocolType.Tls12;
                 mNormalbinding.Security = new NetTcpSecurity
                 {
                     Mode = SecurityMode.Transport,
