@@ -1,4 +1,6 @@
+using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using FenraTo.AuditReport;
 using FenraTo.DraleVik;
@@ -47,6 +49,24 @@ namespace CsTests
         public void EnumSourceRefusesATypeThatIsNoEnum()
         {
             Assert.Throws<System.ArgumentException>(() => BankUploadMode.GetEnumSOurce<string>());
+        }
+
+        // A zip whose entry is not the expected "<name>.xml" leaves no such file after unzipping:
+        // UnZipData and UnZipFile give null, as UnZip does, instead of throwing.
+        [Fact]
+        public void UnZipDataAndUnZipFileGiveNullWhenTheExpectedFileIsMissing()
+        {
+            string name = "Layout" + Guid.NewGuid().ToString("N") + ".xml";
+            var zip = new Model.clsZipFile { ZipName = name, ZipStream = FenraTo.DeCompressor.GetCompressedByteArray(new byte[] { 60, 97, 47, 62 }) };
+            try
+            {
+                Assert.Null(FenraTo.DeCompressor.UnZipData(zip));
+                Assert.Null(FenraTo.DeCompressor.UnZipFile(zip));
+            }
+            finally
+            {
+                File.Delete(FenraTo.Helper.getDownloadPath("") + name.Replace(".xml", ".zip"));
+            }
         }
     }
 }
