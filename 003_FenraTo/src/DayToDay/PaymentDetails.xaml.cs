@@ -1309,7 +1309,7 @@ namespace FenraTo.DayToDay
                 cboPayMode.Visibility = Visibility.Hidden;
                 MessageHelper.Show(_displayText);
             }
-            else if (e.Error.Message != null)
+            else
             {
                 this.IsActive(true);
                 this.CRUDD.CancelTransaction();
