@@ -300,12 +300,14 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I
                 }
                 else if (OptionName == "braddon32989")
                 {
-                    // This branch skips ErrorHandle. If the call failed, reading e.Result throws
-                    // or the text is shorter than 2 characters, and the outer catch only logs it.
-                    if (e.Result.Substring(0, 2) != "99")
-                        MessageHelper.Show(e.Result.Replace("~", ""), "Message");
-                    else
-                        MessageHelper.Show(e.UserState + " Uploaded Successfully", "Import");
+                    // A text shorter than 2 characters throws, and the outer catch only logs it.
+                    if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
+                    {
+                        if (e.Result.Substring(0, 2) != "99")
+                            MessageHelper.Show(e.Result.Replace("~", ""), "Message");
+                        else
+                            MessageHelper.Show(e.UserState + " Uploaded Successfully", "Import");
+                    }
                 }
                 else if (OptionName == "braddon33000" || OptionName == "braddon33002")
                 {
