@@ -644,10 +644,10 @@ namespace FenraTo.DayToDay.CBPayment.NBFCFundTransfer
             else
             {
                 // A daily series accepts only a voucher date equal to its series date. The
-                // comparison is on full DateTime values, so any time part takes part in it.
+                // comparison is on the date part only.
                 if ((leSeriesFundTransfer.SelectedItem as getSeriesmaster).SERIESTYPE == "Daily")
                 {
-                    if ((leSeriesFundTransfer.SelectedItem as getSeriesmaster).SERIESDATE != dtVoucherDate.DateTime)
+                    if ((leSeriesFundTransfer.SelectedItem as getSeriesmaster).SERIESDATE?.Date != dtVoucherDate.DateTime.Date)
                     {
                         MessageBox.Show("Series not available for the Series date selected");
                         return false;
@@ -679,7 +679,7 @@ namespace FenraTo.DayToDay.CBPayment.NBFCFundTransfer
 
                 if (cboSecCBSeries.SelectedItem != null && (cboSecCBSeries.SelectedItem as getSeriesmaster).SERIESTYPE == "Daily")
                 {
-                    if ((cboSecCBSeries.SelectedItem as getSeriesmaster).SERIESDATE != dtSecVoucherDate.DateTime)
+                    if ((cboSecCBSeries.SelectedItem as getSeriesmaster).SERIESDATE?.Date != dtSecVoucherDate.DateTime.Date)
                     {
                         MessageBox.Show("Series not available for the Series date selected");
                         return false;
