@@ -1581,7 +1581,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                             }
                             break;
                         case "DAILY":
-                            if (_GetSeriesmaster.SERIESDATE == null || (DateTime)_GetSeriesmaster.SERIESDATE != _objBillDataGenerationEntity.SubBrokDate)
+                            if (_GetSeriesmaster.SERIESDATE == null || _GetSeriesmaster.SERIESDATE.Value.Date != _objBillDataGenerationEntity.SubBrokDate.Date)
                             {
                                 MessageHelper.Show("Series not available for the date selected", "Series Selection Problem");
                                 return isSuccess = false;
@@ -1610,7 +1610,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                             }
                             break;
                         case "DAILY":
-                            if (_GetSeriesmaster.SERIESDATE == null || (DateTime)_GetSeriesmaster.SERIESDATE != _objBillDataGenerationEntity.SubscriptionDate)
+                            if (_GetSeriesmaster.SERIESDATE == null || _GetSeriesmaster.SERIESDATE.Value.Date != _objBillDataGenerationEntity.SubscriptionDate.Date)
                             {
                                 MessageHelper.Show("Series not available for the date selected", "Series Selection Problem");
                                 return isSuccess = false;
