@@ -1259,207 +1259,80 @@ namespace FenraTo.DayToDay.HoldingTransactionCharges
                             if (OptionName == "HoldingTra1629")
                             {
                                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Gen. Ded. - HOLDING + TRANSACTION CHARGES - Beneficiary Charges - Excel Click", 1629);
-                                if (grDpChargesI.ItemsSource != null)
-                                {
-                                    string UHeader = "DP Charges for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
-                                    string Uheaders = "CCLIENTNAME";
-                                    string Uproperties = "Cyan";
-
-                                    string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesI, "DP Charges I.xml", "DPCHGI", UHeader, CurrentCompany.Telnofen,Uheaders,Uproperties, AppResources.XLVersion);
-
-                                    if (!string.IsNullOrWhiteSpace(errMsg))
-                                    {
-                                        MessageHelper.Show(errMsg,"Excel");
-                                    }
-
-                                    this.Cursor = Cursors.Arrow;
-                                }
-
-                                else
-                                {
-                                     MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                                }
+                                ExportGridToExcel(grDpChargesI, "DP Charges I.xml", "DPCHGI", "DP Charges for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|", "CCLIENTNAME");
                             }
 
                             else if (OptionName == "GeneralDed2662")
                             {
                                 mOptionHistory.OptionHistoryAsync("DaytoDay", "General Deduction - Contract Charges - Excel Click", 2662);
-                                if (grDpChargesI.ItemsSource != null)
-                                {
-                                    string UHeader = "Contract Charges for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
-                                    string Uheaders = "CCLIENTNAME";
-                                    string Uproperties = "Cyan";
-
-                                    string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesI, "Contract Charges", "CONTRA", UHeader,CurrentCompany.Telnofen,Uheaders, Uproperties, AppResources.XLVersion);
-
-                                    if (!string.IsNullOrWhiteSpace(errMsg))
-                                    {
-                                        MessageHelper.Show(errMsg, "Excel");
-                                    }
-
-                                    this.Cursor = Cursors.Arrow;
-                                }
-
-                                else
-                                {
-                                    MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                                }
+                                ExportGridToExcel(grDpChargesI, "Contract Charges", "CONTRA", "Contract Charges for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|", "CCLIENTNAME");
                             }
 
                             else if (OptionName == "PersonalAd2185")
                             {
                                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Personal Addon II - Span Late Payin Charges - Excel Click", 2185);
-                                if (grDpChargesI.ItemsSource != null)
-                                {
-                                    string UHeader = "Turnover Reversal Brokerage Details Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
-                                    string Uheaders = "CCLIENTNAME";
-                                    string Uproperties = "Cyan";
-
-                                    string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesI, "Turnover Reversal Brokerage.xml", "TuRevBrok", UHeader, CurrentCompany.Telnofen,Uheaders, Uproperties, AppResources.XLVersion);
-
-                                    if (!string.IsNullOrWhiteSpace(errMsg))
-                                    {
-                                        MessageHelper.Show(errMsg, "Excel");
-                                    }
-
-                                    this.Cursor = Cursors.Arrow;
-                                }
-
-                                else
-                                {
-                                    MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                                }
+                                ExportGridToExcel(grDpChargesI, "Turnover Reversal Brokerage.xml", "TuRevBrok", "Turnover Reversal Brokerage Details Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|", "CCLIENTNAME");
                             }
 
                             else if (OptionName == "PersonalAd2676")
                             {
                                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Gen. Ded. - HOLDING + TRANSACTION CHARGES - TurnOver Reversal Brokerage - Excel Click", 2676);
-                                if (grDpChargesI.ItemsSource != null)
-                                {
-                                    // This header has no separator between the year and "Start
-                                    // Date".
-                                    string UHeader = "Span Late Payin Charges F.Y. : " + CurrentCompany.FinancialYear;
-                                    UHeader += string.Format("Start Date : {0}   End Date : {1} |", dtStartDt.DateTime.ToString("dd/MM/yyyy"), dtToDate.DateTime.ToString("dd/MM/yyyy"));
-
-                                    string Uheaders = "CCLIENTNAME";
-                                    string Uproperties = "Cyan";
-
-                                    string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesI, "SpanLatePay.xml", "SpanLatePay", UHeader, CurrentCompany.Telnofen,Uheaders, Uproperties, AppResources.XLVersion);
-
-                                    if (!string.IsNullOrWhiteSpace(errMsg))
-                                    {
-                                        MessageHelper.Show(errMsg, "Excel");
-                                    }
-
-                                    this.Cursor = Cursors.Arrow;
-                                }
-
-                                else
-                                {
-                                    MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                                }
+                                // This header has no separator between the year and "Start
+                                // Date".
+                                string UHeader = "Span Late Payin Charges F.Y. : " + CurrentCompany.FinancialYear;
+                                UHeader += string.Format("Start Date : {0}   End Date : {1} |", dtStartDt.DateTime.ToString("dd/MM/yyyy"), dtToDate.DateTime.ToString("dd/MM/yyyy"));
+                                ExportGridToExcel(grDpChargesI, "SpanLatePay.xml", "SpanLatePay", UHeader, "CCLIENTNAME");
                             }
 
                             else if (OptionName == "GeneralDed2719")
                             {
-                                if (grDpChargesI.ItemsSource != null)
-                                {
-                                    string UHeader = "Additional Surveillance Margin for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
-                                    string Uheaders = "CCLIENTNAME";
-                                    string Uproperties = "Cyan";
-
-                                    string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesI, "Additional Surveillance Margin.xml", "ASM", UHeader, CurrentCompany.Telnofen, Uheaders, Uproperties, AppResources.XLVersion);
-
-                                    if (!string.IsNullOrWhiteSpace(errMsg))
-                                    {
-                                        MessageHelper.Show(errMsg, "Excel");
-                                    }
-
-                                    this.Cursor = Cursors.Arrow;
-                                }
-
-                                else
-                                {
-                                    MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                                }
+                                ExportGridToExcel(grDpChargesI, "Additional Surveillance Margin.xml", "ASM", "Additional Surveillance Margin for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|", "CCLIENTNAME");
                             }
                         }
                         else if (tbDpChargeII.IsSelected)
                         {
                             this.Cursor = Cursors.Wait;
-                            if (grDpChargesII.ItemsSource != null)
-                            {
-                                string UHeader = "DP Charges for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
-                                string Uheaders = "CCLIENTNAME";
-                                string Uproperties = "Cyan";
-
-                                string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grDpChargesII, "DP Charges II.xml", "DPCHGI", UHeader, CurrentCompany.Telnofen,Uheaders, Uproperties, AppResources.XLVersion);
-
-                                if (!string.IsNullOrWhiteSpace(errMsg))
-                                {
-                                    MessageHelper.Show(errMsg, "Excel");
-                                }
-
-                                this.Cursor = Cursors.Arrow;
-                            }
-
-                            else
-                            {
-                                MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                            }
+                            ExportGridToExcel(grDpChargesII, "DP Charges II.xml", "DPCHGI", "DP Charges for the Financial Year: " + CurrentCompany.FinancialYear + "|Run Date : " + DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|", "CCLIENTNAME");
                         }
                         else if (tbFailureLog.IsSelected)
                         {
                             this.Cursor = Cursors.Wait;
-                            if (grFailLog.ItemsSource != null)
-                            {
-                                string UHeader = "Failure Log Details Run Date : " + System.DateTime.Today+ "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
-                                string Uheaders = "CDESCRIPTION";
-                                string Uproperties = "Cyan";
-
-                                string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grFailLog, "Failure Log.xml", "FailLog", UHeader, CurrentCompany.Telnofen,Uheaders, Uproperties, AppResources.XLVersion);
-
-                                if (!string.IsNullOrWhiteSpace(errMsg))
-                                {
-                                    MessageHelper.Show(errMsg, "Excel");
-                                }
-
-                                this.Cursor = Cursors.Arrow;
-                            }
-
-                            else
-                            {
-                                MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                            }
+                            ExportGridToExcel(grFailLog, "Failure Log.xml", "FailLog", "Failure Log Details Run Date : " + System.DateTime.Today+ "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|", "CDESCRIPTION");
                         }
                         else if (tbFailLog1.IsSelected)
                         {
                             this.Cursor = Cursors.Wait;
-                            if (grFail1Log.ItemsSource != null)
-                            {
-                                string UHeader = "Failure Log Details Run Date : " + System.DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|";
-                                string Uheaders = "CDESCRIPTION";
-                                string Uproperties = "Cyan";
-
-                                string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grFail1Log, "Failure Log.xml", "FailLog", UHeader, CurrentCompany.Telnofen, Uheaders, Uproperties, AppResources.XLVersion);
-
-                                if (!string.IsNullOrWhiteSpace(errMsg))
-                                {
-                                    MessageHelper.Show(errMsg, "Excel");
-                                }
-
-                                this.Cursor = Cursors.Arrow;
-                            }
-
-                            else
-                            {
-                                MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
-                            }
+                            ExportGridToExcel(grFail1Log, "Failure Log.xml", "FailLog", "Failure Log Details Run Date : " + System.DateTime.Today + "|Dates :" + CurrentCompany.FinStartdate + "  To :" + CurrentCompany.FinEnddate + "|", "CDESCRIPTION");
                         }
                     }
                 };
             cfw.Show();
 
+        }
+
+        /// <summary>
+        /// Exports the grid to Excel with the given header, the colour field shown in cyan, or asks
+        /// for a Refresh when the grid holds no data. The wait cursor goes back to an arrow only
+        /// after an export.
+        /// </summary>
+        private void ExportGridToExcel(GridControl grid, string fileName, string sheetName, string header, string colorField)
+        {
+            if (grid.ItemsSource != null)
+            {
+                string errMsg = TalteTra.ExportToExcel.ExportDataGrid(grid, fileName, sheetName, header, CurrentCompany.Telnofen, colorField, "Cyan", AppResources.XLVersion);
+
+                if (!string.IsNullOrWhiteSpace(errMsg))
+                {
+                    MessageHelper.Show(errMsg, "Excel");
+                }
+
+                this.Cursor = Cursors.Arrow;
+            }
+
+            else
+            {
+                MessageHelper.Show("Data has not been Downloaded. Please click on Refresh Button");
+            }
         }
 
         /// <summary>
