@@ -306,38 +306,16 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
 
         private void mClient_ImportExchTurnoverCompleted(object sender, ImportExchTurnoverCompletedEventArgs e)
         {
-            if (DeCompressor.ErrorHandle(e.Error, ""))
+            // A failed call leaves the exchange's status as it is, but its reply still counts.
+            bool lbCallOk = DeCompressor.ErrorHandle(e.Error, "");
+            foreach (ImportExchTurnoverSC aExch in lstImpExch)
             {
-                //Check Exchange Code
-                if (e.Result == "99")
+                if (aExch.EXCHANGECODE == e.UserState.ToString())
                 {
-                    foreach (ImportExchTurnoverSC aExch in lstImpExch)
-                    {
-                        if (aExch.EXCHANGECODE == e.UserState.ToString())
-                        {
-                            aExch.STATUS = "Success : Turnover Details Imported";
-                            lnCount--;
-                        }
-                    }
-                }
-                else
-                {
-                    foreach (ImportExchTurnoverSC aExch in lstImpExch)
-                    {
-                        if (aExch.EXCHANGECODE == e.UserState.ToString())
-                        {
-                            aExch.STATUS = "Failed : " + e.Result.Trim();
-                            lnCount--;
-                        }
-                    }
-                }
-            }
-            else
-            {
-                foreach (ImportExchTurnoverSC aExch in lstImpExch)
-                {
-                    if (aExch.EXCHANGECODE == e.UserState.ToString())
-                        lnCount--;
+                    //Check Exchange Code
+                    if (lbCallOk)
+                        aExch.STATUS = e.Result == "99" ? "Success : Turnover Details Imported" : "Failed : " + e.Result.Trim();
+                    lnCount--;
                 }
             }
             // Only when every expected reply has arrived is the handler detached and loading
