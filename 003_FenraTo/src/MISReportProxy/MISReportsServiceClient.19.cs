@@ -621,15 +621,21 @@ namespace FenraTo.MISReportProxy {
                 outcome.mResult = null;
                 try {
                     if (Client.TwoTier) {
-                        // The ref argument is a field on the shared client, so it is written on
-                        // the worker thread while other calls on the same client may also use it.
-                        outcome.mResult = new BLL.bllSpanInterestCalculation(Client.CurrentUserObj).SpanIntCalFillDetails(tcOptionType, ref Client.RoleButtonArrey);
+                        // The ref argument is a local copy of the client's field, so this call's
+                        // role buttons are kept on the Outcome and then stored on the client.
+                        var roleButtonArrey = Client.RoleButtonArrey;
+                        outcome.mResult = new BLL.bllSpanInterestCalculation(Client.CurrentUserObj).SpanIntCalFillDetails(tcOptionType, ref roleButtonArrey);
+                        outcome.RoleButton = new System.Collections.Generic.List<string>(roleButtonArrey);
+                        Client.RoleButtonArrey = roleButtonArrey;
                     }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // An out parameter is assigned by the service proxy before it returns. So
                         // RoleButton holds this call's value unless the call throws.
-                        outcome.mResult = serviceClient.SpanIntCalFillDetails(tcOptionType, out Client.RoleButton);
+                        var roleButton = Client.RoleButton;
+                        outcome.mResult = serviceClient.SpanIntCalFillDetails(tcOptionType, out roleButton);
+                        outcome.RoleButton = roleButton;
+                        Client.RoleButton = roleButton;
                     }
                 }
                 catch (System.Exception ex) {
@@ -643,17 +649,17 @@ namespace FenraTo.MISReportProxy {
                 public SpanIntCalFillDetailsCall Call;
                 public System.Exception _Exception;
                 public Model.clsZipFile mResult;
+                public System.Collections.Generic.List<string> RoleButton;
 
                 /// <summary>
-                /// RoleButton is read from the client when the dispatcher runs this, not when the
-                /// call finished. Another call that finishes in between can change the value
-                /// reported here.
+                /// RoleButton is the value this call produced, kept on the Outcome, so another
+                /// call that finishes in between cannot change the value reported here.
                 /// </summary>
                 public void RaiseCompleted() {
                     if ((Call.Client.SpanIntCalFillDetailsCompleted != null)) {
                         // Args order is result then role buttons. Handlers read them by these
                         // indexes, so the order must match the completed-event args class.
-                        Call.Client.SpanIntCalFillDetailsCompleted.Invoke(Call.Client, new SpanIntCalFillDetailsCompletedEventArgs(new object[] { mResult, Call.Client.RoleButton }, _Exception, false, Call.userState));
+                        Call.Client.SpanIntCalFillDetailsCompleted.Invoke(Call.Client, new SpanIntCalFillDetailsCompletedEventArgs(new object[] { mResult, RoleButton }, _Exception, false, Call.userState));
                     }
                 }
             }
@@ -790,14 +796,20 @@ namespace FenraTo.MISReportProxy {
                 try {
                     if (Client.TwoTier) {
                         // The count is returned by ref into the Outcome, and the role buttons go
-                        // into the client's shared RoleButtonArrey.
-                        outcome.mResult = new BLL.bllClientRiskTemplate(Client.CurrentUserObj).GetClientRiskTemplate(RecordNum, AllRecords, ref outcome.count, ref Client.RoleButtonArrey);
+                        // into a local copy that is kept on the Outcome and stored on the client.
+                        var roleButtonArrey = Client.RoleButtonArrey;
+                        outcome.mResult = new BLL.bllClientRiskTemplate(Client.CurrentUserObj).GetClientRiskTemplate(RecordNum, AllRecords, ref outcome.count, ref roleButtonArrey);
+                        outcome.RoleButton = new System.Collections.Generic.List<string>(roleButtonArrey);
+                        Client.RoleButtonArrey = roleButtonArrey;
                     }
                     else {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // The remote proxy returns the count and the role buttons as out
                         // parameters. The count comes first in the argument order.
-                        outcome.mResult = serviceClient.GetClientRiskTemplate(out outcome.count, RecordNum, AllRecords, out Client.RoleButton);
+                        var roleButton = Client.RoleButton;
+                        outcome.mResult = serviceClient.GetClientRiskTemplate(out outcome.count, RecordNum, AllRecords, out roleButton);
+                        outcome.RoleButton = roleButton;
+                        Client.RoleButton = roleButton;
                     }
                 }
                 catch (System.Exception ex) {
@@ -812,13 +824,13 @@ namespace FenraTo.MISReportProxy {
                 public System.Exception _Exception;
                 public Model.clsZipFile mResult;
                 public int count;
+                public System.Collections.Generic.List<string> RoleButton;
 
                 public void RaiseCompleted() {
                     if ((Call.Client.GetClientRiskTemplateCompleted != null)) {
-                        // Args are the zip, the count, then RoleButton. RoleButton is read from
-                        // the shared client field at dispatch time, as in
-                        // SpanIntCalFillDetailsCall.
-                        Call.Client.GetClientRiskTemplateCompleted.Invoke(Call.Client, new GetClientRiskTemplateCompletedEventArgs(new object[] { mResult, count, Call.Client.RoleButton }, _Exception, false, Call.userState));
+                        // Args are the zip, the count, then RoleButton. RoleButton is this call's
+                        // own value kept on the Outcome, as in SpanIntCalFillDetailsCall.
+                        Call.Client.GetClientRiskTemplateCompleted.Invoke(Call.Client, new GetClientRiskTemplateCompletedEventArgs(new object[] { mResult, count, RoleButton }, _Exception, false, Call.userState));
                     }
                 }
             }
