@@ -1026,6 +1026,12 @@ namespace FenraTo.MISReports.ActualProfitLoss
                         EnableDisable(true);
                     }
                 }
+                else
+                {
+                    navCrud.EnableButton(ButtonType.Print, true);
+                    navCrud.EnableButton(ButtonType.Info, true);
+                    EnableDisable(true);
+                }
             }
             catch (Exception ex)
             {
@@ -1398,6 +1404,7 @@ namespace FenraTo.MISReports.ActualProfitLoss
                     }
                     else
                     {
+                        tnEntireProduct = 0;
                         // Each selected product code is appended followed by a comma, e.g. "3,7,".
                         // The trailing comma is not trimmed here. lcProductDesc ends up holding
                         // only the description of the last selected product.
@@ -1725,11 +1732,24 @@ namespace FenraTo.MISReports.ActualProfitLoss
                     // service.
                     if (OptionType == "SEBIInspec1709")
                     {
+                        if (nchkEntireDate.IsChecked == true)
+                        {
+                            tdEntireDate = 1;
+                            tdStartdate = DateTime.ParseExact(CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB"));
+                            tdEnddate = DateTime.ParseExact(CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB"));
+                        }
+                        else
+                        {
+                            tdEntireDate = 0;
+                            tdStartdate = DateTime.ParseExact(Helper.year4Dig(dtBVDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                            tdEnddate = DateTime.ParseExact(Helper.year4Dig(dtBVDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                        }
+
                         mWindowRep = ServiceFactory.CreateMyReportsClient();
                         mWindowRep.DosBusinessVolumeCompleted += new EventHandler<ReportDataProxy.DosBusinessVolumeCompletedEventArgs>(mWindowRep_DosBusinessVolumeCompleted);
                         mWindowRep.DosBusinessVolumeAsync(tnEntireexchange,
                                                         tnEntireProduct,
-                                                        tcProductcode,
+                                                        lcProduct,
                                                         lcProductDesc,
                                                         tcExchangecode,
                                                         Convert.ToInt32(tdEntireDate),
