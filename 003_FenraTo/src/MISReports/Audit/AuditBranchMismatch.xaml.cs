@@ -30,7 +30,7 @@ namespace FenraTo.MISReports.Audit
         public AuditBranchMismatch(Boolean isBranchCodeChange)
         {
             // With false, InitializeComponent is never called, so the named controls stay null and
-            // Dispose would fail on them. With true, the grid loads at once and no role check
+            // Dispose skips them. With true, the grid loads at once and no role check
             // runs, so Validate stays disabled.
             if (isBranchCodeChange)
             {
@@ -372,16 +372,20 @@ namespace FenraTo.MISReports.Audit
                 grConAuditBr.ItemsSource = null;
                 grConAuditBr.Columns.Clear();
             }
-            // The layout is emptied and the named fields are cleared after the grid. Calling
-            // Dispose twice would fail on lytGrpCntl and MainLayout, which are then null.
+            // The layout is emptied and the named fields are cleared after the grid. Layout
+            // fields that are already null are skipped.
             vwAuditBr = null;
             grConAuditBr = null;
-            lytGrpCntl.Children.Clear();
+            if (lytGrpCntl != null)
+                lytGrpCntl.Children.Clear();
             lytGrpCntl = null;
             myFlipper = null;
             ActControl = null;
-            MainLayout.DataContext = null;
-            MainLayout.Children.Clear();
+            if (MainLayout != null)
+            {
+                MainLayout.DataContext = null;
+                MainLayout.Children.Clear();
+            }
             MainLayout = null;
         }
 
