@@ -358,7 +358,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                         {
                             var lstTurn = DeCompressor.Execute<List<getTurnOver>>(lo[13].ListItem);
                             grConCrossMonth.ItemsSource = lstTurn;
-                            lstSum = DeCompressor.Execute<List<getTurnOver>>(lo[3].ListItem);
+                            lstSum = DeCompressor.Execute<List<getTurnOver>>(lo[13].ListItem);
                         }
                         if (OptionType == "ClientTurn582")
                         {
@@ -415,7 +415,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                         {
                             var lstTurn = DeCompressor.Execute<List<getTurnOver>>(lo[23].ListItem);
                             grConCrossMonth.ItemsSource = lstTurn;
-                            lstSum = DeCompressor.Execute<List<getTurnOver>>(lo[2].ListItem);
+                            lstSum = DeCompressor.Execute<List<getTurnOver>>(lo[23].ListItem);
                         }
 
                         if (OptionType == "FirmBroker557")
