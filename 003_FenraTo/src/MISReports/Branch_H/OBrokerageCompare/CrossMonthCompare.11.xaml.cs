@@ -34,6 +34,12 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                 bsyIndctr.IsBusy = false;
                 BtnBasic.EnableButton(ButtonType.BtnPreview, true);
                 BtnBasic.EnableButton(ButtonType.BtnPrintFile, true);
+                if (!DeCompressor.ErrorHandle(e.Error, "Message Box", null, ""))
+                {
+                    TextEnableDisable(true);
+                    CheckEditClick();
+                    return;
+                }
                 #region split multipla Items
                 string[] lsMemberItem = ((TextEditBase)cbcExchange).Text.Split(',');
                 lcExch = new List<string>(lsMemberItem);
