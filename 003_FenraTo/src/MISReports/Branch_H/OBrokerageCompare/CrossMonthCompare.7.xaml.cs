@@ -155,7 +155,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 
         void mOptionHistory_OptionHistoryCompleted(object sender, System.ComponentModel.AsyncCompletedEventArgs e)
         {
-            mOptionHistory.OptionHistoryCompleted += mOptionHistory_OptionHistoryCompleted;
+            mOptionHistory.OptionHistoryCompleted -= mOptionHistory_OptionHistoryCompleted;
 
         }
 
