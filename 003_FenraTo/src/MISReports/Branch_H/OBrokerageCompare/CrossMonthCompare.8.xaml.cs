@@ -854,7 +854,8 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                         }
                         // Client grouping. Unlike the other groupings, rows are matched on
                         // CCLIENTCODE rather than RowId, and no client of lo[2] is dropped. Each
-                        // one must find its match in lo[17]. The rows are sorted by CCLIENTNAME.
+                        // one takes its later months from its match in lo[17], when there is one.
+                        // The rows are sorted by CCLIENTNAME.
                         if (OptionType == "ClientBrok1120")
                         {
                             // The base list. Its row order is the order in which loClientList is
@@ -872,15 +873,15 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                                 // for any client would shift every later index onto the wrong row.
                                 loClientList.Add(item);
 
-                                // Each client in lo[2] must have a row in lo[17] with the same
-                                // CCLIENTCODE. The first match wins, and any later duplicates in
-                                // lo[17] are ignored. If there is no match, loSinClient is null,
-                                // the next line ends the loop with an exception and the catch
-                                // block shows the message. The grid then stays empty because
-                                // ItemsSource was cleared at the start. The search is a linear
+                                // Each client in lo[2] is looked up in lo[17] by CCLIENTCODE. The
+                                // first match wins, and any later duplicates in lo[17] are
+                                // ignored. If there is no match, the client keeps its lo[2] values
+                                // for every month and the totals. The search is a linear
                                 // scan for every client, so 3,000 clients against 3,000 rows can
                                 // take up to 9,000,000 comparisons.
                                 var loSinClient = loDecList.Where(l => l.CCLIENTCODE == item.CCLIENTCODE).FirstOrDefault();
+                                if (loSinClient == null)
+                                    continue;
 
                                 // From December onward, the client's columns are overwritten with
                                 // the lo[17] values. April to November keep the values from lo[2].
