@@ -120,7 +120,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                             if (chkAscending.IsChecked == true) tnReportOutput = "BranchName";
                             else tnReportOutput = "BranchNamedesc";
                         else if (OptionType == "zonebrok1342") if (chkAscending.IsChecked == true) tnReportOutput = "ZonalName"; else tnReportOutput = "ZonalNamedesc";
-                        else if (OptionType == "Introducer1986") if (chkAscending.IsChecked == true) tnReportOutput = "Introducer Name"; else tnReportOutput = "IntroducerNamedesc";
+                        else if (OptionType == "Introducer1986") if (chkAscending.IsChecked == true) tnReportOutput = "IntroducerName"; else tnReportOutput = "IntroducerNamedesc";
                         else if (OptionType == "FirmBroker555") if (chkAscending.IsChecked == true) tnReportOutput = "Datewise"; else tnReportOutput = "Datewisedesc";
                         else if (OptionType == "famcomp991") if (chkAscending.IsChecked == true) tnReportOutput = "FamilyName"; else tnReportOutput = "FamilyNamedesc";
                         else if (OptionType == "famcomp993") if (chkAscending.IsChecked == true) tnReportOutput = "FamilyName"; else tnReportOutput = "FamilyNamedesc";
