@@ -87,6 +87,7 @@ namespace FenraTo.MISReports
         int lnCopies = 0;
         string tcReportOutput = string.Empty;
         bool lRefreshedClicked = false;
+        bool lSaveAllowed = false;
         string lcFileName = string.Empty;
 
         List<InstturnbrokerageSC> FillInstturnbrokerage = null;
@@ -248,7 +249,8 @@ namespace FenraTo.MISReports
                 {
                     // The first element of the role result sets whether Save is allowed. An empty
                     // result leaves Save as it was.
-                    navCrud.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]));
+                    lSaveAllowed = Convert.ToBoolean(e.Result[0]);
+                    navCrud.EnableButton(ButtonType.Save, lSaveAllowed);
                     if (!Convert.ToBoolean(e.Result[0]))
                     {
                         MessageHelper.Show("You do not have rights to access this option");
@@ -611,10 +613,10 @@ namespace FenraTo.MISReports
             {
                 IsLoading = false;
                 EnableDisable(true);
-                // Export and Save are enabled as soon as the call returns. They are disabled again
-                // below if the call failed or no rows came back.
+                // Export is enabled as soon as the call returns, and Save only if the role check
+                // allowed it. They are disabled again below if the call failed or no rows came back.
                 navCrud.EnableButton(ButtonType.Export, true);
-                navCrud.EnableButton(ButtonType.Save, true);
+                navCrud.EnableButton(ButtonType.Save, lSaveAllowed);
 
                 loMISProxy.getChangePymtReqStatusCompleted -= loMISProxy_getChangePymtReqStatusCompleted;
                 FillChangePytReq = null;
