@@ -44,9 +44,9 @@ namespace FenraTo.MISReports
             // are ordered by RiskID so the first one read below is predictable.
             lnq_data = (from obj in listForNavi.Where(p => p.NROWNUMBER == RecordNumber) orderby obj.RiskID select obj).ToList();
 
-            // This guards only against an empty list, not against an empty match. If no row
-            // carries RecordNumber, lnq_data is empty and lnq_data[0] throws.
-            if (listForNavi.Count > 0)
+            // This runs only when some row carries RecordNumber, so lnq_data[0] below always
+            // exists. Otherwise the pager is left as it was.
+            if (listForNavi.Count > 0 && lnq_data.Count > 0)
             {
                 // The highest row number sets the pager's range. After the renumbering above this
                 // equals the client count, so five clients give a range of 1 to 5.
