@@ -186,7 +186,7 @@ namespace FenraTo.MISReports
 
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listFamily.Clear();
+                listFamily = null;
             }
         }
         /// <summary>
@@ -231,7 +231,7 @@ namespace FenraTo.MISReports
 
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listSubFamily.Clear();
+                listSubFamily = null;
             }
         }
         /// <summary>
@@ -275,7 +275,7 @@ namespace FenraTo.MISReports
 
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listTeamLeader.Clear();
+                listTeamLeader = null;
             }
         }
         /// <summary>
@@ -319,7 +319,7 @@ namespace FenraTo.MISReports
 
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listIntroducer.Clear();
+                listIntroducer = null;
             }
         }
     }
