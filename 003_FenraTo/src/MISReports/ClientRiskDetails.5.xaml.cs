@@ -30,8 +30,8 @@ namespace FenraTo.MISReports
         private void checkForRelation(string filterCriteria)
         {
             listRelation = null;
-            // listRelation holds the same list instance as the lookup's ItemsSource, so the Clear
-            // below also empties the lookup's items.
+            // listRelation holds the same list instance as the lookup's ItemsSource; only the
+            // ticked copy is cleared below.
             listRelation = this.lookUpRelation.ItemsSource as List<GetRelationshipMaster>;
             List<GetRelationshipMaster> listrelation = listRelation.Where(p => p.NSelect == true).ToList();
             if (listrelation.Count == 0)
@@ -49,10 +49,10 @@ namespace FenraTo.MISReports
             }
             else
             {
-                // The join uses _listRelationshipMaster, and results are ordered by account. A
-                // client appears once for each master row that shares its relationship code.
+                // The join uses only the ticked managers, and results are ordered by account. A
+                // client appears once for each ticked row that shares its relationship code.
                 listFilteredClient = (from a in (from client in _listSearch
-                                                 join relation in _listRelationshipMaster on client.CRELATIONSHIPCODE equals relation.OOWNCODE
+                                                 join relation in listrelation on client.CRELATIONSHIPCODE equals relation.OOWNCODE
                                                  select new { client, relation }).OrderBy(a => a.client.FIBSACCT)
                                       select new getClientlisttable
                                       {
@@ -74,7 +74,7 @@ namespace FenraTo.MISReports
                                       }).ToList();
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listRelation.Clear();
+                listrelation.Clear();
             }
         }
         /// <summary>
@@ -84,8 +84,7 @@ namespace FenraTo.MISReports
         private void checkForDealer(string filterCriteria)
         {
             listDealer = null;
-            // listDealer is the lookup's own list, so Clear at the end empties lookUpDealer's
-            // items as well.
+            // listDealer is the lookup's own list; only the ticked copy is cleared at the end.
             listDealer = this.lookUpDealer.ItemsSource as List<GetDealerMaster>;
             List<GetDealerMaster> listdealer = listDealer.Where(p => p.NSelect == true).ToList();
 
@@ -125,7 +124,7 @@ namespace FenraTo.MISReports
                                       }).ToList();
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listDealer.Clear();
+                listdealer.Clear();
             }
         }
 
@@ -556,6 +555,7 @@ namespace FenraTo.MISReports
             try
             {
                 searchcount = 1;
+                // SearchClick detaches one copy again at its end, so one stays attached.
                 frmSearch.RadioButtonChecked += new EventHandler(frmSearch_RadioButtonChecked);
                 string radioName = ((ContentControl)sender).Content.ToString();
                 SearchClick(radioName);
