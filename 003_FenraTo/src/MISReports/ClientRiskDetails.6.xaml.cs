@@ -41,6 +41,7 @@ namespace FenraTo.MISReports
 
             if (Convert.ToBoolean(e.NewValue))
             {
+                selectionCriteria = string.Empty;
                 if (chkedt == chkEntireZone)
                 {
                     listZone = cbcZone.ItemsSource as List<GetZonalMaster>;
@@ -48,6 +49,8 @@ namespace FenraTo.MISReports
                     // previous selection are dropped before the zone filter is re-evaluated.
                     listZone = listZone.Select(zone => new GetZonalMaster { CZOCODE = zone.CZOCODE, CZONAME = zone.CZONAME, NSelect = false }).ToList();
                     cbcZone.Text = string.Empty;
+                    cbcZone.UnselectAllItems();
+                    cbcZone.ItemsSource = listZone;
                     this.checkForZoneFilter();
                 }
                 else if (chkedt == chkEntireRegion)
@@ -479,7 +482,7 @@ namespace FenraTo.MISReports
                 List<GetClientRiskTemplate> TempDetails = new List<GetClientRiskTemplate>();
                 // Template rows are matched on the exact combo text, so a blank or unknown
                 // template gives zero rows.
-                TempDetails = _listRiskTempDetails.Where(rec => rec.RiskTemplateCode == str).ToList();
+                TempDetails = Model.ListHelper.copy(_listRiskTempDetails.Where(rec => rec.RiskTemplateCode == str).ToList());
                 if (TempDetails.Count == 0)
                 {
                     // With no template rows, a copy of _listRiskID is bound so that relabelling
