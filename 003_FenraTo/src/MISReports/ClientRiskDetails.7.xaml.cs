@@ -304,7 +304,7 @@ namespace FenraTo.MISReports
                             break;
                         case "BookedLossBenefit":
                             ln_Value = ((GetClientRiskTemplate)gridMenuInfo.Row.Row).BookedLossBenefit;
-                            
+                            flag = true;
                             break;
                         case "IngoreSpanMargin":
                             ln_Value = ((GetClientRiskTemplate)gridMenuInfo.Row.Row).IngoreSpanMargin;
@@ -534,14 +534,15 @@ namespace FenraTo.MISReports
                     if (listrecentAddClient != null)
                     {
                         // This is an inner join on client code. Rows without a match in lst are
-                        // dropped, and only code, template and row state are carried across.
+                        // dropped, and only code, template, row state and new-client flag are carried across.
                         _lstfilterClient = (from list in lst
                                             join listClient in listrecentAddClient on list.OOWNCODE equals listClient.ClientCode
                                             select new GetClientRiskTemplate
                                             {
                                                 ClientCode = list.OOWNCODE,
                                                 RiskTemplateCode = listClient.RiskTemplateCode,
-                                                rowState = listClient.rowState
+                                                rowState = listClient.rowState,
+                                                IsNewClient = listClient.IsNewClient
                                             }
                                            ).ToList();
                             gcProductRiskID.RefreshData();
@@ -675,7 +676,7 @@ namespace FenraTo.MISReports
             IsLoading = false;
          
             // Only a transport or service error takes the else branch. A non-null result leaves
-            // the form in its edit state with no message shown.
+            // the form in its edit state with a message shown.
             if ((DeCompressor.ErrorHandle(e.Error)))
             {
                 string result;
@@ -753,6 +754,14 @@ namespace FenraTo.MISReports
                     crud.SetEnable(ButtonType.Modify, true);
 
 
+                }
+                else
+                {
+                    AppControls.MessageHelper.Show("Record not saved.", "Message");
+                    crud.CurrFormState = FormStates.Edit;
+                    crud.CancelTransaction();
+                    crud.SetEnable(ButtonType.btnDelete, true);
+                    crud.SetEnable(ButtonType.btnRefresh, true);
                 }
            
             }
