@@ -33,9 +33,9 @@ namespace FenraTo.MISReports
                 // Keeps only the rows of the requested record, ordered by RiskID so the grid order
                 // is stable between pages.
                 mobj = items.Where(obj => obj.NROWNUMBER == RecordNumber).OrderBy(obj => obj.RiskID).ToList();
-                // The count is taken on all rows, not the filtered ones, so mobj[0] assumes the
+                // The count is taken on the filtered rows, so mobj[0] is read only when the
                 // requested record exists in the reply.
-                if (items.Count > 0)
+                if (mobj.Count > 0)
                 {
                     // The highest row number is the last page the pager can move to.
                     LastRecordNumber = items.Max(p => p.NROWNUMBER);
