@@ -419,6 +419,7 @@ namespace FenraTo.MISReports
                         break;
                     case "BookedLossBenefit":
                         value = ((GetClientRiskTemplate)(info).Row.Row).BookedLossBenefit;
+                        isNumber = true;
                         break;
                     case "IngoreSpanMargin":
                         value = ((GetClientRiskTemplate)(info).Row.Row).IngoreSpanMargin;
@@ -672,6 +673,8 @@ namespace FenraTo.MISReports
             this.str = string.Empty;
             int evalradioButton = 0;
             this.AdditionalMarginCheck = 0;
+            this.TopUpPerSpanCheck = 0;
+            this.TopUpPerExposureCheck = 0;
             this.margincheck = 0;
 
             switch (Convert.ToString(this.CurrCRUDState))
@@ -1116,6 +1119,16 @@ namespace FenraTo.MISReports
                 MessageHelper.Show("Additional Margin Percent cannot be greater than 100.", "Message", gcProductRiskID);
                 return false;
             }
+            else if (TopUpPerSpanCheck == 1)
+            {
+                MessageHelper.Show("Top Up Per Span cannot be greater than 100.", "Message", gcProductRiskID);
+                return false;
+            }
+            else if (TopUpPerExposureCheck == 1)
+            {
+                MessageHelper.Show("Top Up Per Exposure cannot be greater than 100.", "Message", gcProductRiskID);
+                return false;
+            }
             return true;
         }
         public void ClearsText()
@@ -1315,9 +1328,10 @@ namespace FenraTo.MISReports
                     list = _listClient.Where(obj => obj.NROWNUMBER == this.lnRecNo).OrderBy(obj =>obj.RiskID).ToList();
                     gcProductRiskID.ItemsSource = list;
 
-                    // This assumes the requested page exists. If no row has that number, list is
-                    // empty and indexing it throws.
-                    ctxtRiskTemplateCode.Text = list[0].RiskTemplateCode;
+                    // If no row has the requested number, list is empty and the code is left
+                    // as it was.
+                    if (list.Count > 0)
+                        ctxtRiskTemplateCode.Text = list[0].RiskTemplateCode;
                     ctxtRiskTemplateCode.IsReadOnly = true;
                     this.AllowEditing(false);
                     this.Dispatcher.BeginInvoke(() => { ctxtRiskTemplateCode.Focus(); });
@@ -1350,7 +1364,7 @@ namespace FenraTo.MISReports
             {
                 // chkSelectAll is assigned only once the select column header has loaded, and Add
                 // and Edit show that column before any save.
-                if (chkSelectAll.IsChecked == true)
+                if (chkSelectAll != null && chkSelectAll.IsChecked == true)
                     chkSelectAll.IsChecked = false;
                 // A null result is treated as success. Any non-null result leaves the grid and
                 // pager as they are, apart from the hidden select column.
@@ -1372,7 +1386,8 @@ namespace FenraTo.MISReports
                     }
                     else if (this.CurrCRUDState.ToString() == "Deleted")
                     {
-                        chkSelectAll.IsEnabled = false;
+                        if (chkSelectAll != null)
+                            chkSelectAll.IsEnabled = false;
                         // After delete or update the view reloads from page 1, because the edited
                         // template's row number may no longer point at the same template.
                         this.FetchRecords(1);
