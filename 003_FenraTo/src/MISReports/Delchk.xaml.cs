@@ -368,11 +368,11 @@ namespace FenraTo.MISReports
             {
                 if (CurrColName == "CCORRCITY")
                 {
-                    // FirstOrDefault gives null when the typed text matches no city. The next line
-                    // then dereferences it inside an event handler with no try block.
+                    // FirstOrDefault gives null when the typed text matches no city, and such a
+                    // value is not checked against the state.
                     getCityStateLookupSCLocal selectedCity = listlookupcitymaster.Where(x => x.Ccity.Trim() == Convert.ToString(e.EditValue).Trim()).FirstOrDefault();
 
-                    if (selectedCity.Cstate.Trim() != loCurrentRow.CCORRSTATE.Trim())
+                    if (selectedCity != null && selectedCity.Cstate.Trim() != loCurrentRow.CCORRSTATE.Trim())
                     {
                         grdDelChk.SetCellValue(grvwDelChk.FocusedRowHandle, CurrColName, lcOldCity);
                         (grdDelChk.SelectedItem as ModMarginMoneySC).CCORRCITY = lcOldCorrCity;
@@ -385,7 +385,7 @@ namespace FenraTo.MISReports
                 {
                     getCityStateLookupSCLocal selectedCity = listlookupcitymaster.Where(x => x.Ccity.Trim() == Convert.ToString(e.EditValue).Trim()).FirstOrDefault();
 
-                    if (selectedCity.Cstate.Trim() != loCurrentRow.CSTATE.Trim())
+                    if (selectedCity != null && selectedCity.Cstate.Trim() != loCurrentRow.CSTATE.Trim())
                     {
                         grdDelChk.SetCellValue(grvwDelChk.FocusedRowHandle, CurrColName, lcOldCity);
                         (grdDelChk.SelectedItem as ModMarginMoneySC).CCITY = lcOldCity;
@@ -515,12 +515,12 @@ namespace FenraTo.MISReports
             }
         }
         /// <summary>
-        /// Fires while the margin account code is still being typed. A non-blank code is looked up
+        /// Fires when the margin account code editor loses focus. A non-blank code is looked up
         /// on the server, and an unknown one is cleared in the completion handler.
         /// </summary>
         private void txtClientcode_LostFocus(object sender, DevExpress.Xpf.Editors.ValidationEventArgs e)
         {
-            if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.ValueChanging)
+            if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.LostFocus)
             {
                 ModMarginMoneySC objMoney = grdDelChk.SelectedItem as ModMarginMoneySC;
                 if (!string.IsNullOrWhiteSpace(objMoney.CClifomarac))
@@ -573,8 +573,8 @@ namespace FenraTo.MISReports
             }
             else if (((e.Column.FieldName == "CSTATE" && loCurrentRow.CCOUNTRY != "INDIA") ||
                       (e.Column.FieldName == "CCITY" && loCurrentRow.CCOUNTRY != "INDIA")) ||
-                   ((e.Column.FieldName == "CCORRSTATE" && loCurrentRow.CCOUNTRY != "INDIA") ||
-                      (e.Column.FieldName == "CCORRCITY" && loCurrentRow.CCOUNTRY != "INDIA"))
+                   ((e.Column.FieldName == "CCORRSTATE" && loCurrentRow.CCORRCOUNTRY != "INDIA") ||
+                      (e.Column.FieldName == "CCORRCITY" && loCurrentRow.CCORRCOUNTRY != "INDIA"))
                    )
             {
                 e.Cancel = true;
@@ -1456,6 +1456,10 @@ namespace FenraTo.MISReports
 		private void loReportSrv_DosDelBrokChkFileCreationCompleted(object sender, DosDelBrokChkFileCreationCompletedEventArgs e)
 		{
             this.loReportSrv.DosDelBrokChkFileCreationCompleted -= new EventHandler<ReportDataProxy.DosDelBrokChkFileCreationCompletedEventArgs>(this.loReportSrv_DosDelBrokChkFileCreationCompleted);
+			if (!DeCompressor.ErrorHandle(e.Error))
+			{
+				return;
+			}
 			this.gcFileName = string.Empty;
 			byte[] loZipFile = e.Result.ZipStream;
 			this.gcFileName = e.Result.ZipName;
