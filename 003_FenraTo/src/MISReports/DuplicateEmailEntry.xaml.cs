@@ -386,14 +386,13 @@ namespace FenraTo.MISReports
                         // alternate between ItemStyle and s73 on each row.
                         if (k == 2)
                         {
-                            // ToString throws on a null cell value. The exception reaches the
-                            // caller, because this method has no catch.
-                            strValue = dGrid.GetCellValue(i, dGrid.Columns[k]).ToString();
+                            // A null cell value is written as an empty string.
+                            strValue = Convert.ToString(dGrid.GetCellValue(i, dGrid.Columns[k]));
                             lstFields.Add(FormatField(strValue, strFormat, "s65"));
                         }
                         else
                         {
-                            strValue = dGrid.GetCellValue(i, dGrid.Columns[k]).ToString();
+                            strValue = Convert.ToString(dGrid.GetCellValue(i, dGrid.Columns[k]));
                             if (lnAlt == 0)
                             {
                                 lstFields.Add(FormatField(strValue, strFormat, "ItemStyle"));
@@ -428,10 +427,10 @@ namespace FenraTo.MISReports
                     loxmlwr.WriteLine("<?mso-application progid=\"Excel.Sheet\"?>");
                     loxmlwr.WriteLine("<Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\">");
                     loxmlwr.WriteLine("<DocumentProperties xmlns=\"urn:schemas-microsoft-com:office:office\">");
-                    loxmlwr.WriteLine("<Author>" + CurrentCompany.Telnofen + "</Author>");
+                    loxmlwr.WriteLine("<Author>" + EscapeXml(CurrentCompany.Telnofen) + "</Author>");
                     loxmlwr.WriteLine("<Created>" + System.DateTime.Now.ToLocalTime().ToLongDateString() + "</Created>");
                     loxmlwr.WriteLine("<LastSaved>" + System.DateTime.Now.ToLocalTime().ToLongDateString() + "</LastSaved>");
-                    loxmlwr.WriteLine("<Company>" + CurrentCompany.Telnofen + "</Company>");
+                    loxmlwr.WriteLine("<Company>" + EscapeXml(CurrentCompany.Telnofen) + "</Company>");
                     loxmlwr.WriteLine("<Version>12.00</Version>");
                     loxmlwr.WriteLine("</DocumentProperties>");
                     loxmlwr.WriteLine("<Styles>");
@@ -621,20 +620,25 @@ namespace FenraTo.MISReports
         /// <summary>
         /// Wraps one value for the given format. XML makes a string cell with the given style. CSV
         /// quotes the value, doubles any quotes and removes line breaks, so "a\"b" becomes
-        /// "\"a\"\"b\"". Values are inserted without XML escaping.
+        /// "\"a\"\"b\"". XML values have &amp;, &lt; and &gt; escaped.
         /// </summary>
         private static string FormatField(string data, string format, string lcStyle)
         {
             switch (format)
             {
                 case "XML":
-                    return String.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data);
+                    return String.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", EscapeXml(data));
                 case "CSV":
                     return String.Format("\"{0}\"",
                       data.Replace("\"", "\"\"").Replace("\n", "").Replace("\r", ""));
                 default:
                     return data;
             }
+        }
+
+        private static string EscapeXml(string data)
+        {
+            return data.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;");
         }
 
         /// <summary>
@@ -697,7 +701,7 @@ namespace FenraTo.MISReports
                             // the user sees them.
                             lcFirmCriteria = "  Firm Number : " + ccboFirmnumber.DisplayText;
                         }
-                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + CurrentCompany.Telnofen.ToUpper() + "</Data></Cell></Row>");
+                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + EscapeXml(CurrentCompany.Telnofen.ToUpper()) + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">Duplicate Email Entry for the Financial Year " + CurrentCompany.FinancialYear + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + lcEntireFirmCriteria + lcFirmCriteria + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"34\">");
