@@ -154,12 +154,14 @@ namespace FenraTo.MISReports
         /// <summary>
         /// Sends the entered From date to the query service, which returns the matching pay-in date
         /// for the To field. DisplayText goes through Helper.year4Dig before parsing, so the strict
-        /// "dd/MM/yyyy" pattern can match. A blank or half-typed date makes ParseExact throw here,
-        /// and nothing in this handler catches it.
+        /// "dd/MM/yyyy" pattern can match. A blank or half-typed date is ignored and no request
+        /// is sent.
         /// </summary>
         private void dtxtDateFrom_LostFocus(object sender, RoutedEventArgs e)
         {
-            DateTime fromdate = DateTime.ParseExact(Helper.year4Dig(dtxtDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            DateTime fromdate;
+            if (!DateTime.TryParseExact(Helper.year4Dig(dtxtDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"), DateTimeStyles.None, out fromdate))
+                return;
             this.IsLoading = true;
             QuanevoDataProxy = ServiceFactory.CreateQuanevoDataClient();
             QuanevoDataProxy.getDateCriteriaCompleted += new EventHandler<getDateCriteriaCompletedEventArgs>(QuanevoDataProxy_getDateCriteriaCompleted);
