@@ -129,7 +129,7 @@ namespace FenraTo.MISReports
             {
                 // Headers are only placeholders. Columns 1 to 45 are renamed per segment by
                 // HeaderInitailize once the comparison data arrives.
-                lcFieldHeader = "Tran. Date|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(0)|Turnover(E)|Turnover(O)|Turnover(E)|Percentage|Total Turnover(O)|Total Turnover(E)|Percentage";
+                lcFieldHeader = "Tran. Date|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(O)|Turnover(E)|Percentage|Turnover(0)|Percentage|Turnover(E)|Percentage|Total Turnover(O)|Percentage|Total Turnover(E)|Percentage";
                 lnColumnWidth = "80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|115|80|115|80|115|80|115|80|115|80";
                 lcDataType = "C|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N2|N4|N2|N4|N2|N4|N2|N4|N2|N4";
                 lcFieldName = "DateofTran|ExchOurTurn1|ExchTurn1|ExchOurPer1|ExchOurTurn2|ExchTurn2|ExchOurPer2|ExchOurTurn3|ExchTurn3|ExchOurPer3|ExchOurTurn4|ExchTurn4|ExchOurPer4|ExchOurTurn5|ExchTurn5|ExchOurPer5|ExchOurTurn6|ExchTurn6|ExchOurPer6|ExchOurTurn7|ExchTurn7|ExchOurPer7|ExchOurTurn8|ExchTurn8|ExchOurPer8|ExchOurTurn9|ExchTurn9|ExchOurPer9|ExchOurTurn10|ExchTurn10|ExchOurPer10|ExchOurTurn11|ExchTurn11|ExchOurPer11|ExchOurTurn12|ExchTurn12|ExchOurPer12|ExchOurTurn13|ExchTurn13|ExchOurPer13|ExchOurTurn14|ExchTurn14|ExchOurPer14|ExchOurTurn15|ExchTurn15|ExchOurPer15|ExchOurTurnOth|ourExchPerOth|ExchTurnOth|ExOthPerCent|ExchOurTurnTot|OurExpercent|ExchTurnTot|ExchPerTot";
@@ -309,8 +309,8 @@ namespace FenraTo.MISReports
 
         /// <summary>
         /// Builds the request from the current filters and starts it without blocking the screen.
-        /// Both the compare type and the firm must have a selected item at this point, because each
-        /// is cast directly.
+        /// The compare type must have a selected item at this point, because it is cast directly.
+        /// With no firm selected, a message is shown and nothing is sent.
         /// </summary>
         private void RefreshClick()
         {
@@ -335,6 +335,7 @@ namespace FenraTo.MISReports
             _ExchourComparision.tcBackend = "Oracle";
             _ExchourComparision.tcMainstring = string.Empty;
             _ExchourComparision.tcSubstring = string.Empty;
+            if (leFirm.SelectedItem == null) { MessageHelper.Show("Firm not Selected"); return; }
             _ExchourComparision.tcFirmFilter = ((Model.GetFirmMaster)leFirm.SelectedItem).CUSERFIRMCODE;
             _ExchourComparision.tcProductFilter = string.Empty;
             _ExchourComparision.tnInclstkprice = tnInclstkprice;
@@ -664,15 +665,14 @@ namespace FenraTo.MISReports
         }
 
         /// <summary>
-        /// Builds the caption used for both print and export. When the Region box is unticked, the
-        /// region name is read from the selected item's CRONAME, so a region must be selected. Zone
-        /// and branch use the lookup text instead.
+        /// Builds the caption used for both print and export. When a box is unticked, zone, region
+        /// and branch use the lookup text.
         /// </summary>
         private void GenReportHed()
         {
             sRepHdr = "Exchange - Our Comparision Details for the Financial Year : " + CurrentCompany.FinancialYear + "|" +
             "ZONE: " + ((chkZone.IsChecked == true) ? "All Zone" : leZone.Text) + " , " +
-            "REGION: " + ((chkRegion.IsChecked == true) ? "All Region" : ((Model.GetRegionMaster)leRegion.SelectedItem).CRONAME) + "|" +
+            "REGION: " + ((chkRegion.IsChecked == true) ? "All Region" : leRegion.Text) + "|" +
             "BRANCH: " + ((chkBranch.IsChecked == true) ? "All Branch" : leBranch.Text) + ", " +
             ((chkEntireDate.IsChecked == false) ? "Start Date " + ddpdtStart.DateTime.ToString("dd/MM/yyyy") + " End Date " + ddpdtEndTo.DateTime.ToString("dd/MM/yyyy") : " Entire Date ") + " | " +
             "Firm: " + leFirm.Text + " , Option Type: " + cboCompareType.Text;
