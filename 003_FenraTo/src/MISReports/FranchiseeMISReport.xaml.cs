@@ -1086,6 +1086,7 @@ namespace FenraTo.MISReports
                     lcSql = "Select Max(tblproduct.cProductdescription) as STR1, tblproduct.nProductcode as STR2 from tblproduct where " + lcProductFirmFilter + "  Group by tblproduct.nProductcode Order by nProductcode";
                 }
 
+                loWebSrv.LD_DatatableCompleted -= new EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
                 loWebSrv.LD_DatatableCompleted += new EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
                 loWebSrv.LD_DatatableAsync(Encoding.Unicode.GetBytes(lcSql), p_Error, "Firm");
 
@@ -1100,6 +1101,7 @@ namespace FenraTo.MISReports
                     lcSql = "Select Branch.Branchcode as STR1, Max(Branch.Branchname) as STR2 from Branch Where " + lcBranchFirmFilter + " Group by Branch.Branchcode Order by STR1";
                 }
 
+                loWebSrv.LD_DatatableCompleted -= new EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
                 loWebSrv.LD_DatatableCompleted += new EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
                 loWebSrv.LD_DatatableAsync(Encoding.Unicode.GetBytes(lcSql), p_Error, "Branch");
             }
