@@ -495,6 +495,7 @@ namespace FenraTo.MISReports
                     lcSql = "Select Max(tblproduct.cProductdescription) as STR1, tblproduct.nProductcode as STR2 from tblproduct where " + lcProductFirmFilter + "  Group by tblproduct.nProductcode Order by nProductcode";
                 }
 
+                // This one subscription on the fresh client serves both the product and the branch reply.
                 loWebSrv.LD_DatatableCompleted += new System.EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
                 loWebSrv.LD_DatatableAsync(System.Text.Encoding.Unicode.GetBytes(lcSql), p_Error, "Firm");
 
@@ -508,7 +509,6 @@ namespace FenraTo.MISReports
                     lcSql = "Select Branch.Branchcode as STR1, Max(Branch.Branchname) as STR2 from Branch Where " + lcBranchFirmFilter + " Group by Branch.Branchcode Order by STR1";
                 }
 
-                loWebSrv.LD_DatatableCompleted += new System.EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
                 loWebSrv.LD_DatatableAsync(System.Text.Encoding.Unicode.GetBytes(lcSql), p_Error, "Branch");
 
 
@@ -720,7 +720,7 @@ namespace FenraTo.MISReports
                         tcProdFilter = "";
                         break;
                     }
-                    tcProdFilter = tcProdFilter + (cboProduct.SelectedItems[recCntr] as Model.GetProductMaster).NPRODUCTCODE.ToString().Trim() + ",";
+                    tcProdFilter = tcProdFilter + (cboProduct.SelectedItems[recCntr] is Model.GetProductMaster ? (cboProduct.SelectedItems[recCntr] as Model.GetProductMaster).NPRODUCTCODE.ToString() : (cboProduct.SelectedItems[recCntr] as tblbrk).Str2).Trim() + ",";
                 }
                 if (tcProdFilter.Length >= 2)
                                  tcProdFilter = tcProdFilter.Substring(0, tcProdFilter.Length - 1);
@@ -740,7 +740,7 @@ namespace FenraTo.MISReports
                         tcBranchFilter = "";
                         break;
                     }
-                    tcBranchFilter = tcBranchFilter + (cboBranch.SelectedItems[recCntr] as Model.GetBranchMaster).BRANCHCODE.ToString().Trim() + ",";
+                    tcBranchFilter = tcBranchFilter + (cboBranch.SelectedItems[recCntr] is Model.GetBranchMaster ? (cboBranch.SelectedItems[recCntr] as Model.GetBranchMaster).BRANCHCODE.ToString() : (cboBranch.SelectedItems[recCntr] as tblbrk).Str1).Trim() + ",";
                 }
                 if (tcBranchFilter.Length > 2)
                     tcBranchFilter = tcBranchFilter.Substring(0 , tcBranchFilter.Length - 1);
