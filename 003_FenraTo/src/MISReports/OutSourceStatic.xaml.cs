@@ -297,6 +297,7 @@ namespace FenraTo.MISReports
                 catch (Exception ex)
                 {
                     LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                    myFlipper.StopTimer();
                     mcUact = string.Empty;
                     EnableDisableDate(false);
                     IsLoading = false;
@@ -359,9 +360,11 @@ namespace FenraTo.MISReports
         /// <param name="e"></param>
         private void ccboFirm_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
-            // SelectedItem is null when the selection is cleared, and that makes NCOMMODITY throw
+            // SelectedItem is null when the selection is cleared, and then nothing is rebuilt
             // here.
             GetFirmMaster selectfirm = ccboFirm.SelectedItem as GetFirmMaster;
+            if (selectfirm == null)
+                return;
             lnCommodity = Convert.ToInt32(selectfirm.NCOMMODITY);
 
             // When the commodity flag is non-zero, the New_Comm format is added as a third choice.
@@ -382,10 +385,10 @@ namespace FenraTo.MISReports
 
             cboFormat.ValueMember = "Str1";
             cboFormat.DisplayMember = "Str1";
-            // SelectedIndex is set before ItemsSource. GridColumnGenerator then reads
+            // ItemsSource is set before SelectedIndex. GridColumnGenerator then reads
             // cboFormat.Text to pick the column set, so it depends on which format ends up shown.
-            cboFormat.SelectedIndex = 0;
             cboFormat.ItemsSource = _Format;
+            cboFormat.SelectedIndex = 0;
             GridColumnGenerator();
         }
 
@@ -436,6 +439,7 @@ namespace FenraTo.MISReports
                 grConOutSourcestaticDet.ShowLoadingPanel = false;
                 Cursor = Cursors.Arrow;
                 mcUact = string.Empty;
+                throw;
             }
         }
 
@@ -571,10 +575,10 @@ namespace FenraTo.MISReports
                             {
                                 if (cboFormat.Text.ToUpperInvariant().Equals("NEW"))        //Dont have to show this in New Format
                                 {
-                                    // For the New format column index 3 is left out, which matches
+                                    // For the New format the UCC Category column is left out, which matches
                                     // the UCC Category header being dropped at line 527. New_Comm
                                     // keeps every column.
-                                    if (j != 3)
+                                    if (!dGrid.Columns[j].Header.ToString().Equals("UCC Category"))
                                     {
                                         if (isHeaderRow == 0)
                                         {
@@ -1069,11 +1073,11 @@ namespace FenraTo.MISReports
             {
                 tcfirmnumber = ccboFirm.DisplayText;
                 DateTime fromdate;
-                // An 8-character date like 09/01/24 is parsed with a two-digit-year pattern, and
-                // anything else as dd/MM/yyyy.
+                // An 8-character date like 09/01/24 is expanded to a four-digit year by
+                // Helper.year4Dig, so both branches parse dd/MM/yyyy.
                 if (dtpfromDate.DisplayText.Length == 8)
                 {
-                    fromdate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), "dd/MM/yy", new CultureInfo("en-GB"));
+                    fromdate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 }
                 else
                 {
