@@ -184,9 +184,10 @@ namespace FenraTo.MISReports
 
         private void ccboFirm_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
-            // This assumes a firm is selected. A null selection throws at the cast result, and the
-            // exception is not caught.
+            // With no firm selected, nothing is rebuilt here.
             Model.GetFirmMaster lotemp = ccboFirm.SelectedItem as Model.GetFirmMaster;
+            if (lotemp == null)
+                return;
             lnCommodity = Convert.ToInt32(lotemp.NCOMMODITY);
 
             // Firms with commodity 0 get only Old and New. Any other value also offers New_Comm.
@@ -209,10 +210,10 @@ namespace FenraTo.MISReports
             }
             cboFormat.ValueMember = "Str1";
             cboFormat.DisplayMember = "Str1";
-            // SelectedIndex is set before ItemsSource. GridColumnGenerator reads cboFormat.Text,
+            // ItemsSource is set before SelectedIndex. GridColumnGenerator reads cboFormat.Text,
             // so the columns follow whatever text the combo holds at that point.
-            cboFormat.SelectedIndex = 0;
             cboFormat.ItemsSource = _Format;
+            cboFormat.SelectedIndex = 0;
             GridColumnGenerator();
         }
 
@@ -401,8 +402,10 @@ namespace FenraTo.MISReports
             catch (Exception ex)
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+                myFlipper.StopTimer();
                 base.IsLoading = false;
                 mcUact = string.Empty;
+                Clearform();
             }
         }
 
@@ -545,12 +548,12 @@ namespace FenraTo.MISReports
                 tcfirmnumber = ccboFirm.DisplayText;
 
                 DateTime ldtDate;
-                // An eight-character display text is treated as a two-digit year ("dd/MM/yy"), and
-                // any other length as four digits. In both cases the text first goes through
-                // Helper.year4Dig.
+                // An eight-character display text holds a two-digit year ("dd/MM/yy"), and any
+                // other length four digits. In both cases the text first goes through
+                // Helper.year4Dig, so it is parsed as dd/MM/yyyy.
                 if (dtpfromDate.DisplayText.Length == 8)
                 {
-                    ldtDate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), format: "dd/MM/yy", provider: new CultureInfo("en-GB"));
+                    ldtDate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), format: "dd/MM/yyyy", provider: new CultureInfo("en-GB"));
                 }
                 else
                 {
