@@ -396,7 +396,7 @@ namespace FenraTo.MISReports
             cSeriesMonth = (ccboSeries.SelectedItem as getSeriesmaster).SERIESMONTH;
             Month = dtxtVoucherDate.DateTime.ToString("MM");
             DateTime? getdate = (ccboSeries.SelectedItem as getSeriesmaster).SERIESDATE;
-            cSeriesDate = Convert.ToString(getdate);
+            cSeriesDate = getdate.HasValue ? getdate.Value.ToString("dd/MM/yyyy") : string.Empty;
             Date = dtxtVoucherDate.DateTime.ToString("dd/MM/yyyy");
             if (cSeriesType == "Monthly")
             {
@@ -847,7 +847,7 @@ namespace FenraTo.MISReports
         private void ExportClick()
         {
             mList = grSpanIntCal.ItemsSource as List<SpanInterestCalculationSC>;
-            if (mList.Count > 0)
+            if (mList != null && mList.Count > 0)
             {
                 if (Options == SpanInterest.ARBITRAGEINTCAL)
                 {
