@@ -371,7 +371,7 @@ namespace FenraTo.MISReports.Stamp_Charges_Report
             // Runs from the Checked handler, which can fire before any exchange list has been
             // received; the list starts null and is only filled once GetStatusAndExchange
             // completes.
-            if (_listExchange.Count > 0)
+            if (_listExchange != null && _listExchange.Count > 0)
                 cboExchange.Text = _listExchange[0].CODE;
             EntireExchange = 1;
         }
@@ -423,7 +423,8 @@ namespace FenraTo.MISReports.Stamp_Charges_Report
             IsLoading = false;
             // Detach before anything else; each refresh creates a new client and attaches a fresh
             // handler, so this keeps one completion from being handled twice.
-            mReport.StampChargesCompleted -= new EventHandler<StampChargesCompletedEventArgs>(mreport_StampChargesCompleted);
+            ((MyServiceClient)sender).StampChargesCompleted -= new EventHandler<StampChargesCompletedEventArgs>(mreport_StampChargesCompleted);
+            if (sender != mReport) return;
             _listCashSegment = new List<modCashSegment>();
 
             if (DeCompressor.ErrorHandle(e.Error, "Stamp Charge", cboExchange, "")
