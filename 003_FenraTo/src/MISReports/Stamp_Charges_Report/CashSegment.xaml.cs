@@ -337,7 +337,8 @@ namespace FenraTo.MISReports.Stamp_Charges_Report {
             // The client may already be null after Dispose. A late completion then returns without
             // touching controls that have been torn down.
             if (mReport == null) return;
-            mReport.StampChargesCompleted -= mreport_StampChargesCompleted;
+            ((MyServiceClient)sender).StampChargesCompleted -= mreport_StampChargesCompleted;
+            if (sender != mReport) return;
 
             var mySuperList = new List<Model.modCashSegment>();
             // This branch is taken only when the request came from PrintClick, because only that
@@ -345,9 +346,12 @@ namespace FenraTo.MISReports.Stamp_Charges_Report {
             // keeps its name in lcRptXMLFile, which the Window Preview report reads later as its
             // file parameter.
             if (OptionName.Contains("Window Preview")) {
-                DeCompressor.UnZipFile(e.Result, ".xml", false);
-                lcRptXMLFile = e.Result.ZipName.Replace(".zip", "");
-                loSlipBookPrint.ShowDialog();
+                if (DeCompressor.ErrorHandle(e.Error, "Error", grdStampCharges, "")) {
+                    DeCompressor.UnZipFile(e.Result, ".xml", false);
+                    lcRptXMLFile = e.Result.ZipName.Replace(".zip", "");
+                    loSlipBookPrint.ShowDialog();
+                }
+                OptionName = lcOption2;
             } else {
                 // This exact match fails while OptionName still carries the print suffix. That is
                 // why the print path is handled by the branch above and never reaches this
