@@ -288,6 +288,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             // The handler detaches itself first, so a later CheckRole does not add a second
             // subscription.
             _AddonProxy.GetRolesDetailsCompleted -= _AddonProxy_GetRolesDetailsCompleted;
+            if (!DeCompressor.ErrorHandle(e.Error)) return;
             // Save is enabled only when the first element of the role result converts to true.
             // When it is false, a message is shown as well.
             CRUD.EnableButton(ButtonType.Save, Convert.ToBoolean(e.Result[0]));
@@ -1034,6 +1035,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                             lstDetail = DeCompressor.Execute<List<BusinessIntelSC>>(mContainer[0].ListItem);
                             mContainer1 = DeCompressor.Execute<List<clsZipFile>>(mContainer[1].ListItem);
                             GridGenerator(1);
+                            lstDetail1 = new List<BusinessIntelSC>();
                             // In Business Intelligence mode, container index 1 lists the zip files
                             // that hold the client-wise rows. Fetching starts only when at least
                             // one file is named.
