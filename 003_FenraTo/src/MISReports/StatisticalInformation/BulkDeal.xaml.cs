@@ -350,7 +350,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         void mClient_getBulkdealdetailsCompleted(object sender, FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs e)
         {
             base.IsLoading = false;
-            mClient.getBulkdealdetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
+            ((MISReportsServiceClient)sender).getBulkdealdetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getBulkdealdetailsCompletedEventArgs>(mClient_getBulkdealdetailsCompleted);
             if (DeCompressor.ErrorHandle(e.Error, "Error", deTranDate))
             {
                 if (DeCompressor.Execute(e.Result, out lstDetails))
@@ -426,6 +426,8 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         private void cboExchangeBooktype_PopupClosed_1(object sender, DevExpress.Xpf.Editors.ClosePopupEventArgs e)
         {
+            if (this.lstExchange == null)
+                return;
             List<LienFundSC> bookselected = this.lstExchange.Where(p => p.NSELECT.Equals(true)).ToList();
             if (bookselected.Count > 0)
             {
@@ -447,6 +449,8 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         private void chkSelectAll_Unchecked(object sender, System.Windows.RoutedEventArgs e)
         {
+            if (this.lstExchange == null)
+                return;
             this.lstExchange.ForEach(x => x.NSELECT = false);
             cboExchangeBooktype.ItemsSource = null;
             cboExchangeBooktype.ItemsSource = lstExchange;
@@ -454,6 +458,8 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         private void chkSelectAll_checked(object sender, System.Windows.RoutedEventArgs e)
         {
+            if (this.lstExchange == null)
+                return;
             this.lstExchange.ForEach(x => x.NSELECT = true);
             cboExchangeBooktype.ItemsSource = null;
             cboExchangeBooktype.ItemsSource = lstExchange;
