@@ -817,6 +817,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             else if (UserState == "Window Preview")
             {
                 IsLoading = true;
+                _flag = string.Empty;
                 fillWindowPreview();
             }
         }
@@ -1111,7 +1112,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                             List<ManualSpanPnenatyJV>[] sheetvalues = new List<ManualSpanPnenatyJV>[ListsheetNames.Count];
                             for (int k = 0; k < mContainer.Count; k++)
                             {
-                                if (_lstSpanPenalty.Count > 0)
+                                if (k == 0 && _lstSpanPenalty.Count > 0)
                                 {
                                     for (int j = 0; j < ListsheetNames.Count; j++)
                                     {
@@ -1469,7 +1470,7 @@ namespace FenraTo.MISReports.StatisticalInformation
 
             if (lcOptFunc == "Export")
             {
-                if (string.IsNullOrWhiteSpace(cTxtDivDrAcc.Text)) { MessageHelper.Show("Offset A/c cannot be left empty"); return; }
+                if (string.IsNullOrWhiteSpace(cTxtDivDrAcc.Text)) { IsLoading = false; MessageHelper.Show("Offset A/c cannot be left empty"); return; }
                 loutil.GetManualSpanJVDetAsync(lstExchange, dtJvDate.DateTime, dtRevDate.DateTime, lcOptFunc + "~" + e.ItemInfo.Name, (leSeries.SelectedItem as getSeriesmaster).SERIESCODE, ctxtNarrat1.Text, ctxtNarrat2.Text, ctxtNarrat3.Text, ctxtNarrat4.Text, chkSplJv.IsChecked == true ? "Y" : "N", cTxtDivDrAcc.Text, lnOtherShort, lcOptFunc);
             }
             else loutil.GetManualSpanJVDetAsync(lstExchange, ldStartdate, ldEnddate, lcOptFunc + "~" + e.ItemInfo.Name, "", "", "", "", "", "", "", lnOtherShort, lcOptFunc);
@@ -1568,7 +1569,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 _lstSpanPenalty = (dTabItem.Content as GridControl).ItemsSource as List<ManualSpanPnenatyJV>;
                 if ((bool)e.NewValue == true && _lstSpanPenalty != null)
                     _lstSpanPenalty.ForEach(x => x.Nselect = true);
-                else
+                else if (_lstSpanPenalty != null)
                     _lstSpanPenalty.ForEach(x => { x.Nselect = false; x.Status = string.Empty; });
                 (dTabItem.Content as GridControl).ItemsSource = null;
                 (dTabItem.Content as GridControl).ItemsSource = _lstSpanPenalty;
@@ -1576,9 +1577,9 @@ namespace FenraTo.MISReports.StatisticalInformation
             else
             {
                 _lstSpanPenalty = grdChequeDishonour.ItemsSource as List<ManualSpanPnenatyJV>;
-                if ((bool)e.NewValue == true && grdChequeDishonour.ItemsSource != null)
+                if ((bool)e.NewValue == true && _lstSpanPenalty != null)
                     _lstSpanPenalty.ForEach(x => x.Nselect = true);
-                else
+                else if (_lstSpanPenalty != null)
                     _lstSpanPenalty.ForEach(x => { x.Nselect = false; x.Status = string.Empty;});
                 grdChequeDishonour.ItemsSource = null;
                 grdChequeDishonour.ItemsSource = _lstSpanPenalty;
