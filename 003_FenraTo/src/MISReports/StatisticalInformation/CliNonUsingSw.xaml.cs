@@ -189,9 +189,10 @@ namespace FenraTo.MISReports.StatisticalInformation
         }
         void mClient_getClientLevelnonusageCompleted(object sender, getClientLevelnonusageCompletedEventArgs e)
         {
+            ((MISReportsServiceClient)sender).getClientLevelnonusageCompleted -= new EventHandler<getClientLevelnonusageCompletedEventArgs>(mClient_getClientLevelnonusageCompleted);
+            if (!ReferenceEquals(sender, mClient)) return;
             lstClientDetails = new List<LienFundSC>();
             this.IsLoading = false;
-            mClient.getClientLevelnonusageCompleted -= new EventHandler<getClientLevelnonusageCompletedEventArgs>(mClient_getClientLevelnonusageCompleted);
             // ErrorHandle is checked first so that a failed call never reaches Execute and
             // e.Result is not read.
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<LienFundSC>>(e.Result, out lstClientDetails))
