@@ -780,7 +780,8 @@ namespace FenraTo.MISReports.StatisticalInformation
             {
                 leBranch.ItemsSource = DeCompressor.Execute<List<Model.GetBranchMaster>>(mList[0].ListItem, "");
                 _Branchcode = DeCompressor.Execute<List<Model.GetBranchMaster>>(mList[0].ListItem, "");
-                leBranch.Text = _Branchcode.FirstOrDefault().BRANCHCODE;
+                if (_Branchcode != null && _Branchcode.Count > 0)
+                    leBranch.Text = _Branchcode.FirstOrDefault().BRANCHCODE;
                 leBranch.SelectAllItems();
             }
         }
