@@ -174,6 +174,8 @@ namespace FenraTo.MISReports.StatisticalInformation
         }
         private bool CommandSave()
         {
+            if (!CheckRefresh())
+                return false;
             proxyMis = ServiceFactory.CreateMISReportsClient();
             proxyMis.SebiReportSaveCompleted += new EventHandler<FenraTo.MISReportProxy.SebiReportSaveCompletedEventArgs>(proxyMis_SebiReportSaveCompleted);
             // The record count sent is the whole grid list, not only the selected rows.
