@@ -503,12 +503,14 @@ namespace FenraTo.MISReports.StatisticalInformation
         /// <summary>
         /// Commits the editor first so the value still being typed reaches the list. Only the first
         /// row carries the user action ("I" or "U"); the service reads the action from that row, so
-        /// an empty grid makes the indexer throw.
+        /// an empty grid is not saved.
         /// </summary>
         bool SaveClick()
         {
             grClientOpeningDate.View.CommitEditing();
             lstNavDet = grClientOpeningDate.ItemsSource as List<NAVRateUpdateSC>;
+            if (lstNavDet == null || lstNavDet.Count == 0)
+                return false;
             lstNavDet[0].CUSERACTION = UserAction;
             IsLoading = true;
             mclient = ServiceFactory.CreateMISReportsClient();
@@ -633,10 +635,10 @@ namespace FenraTo.MISReports.StatisticalInformation
                 }
                 else
                 {
-                    // Index 1 is the second requested role (NAVDETAILSEDIT), yet it drives the Add
+                    // Index 0 is the first requested role (NAVDETAILSADD); it drives the Add
                     // button and the later Add state after a load.
-                    lOptionEnable = Convert.ToBoolean(e.Result[1]);
-                   crudOperation.SetEnable(ButtonType.Add, Convert.ToBoolean(e.Result[1]));
+                    lOptionEnable = Convert.ToBoolean(e.Result[0]);
+                   crudOperation.SetEnable(ButtonType.Add, Convert.ToBoolean(e.Result[0]));
                 }
             }
         }
