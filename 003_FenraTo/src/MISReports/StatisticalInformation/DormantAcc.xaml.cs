@@ -202,10 +202,17 @@ namespace FenraTo.MISReports.StatisticalInformation
         {
             this.IsLoading = true;
 
-            // IsLoading is set to true before this check, and the else branch does not clear it,
-            // so the loading state stays on after the message.
+            // IsLoading is set to true before this check, and the else branch clears it again
+            // after the message.
             if (!string.IsNullOrWhiteSpace(cboselection.Text))
             {
+                if (string.IsNullOrEmpty(tcDormantAccfile) || cboselection.Text.Contains("Mark Clients Dormant") != tldormant)
+                {
+                    MessageHelper.Show("Click Refresh for the selected Mark Client before saving", cboselection.Text);
+                    this.IsLoading = false;
+                    return;
+                }
+
                 if (cboselection.Text.Contains("Mark Clients Dormant"))
                 {
                     tldormant = true;
@@ -222,7 +229,10 @@ namespace FenraTo.MISReports.StatisticalInformation
                 loUtility.UpdateDormantAccAsync(tcDormantAccfile, tldormant, txtremark.Text);
             }
             else
+            {
                 MessageHelper.Show("Select any one Mark Client ", cboselection.Text);
+                this.IsLoading = false;
+            }
         }
 
         private void loUtility_UpdateDormantAccCompleted(object sender, UpdateDormantAccCompletedEventArgs e)
@@ -344,13 +354,16 @@ namespace FenraTo.MISReports.StatisticalInformation
 
                 StringBuilder sb = new StringBuilder();
 
-                // Visible header captions are appended with no separator, so the first CSV line is
-                // one joined string. Data rows have a fixed set of fields per option and do not
-                // follow column visibility.
+                // Visible header captions are appended separated by commas. Data rows have a fixed
+                // set of fields per option and do not follow column visibility.
                 for (int i = 0; i < grConDormantAcc.Columns.Count; i++)
                 {
                     if (grConDormantAcc.Columns[i].Visible)
+                    {
+                        if (sb.Length > 0)
+                            sb.Append(",");
                         sb.Append(grConDormantAcc.Columns[i].HeaderCaption);
+                    }
                 }
 
                 sb.Append("\n");
@@ -358,18 +371,17 @@ namespace FenraTo.MISReports.StatisticalInformation
                 {
                     if (OptionType.Equals("brclistats2815"))
                     {
-                        // Fields are joined with plain commas and are not quoted, so a name
-                        // containing a comma moves every later field one column to the right.
-                        // ToString on a null CLIENTCODE or CLIENTNAME throws, while the branch
-                        // code is replaced by an empty string when blank.
-                        sb.Append(data.CLIENTCODE.ToString() + "," + data.CLIENTNAME.ToString() +
-                            "," + ((string.IsNullOrWhiteSpace(data.CBRANCHCODE)) ? "" : data.CBRANCHCODE.ToString()) + "," + data.DOPENINGDATE.ToString() + "," + data.DLASTCASHTRADEDATE.ToString() + "," + data.DLASTDRVTRADEDATE.ToString() + "," + data.DGREATESTDATE.ToString() + "\n");
+                        // Fields are joined with commas and quoted by CsvField when they contain
+                        // a comma, quote or line break. Null values are written as empty fields,
+                        // and the branch code is replaced by an empty string when blank.
+                        sb.Append(CsvField(data.CLIENTCODE) + "," + CsvField(data.CLIENTNAME) +
+                            "," + CsvField((string.IsNullOrWhiteSpace(data.CBRANCHCODE)) ? "" : data.CBRANCHCODE) + "," + CsvField(data.DOPENINGDATE) + "," + CsvField(data.DLASTCASHTRADEDATE) + "," + CsvField(data.DLASTDRVTRADEDATE) + "," + CsvField(data.DGREATESTDATE) + "\n");
                     }
                     else
                     {
-                        sb.Append(data.CLIENTCODE.ToString() + "," + data.CLIENTNAME.ToString() + "," + data.CTERMCODE.ToString() +
-                            "," + ((string.IsNullOrWhiteSpace(data.BRCODE)) ? "" : data.BRCODE.ToString()) + "," + data.DCASHLASTDATE.ToString() + "," + data.NCASHTOTALVALUE.ToString() + "," +
-                            data.DFUTURESLASTDATE.ToString() + "," + data.NFUTURESTOTALVALUE.ToString() + "\n");
+                        sb.Append(CsvField(data.CLIENTCODE) + "," + CsvField(data.CLIENTNAME) + "," + CsvField(data.CTERMCODE) +
+                            "," + CsvField((string.IsNullOrWhiteSpace(data.BRCODE)) ? "" : data.BRCODE) + "," + CsvField(data.DCASHLASTDATE) + "," + CsvField(data.NCASHTOTALVALUE) + "," +
+                            CsvField(data.DFUTURESLASTDATE) + "," + CsvField(data.NFUTURESTOTALVALUE) + "\n");
                     }
                 }
 
@@ -409,6 +421,14 @@ namespace FenraTo.MISReports.StatisticalInformation
                 lstFileDetails = null;
             }
             return true;
+        }
+
+        private static string CsvField(object value)
+        {
+            string lcValue = Convert.ToString(value);
+            if (lcValue.IndexOfAny(new char[] { ',', '"', '\r', '\n' }) >= 0)
+                lcValue = "\"" + lcValue.Replace("\"", "\"\"") + "\"";
+            return lcValue;
         }
 
         private bool SendSMS_Click()
@@ -614,6 +634,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                         // leaves it running.
                         myFlipper.StartTimer();
                         grConDormantAcc.ItemsSource = null;
+                        tcDormantAccfile = string.Empty;
                         // Marking needs exactly one criterion. The same Dormant/Inactive choice is
                         // sent here and again in Save_Click, so the rows fetched and the rows
                         // marked follow the same flag.
@@ -748,17 +769,18 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         private void mClient_getDormantaccountdetailsCompleted(object sender, FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs e)
         {
+            ((MISReportsServiceClient)sender).getDormantaccountdetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
+            if (!ReferenceEquals(sender, mClient)) return;
             IsLoading = false;
-            mClient.getDormantaccountdetailsCompleted -= new EventHandler<FenraTo.MISReportProxy.getDormantaccountdetailsCompletedEventArgs>(mClient_getDormantaccountdetailsCompleted);
 
             // Execute writes lstDetails through an out argument before Count is checked. An empty
             // result therefore still replaces the list that the print path later binds in
             // objService_getDormantaccountdetailsCompleted.
             if (DeCompressor.ErrorHandle(e.Error, "Error", deTranDate, "") && DeCompressor.Execute<List<LienFundSC>>(e.Result, out lstDetails))
             {
-                // tcDormantAccfile is kept from the last successful fetch and is the only client
-                // reference Save_Click sends to UpdateDormantAcc. Saving before any refresh sends
-                // the initial empty string.
+                // tcDormantAccfile is cleared when a marking refresh starts, set here from a
+                // successful fetch, and is the only client reference Save_Click sends to
+                // UpdateDormantAcc. Save_Click refuses to save while it is empty.
                 tcDormantAccfile = e.tcDormantAccfile;
                 if (lstDetails != null)
                 {
