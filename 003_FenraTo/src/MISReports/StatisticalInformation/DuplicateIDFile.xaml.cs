@@ -53,14 +53,15 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         #endregion
         /// <summary>
-        /// Builds the output list, stores the filters and wires the OK button. The branch and
-        /// family flags stay at their field value of 1 here, which the window preview reads as "All
-        /// Branch" and "All Family".
+        /// Builds the output list, stores the filters and flags, and wires the OK button. A branch or
+        /// family flag of 1 is read by the window preview as "All Branch" or "All Family".
         /// </summary>
         public DuplicateIDFile(int lnchkBranch, string lcBranch, int lnchkFamily, string lcFamily, int lnAngleselection)
         {
             InitializeComponent();
             _CurrActionControl = btnBasic;
+            this.lnchkBranch = lnchkBranch;
+            this.lnchkFamily = lnchkFamily;
             SetRecord(lcBranch, lcFamily, lnAngleselection);
             Actionfunction();
         }
@@ -141,7 +142,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 {
                     MessageHelper.Show("Output type cannot be left empty"); return;
                 }
-                if (string.IsNullOrWhiteSpace(ctxtfilename.Text))
+                if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtfilename.Text))
                 {
                     MessageHelper.Show("File name cannot be left empty"); return;
                 }
