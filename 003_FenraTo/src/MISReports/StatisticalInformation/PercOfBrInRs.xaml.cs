@@ -187,6 +187,12 @@ namespace FenraTo.MISReports.StatisticalInformation
                 DateTime tcEndSetal = DateTime.ParseExact(Convert.ToString(dtEndSettDate.DateTime).Substring(0, 10), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                 DateTime tcStartFin = DateTime.ParseExact(Convert.ToString(dtStartFinDate.DateTime).Substring(0, 10), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
                 DateTime tcEndFin = DateTime.ParseExact(Convert.ToString(dtEndFinDate.DateTime).Substring(0, 10), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                int lnTopClients;
+                if (!int.TryParse(txtTopClients.Text, out lnTopClients))
+                {
+                    MessageHelper.Show("Please insert value between 100 to 50000", "Message", txtTopClients);
+                    return true;
+                }
                 this.IsLoading = true;
                 grConPercOfBr.ItemsSource = grConPercOfBr2.ItemsSource = null;
                 mClient = ServiceFactory.CreateMISReportsClient();
@@ -194,7 +200,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 // In this mode the branch, region and zone filters go as zero and empty, the
                 // settlement dates go in the second date pair, and the top-client count and the
                 // last uploaded file name go at the end.
-                mClient.ClientpiecomparisionAsync(tcStartFin, tcEndFin, 0, 0, "", 0, "", 0, "", tcStartSetal, tcEndSetal, _Option, Convert.ToInt32(txtTopClients.Text), tcClientfile);
+                mClient.ClientpiecomparisionAsync(tcStartFin, tcEndFin, 0, 0, "", 0, "", 0, "", tcStartSetal, tcEndSetal, _Option, lnTopClients, tcClientfile);
             }
             else
             {
@@ -246,13 +252,14 @@ namespace FenraTo.MISReports.StatisticalInformation
         {
             try
             {
+                // The handler is removed before use, because every refresh creates a new client
+                // and subscribes again.
+                ((FenraTo.MISReportProxy.MISReportsServiceClient)sender).ClientpiecomparisionCompleted -= new EventHandler<FenraTo.MISReportProxy.ClientpiecomparisionCompletedEventArgs>(mClient_ClientpiecomparisionCompleted1);
+                if (!ReferenceEquals(sender, mClient)) return;
                 List<Model.ListContainer> cont = new List<Model.ListContainer>();
                 lstSebi = new List<Model.ModSebiFlushoutInspec>();
                 lstSebi1 = new List<Model.ModSebiFlushoutInspec>();
                 this.IsLoading = false;
-                // The handler is removed before use, because every refresh creates a new client
-                // and subscribes again.
-                mClient.ClientpiecomparisionCompleted -= new EventHandler<FenraTo.MISReportProxy.ClientpiecomparisionCompletedEventArgs>(mClient_ClientpiecomparisionCompleted1);
                 // The result is a container list: entry 0 feeds the main grid and entry 1 feeds
                 // the Top Clients grid. Both entries must be present or the indexing below throws,
                 // which the catch logs.
@@ -415,9 +422,10 @@ namespace FenraTo.MISReports.StatisticalInformation
 
         void mClient_ClientpiecomparisionCompleted(object sender, FenraTo.MISReportProxy.ClientpiecomparisionCompletedEventArgs e)
         {
+            ((FenraTo.MISReportProxy.MISReportsServiceClient)sender).ClientpiecomparisionCompleted -= new EventHandler<FenraTo.MISReportProxy.ClientpiecomparisionCompletedEventArgs>(mClient_ClientpiecomparisionCompleted);
+            if (!ReferenceEquals(sender, mClient)) return;
             lstClientDetails = new List<Model.LienFundSC>();
             this.IsLoading = false;
-            mClient.ClientpiecomparisionCompleted -= new EventHandler<FenraTo.MISReportProxy.ClientpiecomparisionCompletedEventArgs>(mClient_ClientpiecomparisionCompleted);
             if (DeCompressor.ErrorHandle(e.Error, "", null) && DeCompressor.Execute(e.Result, out lstClientDetails, true))
             {
                 // A null list and an empty list both show the same "no data" message.
@@ -622,7 +630,8 @@ namespace FenraTo.MISReports.StatisticalInformation
             {
                 // Runs only when focus leaves the box. A value outside 100 to 50000 shows a
                 // message but stays in the box and is sent on refresh.
-                if (Convert.ToInt32(txtTopClients.Text) < 100 || Convert.ToInt32(txtTopClients.Text) > 50000)
+                int lnTopClients;
+                if (!int.TryParse(txtTopClients.Text, out lnTopClients) || lnTopClients < 100 || lnTopClients > 50000)
                 {
                     MessageHelper.Show("Please insert value between 100 to 50000", "Message", txtTopClients);
                 }
