@@ -879,9 +879,8 @@ namespace FenraTo.MISReports.StatisticalInformation
                     double TotalSecDR = Math.Abs(lstSDet[0].NCOLATERALDR) + Math.Abs(lstSDet[0].NSECURITYVALUE);
                     double TotalSec = TotalSecDR - TotalSecCR;
                     if (TotalSec >= 0) lstSDet[0].NTOTALSECDR = TotalSec; else lstSDet[0].NTOTALSECCR = Math.Abs(TotalSec);
-                    // dsPayout is set here for the current client. The branch with no annexure row
-                    // reads dsPayout without refreshing it, so it carries whatever the last call
-                    // left.
+                    // dsPayout is set here for the current client, as it is in the branch with no
+                    // annexure row.
                     dsPayout = getData(lstSDet[0].ClientCode, mListPayoutDetails);
                     // The total released is the payout value plus the fund settled. For example,
                     // payouts of 2000 and NFUNDSETTLE 500 give 2500.
@@ -980,6 +979,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                     double TotalSec = TotalSecDR - TotalSecCR;
                     if (TotalSec >= 0) loNoStatment.NTOTALSECDR = TotalSec; else loNoStatment.NTOTALSECCR = Math.Abs(TotalSec);
 
+                    dsPayout = getData(loNoStatment.ClientCode, mListPayoutDetails);
                     loNoStatment.NTOTSECRELEASE = dsPayout != null ? (dsPayout as List<PayoutDetails>).Sum(x => x.NVALUE) + lstAnnexClient[0].NFUNDSETTLE : 0;
                     loNoStatment.NPAYOUT = dsPayout != null ? (dsPayout as List<PayoutDetails>).Sum(x => x.NVALUE) : 0;
                     List<ClientBreakUp> retetionData = getRetentionData(mListClientLetter[activeRecord].ClientCode, dsRetentionDetails as List<ClientBreakUp>) as List<ClientBreakUp>;
@@ -1336,7 +1336,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 // it moves one index along.
                 if (chkDigitalSignature.IsChecked == true)
                 {
-                    if (certificate == null) { MessageHelper.Show("Please Select Certificate"); return; }
+                    if (certificate == null) { MessageHelper.Show("Please Select Certificate"); disableControls(true); return; }
 
                     lstFile.Add(certificate);
                 }
