@@ -75,6 +75,8 @@ namespace FenraTo.MISReports.StatisticalInformation
         void mOptionHistory_GetRolesDetailsCompleted(object sender, GetRolesDetailsCompletedEventArgs e)
         {
             mOptionHistory.GetRolesDetailsCompleted -= new EventHandler<GetRolesDetailsCompletedEventArgs>(mOptionHistory_GetRolesDetailsCompleted);
+            if (!DeCompressor.ErrorHandle(e.Error))
+                return;
             // Save is enabled or disabled from the first element of the result, so the button
             // follows the role check even when access is granted.
             ActionControl.EnableButton(ButtonType.Save, (Convert.ToBoolean(e.Result[0])));
