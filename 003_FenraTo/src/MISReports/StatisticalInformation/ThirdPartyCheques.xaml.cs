@@ -160,10 +160,11 @@ namespace FenraTo.MISReports.StatisticalInformation
         #region -------- Completed ----------
         void mClient_getThirdPartychequedetailsCompleted(object sender, getThirdPartychequedetailsCompletedEventArgs e)
             {
-                IsLoading = false ;
                 // The handler is removed before the result is processed so a later refresh on the
                 // same field does not stack handlers.
-                mClient.getThirdPartychequedetailsCompleted -= new EventHandler<getThirdPartychequedetailsCompletedEventArgs>(mClient_getThirdPartychequedetailsCompleted);
+                ((MISReportsServiceClient)sender).getThirdPartychequedetailsCompleted -= new EventHandler<getThirdPartychequedetailsCompletedEventArgs>(mClient_getThirdPartychequedetailsCompleted);
+                if (!ReferenceEquals(sender, mClient)) return;
+                IsLoading = false ;
             // With &&, the result is unpacked only when ErrorHandle reports no error. If either
             // step fails, the user gets the no-data message.
             if (DeCompressor.ErrorHandle(e.Error, "Error", deStartDate) && DeCompressor.Execute<List<LienFundSC>>(e.Result, out lstDetails))
