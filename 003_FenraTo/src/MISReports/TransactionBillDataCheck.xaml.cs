@@ -255,8 +255,12 @@ namespace FenraTo.MISReports
                 TransBill Row = this.grdTransBill.SelectedItem as TransBill;
                 oBillDataContext = new NotionalPrfLossFilterCriteria();
                 oBillDataContext.OptionType = "AutditZoom";
-                // BillDate.Value throws if the row has no bill date. Every zoomed row must carry
-                // one.
+                // BillDate.Value throws if the row has no bill date, so such a row is not zoomed.
+                if (!Row.BillDate.HasValue)
+                {
+                    MessageHelper.Show("Bill Date is not available for this row", "Bill Date");
+                    return;
+                }
                 oBillDataContext.TransactionDate = Row.BillDate.Value;
                 oBillDataContext.SortingBy = "FIBSACCT";
                 oBillDataContext.FileName = "GLDELDEM";
