@@ -530,6 +530,7 @@ namespace FenraTo.MISReports.TurnoverBifurcation
                         lstProduct[0].NSelect = true;
                         cboProduct.ItemsSource = lstProduct;
                         cboProduct.Text = lstProduct[0].CPRODUCTDESCRIPTION.ToString();
+                        nProductCode = lstProduct[0].NPRODUCTCODE;
                     }
                 }
             }
