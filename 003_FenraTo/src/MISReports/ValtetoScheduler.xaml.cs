@@ -538,8 +538,8 @@ namespace FenraTo.MISReports
                         }
                     }
                 }
-                // Each parameter check below reads JobParamFileName from the grid's SelectedItem,
-                // not from the matched row. The marker it compares against is written by the
+                // Each parameter check below reads JobParamFileName from the matched rows.
+                // The marker it compares against is written by the
                 // closing handler of that job's parameter window.
                 List<ModelValtetoScheduler> selectLiveSpanMarginItem = ((List<ModelValtetoScheduler>)grdIeqScheduler.ItemsSource).Where(x => x.OptionName == "Dp Holding" && x.IsRunJob == 1 && !isDelete).ToList();
                 if (selectLiveSpanMarginItem.Count > 0)
@@ -547,7 +547,7 @@ namespace FenraTo.MISReports
                     // "DP" is written in frmWindow_Closed. That handler also runs for the
                     // Beneficary Charges and Span Interest Calculation windows, because they
                     // attach the same close handler.
-                    if ((((ModelValtetoScheduler)grdIeqScheduler.SelectedItem).JobParamFileName != "DP"))
+                    if (selectLiveSpanMarginItem.Any(x => x.JobParamFileName != "DP"))
                     {
                         MessageHelper.Show("Please double click on job and fill the Parameters for DP Holding and Sa", "Parameters Empty");
                         return;
@@ -558,7 +558,7 @@ namespace FenraTo.MISReports
                 {
                     // "CM" is set only by BasicButtons_OkClick, the OK action of the Client Master
                     // Transmission window.
-                    if ((((ModelValtetoScheduler)grdIeqScheduler.SelectedItem).JobParamFileName != "CM"))
+                    if (selectMarginUploadItem.Any(x => x.JobParamFileName != "CM"))
                     {
                         MessageHelper.Show("Please double click on job and fill the Parameters for Client Master Transmission", "Parameters Empty");
                         return;
@@ -569,7 +569,7 @@ namespace FenraTo.MISReports
                 {
                     // "MA" is set only by btnSave_SaveClick in the Manual Position window, after
                     // AssignParameters has filled vParam.
-                    if ((((ModelValtetoScheduler)grdIeqScheduler.SelectedItem).JobParamFileName != "MA"))
+                    if (selectMarginUploadItem1.Any(x => x.JobParamFileName != "MA"))
                     {
                         MessageHelper.Show("Please double click on job and fill the Parameters for Manual Position (Derivatives Segment)", "Parameters Empty");
                         return;
@@ -1160,12 +1160,11 @@ namespace FenraTo.MISReports
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out lCont))
                 {
                     // lCont[1] holds products and lCont[2] holds branches. The Distinct call and
-                    // the ItemsSource assignments below run on new empty lists, not on the loaded
-                    // ones.
+                    // the ItemsSource assignments below run on copies of the loaded lists.
                     _ProductDetails = DeCompressor.Execute<List<ProductDetails>>(lCont[1].ListItem);
                     _BranchDetails = DeCompressor.Execute<List<BranchDetails>>(lCont[2].ListItem);
-                    List<BranchDetails> _DistinctBranch = new List<BranchDetails>();
-                    List<ProductDetails> _DistinctProdut = new List<ProductDetails>();
+                    List<BranchDetails> _DistinctBranch = new List<BranchDetails>(_BranchDetails);
+                    List<ProductDetails> _DistinctProdut = new List<ProductDetails>(_ProductDetails);
                     _DistinctProdut = _DistinctProdut.Distinct(new ListComparerProduct()).ToList();
 
                     cboBranch.ItemsSource = _DistinctBranch;
