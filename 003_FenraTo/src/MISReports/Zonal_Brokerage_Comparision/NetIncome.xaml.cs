@@ -784,8 +784,10 @@ namespace FenraTo.MISReports.Zonal_Brokerage_Comparision
             MISClient.getNetIncomeDetailsCompleted -= new EventHandler<getNetIncomeDetailsCompletedEventArgs>(MISClient_getNetIncomeDetailsCompleted);
 
             // The lists are created empty first so the combo handlers find non-null lists even if
-            // the call fails. The region and zone lists are not pre-created.
+            // the call fails.
             lstCont = new List<ListContainer>();
+            lstRegion = new List<GetRegionMaster>();
+            lstZone = new List<GetZonalMaster>();
             lstExch = new List<getExchangemaster>();
             lstBranch = new List<GetBranchMaster>();
             lstFirm = new List<NetIncomeSC>();
