@@ -299,6 +299,7 @@ namespace FenraTo.MISReports
         {
 
             // The filter sent to the server is Str2 of the source, not its display text.
+            if (cbFiredFrom.SelectedItem == null) { DailyHitParam = null; return; }
             string lcStr2 = ((tblld)cbFiredFrom.SelectedItem).Str2;
 
             DailyHitParam = new modDailyHitParam()
@@ -342,7 +343,8 @@ namespace FenraTo.MISReports
 
         void loWebSrv_MenuOperatorLoadedEventCompleted(object sender, MenuOperatorLoadedEventCompletedEventArgs e)
         {
-            loWebSrv.MenuOperatorLoadedEventCompleted -= new EventHandler<MenuOperatorLoadedEventCompletedEventArgs>(loWebSrv_MenuOperatorLoadedEventCompleted);
+            ((MISReportsServiceClient)sender).MenuOperatorLoadedEventCompleted -= new EventHandler<MenuOperatorLoadedEventCompletedEventArgs>(loWebSrv_MenuOperatorLoadedEventCompleted);
+            if (loWebSrv == null) return;
             base.IsLoading = false;
 
             if (!DeCompressor.ErrorHandle(e.Error, "", null)) return;
@@ -364,12 +366,13 @@ namespace FenraTo.MISReports
 
         void loWebSrv_getDailyHitDataCompleted(object sender, getDailyHitDataCompletedEventArgs e)
         {
+            // Detaching here keeps a later refresh from running this handler once for each earlier
+            // request.
+            ((MISReportsServiceClient)sender).getDailyHitDataCompleted -= new EventHandler<getDailyHitDataCompletedEventArgs>(loWebSrv_getDailyHitDataCompleted);
+            if (loWebSrv == null) return;
             base.IsLoading = false;
 
             List<ListContainer> ListContainer1 = null;
-            // Detaching here keeps a later refresh from running this handler once for each earlier
-            // request.
-            loWebSrv.getDailyHitDataCompleted -= new EventHandler<getDailyHitDataCompletedEventArgs>(loWebSrv_getDailyHitDataCompleted);
             if (!DeCompressor.ErrorHandle((e.Error), "", null)) return;
 
             if (!DeCompressor.Execute<List<ListContainer>>(e.Result, out ListContainer1, true)) return;
