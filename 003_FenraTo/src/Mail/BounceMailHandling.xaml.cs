@@ -25,6 +25,7 @@ namespace FenraTo.Mail
 
         List<BounceEmailData> mBounceEmailData = null;
         AddonServiceClient _AddonProxy = null;
+        FenraTo.ServiceProxy.ServiceAddonClient _MailConfigProxy = null;
         #endregion Globals
 
         #region Constructor
@@ -73,11 +74,14 @@ namespace FenraTo.Mail
                 // the fetch fails or finds nothing.
                 _AddonProxy.OptionHistoryAsync("Personal Addon I", "Parameter Settngs - Bounce Mail Handling - Refresh Click", 2056, null);
                 mailConfigServiceProxy = ServiceFactory.CreateAddonClient();
+                _MailConfigProxy = mailConfigServiceProxy;
                 gcBounceData.ShowLoadingPanel = true;
                 // A new handler is attached on every click, and each click also gets a new client.
                 // Every path through the handler clears the loading panel the click turned on.
                 mailConfigServiceProxy.getBounceMailDataCompleted += (src, res) =>
                 {
+                    if (gcBounceData == null)
+                        return;
                     if (res.Error == null)
                     {
                         mBounceEmailData = new List<BounceEmailData>();
@@ -185,6 +189,11 @@ namespace FenraTo.Mail
                 _AddonProxy.GetRolesDetailsCompleted -= new EventHandler<FenraTo.AddonProxy.GetRolesDetailsCompletedEventArgs>(_AddonProxy_GetRolesDetailsCompleted);
                 _AddonProxy.Abort();
                 _AddonProxy = null;
+            }
+            if (_MailConfigProxy != null)
+            {
+                _MailConfigProxy.Abort();
+                _MailConfigProxy = null;
             }
             gcBounceData.Columns.Clear();
             gcBounceData.ItemsSource = null;
