@@ -888,6 +888,7 @@ namespace FenraTo.Mail
             grJobs.ItemsSource = null;
             grJobs = null;
             vwJobs = null;
+            ThemeManager.ApplicationThemeChanged -= ThemeManager_ApplicationThemeChanged;
             layoutControl1.Loaded -= new RoutedEventHandler(this.layoutControl1_Loaded);
             layoutControl1 = null;
             layoutItem8 = layoutItem6 = layoutItem5 = layoutItem4 = layoutItem3 = layoutItem2 = layoutItem1 = null;
