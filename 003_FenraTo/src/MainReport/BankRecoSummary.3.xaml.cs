@@ -118,8 +118,9 @@ namespace FenraTo.MainReport
                     if (lnTranamt > lnAvailamt)
                     {
                         // An entry over the limit is reset to the available amount before the
-                        // message, and the header totals are not recalculated in this branch.
+                        // message, and the header totals are then recalculated.
                         grdDynamic.SetCellValue(e.RowHandle, grdDynamic.Columns[ColumName], lnAvailamt);
+                        SumHeader();
                         ErrorWindow.Result result = MessageHelper.Show("Funt to Transfer cannot be greater than Available Fund ");
 
                     }
