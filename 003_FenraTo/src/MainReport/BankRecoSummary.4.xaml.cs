@@ -51,7 +51,7 @@ namespace FenraTo.MainReport
         private void GetFormDefaultSettings()
         {
             byte[] FormData = null;
-            // Only these three options read saved defaults here. For any other option FormData
+            // Only these four options read saved defaults here. For any other option FormData
             // stays null and no control is changed.
             if (tcOption == "brSEBIInspec2632")
             {
@@ -65,6 +65,10 @@ namespace FenraTo.MainReport
             else if (tcOption == "brSEBIInspec2633")
             {
                 FormData = new CommonAsyncMethods().GetFormDefaultParam("SEBIInspec2633", 1);
+            }
+            else if (tcOption == "brSegregatio2996")
+            {
+                FormData = new CommonAsyncMethods().GetFormDefaultParam("Segregatio2996", 1);
             }
             // A null or empty result means no defaults are saved, so the controls keep their
             // current values.
