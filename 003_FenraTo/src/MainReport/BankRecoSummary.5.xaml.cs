@@ -142,9 +142,9 @@ namespace FenraTo.MainReport
             _ModParam.tcCommodityfirmnumber = (null != cbcFirm) ? (!string.IsNullOrWhiteSpace(cbcFirm.Text) ? cbcFirm.Text : "") : "";
             if (tcOption.Equals("brSEBIInspec2753"))
             {
-                var llOther = ((List<GetExtraCodeMaster>)leOtherChrg.ItemsSource).Where(x => x.NSelect == true).ToList();
-                var llClear = ((List<GetExtraCodeMaster>)leClearChrg.ItemsSource).Where(x => x.NSelect == true).ToList();
-                var llTurn = ((List<GetExtraCodeMaster>)leTurnChrg.ItemsSource).Where(x => x.NSelect == true).ToList();
+                var llOther = (((List<GetExtraCodeMaster>)leOtherChrg.ItemsSource) ?? new List<GetExtraCodeMaster>()).Where(x => x.NSelect == true).ToList();
+                var llClear = (((List<GetExtraCodeMaster>)leClearChrg.ItemsSource) ?? new List<GetExtraCodeMaster>()).Where(x => x.NSelect == true).ToList();
+                var llTurn = (((List<GetExtraCodeMaster>)leTurnChrg.ItemsSource) ?? new List<GetExtraCodeMaster>()).Where(x => x.NSelect == true).ToList();
                 // The lists are rotated so that each category is checked against the other two.
                 // The first clash found shows its message and stops the screen: no request is sent
                 // and IsLoading stays false.
