@@ -154,7 +154,7 @@ namespace FenraTo.MainReport
             else if (dtxtEnddate.DateTime > ldEndsysdate)
             {
                 MessageHelper.Show("End date does not fall within the dates specified in Setup Parameters", "Transaction Problem", dtxtEnddate);
-                return true;
+                return false;
             }
             else if (string.IsNullOrWhiteSpace(ccboZone.Text) && nchkEntZon == 0)
             {
