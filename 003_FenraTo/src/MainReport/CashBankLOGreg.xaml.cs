@@ -374,7 +374,7 @@ namespace FenraTo.MainReport
         /// </summary>
         private void BtnBasic_ExcelClick()
         {
-            if (grdCashBank.ItemsSource != null)
+            if (grdCashBank.ItemsSource is List<GetCashBankDetail>)
             {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.OptionHistoryCompleted += new EventHandler<AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
@@ -561,7 +561,7 @@ namespace FenraTo.MainReport
         /// </summary>
         private void BtnBasic_ExportClick()
         {
-            if (grdCashBank.ItemsSource != null)
+            if (grdCashBank.ItemsSource is List<GetCashBankDetail>)
             {
                 if (cboFinyear.Text != CurrentCompany.FinancialYear)
                 {
@@ -581,7 +581,7 @@ namespace FenraTo.MainReport
                 // a file import.
                 List<GetCashBankDetail> lo_Data = _loCashBankData.Where(row => row.ChkGrdSelect).ToList();
                 var lnShowMessage = MessageHelper.Show("Shall I Auto-Mark Bank Reconciliation for Entries Reversed ?", "Bank Reconciliation", MsgBoxBtnType.YesNo);
-                if (lnShowMessage == ErrorWindow.Result.Yes)
+                if (lnShowMessage == ErrorWindow.Result.Yes || lnShowMessage == ErrorWindow.Result.No)
                 {
                     // With Select Narration checked, the narration picked from the master is used.
                     // Otherwise the previous values are kept, and these are cleared after every
@@ -1237,8 +1237,8 @@ namespace FenraTo.MainReport
                         }
                         else
                         {
-                            // An empty string is bound so the grid shows no rows. Later checks
-                            // against null do not treat this as "no data".
+                            // An empty string is bound so the grid shows no rows. Excel and
+                            // Export check for a row list, so they treat this as "no data".
                             grdCashBank.ItemsSource = string.Empty;
                             MessageHelper.Show("No Data Exist", "No Data", dtxtStartdate);
                             return;
