@@ -42,6 +42,7 @@ namespace FenraTo.MainReport.ChequePrintout
         string lcOptionname = string.Empty;
         string lcPayrevbankcode = string.Empty;
         string _BatchReInitFileName = string.Empty;
+        int _BatchReInitNumber = 0;
 
         public PaymentDetails(long BatchNumber = 0,string tcOptionname = "",string tcBankcode="")
         {
@@ -104,7 +105,7 @@ namespace FenraTo.MainReport.ChequePrintout
                 IsLoading = true;
                 mClient = ServiceFactory.CreateMainReportsClient();
                 mClient.SetPaymentBatchReInitilizaionCompleted += new EventHandler<SetPaymentBatchReInitilizaionCompletedEventArgs>(mClient_SetPaymentBatchReInitilizaionCompleted);
-                mClient.SetPaymentBatchReInitilizaionAsync(_BatchReInitFileName, Convert.ToInt32(txtBatchNum.Text));
+                mClient.SetPaymentBatchReInitilizaionAsync(_BatchReInitFileName, _BatchReInitNumber);
             }
             return true;
         }
@@ -183,6 +184,7 @@ namespace FenraTo.MainReport.ChequePrintout
                 if (!string.IsNullOrWhiteSpace(txtBatchNum.Text) && Convert.ToInt32(txtBatchNum.Text) > 0)
                 {
                     grConSelection.ItemsSource = null;
+                    _BatchReInitNumber = Convert.ToInt32(txtBatchNum.Text);
                     mClient = ServiceFactory.CreateMainReportsClient();
                     mClient.PaymentBatchReInitilizaionCompleted += new EventHandler<PaymentBatchReInitilizaionCompletedEventArgs>(mClient_PaymentBatchReInitilizaionCompleted);
                     mClient.PaymentBatchReInitilizaionAsync(Convert.ToInt32(txtBatchNum.Text));
