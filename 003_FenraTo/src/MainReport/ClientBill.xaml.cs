@@ -446,6 +446,7 @@ namespace FenraTo.MainReport
         void PART_GridControl_StartSorting(object sender, RoutedEventArgs e)
         {
             _GridControl = (GridControl)sender;
+            if (_GridControl.SortInfo.Count == 0) return;
             if (_GridControl.Columns[_GridControl.SortInfo[0].FieldName].FieldName == "NSelect")
             {
                 _GetBranchMaster = (List<getSettlementMaster>)cboExchangeBooktype.ItemsSource;
@@ -824,6 +825,8 @@ namespace FenraTo.MainReport
                 }
                 else
                 {
+                    IsLoading = false;
+                    EnableControls(true);
                     MessageHelper.Show("No Client selected.");
                     return;
                 }
@@ -2545,7 +2548,7 @@ namespace FenraTo.MainReport
                 {
                     string _GetColumnFilterValue = string.Empty;
                     var Result = grConClientBillOption.ItemsSource as List<GetClientBill>;
-                    if (grConClientBillOption.Columns["CEXCH"].AutoFilterValue != null && Result.Count() > 0)
+                    if (grConClientBillOption.Columns["CEXCH"] != null && grConClientBillOption.Columns["CEXCH"].AutoFilterValue != null && Result.Count() > 0)
                     {
                         _GetColumnFilterValue = grConClientBillOption.Columns["CEXCH"].AutoFilterValue.ToString();
                         string _DrAmountTotal = Math.Abs(Convert.ToDouble(Result.Where(i => i.NDRNOTINCL == "N" && i.CEXCH == _GetColumnFilterValue).Sum(i => i.NDRAMOUNT))).ToString("n2");
