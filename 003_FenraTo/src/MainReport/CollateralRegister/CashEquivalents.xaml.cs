@@ -62,10 +62,9 @@ namespace FenraTo.MainReport.CollateralRegister
             // Only the date group is bound to this object. The status combo and the grid never
             // read from it, and the DateEdits push their changes back through the TwoWay bindings.
             selDate.DataContext = _GetCashCollateralDate;
-            // Refresh stays disabled until the first successful load re-enables it in the
-            // completed handler. No load starts on its own here, so enabling it later depends on a
-            // path that sets the grid.
-            navCrud.EnableButton(ButtonType.Refresh, false);
+            // Refresh is enabled from the start, because no load starts on its own here and
+            // Refresh is the only path that loads the grid.
+            navCrud.EnableButton(ButtonType.Refresh, true);
             GridColumnGenerator();
             // Index 0 maps to CnIsAutoAllocateqty = 0, and every other index maps to 1. The combo
             // items must therefore keep the unallocated or default choice first.
