@@ -298,7 +298,7 @@ namespace FenraTo.MainReport.ContractNote
                     long vallan;
                     // The vallan is parsed as an invariant-culture integer and written back in the
                     // same culture. Entries whose third part is not a number are skipped.
-                    if (strCollLst1.Length > 1 && long.TryParse(strCollLst1[2], NumberStyles.Integer, CultureInfo.InvariantCulture, out vallan))
+                    if (strCollLst1.Length > 2 && long.TryParse(strCollLst1[2], NumberStyles.Integer, CultureInfo.InvariantCulture, out vallan))
                     {
                         // Single quotes in the exchange and group parts are doubled, so they stay
                         // inside the SQL string literals.
