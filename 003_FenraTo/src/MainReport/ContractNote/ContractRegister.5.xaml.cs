@@ -258,7 +258,8 @@ namespace FenraTo.MainReport.ContractNote {
         private void PART_GridControl_StartSorting(object sender, RoutedEventArgs e) {
             GridControl grid = (GridControl)sender;
             // Sorting on the NSelect column works as a select-all or clear-all toggle. It reads
-            // SortInfo[0], so a sort has to be active when this handler runs.
+            // SortInfo[0] only when a sort is active.
+            if (grid.SortInfo.Count == 0) return;
             if (grid.Columns[grid.SortInfo[0].FieldName].FieldName == "NSelect") {
                 var itemSource = (List<getSettlementMaster>)cboExchangeBooktype.ItemsSource;
                 if (_listSettlementEntity != null && itemSource.Count > 0) {
@@ -280,6 +281,7 @@ namespace FenraTo.MainReport.ContractNote {
         }
         private void PART_PurcGridControl_StartSorting(object sender, RoutedEventArgs e) {
             GridControl grid = (GridControl)sender;
+            if (grid.SortInfo.Count == 0) return;
             if (grid.Columns[grid.SortInfo[0].FieldName].FieldName == "NSelect") {
                 var itemSource = (List<getSettlementMaster>)cboPurExchangeBooktype.ItemsSource;
                 if (_listPurSettlementEntity != null && itemSource.Count > 0) {
@@ -415,6 +417,12 @@ namespace FenraTo.MainReport.ContractNote {
                         mClient.DosNbfcctrlAsync(Convert.ToInt32(cboStockBal.Text.Contains("Clear Fin. Balance")), Convert.ToInt32(cboStockBal.Text.Contains("Clear Stocks")), cbcFirm.Text, cboTranTyp.Text, dtCurrTo.DateTime, dtCurrFrm.DateTime, dtPrvFrm.DateTime, _PrintOptionsSC.OutputIndex, optshowempty, _PrintOptionsSC.cFileName, _PrintOptionsSC.IsReportOrderAlpha == true ? 1 : 0, attachsqroff);
 
                     }
+                    else {
+                        IsLoading = false;
+                    }
+                }
+                else {
+                    IsLoading = false;
                 }
             }
             else {
@@ -447,6 +455,12 @@ namespace FenraTo.MainReport.ContractNote {
                         mReport.DosNbfcctrlAsync(Convert.ToInt32(cboStockBal.Text.Contains("Clear Fin. Balance")), Convert.ToInt32(cboStockBal.Text.Contains("Clear Stocks")), cbcFirm.Text, cboTranTyp.Text, dtCurrTo.DateTime, dtCurrFrm.DateTime, dtPrvFrm.DateTime, _PrintOptionsSC.OutputIndex, optshowempty, _PrintOptionsSC.cFileName, _PrintOptionsSC.IsReportOrderAlpha == true ? 1 : 0, attachsqroff);
 
                     }
+                    else {
+                        IsLoading = false;
+                    }
+                }
+                else {
+                    IsLoading = false;
                 }
             }
 
