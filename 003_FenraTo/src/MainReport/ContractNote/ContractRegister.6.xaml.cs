@@ -450,6 +450,12 @@ namespace FenraTo.MainReport.ContractNote
                         _cbcgrpcode += item.GROUPCODE + ",";
                         _dtPayOutDate += item.VALLAN + ",";
                     }
+                    if (string.IsNullOrEmpty(_cbcbuyin))
+                    {
+                        IsLoading = false;
+                        MessageHelper.Show("Please select a settlement");
+                        return;
+                    }
                     var _listExchange = ((List<getSettlementMaster>)cboExchangeBooktype.ItemsSource).Where(x => x.NSelect).ToList();
                     var _listDematExchange = ((List<getSettlementMaster>)cboDematExchangeBooktype.ItemsSource).Where(x => x.NSelect).ToList();
                     // Takes the payout date from the first selected exchange row that has a demat
