@@ -51,7 +51,7 @@ namespace FenraTo.MainReport.ContractNote
                     BtnBasic.ShowExport = true;
                 }
             }
-            else { MessageHelper.Show(e.Error.Message); }
+            else if (e.Error != null) { MessageHelper.Show(e.Error.Message); }
         }
 
         private void mClient_SaveSebiMTFshortfallCompleted(object sender, FenraTo.MainReportProxy.SaveSebiMTFshortfallCompletedEventArgs e)
@@ -68,9 +68,9 @@ namespace FenraTo.MainReport.ContractNote
 
         private void mClient_SaveProvauctiondrCompleted(object sender, FenraTo.MainReportProxy.SaveProvauctiondrCompletedEventArgs e)
         {
-            // This unhooks the demat reversal handler, not the auction handler, so the
-            // SaveProvauctiondrCompleted subscription stays attached after this call.
-            mClient.SaveDematreversalCompleted -= new EventHandler<FenraTo.MainReportProxy.SaveDematreversalCompletedEventArgs>(mClient_SaveDematreversalCompleted);
+            // This unhooks the auction handler, so the SaveProvauctiondrCompleted
+            // subscription does not stay attached after this call.
+            mClient.SaveProvauctiondrCompleted -= new EventHandler<FenraTo.MainReportProxy.SaveProvauctiondrCompletedEventArgs>(mClient_SaveProvauctiondrCompleted);
             base.IsLoading = false;
 
             if (DeCompressor.ErrorHandle(e.Error))
@@ -374,9 +374,9 @@ namespace FenraTo.MainReport.ContractNote
 
         private void mClient_getbrokdatecompareCompleted(object sender, FenraTo.MainReportProxy.getbrokdatecompareCompletedEventArgs e)
         {
-            // This unhooks ContractregisterCompleted, not getbrokdatecompareCompleted, so this
-            // handler stays subscribed after it runs.
-            mClient.ContractregisterCompleted -= new EventHandler<FenraTo.MainReportProxy.ContractregisterCompletedEventArgs>(mClient_ContractregisterCompleted);
+            // This unhooks getbrokdatecompareCompleted, so this handler does not stay
+            // subscribed after it runs.
+            mClient.getbrokdatecompareCompleted -= new EventHandler<FenraTo.MainReportProxy.getbrokdatecompareCompletedEventArgs>(mClient_getbrokdatecompareCompleted);
             base.IsLoading = false;
 
             List<Model.ListContainer> lstitems = null;
