@@ -104,10 +104,9 @@ namespace FenraTo.MainReport.ContractNote
                     MessageHelper.Show("No Data Found for Save", "No Data", dtTransaction);
                     return;
                 }
-                // Records are gathered from three separate filters and concatenated without
-                // de-duplication, so a record positive in more than one of the tested fields
-                // appears once per matching filter in the upload. For example, a row with
-                // NSHORTDEMATSTK 5 and NSHORTPOASTOCK 2 is sent twice.
+                // Records are gathered from three separate filters, concatenated and then
+                // de-duplicated, so a record positive in more than one of the tested fields
+                // appears only once in the upload.
                 List<ModNBFCControlSheetSC> nBFCControlShl = _NBFCControl.Where(p => p.NSHORTDEMATSTK > 0).ToList();
                 // This list holds records with a positive nReversecollateral, whatever its
                 // variable name suggests; it is appended after the NSHORTDEMATSTK matches.
@@ -116,6 +115,7 @@ namespace FenraTo.MainReport.ContractNote
 
                 nBFCControlShl.AddRange(NSHORTDEMATSTk);
                 nBFCControlShl.AddRange(NSHORTPOASTOCK);
+                nBFCControlShl = nBFCControlShl.Distinct().ToList();
                 // Nothing is uploaded and no message is shown when no record has a positive value
                 // in any of the three fields.
                 if (nBFCControlShl.Count > 0)
@@ -248,10 +248,9 @@ namespace FenraTo.MainReport.ContractNote
             }
             else if (OptionTyp.Equals("brVallanWise2656"))
             {
-                // This assumes a product is selected; if cboProduct has no selection, the cast
-                // yields null and reading its description throws before any export is done.
+                // If cboProduct has no selection, the product description in the title is left empty.
                 Title = "SEBI MTF Shortfall Report for the F.Y. : " + CurrentCompany.FinancialYear + "|Fin. Date : " + dtCurrFrm.DateTime.ToString("dd/MM/yyyy") + " Var Date : " + dtCurrTo.DateTime.ToString("dd/MM/yyyy")+
-                          "Market Date : " + dtPrvFrm.DateTime.ToString("dd/MM/yyyy") + " Clearbalance : " + cboStockBal.Text + "|Product : " + ((GetProductMaster)cboProduct.SelectedItem).CPRODUCTDESCRIPTION + "|";
+                          "Market Date : " + dtPrvFrm.DateTime.ToString("dd/MM/yyyy") + " Clearbalance : " + cboStockBal.Text + "|Product : " + (cboProduct.SelectedItem == null ? string.Empty : ((GetProductMaster)cboProduct.SelectedItem).CPRODUCTDESCRIPTION) + "|";
                 TitleTab = "CCLIENTNAME|";
                 colWidth = "Cyan|";
                 XLFile = "SEBIMTFShl.xml";
