@@ -498,6 +498,9 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
                     ccboNarrationcode.SelectedIndex = 0;
 
 
+                    if (dxExport != null)
+                        dxExport.Content = null;
+                    dxExport = new BaseDXWindow();
                     dxExport.Content = wndJvExport;
                     dxExport.ShowDialog();
 
@@ -768,9 +771,9 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
             // stored the same way to match.
             Month = dtxtVoucherDate.DateTime.ToString("MM");
             DateTime? cSeries = ((getSeriesmaster)ccboSeries.SelectedItem).SERIESDATE;
-            // The series date becomes text in the current culture and is then compared with a
-            // dd/MM/yyyy string. A null series date gives an empty string and never matches.
-            cSeriesDate = Convert.ToString(cSeries);
+            // The series date becomes dd/MM/yyyy text and is then compared with a dd/MM/yyyy
+            // string. A null series date gives an empty string and never matches.
+            cSeriesDate = cSeries.HasValue ? cSeries.Value.ToString("dd/MM/yyyy") : string.Empty;
             Date = dtxtVoucherDate.DateTime.ToString("dd/MM/yyyy");
 
             if (cSeriesType == "Monthly")
