@@ -69,6 +69,7 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
       List<tblld> Ecode1 = null;
       List<tbllds> lstShortcutInfo = null;
       bool lOptionEnable = false;
+      int lnPendingImports = 0;
       public ImportDPCDetails(string Option)
       {
          InitializeComponent();
@@ -202,8 +203,8 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
             DateTime ImpDate = DateTime.ParseExact(Helper.year4Dig(dtImpFTMast.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
             loWebSrv = ServiceFactory.CreateMainReportsClient();
 
-            // The handler is attached once per Import click, and it detaches itself on the first
-            // completion.
+            // The handler is attached once per Import click, and it detaches itself when the last
+            // pending call completes.
             loWebSrv.ImportDPCDetailsCompleted += new EventHandler<ImportDPCDetailsCompletedEventArgs>(loWebSrv_ImportDPCDetailsCompleted);
             // Controls are visited by their Name values, UploadVar1 to UploadVar13. Renaming one
             // in XAML silently drops its row from the import.
@@ -312,6 +313,7 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
                   // these same literals to pick which Browse button to re-enable. Any text changed
                   // here must also change there. One call is made for each row that has a file, in
                   // the order of UploadGroup, and all calls share one client.
+                  lnPendingImports++;
                   loWebSrv.ImportDPCDetailsAsync(tcFilename, tcOptionName, lcExch, ImpDate, tcFileName123, tcOptionName);
 
                }
@@ -434,6 +436,11 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
          catch (Exception ex)
          {
             FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+            btnbasic.EnableButton(ButtonType.Import, OptionName == "brdelaypay2099" ||
+               OptionName == "brftmenu2771" ? lOptionEnable : true);
+            System.Windows.Controls.Control loBtn = FindName(tcButton) as System.Windows.Controls.Control;
+            if (loBtn != null)
+               loBtn.IsEnabled = true;
 
             return null;
          }
@@ -918,8 +925,9 @@ namespace FenraTo.MainReport.DelayedPaymentCharges
       void loWebSrv_ImportDPCDetailsCompleted(object sender, ImportDPCDetailsCompletedEventArgs e)
       {
 
-         // The handler detaches at the first completion it receives.
-         loWebSrv.ImportDPCDetailsCompleted -= new EventHandler<ImportDPCDetailsCompletedEventArgs>(loWebSrv_ImportDPCDetailsCompleted);
+         // The handler detaches when the last pending call completes.
+         if (--lnPendingImports <= 0)
+            loWebSrv.ImportDPCDetailsCompleted -= new EventHandler<ImportDPCDetailsCompletedEventArgs>(loWebSrv_ImportDPCDetailsCompleted);
          try
          {
             // Controls are restored before the error check, so the screen is usable again even
