@@ -63,6 +63,8 @@ namespace FenraTo.MainReport
             // code.
             if (sectioncode == "RPT-000004")
             {
+                if (financialstatement.Count > 0)
+                    return financialstatement;
                 financialstatement.Add(new ComboBoxData() { DisplayMember = "Merge Financial Margin A/c" });
                 financialstatement.Add(new ComboBoxData() { DisplayMember = "Only E-Confirmation Clients" });
                 financialstatement.Add(new ComboBoxData() { DisplayMember = "Exclude E-Confirmation" });
@@ -76,6 +78,8 @@ namespace FenraTo.MainReport
             }
             else if (sectioncode == "RPT-000005")
             {
+                if (dailycontract.Count > 0)
+                    return dailycontract;
                 dailycontract.Add(new ComboBoxData() { DisplayMember = "Alternate Colour" });
                 dailycontract.Add(new ComboBoxData() { DisplayMember = "Ignore Institution" });
                 dailycontract.Add(new ComboBoxData() { DisplayMember = "Merge Contract" });
@@ -98,6 +102,8 @@ namespace FenraTo.MainReport
             }
             else if (sectioncode == "RPT-000006")
             {
+                if (clientbill.Count > 0)
+                    return clientbill;
                 clientbill.Add(new ComboBoxData() { DisplayMember = "All Clients" });
                 clientbill.Add(new ComboBoxData() { DisplayMember = "Only E-Confirm" });
                 clientbill.Add(new ComboBoxData() { DisplayMember = "Non E-Confirm" });
@@ -106,6 +112,8 @@ namespace FenraTo.MainReport
             }
             else if (sectioncode == "RPT-000008")
             {
+                if (dematholding.Count > 0)
+                    return dematholding;
                 dematholding.Add(new ComboBoxData() { DisplayMember = "Demat Confirmation" });
                 dematholding.Add(new ComboBoxData() { DisplayMember = "Only E-Confirmation Clients" });
                 dematholding.Add(new ComboBoxData() { DisplayMember = "Exclude E-Confirmation" });
@@ -114,6 +122,8 @@ namespace FenraTo.MainReport
             }
             else if (sectioncode == "RPT-000014")
             {
+                if (InitialMarginStatement.Count > 0)
+                    return InitialMarginStatement;
                 InitialMarginStatement.Add(new ComboBoxData() { DisplayMember = "Print Transactions" });
                 InitialMarginStatement.Add(new ComboBoxData() { DisplayMember = "Print Net O/S Summary" });
                 InitialMarginStatement.Add(new ComboBoxData() { DisplayMember = "Print Bullish-Bearish Position" });
@@ -125,6 +135,8 @@ namespace FenraTo.MainReport
             }
             else if (sectioncode == "RPT-000022")
             {
+                if (FinancialDematHolding.Count > 0)
+                    return FinancialDematHolding;
                 FinancialDematHolding.Add(new ComboBoxData() { DisplayMember = "Financial Confirmation" });
                 FinancialDematHolding.Add(new ComboBoxData() { DisplayMember = "Exclude E-Confirmation" });
                 FinancialDematHolding.Add(new ComboBoxData() { DisplayMember = "Merge Financial Margin A/c" });
@@ -137,6 +149,8 @@ namespace FenraTo.MainReport
 
             else if (sectioncode == "RPT-009998")
             {
+                if (Form10db.Count > 0)
+                    return Form10db;
                 Form10db.Add(new ComboBoxData() { DisplayMember = "Ignore E-Confirmation" });
                 Form10db.Add(new ComboBoxData() { DisplayMember = "Only E-Confirmation Clients" });
                 
@@ -144,6 +158,8 @@ namespace FenraTo.MainReport
             }
             else if (sectioncode == "RPT-009999")
             {
+                if (MarginStatusStatement.Count > 0)
+                    return MarginStatusStatement;
                 MarginStatusStatement.Add(new ComboBoxData() { DisplayMember = "Print Only Bounced" });
                 MarginStatusStatement.Add(new ComboBoxData() { DisplayMember = "Print Only Failures" });
                 MarginStatusStatement.Add(new ComboBoxData() { DisplayMember = "Custom Report" });
@@ -170,6 +186,8 @@ namespace FenraTo.MainReport
             }
             else if (sectioncode == "RPT-000027")
             {
+                if (SebiMTF.Count > 0)
+                    return SebiMTF;
                 SebiMTF.Add(new ComboBoxData() { DisplayMember = "Include Margin A/c" });
                 SebiMTF.Add(new ComboBoxData() { DisplayMember = "Include FO Balance" });
                 SebiMTF.Add(new ComboBoxData() { DisplayMember = "Transfer Mode Clearance" });
