@@ -327,16 +327,16 @@ namespace FenraTo.MainReport
             {
                 if (objFinStFilterCriteria.ExchangeName.Contains(';'))
                 {
-                    string exchangeCode = objFinFilterCriteria.ExchangeName.Split(';').FirstOrDefault();
+                    string exchangeCode = objFinStFilterCriteria.ExchangeName.Split(';').FirstOrDefault();
                     var exchanges = _listExchange.Where(x => x.CODE.Equals(exchangeCode));
                     var ex = exchanges.First();
                     SebiNo = ex.SEBINO;
                 }
                 else
                 {
-                    if (objFinFilterCriteria != null)
+                    if (objFinStFilterCriteria != null)
                     {
-                        var exchanges = _listExchange.Where(x => x.CODE.Equals(objFinFilterCriteria.ExchangeName));
+                        var exchanges = _listExchange.Where(x => x.CODE.Equals(objFinStFilterCriteria.ExchangeName));
                         var ex = exchanges.First();
                         SebiNo = ex.SEBINO;
                     }
@@ -461,7 +461,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[0].FileStatus = "Completed";
                 pdfStatuslist[0].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
                 if (CheckPDFStaus)
                     CombineDatFiles();
             }
