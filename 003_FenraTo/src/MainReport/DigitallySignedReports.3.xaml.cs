@@ -225,10 +225,10 @@ int tnLatestcircular,
                 {
                     pdfStatuslist[8].FileStatus = "Completed";
                     pdfStatuslist[8].FileName = e.Result.ZipName;
-                    // Only "Completed" counts here, unlike the failure path, which also accepts
-                    // "No data available". A slot already marked as having no data will therefore
-                    // keep CombineDatFiles from running from this handler.
-                    CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                    // As in the failure path, both "Completed" and "No data available" count
+                    // here, so a slot already marked as having no data does not block
+                    // CombineDatFiles.
+                    CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
                     if (CheckPDFStaus) CombineDatFiles();
                 }
             }
@@ -514,10 +514,9 @@ int tnLatestcircular,
                 tcContractFilter = PrepareExchangeOption("CONTRACT", exch);
                 tcBillChargesFilter = PrepareExchangeOption("BILLCHARGES", exch);
                 tcExchangefilter = string.Join(",", lstStlemntMstrDemat.Select(y => y.EXCHCODE));
-                // The flags are reset on each call, but SingleHeaderCont, IncludeBF, OtherLivies
-                // and tnEnableclearcorp are not reset here and keep their values from the previous
-                // call.
-                tnGSTContract = tnentirecontract = tnMutualFund = tnignoreinstitution = tnIgnoreeconfirm = 0;
+                // The flags are reset on each call, but SingleHeaderCont, IncludeBF and OtherLivies
+                // are not reset here and keep their values from the previous call.
+                tnGSTContract = tnentirecontract = tnMutualFund = tnignoreinstitution = tnIgnoreeconfirm = tnEnableclearcorp = 0;
                 AlternateColor = "N";
                 mergeclicked = mutualclicked = GSTclicked = false;
                 if (dailymultidata != null)
