@@ -126,9 +126,9 @@ namespace FenraTo.MainReport
                 {
                     DuplexExpStatus.IntializeValue();
                     DuplexExpStatus.myFlipper.StartTimer();
-                    // This handler is added on every qualifying callback and is not removed in
-                    // DuplexExpStatus_PDFCompleted, so repeated runs can raise the follow-up
-                    // request more than once.
+                    // Removing the handler before adding it keeps a single subscription across
+                    // repeated runs, so each completion raises the follow-up request once.
+                    DuplexExpStatus.PDFCompleted -= new EventHandler(DuplexExpStatus_PDFCompleted);
                     DuplexExpStatus.PDFCompleted += new EventHandler(DuplexExpStatus_PDFCompleted);
                 }
 
@@ -176,7 +176,8 @@ namespace FenraTo.MainReport
         }
         /// <summary>
         /// Runs once per filter request and records the generated .dat path in slot 1 of
-        /// pdfStatuslist. Merging starts only when every slot reports "Completed".
+        /// pdfStatuslist. Merging starts only when every slot reports "Completed" or "No data
+        /// available".
         /// </summary>
         private void loMainWebSrv_ContdigitalclifilterCompleted(object sender, ContdigitalclifilterCompletedEventArgs e)
         {
@@ -211,7 +212,7 @@ namespace FenraTo.MainReport
 
                 // All() returns true on an empty list, so an empty pdfStatuslist would combine
                 // files at once. Slot 1 must exist, or the lines above throw.
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
 
                 if (CheckPDFStaus)
                     CombineDatFiles();
@@ -570,13 +571,10 @@ namespace FenraTo.MainReport
                     {
                         objFinFilterCriteria.PrintWithoutTxn = 1;
                     }
-                    // Every item the loop visits resets this flag, so only the last item in the
-                    // selection decides it. For example, with "Include InActive Clients" first and
-                    // another option after it, the flag ends up as 1.
+                    // Selecting "Include InActive Clients" anywhere in the selection clears this
+                    // flag. Otherwise it keeps its default of 1.
                     if (comboData.DisplayMember == "Include InActive Clients")
                         objFinancialGridFilter.tnOnlyactiveclients = 0;
-                    else
-                        objFinancialGridFilter.tnOnlyactiveclients = 1;
                 }
             }
 
@@ -711,7 +709,7 @@ namespace FenraTo.MainReport
                 });
             // 4 means margin is included and 2 means it is not, mirroring the Angleorder values
             // set in the loop.
-            int lvalCheck = objFinStFilterCriteria.IncludeMargin == 1 ? 4 : 2;
+            int lvalCheck = objFinFilterCriteria.IncludeMargin == 1 ? 4 : 2;
             // The extra SQL fragment limits the accounts to codes that start with "In". It is
             // passed through as text.
             lc.getClientFDInformationAsync(strfileName, 1, DematStartdt, DematEnddt, objFinancialStGridFilter.OnlyClient, lvalCheck, objFinFilterCriteria.tnParticularExchange, objFinFilterCriteria.ExchangeName, "  and Substr(Ldfibs.Code,1,2)='In' ", objFinFilterCriteria.PrintWithoutTxn, objFinancialGridFilter.tnEconfirmFlag, objFinancialGridFilter.tnOnlyactiveclients);
