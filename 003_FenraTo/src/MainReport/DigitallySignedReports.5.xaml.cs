@@ -71,7 +71,7 @@ namespace FenraTo.MainReport
                 pdfStatuslist[5].FileName = RptLocation + e.Result.ZipName.Replace(".zip", ".dat");
                 // The status check is an exact, case-sensitive string match, so any other spelling
                 // keeps the combine step from running.
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
                 if (CheckPDFStaus)
                     CombineDatFiles();
 
@@ -326,7 +326,7 @@ namespace FenraTo.MainReport
                 // Client-bill and demat records keep ZipName as it is; only the financial
                 // statement rewrites it to a .dat path.
                 pdfStatuslist[2].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
                 if (CheckPDFStaus)
                     CombineDatFiles();
 
@@ -458,7 +458,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[3].FileStatus = "Completed";
                 pdfStatuslist[3].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
                 if (CheckPDFStaus)
                     CombineDatFiles();
 
@@ -583,9 +583,6 @@ namespace FenraTo.MainReport
             tcInitialMarginParam.tdPreviousdate = param.PrvsDt;
             // Illiquid and market dates always use today's date, not the transaction date.
             tcInitialMarginParam.tdIlliquiddate = tcInitialMarginParam.tdMarketdate = DateTime.Today;
-            // This sets all four print flags to 1 whatever was selected above, so in the request
-            // only the approved and liquid options still depend on the selection.
-            tcInitialMarginParam.NPrintTrans = tcInitialMarginParam.NPrintNetOSSumm = tcInitialMarginParam.NPrintBullBear = tcInitialMarginParam.NPrintSripSpan = 1;
             _ReportDataProxy = ServiceFactory.CreateMyReportsClient();
             _ReportDataProxy.getDosInitialmarginCompleted += new EventHandler<FenraTo.ReportDataProxy.getDosInitialmarginCompletedEventArgs>(_ReportDataProxy_getDosInitialmarginCompleted);
             IsLoading = true;
