@@ -79,7 +79,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[4].FileStatus = "Completed";
                 pdfStatuslist[4].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
 
                 if (CheckPDFStaus)
                     CombineDatFiles();
@@ -204,7 +204,7 @@ namespace FenraTo.MainReport
                     DuplexForm10DB.myFlipper.StartTimer();
                     DuplexForm10DB.PDFCompleted += new EventHandler(DuplexForm10DB_PDFCompleted);
                     digital.AddReportsData(mlistForm10DB, listreport[7].ReportCode, listreport[7].ReportName);
-                    for (int i = 0; i < 2; i++)
+                    for (int i = 0; i < userstates.Count; i++)
                     {
                         _ReportProgressduplexformdb = ServiceFactory.CreateReportProgressServiceClient();
                         _ReportProgressduplexformdb.getSttcalculationPDFCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(_ReportProgressduplexformdb_getSttcalculationPDFCompleted);
@@ -245,7 +245,7 @@ namespace FenraTo.MainReport
                     pdfStatuslist[7].FileStatus = "Completed";
                     pdfStatuslist[7].FileName = pdfStatuslist[7].FileName + "~!@#" + e.Result.ZipName;
                 }
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
 
                 if (CheckPDFStaus)
                     CombineDatFiles();
@@ -261,7 +261,7 @@ namespace FenraTo.MainReport
                 mlistForm10DB.Where(X => X.DPId + X.ClientId == item.REFNO && X.IsSelectedRows).ToList().ForEach(Y => Y.Status = item.Status);
                 DuplexForm10DB.StatusUpdate(mlistForm10DB, item.Status,"PDF File Generation Completed");
             }
-            digital.UpdateData(Clientsstat, this.listreport[6].ReportCode);
+            digital.UpdateData(Clientsstat, this.listreport[7].ReportCode);
         }
 
         void _ReportProgressduplexformdb_getSttcalculationPDFCompleted(object sender, System.ComponentModel.AsyncCompletedEventArgs e)
@@ -281,9 +281,13 @@ namespace FenraTo.MainReport
             dtFin = tdFin;
             _SebiMTF.tnIncludefobalance = 0;
 
-            _SebiMTF.tnIncludefobalance = 0;
+            _SebiMTF.tnIncludemarginaccount = 0;
 
             _SebiMTF.tnTransfermodeclearance = 0;
+
+            _SebiMTF.tnClearbalance = 0;
+
+            _SebiMTF.tnFundedstockatcost = 0;
 
             _SebiMTF.tnIgnoreelm = 0;
 
@@ -335,7 +339,7 @@ namespace FenraTo.MainReport
 
         void ReportDataProxy_getDosClientTurnplusbrokCompleted(object sender, getDosClientTurnplusbrokCompletedEventArgs e)
         {
-            List<clsZipFile> lst = e.Result;
+            List<clsZipFile> lst = e.Error == null ? e.Result : null;
             _SebiMTFexportlist = new List<EmailLogGrid>();
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(lst[0], out _SebiMTFexportlist))
@@ -402,7 +406,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[6].FileStatus = "Completed";
                 pdfStatuslist[6].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed");
+                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
 
                 if (CheckPDFStaus)
                     CombineDatFiles();
