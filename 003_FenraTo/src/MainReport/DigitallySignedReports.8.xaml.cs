@@ -133,8 +133,9 @@ namespace FenraTo.MainReport
         private void CallSettlement(DateTime trasdate, string reportcode)
         {
             // Flags are reset before checking so an earlier selection does not carry over;
-            // tnEnableclearcorp is not reset here, so once set to 1 it stays set.
+            // tnEnableclearcorp is reset here as well.
             GSTclicked = mutualclicked = mergeclicked = false;
+            tnEnableclearcorp = 0;
 
             int test = 0;
             if (reportcode == "RPT-000005")
@@ -203,7 +204,7 @@ namespace FenraTo.MainReport
 
 
             // A new client is created for each request and stored in the field, and the completion
-            // handler detaches itself from whatever client the field holds at that time.
+            // handler detaches itself from the client that raised the event.
             loMainWebSrv = ServiceFactory.CreateMainReportsClient();
             loMainWebSrv.getSettlementmasterCompleted += new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
             // The report code goes as the async user state; the completion handler reads it back
@@ -216,7 +217,7 @@ namespace FenraTo.MainReport
         {
             try
             {
-                loMainWebSrv.getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
+                ((MainReportsServiceClient)sender).getSettlementmasterCompleted -= new EventHandler<getSettlementmasterCompletedEventArgs>(loMainWebSrv_getSettlementmasterCompleted);
                 IsLoading = false;
                 // Recorded before the result is checked, so a failed load still counts as loaded
                 // for this report code, and the next getsettlement call for the same code will
@@ -395,6 +396,7 @@ namespace FenraTo.MainReport
                     if (row.ReportCode == "RPT-000005")
                     {
                         GSTclicked = mutualclicked = mergeclicked = false;
+                        tnEnableclearcorp = 0;
 
                         // The cell value is expected to be a List<object> of ComboBoxData; any
                         // other type throws at the cast below.
