@@ -81,7 +81,10 @@ namespace FenraTo.MainReport
                 {
                     ComboBoxData comboBoxData = multiDailydata[i] as ComboBoxData;
                     if (comboBoxData.DisplayMember == "Ignore Illiquid Scrips")
+                    {
                         dtILLLiqDate.IsEnabled = true;
+                        break;
+                    }
                     else
                         dtILLLiqDate.IsEnabled = false;
                 }
