@@ -582,6 +582,7 @@ namespace FenraTo.MainReport
             IsLoading = false;
 
             objFinancialGridFilter.strSub = string.Empty;
+            if (!DeCompressor.ErrorHandle(e.Error)) return;
             PrintData(e.Result.ZipStream, e.Result.ZipName);
         }
         #region Send Output
