@@ -128,7 +128,7 @@ namespace FenraTo.MainReport
                     strRoleName = "PTSTINFORMATION";
                     break;
                 case "braddonpart22002":
-                    lcMnuOptionName = "Beneficiary ls Upload";
+                    lcMnuOptionName = "Beneficiary Details Upload";
                     lcFileTyp = "SOH File";
                     strRoleName = "SOHFILEIMPORT";
                     break;
@@ -749,6 +749,7 @@ namespace FenraTo.MainReport
                                     }
                                     else if (lcMnuOptionName != "POA File Merger" && lcMnuOptionName != "PTST Scrips" && lcMnuOptionName != "Ckyc Status Update")
                                     {
+                                        loWebSrv.ImportMarginStatementCompleted -= new EventHandler<FenraTo.MainReportProxy.ImportMarginStatementCompletedEventArgs>(loWebSrv_ImportMarginStatementCompleted);
                                         loWebSrv.ImportMarginStatementCompleted += new EventHandler<FenraTo.MainReportProxy.ImportMarginStatementCompletedEventArgs>(loWebSrv_ImportMarginStatementCompleted);
                                         if (lcCategory != string.Empty)
                                         {
@@ -781,7 +782,7 @@ namespace FenraTo.MainReport
                         // POA sends the per-screen GUID instead of a file name. The two uploads
                         // were stored as File1_<guid>.txt and File2_<guid>.txt, and the menu title
                         // is the user state that selects the "POA File Merger" case.
-                        loWebSrv.ImportMarginStatementAsync(lcFileName, lcMnuOptionName, lcTranDate, lstOption, strDPCode, lcOption, strExchangeCode, iIsMutual, lcMnuOptionName, null);
+                        loWebSrv.ImportMarginStatementAsync(lcFileName, lcMnuOptionName, lcTranDate, lstOption, strDPCode, lcOption, strExchangeCode, iIsMutual, lcMnuOptionName, lcMnuOptionName);
                     }
                     if (FormName == "brImpindfile2425")
                     {
@@ -959,6 +960,10 @@ namespace FenraTo.MainReport
             catch (Exception ex)
             {
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                navCrud.EnableButton(ButtonType.Save, true);
+                System.Windows.Controls.Control loBtn = FindName(tcButton) as System.Windows.Controls.Control;
+                if (loBtn != null)
+                    loBtn.IsEnabled = true;
                 return null;
             }
         }
@@ -1086,7 +1091,7 @@ namespace FenraTo.MainReport
             else
             {
                 IsLoading = false;
-                MessageHelper.Show(e.Error.Message);
+                MessageHelper.Show(e.Error != null ? e.Error.Message : "Error In File");
                 EnableDisable(true);
                 btnPath1.IsEnabled = true;
                 navCrud.EnableButton(ButtonType.Save, true);
@@ -1363,7 +1368,7 @@ namespace FenraTo.MainReport
                 MessageHelper.Show("BSE NSE Scrip file is Imported. Please check status");
             }
             else
-                MessageHelper.Show(e.Error.Message);
+                MessageHelper.Show(e.Error != null ? e.Error.Message : "Error In File");
 
         }
 
@@ -1524,12 +1529,12 @@ private void btnPath1_Click(object sender, RoutedEventArgs e)
             OpenFileDialog objDialog = new OpenFileDialog();
             objDialog.Filter = "(*.*)|*.*";
             objDialog.Multiselect = false;
-            // When a pre-set source path exists on disk, the dialog is skipped and that file is
-            // uploaded directly. This is how the exchange-file callback triggers the upload with a
-            // null sender.
-            if (!String.IsNullOrWhiteSpace(tcSourcebtnPath1) && System.IO.File.Exists(tcSourcebtnPath1) || objDialog.ShowDialog() == true)
+            // When called without a sender and a pre-set source path exists on disk, the dialog is
+            // skipped and that file is uploaded directly. This is how the exchange-file callback
+            // triggers the upload with a null sender; a Browse click always opens the dialog.
+            if (sender == null && !String.IsNullOrWhiteSpace(tcSourcebtnPath1) && System.IO.File.Exists(tcSourcebtnPath1) || objDialog.ShowDialog() == true)
             {
-                if (!String.IsNullOrWhiteSpace(tcSourcebtnPath1) && System.IO.File.Exists(tcSourcebtnPath1)) objDialog.FileName = tcSourcebtnPath1;
+                if (sender == null && !String.IsNullOrWhiteSpace(tcSourcebtnPath1) && System.IO.File.Exists(tcSourcebtnPath1)) objDialog.FileName = tcSourcebtnPath1;
                 tcSourcebtnPath1 = objDialog.FileName;
                 lcCashMarginFile = UploadFile(new FileInfo(objDialog.FileName), "test", UploadVar1, "btnPath1");
 
@@ -1569,9 +1574,9 @@ private void btnPath1_Click(object sender, RoutedEventArgs e)
                     OpenFileDialog objDialog = new OpenFileDialog();
                     objDialog.Filter = "(*.*)|*.*";
                     objDialog.Multiselect = false;
-                    if (!String.IsNullOrWhiteSpace(tcSourcebtnPath2) && System.IO.File.Exists(tcSourcebtnPath2) || objDialog.ShowDialog() == true)
+                    if (sender == null && !String.IsNullOrWhiteSpace(tcSourcebtnPath2) && System.IO.File.Exists(tcSourcebtnPath2) || objDialog.ShowDialog() == true)
                     {
-                        if (!String.IsNullOrWhiteSpace(tcSourcebtnPath2) && System.IO.File.Exists(tcSourcebtnPath2)) objDialog.FileName = tcSourcebtnPath2;
+                        if (sender == null && !String.IsNullOrWhiteSpace(tcSourcebtnPath2) && System.IO.File.Exists(tcSourcebtnPath2)) objDialog.FileName = tcSourcebtnPath2;
                         tcSourcebtnPath2 = objDialog.FileName;
 
                         lcFandOMarginFile = UploadFile(new FileInfo(objDialog.FileName), "test", UploadVar2, "btnPath2");
@@ -1608,9 +1613,9 @@ private void btnPath1_Click(object sender, RoutedEventArgs e)
                     OpenFileDialog objDialog = new OpenFileDialog();
                     objDialog.Filter = "(*.*)|*.*";
                     objDialog.Multiselect = false;
-                    if (!String.IsNullOrWhiteSpace(tcSourcebtnPath3) && System.IO.File.Exists(tcSourcebtnPath3) || objDialog.ShowDialog() == true)
+                    if (sender == null && !String.IsNullOrWhiteSpace(tcSourcebtnPath3) && System.IO.File.Exists(tcSourcebtnPath3) || objDialog.ShowDialog() == true)
                     {
-                        if (!String.IsNullOrWhiteSpace(tcSourcebtnPath3) && System.IO.File.Exists(tcSourcebtnPath3)) objDialog.FileName = tcSourcebtnPath3;
+                        if (sender == null && !String.IsNullOrWhiteSpace(tcSourcebtnPath3) && System.IO.File.Exists(tcSourcebtnPath3)) objDialog.FileName = tcSourcebtnPath3;
                         tcSourcebtnPath3 = objDialog.FileName;
 
                         lcCurrencyMarginFile = UploadFile(new FileInfo(objDialog.FileName), "test", UploadVar3, "btnPath3");
