@@ -219,6 +219,7 @@ namespace FenraTo.MainReport
                     byte[] reducedArray = DeCompressor.GetCompressedByteArray(serialized);
                     objUploader = new Uploader(string.Empty, reducedArray);
                     objUploader.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(objUploader_FileUploadCompleted);
+                    objUploader.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
                     objUploader.StartUpload();
                     IsLoading = true;
                 }
@@ -238,6 +239,12 @@ namespace FenraTo.MainReport
                 mClient.SaveBudgetAsync(e.ItemInfo.Name, chkMonth.IsChecked == true ? 1 : 0, cboBudg.Text, null);
             }
 
+        }
+
+        void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
+        {
+            IsLoading = false;
+            MessageHelper.Show(e.Message, "Save", ccboBranch2);
         }
 
         void mClient_SaveBudgetCompleted(object sender, SaveBudgetCompletedEventArgs e)
@@ -393,6 +400,7 @@ namespace FenraTo.MainReport
 
             if (ErrorPopupFunction())
             {
+                lcIudsstring = string.Empty;
                 if (nchkJVSeries == 0)
                 {
                     if (string.IsNullOrWhiteSpace(ctxtStartJv.Text))
@@ -418,7 +426,7 @@ namespace FenraTo.MainReport
 
                 if (nchkProduct == 1)
                 {
-                    lcIudsstring += lcIudsstring + " and Journal.nProductcode='" + (ccboProduct.SelectedItem as GetProductMaster).NPRODUCTCODE + "'";
+                    lcIudsstring = lcIudsstring + " and Journal.nProductcode='" + (ccboProduct.SelectedItem as GetProductMaster).NPRODUCTCODE + "'";
                 }
 
                 if (!ccboFiltercrit.Text.Contains("All Entries"))
@@ -557,6 +565,7 @@ namespace FenraTo.MainReport
             {
                 if (ErrorPopupFunction().Equals(true))
                 {
+                    lcIudsstring = string.Empty;
                     if (nchkJVSeries == 0)
                     {
                         if (string.IsNullOrWhiteSpace(ctxtStartJv.Text))
