@@ -106,8 +106,9 @@ namespace FenraTo.MainReport
                 ErrorWindow.Result lvalue = MessageHelper.Show("Would you like to Enable Auto Refresh for every " + spintimer.Value + " Minutes ", "Auto Refresh", MsgBoxBtnType.YesNo);
                 if (lvalue == ErrorWindow.Result.Yes)
                 {
-                    // A new timer replaces the field without stopping the earlier one, so
-                    // confirming again leaves the old timer ticking as well.
+                    // Any earlier timer is stopped before a new one replaces the field.
+                    if (_Timer != null)
+                        _Timer.Stop();
                     _Timer = new DispatcherTimer();
                     // Convert.ToInt16 throws for values above 32767 minutes, and fractional
                     // spinner values are rounded before the interval is set.
