@@ -478,6 +478,10 @@ namespace FenraTo.MainReport
                             _master.getEditRecAsync(0, ctxtClientCode.Text.Trim(), null);
                             blfocus = false;
                         }
+                        else
+                        {
+                            IsLoading = false;
+                        }
                     }
 
                 }
