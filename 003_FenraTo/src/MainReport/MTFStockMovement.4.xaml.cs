@@ -534,25 +534,12 @@ namespace FenraTo.MainReport
             }
             else
             {
-                if (tcoptionname == "brPersonalAd2761")
-                {
-                    if (lcfilter == "All")
-                        lcfilter = "Refresh";
-                    else if (lcfilter == "0-9")
-                        lcfilter = "0-9";
-                    else
-                        lcfilter = lcfilter + "%";
-                }
+                if (lcfilter == "All")
+                    whereclause = string.Empty;
+                else if (lcfilter == "0-9")
+                    whereclause = " and (ascii(substr(FIBSACCT, 1,1)) < 65 or ascii(substr(FIBSACCT, 1,1)) > 90) and (Ldfibs.Fibstype!='Bank' and Ldfibs.Fibstype!='Cash')";
                 else
-                {
-
-                    if (lcfilter == "All")
-                        whereclause = string.Empty;
-                    else if (lcfilter == "0-9")
-                        whereclause = " and (ascii(substr(FIBSACCT, 1,1)) < 65 or ascii(substr(FIBSACCT, 1,1)) > 90) and (Ldfibs.Fibstype!='Bank' and Ldfibs.Fibstype!='Cash')";
-                    else
-                        whereclause = whereclause + " and FIBSACCT like '" + lcfilter.Replace("'", "''") + "%' and (Ldfibs.Fibstype!='Bank' and Ldfibs.Fibstype!='Cash')";
-                }
+                    whereclause = whereclause + " and FIBSACCT like '" + lcfilter.Replace("'", "''") + "%' and (Ldfibs.Fibstype!='Bank' and Ldfibs.Fibstype!='Cash')";
 
                 if (tcoptionname != "brperadd22972")
                 {
