@@ -247,8 +247,8 @@ namespace FenraTo.MainReport
 
                 string ltxtBranchCode = string.Empty;
                 string ltxtCdpid = string.Empty;
-                ltxtBranchCode = (lePledgeedpid.SelectedItem as PledgeeDetails).CDPID;
-                ltxtCdpid = (lePledgeedpid.SelectedItem as PledgeeDetails).CDPCODE;
+                ltxtBranchCode = (lePledgeedpid.SelectedItem as PledgeeDetails)?.CDPID;
+                ltxtCdpid = (lePledgeedpid.SelectedItem as PledgeeDetails)?.CDPCODE;
                 ltxtBranchCode = (ltxtBranchCode ?? string.Empty).Replace("'", "''");
                 ltxtCdpid = (ltxtCdpid ?? string.Empty).Replace("'", "''");
                 if (((LookUpEditBase)ccboVersionControl).Text == "Pledge")
@@ -492,7 +492,7 @@ namespace FenraTo.MainReport
             foreach (string lcValue in laNewValues)
             {
                 if (lcValue.Trim() != string.Empty)
-                    if (!_OldString.Contains(lcValue))
+                    if (!_OldString.Split(',').Select(s => s.Trim()).Contains(lcValue.Trim()))
                         lcFormatted += string.Format(",{0}", lcValue);
             }
             if (lcFormatted.Length > 0)
