@@ -529,11 +529,21 @@ namespace FenraTo.MISReports
                 }
             }
 
-            // AdditionalMarginCheck is used as a flag: 1 blocks saving, so values above 100
-            // percent are rejected. Any other value passes.
+            // AdditionalMarginCheck and the two top-up checks are flags: 1 blocks saving, so
+            // values above 100 percent are rejected. Any other value passes.
             if (AdditionalMarginCheck == 1)
             {
                 MessageHelper.Show("Additional Margin Percent cannot be greater than 100.", "Message", gcProductRiskID);
+                return false;
+            }
+            else if (TopUpPerSpanCheck == 1)
+            {
+                MessageHelper.Show("Top Up Per Span cannot be greater than 100.", "Message", gcProductRiskID);
+                return false;
+            }
+            else if (TopUpPerExposureCheck == 1)
+            {
+                MessageHelper.Show("Top Up Per Exposure cannot be greater than 100.", "Message", gcProductRiskID);
                 return false;
             }
             else 
