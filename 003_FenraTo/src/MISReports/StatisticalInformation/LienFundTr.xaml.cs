@@ -615,9 +615,10 @@ namespace FenraTo.MISReports.StatisticalInformation
         /// </summary>
         void mClient_getLienFundTrCompleted(object sender, FenraTo.MISReportProxy.getLienFundTrCompletedEventArgs e)
         {
+            ((FenraTo.MISReportProxy.MISReportsServiceClient)sender).getLienFundTrCompleted -= new EventHandler<FenraTo.MISReportProxy.getLienFundTrCompletedEventArgs>(mClient_getLienFundTrCompleted);
+            if (!ReferenceEquals(sender, mClient)) return;
             IsLoading = false;
             myFlipper.StopTimer();
-            mClient.getLienFundTrCompleted -= new EventHandler<FenraTo.MISReportProxy.getLienFundTrCompletedEventArgs>(mClient_getLienFundTrCompleted);
 
             // ErrorHandle returns true when there is no error. A service error, a decompression
             // failure, a null list and an empty list all show the same "No details" message.
