@@ -233,6 +233,24 @@ namespace FenraTo.MISReports.ActualProfitLoss
 
         #endregion
 
+        // Business Volume has its own date range. Entire Date replaces it with the company
+        // financial year (Startdate..Enddate) and sends flag 1.
+        private void SetBusinessVolumeDates()
+        {
+            if (nchkEntireDate.IsChecked == true)
+            {
+                tdEntireDate = 1;
+                tdStartdate = DateTime.ParseExact(CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB"));
+                tdEnddate = DateTime.ParseExact(CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB"));
+            }
+            else
+            {
+                tdEntireDate = 0;
+                tdStartdate = DateTime.ParseExact(Helper.year4Dig(dtBVDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                tdEnddate = DateTime.ParseExact(Helper.year4Dig(dtBVDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+            }
+        }
+
         #region "Set Visible"
 
         /// <summary>
@@ -1601,20 +1619,7 @@ namespace FenraTo.MISReports.ActualProfitLoss
                             lcFilterString = string.Empty;
                             lcFosaudaFilter = string.Empty;
 
-                            // Business Volume has its own date range. Entire Date replaces it with
-                            // the company financial year (Startdate..Enddate) and sends flag 1.
-                            if (nchkEntireDate.IsChecked == true)
-                            {
-                                tdEntireDate = 1;
-                                tdStartdate = DateTime.ParseExact(CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                                tdEnddate = DateTime.ParseExact(CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                            }
-                            else
-                            {
-                                tdEntireDate = 0;
-                                tdStartdate = DateTime.ParseExact(Helper.year4Dig(dtBVDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                                tdEnddate = DateTime.ParseExact(Helper.year4Dig(dtBVDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                            }
+                            SetBusinessVolumeDates();
 
                             loWebSrv.BusinessVolumeCompleted += new EventHandler<BusinessVolumeCompletedEventArgs>(loWebSrv_BusinessVolumeCompleted);
                             loWebSrv.BusinessVolumeAsync(tcExchangecode, lcProduct, Convert.ToInt32(tdEntireDate), tdStartdate, tdEnddate);
@@ -1662,18 +1667,7 @@ namespace FenraTo.MISReports.ActualProfitLoss
                     if (OptionType == "SEBIInspec1709")
                     {
 
-                        if (nchkEntireDate.IsChecked == true)
-                        {
-                            tdEntireDate = 1;
-                            tdStartdate = DateTime.ParseExact(CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                            tdEnddate = DateTime.ParseExact(CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                        }
-                        else
-                        {
-                            tdEntireDate = 0;
-                            tdStartdate = DateTime.ParseExact(Helper.year4Dig(dtBVDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                            tdEnddate = DateTime.ParseExact(Helper.year4Dig(dtBVDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                        }
+                        SetBusinessVolumeDates();
 
                         if (nchkEntireExchange.IsChecked == true)
                             tnEntireexchange = 1;
@@ -1732,18 +1726,7 @@ namespace FenraTo.MISReports.ActualProfitLoss
                     // service.
                     if (OptionType == "SEBIInspec1709")
                     {
-                        if (nchkEntireDate.IsChecked == true)
-                        {
-                            tdEntireDate = 1;
-                            tdStartdate = DateTime.ParseExact(CurrentCompany.Startdate, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                            tdEnddate = DateTime.ParseExact(CurrentCompany.Enddate, "dd/MM/yyyy", new CultureInfo("en-GB"));
-                        }
-                        else
-                        {
-                            tdEntireDate = 0;
-                            tdStartdate = DateTime.ParseExact(Helper.year4Dig(dtBVDateFrom.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                            tdEnddate = DateTime.ParseExact(Helper.year4Dig(dtBVDateTo.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                        }
+                        SetBusinessVolumeDates();
 
                         mWindowRep = ServiceFactory.CreateMyReportsClient();
                         mWindowRep.DosBusinessVolumeCompleted += new EventHandler<ReportDataProxy.DosBusinessVolumeCompletedEventArgs>(mWindowRep_DosBusinessVolumeCompleted);
