@@ -461,7 +461,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[0].FileStatus = "Completed";
                 pdfStatuslist[0].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
                 if (CheckPDFStaus)
                     CombineDatFiles();
             }

@@ -160,7 +160,7 @@ int tnLatestcircular,
                                         // Once every report slot is either "Completed" or "No data
                                         // available", the output files are combined. A report with
                                         // no data must not block that step.
-                                        CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                                        CheckPDFStaus = AllPdfSlotsDone();
                                         if (CheckPDFStaus) CombineDatFiles();
                                     }
                                 };
@@ -228,7 +228,7 @@ int tnLatestcircular,
                     // As in the failure path, both "Completed" and "No data available" count
                     // here, so a slot already marked as having no data does not block
                     // CombineDatFiles.
-                    CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                    CheckPDFStaus = AllPdfSlotsDone();
                     if (CheckPDFStaus) CombineDatFiles();
                 }
             }

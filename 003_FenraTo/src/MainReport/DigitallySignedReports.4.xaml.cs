@@ -212,7 +212,7 @@ namespace FenraTo.MainReport
 
                 // All() returns true on an empty list, so an empty pdfStatuslist would combine
                 // files at once. Slot 1 must exist, or the lines above throw.
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
 
                 if (CheckPDFStaus)
                     CombineDatFiles();

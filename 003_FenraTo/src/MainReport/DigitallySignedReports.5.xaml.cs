@@ -71,7 +71,7 @@ namespace FenraTo.MainReport
                 pdfStatuslist[5].FileName = RptLocation + e.Result.ZipName.Replace(".zip", ".dat");
                 // The status check is an exact, case-sensitive string match, so any other spelling
                 // keeps the combine step from running.
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
                 if (CheckPDFStaus)
                     CombineDatFiles();
 
@@ -326,7 +326,7 @@ namespace FenraTo.MainReport
                 // Client-bill and demat records keep ZipName as it is; only the financial
                 // statement rewrites it to a .dat path.
                 pdfStatuslist[2].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
                 if (CheckPDFStaus)
                     CombineDatFiles();
 
@@ -458,7 +458,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[3].FileStatus = "Completed";
                 pdfStatuslist[3].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
                 if (CheckPDFStaus)
                     CombineDatFiles();
 

@@ -79,7 +79,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[4].FileStatus = "Completed";
                 pdfStatuslist[4].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
 
                 if (CheckPDFStaus)
                     CombineDatFiles();
@@ -245,7 +245,7 @@ namespace FenraTo.MainReport
                     pdfStatuslist[7].FileStatus = "Completed";
                     pdfStatuslist[7].FileName = pdfStatuslist[7].FileName + "~!@#" + e.Result.ZipName;
                 }
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
 
                 if (CheckPDFStaus)
                     CombineDatFiles();
@@ -406,7 +406,7 @@ namespace FenraTo.MainReport
             {
                 pdfStatuslist[6].FileStatus = "Completed";
                 pdfStatuslist[6].FileName = e.Result.ZipName;
-                CheckPDFStaus = pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+                CheckPDFStaus = AllPdfSlotsDone();
 
                 if (CheckPDFStaus)
                     CombineDatFiles();

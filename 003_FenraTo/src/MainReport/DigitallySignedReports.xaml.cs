@@ -290,6 +290,13 @@ namespace FenraTo.MainReport
         bool Formloadcalled = false;
         bool CheckPDFStaus;
 
+        // A slot is done once its file is "Completed" or it has "No data available"; the files are
+        // combined when every slot is done.
+        bool AllPdfSlotsDone()
+        {
+            return pdfStatuslist.All(x => x.FileStatus == "Completed" || x.FileStatus == "No data available");
+        }
+
         List<getSettlementMaster> lstStlemntMstr = new List<getSettlementMaster>();
         List<getSettlementMaster> lstStlemntMstrpass = new List<getSettlementMaster>();
         List<getSettlementMaster> lstStlemntMstrClientBill = new List<getSettlementMaster>();
