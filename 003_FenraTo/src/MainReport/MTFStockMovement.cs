@@ -67,6 +67,8 @@ namespace FenraTo.MainReport
 
                     butNameTo.IsEnabled = butNameFrom.IsEnabled = true;
                 }
+                else if (chkUDS.IsChecked == true)
+                    ctxtUdsSel.IsEnabled = true;
                 layUnderlyingSelection.Focus();
             }
             else
@@ -88,6 +90,7 @@ namespace FenraTo.MainReport
             {
                 tnchkdate = 0;
                 lblapstartdt.IsEnabled = lblApdtEnd.IsEnabled = true;
+                dtAPStart.IsEnabled = dtAPEnd.IsEnabled = true;
             }
             else
             {
@@ -284,20 +287,20 @@ namespace FenraTo.MainReport
                                 {
                                     if (butNameFrom.Text.Trim() != string.Empty)
                                     {
-                                        if (string.Compare(butNameFrom.Text, t.OOWNCODE) > 0)
+                                        if (string.Compare(butNameFrom.Text, t.CTERMCODE) > 0)
                                         {
                                             MessageHelper.Show("End Account Code Should be greater than Start Account Code");
                                             butNameTo.Text = string.Empty;
                                         }
                                         else
-                                            butNameTo.Text = t.OOWNCODE;
+                                            butNameTo.Text = t.CTERMCODE;
                                     }
                                 }
 
                                 // For options other than brInspection2760, this line runs after
-                                // the check above and always writes CTERMCODE. Whatever the
-                                // OOWNCODE comparison put into butNameTo is overwritten by it.
-                                if (tcoptionname != "brInspection2760")
+                                // the check above and writes CTERMCODE only when the check
+                                // accepted the picked code.
+                                if (tcoptionname != "brInspection2760" && butNameTo.Text != string.Empty)
                                     butNameTo.Text = t.CTERMCODE;
                             }
                         }
@@ -423,7 +426,7 @@ namespace FenraTo.MainReport
         {
             if (e.Key == Key.Space)
             {
-                ComboBoxEdit ctrl = new ComboBoxEdit();
+                ComboBoxEdit ctrl = (ComboBoxEdit)sender;
                 if (ctrl.IsPopupOpen == true)
                 {
                     ctrl.ClosePopup();
@@ -438,21 +441,21 @@ namespace FenraTo.MainReport
         {
             if (e.Key == Key.Space)
             {
-                DevExpress.Xpf.Grid.LookUp.LookUpEdit ctrl = new DevExpress.Xpf.Grid.LookUp.LookUpEdit();
-                if (ctrl.IsPopupOpen == true)
+                DevExpress.Xpf.Grid.LookUp.LookUpEdit ctrl = sender as DevExpress.Xpf.Grid.LookUp.LookUpEdit;
+                if (ctrl != null && ctrl.IsPopupOpen == true)
                 {
                     ctrl.ClosePopup();
                 }
-                else
+                else if (ctrl != null)
                 {
                     ctrl.ShowPopup();
                 }
-                MyLookUp vlc = new MyLookUp();
-                if (vlc.IsPopupOpen == true)
+                MyLookUp vlc = ctrl == null ? sender as MyLookUp : null;
+                if (vlc != null && vlc.IsPopupOpen == true)
                 {
                     vlc.ClosePopup();
                 }
-                else
+                else if (vlc != null)
                 {
                     vlc.ShowPopup();
                 }
@@ -460,8 +463,8 @@ namespace FenraTo.MainReport
         }
 
         /// <summary>
-        /// Space toggles the popup of a ComboBoxEdit. For a LookUpEditBase, the open/closed test is
-        /// inverted relative to the combo branch.
+        /// Space toggles the popup of a ComboBoxEdit. For a LookUpEditBase, the popup is toggled
+        /// the same way as in the combo branch.
         /// </summary>
         private void ComboBoxKeyEvent(object sender, KeyEventArgs e)
         {
@@ -479,7 +482,7 @@ namespace FenraTo.MainReport
                 if (ctrltype is LookUpEditBase)
                 {
                     LookUpEditBase vlc = (LookUpEditBase)ctrltype;
-                    if (vlc.IsPopupOpen == true) vlc.ShowPopup(); else vlc.ClosePopup();
+                    if (vlc.IsPopupOpen == true) vlc.ClosePopup(); else vlc.ShowPopup();
                 }
             }
         }
