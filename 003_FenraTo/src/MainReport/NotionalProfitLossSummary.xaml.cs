@@ -29,6 +29,7 @@ namespace FenraTo.MainReport
     public partial class NotionalProfitLossSummary : BaseControl, IBaseControl
     {
         QueryDataProxy.QuanevoDataServiceClient objQuanevo = null;
+        QueryDataProxy.QuanevoDataServiceClient objDetailClient = null;
         MainReportsServiceClient objMainReport = null;
         AddonServiceClient mOptionHistory = null;
         SearchBox generateCol = null;
@@ -365,6 +366,7 @@ namespace FenraTo.MainReport
             try
             {
                 objQuanevo = ServiceFactory.CreateQuanevoDataClient();
+                objDetailClient = objQuanevo;
                 // Passed as false, so the detail query runs with its default field selection.
                 Boolean blnSelectFields = false;
                 IsLoading = true;
@@ -583,6 +585,8 @@ namespace FenraTo.MainReport
                         if (_dCount == 0)
                             CallSettlementDetails();
                     }
+                    else
+                        CallSettlementDetails();
                 }
                 else
                     CallSettlementDetails();
@@ -730,7 +734,12 @@ namespace FenraTo.MainReport
 
         private void objQuanevo_getNotionalProfitLossCompleted(object sender, QueryDataProxy.getNotionalProfitLossCompletedEventArgs e)
         {
-            objQuanevo.getNotionalProfitLossCompleted -= new EventHandler<QueryDataProxy.getNotionalProfitLossCompletedEventArgs>(objQuanevo_getNotionalProfitLossCompleted);
+            QueryDataProxy.QuanevoDataServiceClient client = sender as QueryDataProxy.QuanevoDataServiceClient;
+            if (client != null)
+                client.getNotionalProfitLossCompleted -= new EventHandler<QueryDataProxy.getNotionalProfitLossCompletedEventArgs>(objQuanevo_getNotionalProfitLossCompleted);
+            // Only the reply to the latest detail request is shown.
+            if (!ReferenceEquals(client, objDetailClient))
+                return;
             try
             {
                 IsLoading = false;
