@@ -491,7 +491,7 @@ namespace FenraTo.MainReport.PLStatement
                 rm.NSelect = true;
             }
             leRegion.ItemsSource = _Regioncode;
-            leRegion.Text = _Regioncode.FirstOrDefault().CROCODE;
+            leRegion.Text = _Regioncode.Any() ? _Regioncode.First().CROCODE : "";
         }
 
         void chkZone_Unchecked(object sender, RoutedEventArgs e)
