@@ -57,10 +57,11 @@ namespace FenraTo.MainReport.PLStatement
             ((LookUpEdit)this.leBranch).GetGridControl().ClearColumnFilter("NSelect");
 
             // The select-all handler is attached only when every region is selected. Otherwise all
-            // branch checks are reset and the handler is removed. Each opening under "(All
-            // Selected)" adds the handler once more.
+            // branch checks are reset and the handler is removed. The handler stays attached at
+            // most once, however often the popup opens.
             if (this.leRegion.Text == "(All Selected)")
             {
+                this.leBranch.GetGridControl().StartSorting -= new RoutedEventHandler(leBranch_PartSorting);
                 this.leBranch.GetGridControl().StartSorting += new RoutedEventHandler(leBranch_PartSorting);
             }
             else
@@ -201,6 +202,7 @@ namespace FenraTo.MainReport.PLStatement
             }
             else if (this.cbcZone.IsEnabled == false)
             {
+                this.leRegion.GetGridControl().StartSorting -= new RoutedEventHandler(leRegion_Part_Sorting);
                 this.leRegion.GetGridControl().StartSorting += new RoutedEventHandler(leRegion_Part_Sorting);
             }
         }
