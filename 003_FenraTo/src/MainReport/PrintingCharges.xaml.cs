@@ -529,6 +529,8 @@ namespace FenraTo.MainReport
         private void nchkSelectAll_EditValueChanged(object sender, EditValueChangedEventArgs e)
         {
             Printingchrgjv lo;
+            if (_listjv == null)
+                return;
             if ((bool)e.NewValue && grConjvDet.ItemsSource != null)
             {
                 foreach (Printingchrgjv li in _listjv)
@@ -721,6 +723,7 @@ namespace FenraTo.MainReport
         private void ctxtFromClient_SearchClicked(object sender, SimpleSearchEditArgs e)
         {
             lcClientCode = string.Empty;
+            lblostfocus = false;
             SearchColumnGenerator();
             mSearchBox.ItemsSource = null;
             mSearchBox.GridControl.ShowLoadingPanel = true;
@@ -937,7 +940,7 @@ namespace FenraTo.MainReport
             int tnCheque = 0;
             Int32.TryParse(Convert.ToString(e.Value), out tnCheque);
 
-            if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.EditValueChange && e.Value != null && !string.IsNullOrWhiteSpace(e.Value.ToString()) && tnCheque > 0)
+            if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.EditValueChange && e.Value != null && !string.IsNullOrWhiteSpace(e.Value.ToString()) && tnCheque > 0 && leCashbank.SelectedItem is getClientlisttable)
             {
                 IsLoading = true;
                 loWebAddonSrv = ServiceFactory.CreateAddonServiceClient();
