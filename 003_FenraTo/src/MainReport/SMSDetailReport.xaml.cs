@@ -304,7 +304,7 @@ namespace FenraTo.MainReport
                 List<GetFirmMaster> a
                   = leFirm.ItemsSource as List<GetFirmMaster>;
                 string strvalues
-                  = string.Join(",", a.Select(y => y.CUSERFIRMCODE));
+                  = a == null ? string.Empty : string.Join(",", a.Select(y => y.CUSERFIRMCODE));
                 vmodSMSDetailReportparam.cFirm = strvalues;
 
                 vmodSMSDetailReportparam.nEntireFirm = 1;
@@ -896,10 +896,11 @@ namespace FenraTo.MainReport
                 this._ProxyReport.SMSDetailsReportCompleted -= new EventHandler<ReportDataProxy.SMSDetailsReportCompletedEventArgs>(_ProxyReport_SMSDetailsReportCompleted);
             try
             {
-                // On error the loading flag is left set, since it is cleared only in the success
-                // branch or on an exception.
+                // The loading flag is cleared on error, in the success branch and on an
+                // exception.
                 if (e.Error != null)
                 {
+                    IsLoading = false;
                     MessageHelper.Show(e.Error);
                 }
                 else
@@ -940,6 +941,7 @@ namespace FenraTo.MainReport
             {
                 if (e.Error != null)
                 {
+                    IsLoading = false;
                     MessageHelper.Show(e.Error);
                 }
                 else
