@@ -80,8 +80,10 @@ namespace FenraTo.MainReport.StatutoryReports
         {
             if (e.Key == Key.Space)
             {
-                // ItemsSource is cast to a list of exchange masters. This throws if the exchange
-                // list has not been loaded yet.
+                // ItemsSource is cast to a list of exchange masters. Nothing happens until the
+                // exchange list has been loaded.
+                if (ccboExchange.ItemsSource == null)
+                    return;
                 int itemsCount = ((IList<getExchangemaster>)ccboExchange.ItemsSource).Count;
 
                 // The popup closes and the text is locked when every exchange is selected, or when
