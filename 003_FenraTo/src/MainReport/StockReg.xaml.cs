@@ -743,10 +743,12 @@ namespace FenraTo.MainReport
             List<clsZipFile> lstZipFile = null;
             List<Model.modStockReg> lstSRDataSource = null;
 
-            // This branch does not call ErrorHandle first, so e.Result is read even when the call
-            // failed.
+            // This branch calls ErrorHandle first, so e.Result is read only when the call
+            // succeeded.
             if (e.UserState.Equals("Window Preview"))
             {
+                if (!DeCompressor.ErrorHandle(e.Error, "", null, ""))
+                    return;
                 // Computed but not used in this branch. The report takes its file name from
                 // pcZipFileName instead, with ".zip" stripped.
                 string vFileName = e.Result.ZipName.ToString().Replace(".txt", "");
@@ -801,11 +803,11 @@ namespace FenraTo.MainReport
                     else
                         DeCompressor.Execute(e.Result, out lstSRDataSource);
 
-                    // e.Result is dereferenced here for every state. A null result on Refresh
-                    // skips deserialization above but still throws here.
-                    vZipFileName = e.Result.ZipName.ToString().Replace(".txt", "");
+                    // e.Result is read here for every state. A null result on Refresh
+                    // skips deserialization above and leaves the names empty here.
+                    vZipFileName = e.Result != null ? e.Result.ZipName.ToString().Replace(".txt", "") : string.Empty;
 
-                    ListFileName = e.Result.ZipName;
+                    ListFileName = e.Result != null ? e.Result.ZipName : string.Empty;
 
                     // Input for the Dos service, in the form zip name without ".txt", then "|",
                     // then the output file name from the print dialog.
