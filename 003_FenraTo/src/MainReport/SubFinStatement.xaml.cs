@@ -444,8 +444,8 @@ namespace FenraTo.MainReport
                     {
                         if (item.NSelect)
                         {
-                            // lcUDSstring keeps growing over repeated searches in the same screen,
-                            // and the print request uses it ahead of the text box.
+                            // lcUDSstring collects the picked codes, but the print request reads
+                            // the codes from the text box.
                             lcUDSstring = lcUDSstring + item.OOWNCODE + ",";
                             lcOWNCODE = lcOWNCODE + item.OOWNCODE + ",";
                         }
@@ -497,6 +497,7 @@ namespace FenraTo.MainReport
                 if (_lstLookup == null)
                 {
                     frmSearch.GridControl.ShowLoadingPanel = true;
+                    lnPrintSelection = 0;
                     objMainReport = ServiceFactory.CreateMainReportsClient();
                     objMainReport.getSubFinClientlisttableCompleted += new EventHandler<getSubFinClientlisttableCompletedEventArgs>(objMainReport_getPrintSubFinClientlisttableCompleted);
                     // The client list for the search window is fetched only once per screen. Later
@@ -545,10 +546,8 @@ namespace FenraTo.MainReport
             tnPrintonlyFailures = usrPrintOption.chkPrtFailWeekled.IsChecked == true ? 1 : 0;
             tnIgnoreeconfirm = usrPrintOption.chkIgEconf.IsChecked == true ? 1 : 0;
             tdTransactiondate = usrPrintOption.dtBouDt.DateTime;
-            // Text typed in the box is used only when no codes were picked through the search
-            // window.
-            if (string.IsNullOrWhiteSpace(lcUDSstring) && !string.IsNullOrWhiteSpace(usrPrintOption.ctxtUdsSel.Text))
-                lcUDSstring = usrPrintOption.ctxtUdsSel.Text;
+            // The codes in the box, typed or picked through the search window, are used.
+            lcUDSstring = usrPrintOption.ctxtUdsSel.Text;
             lnEntireClient = usrPrintOption.chkAscending.IsChecked == true ? 1 : 0;
 
 
@@ -1294,9 +1293,9 @@ namespace FenraTo.MainReport
         {
             if (!string.IsNullOrEmpty(txtAccCode.Text))
             {
-                // The lookup check runs only when more than one account row is loaded. With zero
-                // or one row the typed code is queried directly.
-                if (_listAccounts != null && _listAccounts.Count > 1)
+                // The lookup check runs only when more than one account row is loaded and a
+                // lookup list exists. Otherwise the typed code is queried directly.
+                if (_listAccounts != null && _listAccounts.Count > 1 && _lstLookup != null)
                 {
                     // The typed code is compared trimmed against the trimmed lookup codes.
                     List<getClientlisttable> spCase = _lstLookup.Where(p => p.OOWNCODE.Trim().Equals(txtAccCode.Text.Trim())).ToList();
