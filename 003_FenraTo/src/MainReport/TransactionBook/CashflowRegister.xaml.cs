@@ -333,7 +333,7 @@ namespace FenraTo.MainReport.TransactionBook {
                     mWindowRep.getDosDematregisterAsync(PrepareExchangeOption("Demat"), cboTransType.Text, dtTransaction.DateTime, dtStart.DateTime, dtEnd.DateTime, _PrintOptionsSC.OutputIndex, lnCopies, _PrintOptionsSC.cFileName, OptionType + "~" + incomplitechk, string.Empty, string.Empty, false);
                 } else if (OptionType == "brMISReports791" || OptionType == "brMISReports791~") {
                     string tnExchSE = PrepareExchangeOption("Sauda");
-                    string strStartandEndDate = dtTransaction.DateTime.ToString("dd/MM/yyyyy");
+                    string strStartandEndDate = dtTransaction.DateTime.ToString("dd/MM/yyyy");
                     // Options are packed into one "|"-separated string: option type, exchange
                     // selection, then the formatted date.
                     string strServicePath = OptionType + "|" + tnExchSE + "|" + strStartandEndDate;
