@@ -160,7 +160,7 @@ namespace FenraTo.MainReport.TransactionBook
 
         void _DayToDay_setDeleteStockTransferCompleted(object sender, setDeleteStockTransferCompletedEventArgs e)
         {
-            mClient.LDSave_DematPenToInProcCompleted -= new EventHandler<LDSave_DematPenToInProcCompletedEventArgs>(mClient_LDSave_DematPenToInProcCompleted);
+            _DayToDay.setDeleteStockTransferCompleted -= new EventHandler<setDeleteStockTransferCompletedEventArgs>(_DayToDay_setDeleteStockTransferCompleted);
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error))
             {
@@ -183,7 +183,7 @@ namespace FenraTo.MainReport.TransactionBook
             if (column.FieldName == "NSelect")
             {
                 List<getSettlementMaster> listitemsource = (cboExchangeBooktype.ItemsSource as List<getSettlementMaster>);
-                if (_listSettlementEntity != null && listitemsource.Count > 0)
+                if (_listSettlementEntity != null && listitemsource != null && listitemsource.Count > 0)
                 {
                     // Every settlement gets the same flag, and SortingFlag flips afterwards, so
                     // successive clicks alternate between selecting all and clearing all.
