@@ -161,7 +161,7 @@ namespace FenraTo.MainReport.TransactionBook
                                 // A row with no settlement account is matched against the "NONE"
                                 // settlement entry. The comparison ignores case, so "none" and
                                 // "None" match too.
-                                obgSettlement = this._listSettlementEntity.Where(x => x.cSEGSETTACCT.Equals(objSummary.CSETTACCT == null ? "NONE" : objSummary.CSETTACCT, StringComparison.OrdinalIgnoreCase)).First();
+                                obgSettlement = this._listSettlementEntity.Where(x => x.cSEGSETTACCT.Equals(objSummary.CSETTACCT == null ? "NONE" : objSummary.CSETTACCT, StringComparison.OrdinalIgnoreCase)).FirstOrDefault();
 
                                 Helper.ExchBookSettleSepCashFO(this.cboExchangeBooktype, out lcCashSettChk, out lcFOSettChk, out ExchangeBookTypeIndex, out lcExhBookType, out lcAllFOExhBookType, lcExcludeExhBookType);
 
