@@ -127,7 +127,7 @@ namespace FenraTo.MainReport.TransactionBook
         {
             IsLoading = false;
             myFlipper.StopTimer();
-            mClient.getDosDematregisterCompleted -= mClient_getDosDematregisterCompleted;
+            mClient.getDailyTransactionDosCompleted -= mClient_getDailyTransactionDosCompleted;
             if (DeCompressor.ErrorHandle(e.Error, ""))
             {
                 if (e.Result != null)
