@@ -256,7 +256,7 @@ namespace FenraTo.MainReport.TransactionBook
                     if (mBolFiller == "All")
                         mStrFilter = "";
                     _AddonProxy.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
-                    _AddonProxy.getClientlisttableAsync(mDatabaseid, mCommandType, "Ldfibs", "Fibsacct1", mStrFilter, "", "Button", null);
+                    _AddonProxy.getClientlisttableAsync(mDatabaseid, mCommandType, "Ldfibs", "Fibsacct1", mStrFilter, "", "Oracle", "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
             }
