@@ -309,6 +309,7 @@ namespace FenraTo.MainReport.TransactionBook
             // Only the error handler is removed here. The completion handler stays attached to
             // this uploader.
             objUploader.UploadError -= new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
+            base.IsLoading = false;
             AppControls.MessageHelper.Show(e.Message);
         }
 
@@ -321,9 +322,9 @@ namespace FenraTo.MainReport.TransactionBook
 
 
             lcFieldHeader = "Tran. Date|Client Code|Client Name|Branch Code|Family Code|Dealer Code|Introducer Code|Terminal Code|Sub-Family|Relationship Code|Financial Bal.|Current Bal.|Collateral|Security Bal.|Total Bal.|Demat Margin|O/S Bal.|Stock Pay-In|Turnover|Fund Retention|Fund Settle|Securities Settle|Int. Amt.|Pledge Value|Bounced Records|Remarks|Image|File Name|Family Name|Subfamily Name|Dealer Name|Teamleader Name|Introducer Name|Relationship Name|Nationalhead Code|Nationalhead Name|Regionalhead Code|Regionalhead Name|Regionalmanager Code|Regionalmanager Name|Areamanager Code|Areamanager Name|Branchmanager Code|Branchmanager Name|Clusterhead Code|Clusterhead Name|Teammanager Code|Teammanager Name|Region Code|Region Name|Zonal Code|Zonal Name|Branch Name";
-            lnColumnWidth = "80|100|220|80|80|80|80|80|80|80|100|100|100|100|100|100|100|100|100|100|100|100|100|100|110|80|50|90100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100";
+            lnColumnWidth = "80|100|220|80|80|80|80|80|80|80|100|100|100|100|100|100|100|100|100|100|100|100|100|100|110|80|50|90|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100|100";
             lcDataType = "DT|C|C|C|C|C|C|C|C|C|N2|N2|N2|N2|N2|N2|N2|N2|N2|N2|N2|N2|N2|N2|C|C|K|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C|C";
-            lcFieldName = "dTransactiondate|cClientcode|cClientname|cBranchcode|cFamilycode|cDealercode|cIntroducercode|cTermcode|cSubfamily|cRelationshipcode|nFinancialbalance|nCurfinbalance|nCollateral|nSecuritybalance|nTotalbalance|nDematmargin|nOsbalance|nStockpayin|nTurnover|nFundretention|nFundsettle|nSecuritiessettle|nInterestamount|nPledgevalue|cbouncestatus|cremarks|chkImage|cFileNameCfamilyname|Csubfamilyname|Cdealername|Cteamleadername|Cintroducername|Crelationshipname|Cnationalheadcode|Cnationalheadname|Cregionalheadcode|Cregionalheadname|Cregionalmanagercode|Cregionalmanagername|Careamanagercode|Careamanagername|Cbranchmanagercode|Cbranchmanagername|Cclusterheadcode|Cclusterheadname|Cteammanagercode|Cteammanagername|Crocode|Croname|Czocode|Czoname|Cbranchname";
+            lcFieldName = "dTransactiondate|cClientcode|cClientname|cBranchcode|cFamilycode|cDealercode|cIntroducercode|cTermcode|cSubfamily|cRelationshipcode|nFinancialbalance|nCurfinbalance|nCollateral|nSecuritybalance|nTotalbalance|nDematmargin|nOsbalance|nStockpayin|nTurnover|nFundretention|nFundsettle|nSecuritiessettle|nInterestamount|nPledgevalue|cbouncestatus|cremarks|chkImage|cFileName|Cfamilyname|Csubfamilyname|Cdealername|Cteamleadername|Cintroducername|Crelationshipname|Cnationalheadcode|Cnationalheadname|Cregionalheadcode|Cregionalheadname|Cregionalmanagercode|Cregionalmanagername|Careamanagercode|Careamanagername|Cbranchmanagercode|Cbranchmanagername|Cclusterheadcode|Cclusterheadname|Cteammanagercode|Cteammanagername|Crocode|Croname|Czocode|Czoname|Cbranchname";
             lcColumnVisible = "Y|Y|Y|N|N|N|N|N|N|N|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
             lcColumnSummary = "N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N|N";
             mGridGenrater.Generate(lcFieldHeader, lcFieldName, lcColumnVisible, lnColumnWidth, lcDataType, lcColumnSummary, grdFlushOutClient, "", false);
