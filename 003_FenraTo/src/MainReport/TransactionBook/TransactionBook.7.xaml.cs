@@ -65,7 +65,7 @@ namespace FenraTo.MainReport.TransactionBook
                 }
                 else
                 {
-                    cboExchangeBooktype.ItemsSource = string.Empty;
+                    cboExchangeBooktype.Text = string.Empty;
                 }
             }
         }
@@ -122,7 +122,7 @@ namespace FenraTo.MainReport.TransactionBook
                             continue;
                         _stringlist[2] = _vallan.ToString(CultureInfo.InvariantCulture);
                     }
-                    if (_stringlist.Length > 1)
+                    if (_stringlist.Length > 2)
                     {
                         // These report types filter on Exchcode/Egroup/Vallan columns. The types
                         // below that use cExchcode/cBooktypecode/nVallan need an alias of a table
