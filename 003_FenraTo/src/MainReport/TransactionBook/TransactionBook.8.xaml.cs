@@ -447,6 +447,11 @@ namespace FenraTo.MainReport.TransactionBook
                             pdf.tcNarrationline3 = NarrationDetails.NARRATION3;
                             pdf.tcNarrationline4 = NarrationDetails.NARRATION4;
                         }
+                        if (cboProduct.SelectedItem as GetProductMaster == null)
+                        {
+                            MessageHelper.Show("Select Product");
+                            return;
+                        }
                         pdf.tnProductcode = (cboProduct.SelectedItem as GetProductMaster).NPRODUCTCODE;
                         pdf.tcOffsetaccount = ctxtCrClientCode.Text;
                         if (!string.IsNullOrWhiteSpace(cboExchangeBooktype.Text)) pdf.tcExchcode = cboExchangeBooktype.Text.Substring(0, 4);
@@ -522,6 +527,11 @@ namespace FenraTo.MainReport.TransactionBook
                     // At least one settlement must be selected. Only the first selected one is
                     // sent.
                     var crtselectstring = _listSettlementEntity.Where(x => x.NSelect).FirstOrDefault();
+                    if (crtselectstring == null)
+                    {
+                        MessageHelper.Show("Select Atleast One Settlement");
+                        return;
+                    }
                     mClient.PoaTransferAsync(crtselectstring.EXCHCODE, crtselectstring.GROUPCODE, crtselectstring.VALLAN, PrepareExchangeOption("Demat"), dtTransaction.DateTime, cboTransType.Text, OptionType);
                     IsLoading = true;
                 }
