@@ -296,9 +296,12 @@ namespace FenraTo.MainReport
 
         void objService_getTransactionsCompleted(object sender, getTransactionsCompletedEventArgs e)
         {
-            // Detaches first so a later fnTransactionDetails call, which attaches to a new client,
-            // does not leave this handler on the old one.
-            objService.getTransactionsCompleted -= new EventHandler<getTransactionsCompletedEventArgs>(objService_getTransactionsCompleted);
+            // Detaches first from the client that raised this result, so a later
+            // fnTransactionDetails call, which attaches to a new client, keeps its own handler.
+            // A result from an older client is ignored.
+            ((QuanevoDataServiceClient)sender).getTransactionsCompleted -= new EventHandler<getTransactionsCompletedEventArgs>(objService_getTransactionsCompleted);
+            if (!ReferenceEquals(sender, objService))
+                return;
             IsLoading = false;
 
             List<TransactionEntity> entity = null;
