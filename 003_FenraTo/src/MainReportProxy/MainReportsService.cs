@@ -125,7 +125,7 @@ namespace FenraTo.MainReportProxy
                     if (this.TwoTier)
                     {
                         mResult = new BLL.bllJournalRegister(this.CurrentUserObj).getJournalRegister(tcOptionType, ref this.RoleButtonArrey);
-                        this.RoleButton = new System.Collections.Generic.List<string>();
+                        this.RoleButton = new System.Collections.Generic.List<string>(this.RoleButtonArrey ?? System.Linq.Enumerable.Empty<string>());
                     }
                     else
                     {
