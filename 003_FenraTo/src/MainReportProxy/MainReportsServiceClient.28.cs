@@ -175,7 +175,7 @@ namespace FenraTo.MainReportProxy
                                 if (this.ExportExcBankAccBalCompleted != null)
                                 {
                                     this.ExportExcBankAccBalCompleted(this, new ExportExcBankAccBalCompletedEventArgs(new object[] {
-                                                mResult}, _Exception, false, userState));
+                                                mResult, excdownload}, _Exception, false, userState));
                                 }
                             }
                             ));
