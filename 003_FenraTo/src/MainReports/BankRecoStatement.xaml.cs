@@ -141,7 +141,7 @@ namespace FenraTo.MainReports
                 grdLessDirctBankpy.ItemsSource = null;
                 mClient = ServiceFactory.CreateMainReportsClient();
                 mClient.getBankrecoCompleted += new EventHandler<getBankrecoCompletedEventArgs>(mClient_getBankrecoCompleted);
-                var BankIbs = ccboCbcode.Text;
+                var BankIbs = llZoom == true ? ctxtCbcode.Text : ccboCbcode.Text;
                 var recday = dtxtRecon.DateTime;
                 // The reconciliation date is sent twice: once as a DateTime and once as a yyyyMMdd
                 // integer.
@@ -292,9 +292,9 @@ namespace FenraTo.MainReports
                     lssubtotal = lssubtotal + item.Sum(x => x.VOUAMT);
                     lsTotaladd = lsTotaladd + item.Sum(x => x.VOUAMT);
                     // The running balance reads only the first row of _Table3. With an empty
-                    // _Table3 this line throws, even though the guard above lets an export through
-                    // when only a grid has data.
-                    lsTotalCondition1 = _Table3.FirstOrDefault().FINCLOSE + lsTotaladd;
+                    // _Table3 the book balance counts as zero, since the guard above lets an
+                    // export through when only a grid has data.
+                    lsTotalCondition1 = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().DBDATE.Value.ToString("MMMyyyy"),
@@ -332,7 +332,7 @@ namespace FenraTo.MainReports
                     lssubtotaldbp = lssubtotaldbp + item.Sum(x => x.VOUAMT);
                     // lssubtotaldbp holds the receipts total from the section above, despite its
                     // name. The later sections reuse it unchanged.
-                    lsFinalCond = _Table3.FirstOrDefault().FINCLOSE + lsTotaladd - lssubtotaldbp;
+                    lsFinalCond = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().DBDATE.Value.ToString("MMMyyyy"),
@@ -368,7 +368,7 @@ namespace FenraTo.MainReports
                     }
                     lssubtotal = lssubtotal + item.Sum(x => x.NCREDITAMOUNT);
                     lsDBdttotal = lsDBdttotal + item.Sum(x => x.NCREDITAMOUNT);
-                    lsaddtotal = _Table3.FirstOrDefault().FINCLOSE + lsTotaladd - lssubtotaldbp + lsDBdttotal;
+                    lsaddtotal = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp + lsDBdttotal;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().TRANDATE.Value.ToString("MMMyyyy"),
@@ -404,7 +404,7 @@ namespace FenraTo.MainReports
                     }
                     lssubtotal = lssubtotal + item.Sum(x => x.NDEBITAMOUNT);
                     lsDBptotal = lsDBptotal + item.Sum(x => x.NDEBITAMOUNT);
-                    lsfinalcond = _Table3.FirstOrDefault().FINCLOSE + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
+                    lsfinalcond = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().TRANDATE.Value.ToString("MMMyyyy"),
@@ -416,7 +416,7 @@ namespace FenraTo.MainReports
                 // This matches the formula behind txtNet in mClient_getBankrecoCompleted: book
                 // closing + payments − receipts + deposits − direct payments. The two must stay in
                 // step, or the sheet and the screen will disagree.
-                double lsBankStmt = _Table3.FirstOrDefault().FINCLOSE + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
+                double lsBankStmt = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
                 testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Balance as Per Bank Statement",
