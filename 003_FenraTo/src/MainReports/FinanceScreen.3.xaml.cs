@@ -690,10 +690,10 @@ namespace FenraTo.MainReports
         private Color getColur(string lcColor)
         {
             // Colour text is expected as "R,G,B"; with fewer than three parts the result is
-            // all-zero. Alpha is always 0 here, so the brush has zero opacity.
+            // all-zero. A parsed R,G,B colour is fully opaque.
             string[] _rgb = lcColor.Split(',');
             if (_rgb.Length > 2)
-                return Color.FromArgb(0, Convert.ToByte(_rgb[0]), Convert.ToByte(_rgb[1]), Convert.ToByte(_rgb[2]));
+                return Color.FromArgb(255, Convert.ToByte(_rgb[0]), Convert.ToByte(_rgb[1]), Convert.ToByte(_rgb[2]));
             else
                 return Color.FromArgb(0, 0, 0, 0);
         }
