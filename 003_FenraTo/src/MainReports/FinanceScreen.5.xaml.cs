@@ -480,12 +480,12 @@ namespace FenraTo.MainReports
 
         /// <summary>
         /// F9 opens payment and receipt vouchers. JV rows open nothing. For bill rows a settlement
-        /// entry is built but no screen is opened. The zooming check runs for every key, before the
-        /// F9 test.
+        /// entry is built but no screen is opened. The zooming check runs only for F9, before the
+        /// row is read.
         /// </summary>
         private void gridFinanceStatement_KeyUp(object sender, KeyEventArgs e)
         {
-            if (!CurrentCompany.AllowZooming)
+            if (e.Key.Equals(Key.F9) && !CurrentCompany.AllowZooming)
             {
                 MessageHelper.Show("Zooming has been disabled in profile setting");
                 return;
