@@ -414,9 +414,9 @@ namespace FenraTo.MainReports
                         {
                             this.CreateEmailWindow(lcAccountcode, _status);
                         }
-                        // The account list is dropped after the email step whether or not the
+                        // The account list is emptied after the email step whether or not the
                         // fetch succeeded.
-                        _listAccounts = null;
+                        _listAccounts = new List<getClientlisttable>();
                     };
                     OnGetClientlisttableData();
                 }
@@ -463,7 +463,7 @@ namespace FenraTo.MainReports
 
         private void cboCompanies_SelectedTextChanged(object sender, EventArgs e)
         {
-            if (GeneralFunctions.GetCount(p => p.TCOMPANYCODE == cboCompanies.SelectedValue.ToString() && p.TWAREHOUSE == "M") > 0)
+            if (cboCompanies.SelectedValue != null && GeneralFunctions.GetCount(p => p.TCOMPANYCODE == cboCompanies.SelectedValue.ToString() && p.TWAREHOUSE == "M") > 0)
             {
                 chkEntireBranch.Visibility = System.Windows.Visibility.Visible;
             }
