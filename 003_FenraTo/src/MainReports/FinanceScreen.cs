@@ -471,7 +471,7 @@ namespace FenraTo.MainReports
                 IsLoading = true;
 
             // AngleSelection is decided again here and overrides the value set in FillGridData.
-            // The non-ledger path always ends up with 3, even though FillGridData chose 10.
+            // The non-ledger path keeps a DP variant chosen there, and otherwise uses 10.
             if (IsLedgerTableUsed)
             {
                 // Margin applies for all accounts, or for a single account whose internal code
@@ -493,8 +493,8 @@ namespace FenraTo.MainReports
                         objFilterOfGrid.AngleSelection = 3;
                 }
             }
-            else
-                objFilterOfGrid.AngleSelection = 3;//with ledger
+            else if (objFilterOfGrid.tnIncldeDPBalance != 1)
+                objFilterOfGrid.AngleSelection = 10;//using ledgerhist and dbftbl1 tables
 
             if (isZoomWind)
                 lytgDateCriteria.DataContext = objFilterOfGrid;
