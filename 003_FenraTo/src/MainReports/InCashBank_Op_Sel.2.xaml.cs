@@ -166,6 +166,11 @@ namespace FenraTo.MainReports
                 AppControls.MessageHelper.Show("Please Select Narration", "Narration Selection", ccboNarrationcode);
                 return false;
             }
+            else if ((chkentireProduct.IsChecked ?? false) && ccboProductcategory.SelectedItem == null)
+            {
+                AppControls.MessageHelper.Show("Please Select Product", "Product Selection", ccboProductcategory);
+                return false;
+            }
 
             return true;
         } 
@@ -294,6 +299,11 @@ namespace FenraTo.MainReports
                     // anything here.
                     if (checkedList.Count > 0 && checkedList != null)
                     {
+                        if (ccboProductcategory.SelectedItem == null)
+                        {
+                            AppControls.MessageHelper.Show("Please Select Product", "Product Selection", ccboProductcategory);
+                            return;
+                        }
                         ErrorWindow.Result result = AppControls.MessageHelper.Show("Shall I Auto-Mark Bank Reconciliation for Entries Reversed ?",
                                 "Bank Reconciliation", (MsgBoxBtnType)MessageBoxButton.YesNoCancel);
                         // With the entire-narration box ticked, the fixed narration values replace
@@ -451,12 +461,12 @@ namespace FenraTo.MainReports
                 this.tnEntireregion = nchkEntRegion;
                 this.tnEntirebranch = nchkEntBranch;
                 this.tnParticularexchange = nchkEntExch;
-                this.tnProductcode = nchkEntProd;
+                this.tnProductcode = (!chkentireProduct.IsChecked ?? false) ? -1 : (ccboProductcategory.SelectedItem != null ? (ccboProductcategory.SelectedItem as GetProductMaster).NPRODUCTCODE : -1);
                 this.tcExchangecode = chkentireexchange.IsChecked ?? false ? string.Empty : ccboExchange.Text;
                 this.tcBranchcode = chkentirebranch.IsChecked ?? false ? string.Empty : leBranch.Text;
                 // This value is overwritten a few lines below by the zone text, so only the later
                 // assignment reaches the drill-down screen; changing it here alone has no effect.
-                this.tcZonefilter = (!chkentirezone.IsChecked ?? false) ? string.Empty : (ccboZone.SelectedItem as GetZonalMaster).CZOCODE;
+                this.tcZonefilter = ((!chkentirezone.IsChecked ?? false) || ccboZone.SelectedItem == null) ? string.Empty : (ccboZone.SelectedItem as GetZonalMaster).CZOCODE;
 
                 
                 tncopgReportoutput = 0;
