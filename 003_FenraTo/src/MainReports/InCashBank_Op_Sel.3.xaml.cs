@@ -43,7 +43,7 @@ namespace FenraTo.MainReports
                 var lccbExch = ltCashBankData.EXCHANGE;
                 var lccbBankCode = ltCashBankData.BANKCODE;
                 // Entries whose number starts with "OPN" never open a voucher window.
-                if ((lccbBankCode != "SYS4" | lccbBankCode != "SYS46" | lccbBankCode != "SYS47" | lccbBankCode != "SYS12" | lccbBankCode != "SYS26" | lccbBankCode != "SYS24" | lccbBankCode != "SYS25" | lccbBankCode != "SYS1" | lccbBankCode != "SYS3") & CBNumberType != "OPN")
+                if ((lccbBankCode != "SYS4" & lccbBankCode != "SYS46" & lccbBankCode != "SYS47" & lccbBankCode != "SYS12" & lccbBankCode != "SYS26" & lccbBankCode != "SYS24" & lccbBankCode != "SYS25" & lccbBankCode != "SYS1" & lccbBankCode != "SYS3") & CBNumberType != "OPN")
                 {
                     // The number prefix chooses the window: "PY" opens the payment entry, "RE" the
                     // receipt entry, and any other prefix opens nothing.
@@ -89,11 +89,11 @@ namespace FenraTo.MainReports
         void _NarrationMaster_GridDoubleClickHandler(int SelectedRecordNo)
         {
             // The narration fields are copied from the picked grid row into the screen's fields.
-            lcNarrationCode = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "CODE").ToString();
-            lcNarration1 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION1").ToString();
-            lcNarration2 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION2").ToString();
-            lcNarration3 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION3").ToString();
-            lcNarration4 = _NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION4").ToString();
+            lcNarrationCode = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "CODE"));
+            lcNarration1 = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION1"));
+            lcNarration2 = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION2"));
+            lcNarration3 = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION3"));
+            lcNarration4 = Convert.ToString(_NarrationMaster.GridControl.GetCellValue(SelectedRecordNo, "NARRATION4"));
             // Only a non-negative record number fills and focuses the narration code box.
             if (SelectedRecordNo > -1)
             {
