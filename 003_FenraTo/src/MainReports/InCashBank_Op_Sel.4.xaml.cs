@@ -45,11 +45,14 @@ namespace FenraTo.MainReports
                 if (MenuName == "brCashBankDe942")
                 {
                     cboCbcode.ItemsSource = loCnameType;
-                    // FirstOrDefault returns null on an empty list, so this branch assumes the
-                    // reply holds at least one account.
-                    cboCbcode.Text = loCnameType.FirstOrDefault().OOWNCODE;
-                    txtcbName.Text = loCnameType.FirstOrDefault().FIBSACCT;
-                    loCnameType.FirstOrDefault().NSelect = true;
+                    // FirstOrDefault returns null on an empty list, so the first account is
+                    // set only when the reply holds at least one account.
+                    if (loCnameType != null && loCnameType.Count > 0)
+                    {
+                        cboCbcode.Text = loCnameType.FirstOrDefault().OOWNCODE;
+                        txtcbName.Text = loCnameType.FirstOrDefault().FIBSACCT;
+                        loCnameType.FirstOrDefault().NSelect = true;
+                    }
                 }
                 else
                 {
