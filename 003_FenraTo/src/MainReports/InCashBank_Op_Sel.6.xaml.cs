@@ -168,7 +168,6 @@ namespace FenraTo.MainReports
                         oBatchRp.Parameters["ReportNo"].Value = 109;
                         oBatchRp.Parameters["ReportNo"].Visible = false;
                         oBatchRp.Parameters["xmlFile"].Value = e.Result.ZipName.Replace(".zip", "");
-                        new ReportModel(oBatchRp, this, null, true);
                     }
                     else
                     {
@@ -264,7 +263,6 @@ namespace FenraTo.MainReports
                         oBatchRP1.Parameters["ReportNo"].Value = 109;
                         oBatchRP1.Parameters["ReportNo"].Visible = false;
                         oBatchRP1.Parameters["xmlFile"].Value = e.Result.ZipName.Replace(".zip", "");
-                        new ReportModel(oBatchRP1, this, null, true); 
                     }
 
                 }
