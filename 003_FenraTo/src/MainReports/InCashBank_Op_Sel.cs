@@ -26,12 +26,12 @@ namespace FenraTo.MainReports
             // again before calling the service, or its result will not reach this method.
             objQuanevo.getCashBankSummarySCCompleted -= new EventHandler<FenraTo.QueryDataProxy.getCashBankSummarySCCompletedEventArgs>(objQuanevo_getCashBankSummarySCCompleted);
             IsLoading = false;
-            if (e.Result != null)
+            if (e.Error != null || e.Result != null)
             {
                 List<ListContainer> loListContains = null;
                 // The error check runs before decompression, and both must succeed before any
-                // header is built. A failed call or an unreadable payload leaves the screen as it
-                // is, with no message shown.
+                // header is built. A failed call shows the service message; a failed call or an
+                // unreadable payload leaves the screen as it is.
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out loListContains))
                 {
                     lcFile = e.p_OutputType;
