@@ -56,6 +56,9 @@ namespace Model
         public double NSDLCHARGE { get; set; }
 
         [DataMember]
+        public double NCDSLCHARGES { get; set; }
+
+        [DataMember]
         public double NVALUE { get; set; }
 
         [DataMember]

@@ -282,8 +282,8 @@ namespace FenraTo.MainReports
                 nNSDLVoucher = DeCompressor.Execute<List<NSDLVoucherDetails>>(mListContainer[0].ListItem);
                 nNSDLVoucherGrid = DeCompressor.Execute<List<NSDLVoucherDetails>>(mListContainer[1].ListItem);
                 // The XAML defaults to NSDL. A CDSL zoom switches the label, the scrip-name column
-                // and the charges column to the CDSL fields. The NSDL-charges total below still
-                // sums NSDLCHARGE.
+                // and the charges column to the CDSL fields. The charges total below sums the
+                // matching field.
                 if (lcNSDL_CDSL == "CDSL_CBZOOM")
                 {
                     lytNSDLCDSLchgs.Label = "CDSL Charges";
@@ -304,7 +304,7 @@ namespace FenraTo.MainReports
                 Double qty = nNSDLVoucher.Sum(item => item.NQUANTITY);
                 Double value = nNSDLVoucher.Sum(item => item.NVALUE);
                 Double chg = nNSDLVoucher.Sum(item => item.NCHARGES);
-                Double nsdlCDSLchg = nNSDLVoucher.Sum(item => item.NSDLCHARGE);
+                Double nsdlCDSLchg = lcNSDL_CDSL == "CDSL_CBZOOM" ? nNSDLVoucher.Sum(item => item.NCDSLCHARGES) : nNSDLVoucher.Sum(item => item.NSDLCHARGE);
 
                 // Quantity keeps three decimals, while money columns keep two. Zero shows as
                 // blank, as in the other totals.
@@ -330,7 +330,7 @@ namespace FenraTo.MainReports
             // The class-level bill date is replaced by the clicked row's date before it is handed
             // to the new tab.
             ldBillDt = lofeesClient.BILLDATE;
-            if (!LcValidFees.Contains(lcFees))
+            if (!("_" + LcValidFees).Contains("_" + lcFees))
             {
                 // Each double-click opens a separate tab with its own instance and its own service
                 // call. The current screen is left as it is.
