@@ -40,6 +40,7 @@ namespace FenraTo.MainReports
                 ln2stFirm = "Firm2";
                 ln3stFirm = "Firm3";
                 ln4stFirm = "Firm4";
+                lnOthFirmCd = string.Empty;
                 _getsource = cbcFirm.ItemsSource as List<Model.GetFirmMaster>;
 
                 // The loop index is a short, so it would wrap past 32767 selected firms. Each
@@ -97,11 +98,10 @@ namespace FenraTo.MainReports
                     if (j != 0 && j != 1 && j != 2 && j != 3)
                     {
                         lnOthFirm = lnOthFirm + (LcFirmName1 + ",");
-                        // Unlike lnOthFirm, this is overwritten rather than appended, so after the
-                        // loop it holds only the last extra firm's code plus a comma. With six
-                        // firms picked, lnOthFirm gets names five and six while lnOthFirmCd gets
-                        // just the sixth code.
-                        lnOthFirmCd = LcFirmCode1 + ",";
+                        // Like lnOthFirm, this is appended, so after the loop it holds every extra
+                        // firm's code, each followed by a comma. With six firms picked, lnOthFirm
+                        // gets names five and six and lnOthFirmCd gets codes five and six.
+                        lnOthFirmCd = lnOthFirmCd + (LcFirmCode1 + ",");
                     }
                 }
             }
