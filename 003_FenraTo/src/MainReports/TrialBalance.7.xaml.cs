@@ -127,9 +127,8 @@ namespace FenraTo.MainReports
                 xrLedger.Parameters["Exch6Heading"].Value = !string.IsNullOrWhiteSpace(ln6stExch) ? ln6stExch : "Exch 6 DR-CR ";
                 string addheading = ln1stExch + ((!string.IsNullOrWhiteSpace(ln1stExch))? "," : "") + ln2stExch + ((!string.IsNullOrWhiteSpace(ln2stExch)) ? "," : "") + ln3stExch + ((!string.IsNullOrWhiteSpace(ln3stExch)) ? "," : "") + ln4stExch + ((!string.IsNullOrWhiteSpace(ln4stExch)) ? "," : "") + ln5stExch + ((!string.IsNullOrWhiteSpace(ln5stExch)) ? "," : "") + ln6stExch.Trim() + ((!string.IsNullOrWhiteSpace(ln6stExch)) ? "," : "");
                 // Each non-blank exchange name is followed by a comma, so this drops the trailing
-                // one. If all six names are blank, the string is empty and Substring(0, -1)
-                // throws, which lands in the catch and no report is shown.
-                xrLedger.Parameters["hdExchange"].Value = addheading.Substring(0, addheading.Length - 1);
+                // one. If the string is empty, it is passed on as it is.
+                xrLedger.Parameters["hdExchange"].Value = addheading.Length > 0 ? addheading.Substring(0, addheading.Length - 1) : addheading;
                 xrLedger.Parameters["hdZone"].Value = lcZonee;
                 xrLedger.Parameters["hdRegion"].Value = lcRegionn;
                 xrLedger.Parameters["hdBranch"].Value = lcBranchh;
