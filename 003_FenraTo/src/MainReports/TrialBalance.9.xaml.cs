@@ -477,7 +477,7 @@ namespace FenraTo.MainReports
         {
             try
             {
-                if (!CurrentCompany.AllowZooming)
+                if (!CurrentCompany.AllowZooming && ((e.Key == Key.Return & _CtrlPressed) || e.Key == Key.F2))
                 {
                     MessageHelper.Show("Zooming has been disabled in profile setting");
                     return;
@@ -500,7 +500,7 @@ namespace FenraTo.MainReports
         {
             try
             {
-                if (!CurrentCompany.AllowZooming)
+                if (!CurrentCompany.AllowZooming && ((e.Key == Key.Return & _CtrlPressed) || e.Key == Key.F2))
                 {
                     MessageHelper.Show("Zooming has been disabled in profile setting");
                     return;
