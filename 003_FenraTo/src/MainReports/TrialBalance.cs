@@ -384,6 +384,7 @@ namespace FenraTo.MainReports
                         if (OptionType == "MainReport538")
                             tnAngleselection = 105;
                         lnEntireExchange = 0;
+                        lnEntireBranch = 0;
                         lcBranchFilter = leBranch.Text;
                     }
                     else
@@ -476,7 +477,7 @@ namespace FenraTo.MainReports
                     OptionType == "FinancialS1203" ||
                     OptionType == "CashBankDe946" || OptionType == "FamilyWise374" ||
                     OptionType == "SubBrokerW438" || OptionType == "BranchWise391" ||
-                    OptionType == "BranchWise395" || OptionType == "PersonalAd2670" || OptionType == "brStockExcha169"
+                    OptionType == "BranchWise395" || OptionType == "PersonalAd2670" || OptionType == "StockExcha169"
                     )
                 {
                     if (Helper.DateCheck(ddpdtStart, ddpdtEndTo, DfinancialStartdate, DfinancialEnddate) == false)
