@@ -41,18 +41,17 @@ namespace FenraTo
             // Without the settings file the layout keeps its unscaled size.
             if (File.Exists(filepath))
             {
-                using (System.IO.StreamReader str = new System.IO.StreamReader(new FileStream(filepath, System.IO.FileMode.Open)))
+                using (System.IO.StreamReader str = new System.IO.StreamReader(new FileStream(filepath, System.IO.FileMode.Open, System.IO.FileAccess.Read)))
                 {
                     // Splits on both CR and LF with empty entries removed, so blank lines and CRLF
                     // endings leave no empty items.
                     addonprop = str.ReadToEnd().Split(System.Environment.NewLine.ToCharArray(), StringSplitOptions.RemoveEmptyEntries);
                 }
 
-                if (addonprop.Contains("WIDTH=", new Comparer()))
+                if (addonprop.Contains("WIDTH=", new Comparer()) && addonprop.Any(x => x.StartsWith("HEIGHT=")))
                 {
-                    // Only WIDTH= is checked, yet HEIGHT= is read too; a missing HEIGHT line
-                    // leaves height null and throws. SingleOrDefault also throws if a key appears
-                    // twice.
+                    // Both WIDTH= and HEIGHT= must be present before either is read.
+                    // SingleOrDefault also throws if a key appears twice.
                     string width = addonprop.SingleOrDefault(x => x.StartsWith("WIDTH="));
                     double scalewidth = Convert.ToDouble(width.Substring(width.IndexOf(@"=") + 1));
                     string height = addonprop.SingleOrDefault(x => x.StartsWith("HEIGHT="));
