@@ -317,13 +317,13 @@ namespace FenraTo
         private void setDates(string DateSetting)
         {
             var args = DateSetting.Split('|');
-            // This check allows exactly three parts, but args[3] is read right after, so a string
-            // with three parts throws IndexOutOfRange. At least four parts are needed.
+            // A string with exactly three parts sets every date except the span date and the POA
+            // date.
             if (args.Count() >= 3)
             {
                 Helper.DateAssign(dtxtCashPayindate, args[1]);
                 Helper.DateAssign(dtxtFOPayindate, args[2]);
-                Helper.DateAssign(dtxtSapn, args[3]);
+                if (args.Count() >= 4) Helper.DateAssign(dtxtSapn, args[3]);
                 if (args.Count() >= 5) Helper.DateAssign(dtxtPOADt, args[4]);
                 Helper.DateAssign(dtxtEndDate, args[0]);
                 // The start date is always the first day of the end date's month. Example: an end
