@@ -444,9 +444,8 @@ namespace FenraTo
 
                         loExp = new List<ModelMarRiskMonitorExport>();
 
-                        // Grid cell i is read alongside loMarRiskMonitorData[i], so the grid's row
-                        // order must match the list order. A sorted or filtered grid would pair
-                        // values with the wrong client.
+                        // The grid value for loMarRiskMonitorData[i] is read by list index, so
+                        // sorting or filtering the grid does not change which client it belongs to.
                         for (int i = 0; i < loMarRiskMonitorData.Count; i++)
                         {
                             loExp.Add(new ModelMarRiskMonitorExport
@@ -458,7 +457,7 @@ namespace FenraTo
                                 nCollstocks = loMarRiskMonitorData[i].CollStocks,
                                 nLedbal = loMarRiskMonitorData[i].Ledbal,
                                 nNetmargin = loMarRiskMonitorData[i].NetMargin,
-                                nUserdefinedNetmargin = Convert.ToDouble(this.grdMarRiskMonitor.GetCellValue(i, grdMarRiskMonitor.Columns[tnColIndex]))
+                                nUserdefinedNetmargin = Convert.ToDouble(this.grdMarRiskMonitor.GetCellValueByListIndex(i, grdMarRiskMonitor.Columns[tnColIndex]))
                             });
                         }
 
@@ -559,7 +558,7 @@ namespace FenraTo
                     if (tnColIndex > 0)
                     {
                         for (int i = 0; i < loMarRiskMonitorData.Count; i++)
-                            loMarRiskMonitorData[i].nUserdefinednetmargin = Convert.ToDouble(this.grdMarRiskMonitor.GetCellValue(i, grdMarRiskMonitor.Columns[tnColIndex]));
+                            loMarRiskMonitorData[i].nUserdefinednetmargin = Convert.ToDouble(this.grdMarRiskMonitor.GetCellValueByListIndex(i, grdMarRiskMonitor.Columns[tnColIndex]));
                     }
 
                     tcOptionType = "Save";

@@ -8,6 +8,7 @@ namespace DevExpress.Xpf.Grid
     {
         public DevExpress.Xpf.Grid.GridColumnCollection Columns { get; } = new DevExpress.Xpf.Grid.GridColumnCollection();
         public object GetCellValue(int rowHandle, object column) { return default(object); }
+        public object GetCellValueByListIndex(int listSourceRowIndex, object column) { return default(object); }
         public DevExpress.Xpf.Grid.GridViewBase View { get; set; }
         public void SetCellValue(int rowHandle, object column, object value) { }
         public int VisibleRowCount { get; set; }
