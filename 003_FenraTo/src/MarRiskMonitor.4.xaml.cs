@@ -509,7 +509,7 @@ namespace FenraTo
         {
             if (e.UpdateSource == UpdateEditorSource.TextInput)
             {
-                if ((tdTransactiondate - (DateTime)dtxtTransactiondate.EditValue).Days != 0)
+                if (dtxtTransactiondate.EditValue is DateTime && (tdTransactiondate - (DateTime)dtxtTransactiondate.EditValue).Days != 0)
                     FillDates();
             }
         }
