@@ -441,7 +441,7 @@ public MarginStatusDeclaration()
                 }
                 strm = null;
                 fileStream = null;
-                diag = null;
+                diag = new OpenFileDialog();
             }
             catch (Exception ex)
             {
