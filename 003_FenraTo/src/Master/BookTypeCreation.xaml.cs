@@ -98,7 +98,11 @@ namespace FenraTo.Master
         # region CancleClick
         public void CancleClick()
         {
+            CurrCRUDState = string.Empty;
+            myPager.IsEnabled = true;
             FillDetails("Normal");
+            ReadOnly(true);
+            crud.CommitTransaction();
         }
         #endregion
 
@@ -292,7 +296,7 @@ namespace FenraTo.Master
                             cbcClBooktype.ValueMember = "BOOKTYPE";
                             // While browsing, the clearing book type is left as it is, so the
                             // value taken from the browsed row is not reset to the first entry.
-                            if (CurrCRUDState != "Browse")
+                            if (CurrCRUDState != "Browse" && LayoutRoot.DataContext == null)
                                 cbcClBooktype.SelectedIndex = 0;
 
                         }
@@ -338,6 +342,9 @@ namespace FenraTo.Master
                             ctxtgroupcode = lo_exch[0].GROUPCODE;
                             ctxtdowncode = lo_exch[0].DOWNCODE;
                             ctxtequider = lo_exch[0].EQUIDER;
+                            cbcClExch.EditValue = lo_exch[0].ClearingExchange;
+                            cbcClBooktype.Text = lo_exch[0].ClearingBooktype;
+                            cbcClBooktype.EditValue = lo_exch[0].ClearingBooktype;
                             ln_RecNo = RecordNumber;
                             // The pager is updated only after the row arrives, so it always shows
                             // the record that is on the form.
@@ -726,7 +733,8 @@ namespace FenraTo.Master
             // Ctrl+Shift+V saves and Ctrl+Shift+C cancels.
             if (e.Key == Key.V && DevExpress.Xpf.Core.Keyboard2.IsControlPressed && DevExpress.Xpf.Core.Keyboard2.IsShiftPressed)
             {
-                SaveClick();
+                if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
+                    SaveClick();
             }
             else if (e.Key == Key.C && DevExpress.Xpf.Core.Keyboard2.IsControlPressed && DevExpress.Xpf.Core.Keyboard2.IsShiftPressed)
             {
