@@ -877,9 +877,10 @@ namespace FenraTo.Master.BranchMaster
         {
             try
             {
-                // Every reload makes the pager usable again, after Add, Edit or Delete disabled
-                // it.
-                myPager.IsEnabled = true;
+                // Every reload except an "Ins" check makes the pager usable again, after Add, Edit
+                // or Delete disabled it.
+                if (Convert.ToString(e.UserState) != "Ins")
+                    myPager.IsEnabled = true;
                 IsLoading = false;
                 mClient.getBranchCTCLimitCompleted -= mClient_getBranchCTCLimitCompleted;
                 mContainer = null;
@@ -899,8 +900,11 @@ namespace FenraTo.Master.BranchMaster
 
                     //Maximum Record Number
                     ln_MaxRecNo = _BranchCTCLimitList.Count;
-                    myPager.InitializePager(ln_MaxRecNo);
-                    ln_RecNo = 1;
+                    if (Convert.ToString(e.UserState) != "Ins")
+                    {
+                        myPager.InitializePager(ln_MaxRecNo);
+                        ln_RecNo = 1;
+                    }
                     //Edit When Only "All" Job
                     if (Convert.ToString(e.UserState) == "All")
                     {
