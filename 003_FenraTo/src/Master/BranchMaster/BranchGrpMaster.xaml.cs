@@ -189,8 +189,8 @@ namespace FenraTo.Master.BranchMaster
             mSearchBox.ItemsSource = null;
             mSearchBox.ItemsSource = lstRecs;
             tcSubString = string.Empty;
-            // This re-subscribes the handler inside itself. The removal below runs only for letter
-            // and digit filters, so "Refresh" and "Confirm" leave an extra subscription behind.
+            // This re-subscribes the handler inside itself. The removal below runs for every
+            // filter, including "Refresh" and "Confirm", so no extra subscription is left behind.
             mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
             SearchColumnGenerator();
             lcFilter = ((ContentControl)sender).Content.ToString();
@@ -227,6 +227,8 @@ namespace FenraTo.Master.BranchMaster
                 }
                 mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             }
+            else
+                mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             tcSubString = null;
             lcFilter = null;
         }
