@@ -476,9 +476,8 @@ namespace FenraTo.Master.BranchMaster
             if (loPrintlocation == null)
             {
                 var loe = MessageHelper.Show("Server IP Address and CTCL Branch Code does not exist in the Master", "IP Address Error");
-                // The save is abandoned here. CommitTransaction is called on the crud control
-                // rather than a cancel.
-                crud.CommitTransaction();
+                // The save is abandoned here and the crud transaction is cancelled.
+                crud.CancelTransaction();
             }
             else
             {
@@ -486,7 +485,7 @@ namespace FenraTo.Master.BranchMaster
                 if (loServer == null)
                 {
                     var loe = MessageHelper.Show("Server IP Address and CTCL Branch Code does not exist in the Master", "IP Address Error");
-                    crud.CommitTransaction();
+                    crud.CancelTransaction();
                 }
                 else
                 {
@@ -707,9 +706,8 @@ namespace FenraTo.Master.BranchMaster
             string icscbprintlocation = lkpSCB.Text;
             string icidbiprintlocation = lkpIDBI.Text;
             string icmobileno = ctxtMobileNo.Text;
-            // The No. Of Copies text must convert to a number. ClearControls puts "0" there so a
-            // fresh record converts cleanly.
-            double innoofcopies = Convert.ToDouble(ntxtNoOfCopies.Text);
+            // A blank No. Of Copies is sent as 0, the same default ClearControls puts there.
+            double innoofcopies = string.IsNullOrWhiteSpace(ntxtNoOfCopies.Text) ? 0 : Convert.ToDouble(ntxtNoOfCopies.Text);
             string icctclipaddress = lkpIPAddress.Text.Trim() == string.Empty ? " " : lkpIPAddress.Text;
             // Only the first letter of the CRUD state is sent as the user action: "I" for
             // Inserted, "U" for Updated, "D" for Deleted. An empty state makes Substring(0, 1)
