@@ -335,7 +335,7 @@ namespace FenraTo.Master.BrokerageMaster
             cbBrokerageCalculation.IsReadOnly = tcEnable;
 
 
-            if (tcEnable == true)
+            if (tcEnable == false)
             {
                 GrConBSBrok.Columns[0].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 GrConBSBrok.Columns[1].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
@@ -800,6 +800,8 @@ namespace FenraTo.Master.BrokerageMaster
         /// </summary>
         private void btnAdd_Click(object sender, BasicButtonArgs e)
         {
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwBSBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -828,6 +830,8 @@ namespace FenraTo.Master.BrokerageMaster
             }
             else
             {
+                addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                 addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                 deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
                 grVwBSBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -1097,6 +1101,7 @@ namespace FenraTo.Master.BrokerageMaster
                 lcBrokCode = (lkpBrokCode.SelectedItem as GetBrokerageSharing).BROKCODE;
                 ctxtBrokCode.Text = (lkpBrokCode.SelectedItem as GetBrokerageSharing).BROKCODE;
                 ctxtBrokDescription.Text = (lkpBrokCode.SelectedItem as GetBrokerageSharing).BROKNAME;
+                LayoutRoot.DataContext = lkpBrokCode.SelectedItem as GetBrokerageSharing;
                 FillRecords("Search", true, lcBrokCode);
 
                 lkpBrokCode.Visibility = Visibility.Collapsed;
@@ -1420,7 +1425,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// </summary>
         private void mClient_GetBrokerageSharingViewCompleted(object sender, GetBrokerageSharingViewCompletedEventArgs e)
         {
-            mClient.GetBrokerageSharingViewCompleted -= new EventHandler<GetBrokerageSharingViewCompletedEventArgs>(mClient_GetBrokerageSharingViewCompleted);
+            ((MasterServiceClient)sender).GetBrokerageSharingViewCompleted -= new EventHandler<GetBrokerageSharingViewCompletedEventArgs>(mClient_GetBrokerageSharingViewCompleted);
             mListContainer = null;
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out mListContainer))
             {
@@ -1456,7 +1461,8 @@ namespace FenraTo.Master.BrokerageMaster
                     lkpBrokCode.ItemsSource = DeCompressor.Execute<List<GetBrokerageSharing>>(mListContainer[0].ListItem, "");
                     lkpBrokCode.PopupWidth = 360;
                     lkpBrokCode.PopupHeight = 440;
-                    GrConBSBrok.ItemsSource = DeCompressor.Execute<List<GetBrokerageSharingDetails>>(mListContainer[1].ListItem, "");
+                    loBrowse22 = new ObservableCollection<GetBrokerageSharingDetails>(DeCompressor.Execute<List<GetBrokerageSharingDetails>>(mListContainer[1].ListItem, ""));
+                    GrConBSBrok.ItemsSource = loBrowse22;
                     lkpBrokCode.Focus();
                 }
                 else
@@ -1552,6 +1558,8 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                     else if (CurrCRUDState.ToString() == "Inserted")
                     {
+                        addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                        deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                         addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                         deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
                         grVwBSBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -1581,7 +1589,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             IsLoading = false;
             mDos.GetDosBrokerageSharingCompleted += new EventHandler<ReportDataProxy.GetDosBrokerageSharingCompletedEventArgs>(mDos_DosBrokerageSharingCompleted);
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error, "", null, ""))
             {
                 string lcFilterData = string.Empty;
                 if (usrReportBrokerageSharing.chkEntAcc.IsChecked == false)
