@@ -378,7 +378,7 @@ namespace FenraTo.Master.BrokerageMaster
             ctxtBrokName.IsReadOnly = tcEnable;
             ntxtMinBrokerage.IsReadOnly = tcEnable;
             chkSetDefault.IsReadOnly = tcEnable;
-            if (tcEnable)
+            if (!tcEnable)
             {
                 GrConCSBrok.Columns[0].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 GrConCSBrok.Columns[1].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
@@ -768,7 +768,7 @@ namespace FenraTo.Master.BrokerageMaster
                         tcSubString = "Where (ascii(substr(cTelnofen, 1,1)) < 65 or ascii(substr(cTelnofen, 1,1)) > 90)";
                     else
                         tcSubString = "Where cTelnofen  like '" + lcFilter.Replace("'", "''") + "%' ";
-                    tcSubString += " Where cCategory = 'EQUITY    ' ";
+                    tcSubString += (tcSubString == "" ? " Where" : " and") + " cCategory = 'EQUITY    ' ";
                     SearchClick(tcSubString);
                 }
             }
@@ -883,8 +883,8 @@ namespace FenraTo.Master.BrokerageMaster
             }
             else
             {
-                e.ErrorContent = string.Format("Scrip Code Cannot be Left Empty");
-                MessageHelper.Show("Scrip Code Cannot be Left Empty");
+                e.ErrorType = ErrorType.None;
+                e.IsValid = true;
             }
         }
 
@@ -1032,6 +1032,7 @@ namespace FenraTo.Master.BrokerageMaster
                     if (e.UserState.Equals("Search"))
                     {
                         LayoutRoot.DataContext = loConsolidatedScripBrokerage[0];
+                        chkSetDefault.IsChecked = loConsolidatedScripBrokerage[0].BROKDEFAULT == "Y";
                         SelectRecord = loConsolidatedScripBrokerage[0].NROWNUMBER;
                         CurrentRecordNumber = loConsolidatedScripBrokerage[0].NROWNUMBER;
 
@@ -1409,7 +1410,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             IsLoading = false;
             mDos.GetDosConsolidatedScripBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosConsolidatedScripBrokerageCompletedEventArgs>(mDos_GetDosConsolidatedScripBrokerageCompleted);
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error, "", null))
             {
                 // The range filter is rebuilt from the dialog here, because the preview report
                 // shows it as a parameter.
@@ -1514,8 +1515,8 @@ namespace FenraTo.Master.BrokerageMaster
         private void mClient_GetConsolidatedScripViewCompleted(object sender, GetConsolidatedScripViewCompletedEventArgs e)
         {
             // A new client is created for each request, so the handler is detached from the client
-            // stored in mClient. This way one answer is not handled twice.
-            mClient.GetConsolidatedScripViewCompleted -= new EventHandler<GetConsolidatedScripViewCompletedEventArgs>(mClient_GetConsolidatedScripViewCompleted);
+            // that raised this answer. This way one answer is not handled twice.
+            ((MasterServiceClient)sender).GetConsolidatedScripViewCompleted -= new EventHandler<GetConsolidatedScripViewCompletedEventArgs>(mClient_GetConsolidatedScripViewCompleted);
             mListContainer = null;
             if (DeCompressor.ErrorHandle(e.Error, "", null) && DeCompressor.Execute(e.Result, out mListContainer, true))
             {
