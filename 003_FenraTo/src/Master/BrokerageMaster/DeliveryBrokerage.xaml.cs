@@ -527,6 +527,8 @@ namespace FenraTo.Master.BrokerageMaster
         /// </summary>
         private void btnAdd_Click(object sender, BasicButtonArgs e)
             {
+            addRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwDelvBrok.RowCellMenuCustomizations.Add(this.addRowItem);
@@ -560,6 +562,8 @@ namespace FenraTo.Master.BrokerageMaster
                 this.ctxtBrokCode.Focus();
                 return;
                 }
+            addRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwDelvBrok.RowCellMenuCustomizations.Add(this.addRowItem);
@@ -679,7 +683,7 @@ namespace FenraTo.Master.BrokerageMaster
 
         /// <summary>
         /// Saves through the service of the current mode. The request is sent only when validation
-        /// passes. In normal mode a failed validation leaves IsLoading set.
+        /// passes. A failed validation clears IsLoading in both modes.
         /// </summary>
         private void btnSave_Click(object sender, BasicButtonArgs e)
             {
@@ -706,6 +710,10 @@ namespace FenraTo.Master.BrokerageMaster
                     {
                     mClient.GetDeliveryBrokerageUpdateCompleted += new EventHandler<GetDeliveryBrokerageUpdateCompletedEventArgs>(mClient_GetDeliveryBrokerageUpdateCompleted);
                     mClient.GetDeliveryBrokerageUpdateAsync(Assign(), Convert.ToString(CurrCRUDState), lcOptionType);
+                    }
+                else
+                    {
+                    IsLoading = false;
                     }
                 }
             }
@@ -740,6 +748,8 @@ namespace FenraTo.Master.BrokerageMaster
                             {
                             // After an insert the screen stays in add mode with a cleared grid, so
                             // the next incentive type can be entered at once.
+                            addRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
+                            deleteRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
                             addRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
                             deleteRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
                             grVwDelvBrok.RowCellMenuCustomizations.Add(this.addRowItem);
@@ -1504,10 +1514,10 @@ namespace FenraTo.Master.BrokerageMaster
                 for (int i = 0; i <= GrConDelvBrok.VisibleRowCount - 1; i++)
                     {
                     dblend = (Double)GrConDelvBrok.GetCellValue(i, GrConDelvBrok.Columns[1]);
-                    Double dblrate = (Double)GrConDelvBrok.GetCellValue(grVwDelvBrok.FocusedRowHandle, "BROKRATE");
-                    string lcrs = (string)GrConDelvBrok.GetCellValue(grVwDelvBrok.FocusedRowHandle, "BROKRS");
-                    Double dbldqr = (Double)GrConDelvBrok.GetCellValue(grVwDelvBrok.FocusedRowHandle, "DSQUARE");
-                    string lcdrs = (string)GrConDelvBrok.GetCellValue(grVwDelvBrok.FocusedRowHandle, "DSQRS");
+                    Double dblrate = (Double)GrConDelvBrok.GetCellValue(i, "BROKRATE");
+                    string lcrs = (string)GrConDelvBrok.GetCellValue(i, "BROKRS");
+                    Double dbldqr = (Double)GrConDelvBrok.GetCellValue(i, "DSQUARE");
+                    string lcdrs = (string)GrConDelvBrok.GetCellValue(i, "DSQRS");
                     // A zero lnMaxBrokAllowed means no limit is applied. Only rates typed as "%"
                     // are compared against the limit, and "Rs." rates are never checked here.
                     if (lnMaxBrokAllowed != 0 && ((dblrate > lnMaxBrokAllowed && lcrs == "%") || (dbldqr > lnMaxBrokAllowed && lcdrs == "%")))
@@ -1846,6 +1856,7 @@ namespace FenraTo.Master.BrokerageMaster
             mDos.GetDosDeliveryBrokerageCompleted -= new EventHandler<FenraTo.ReportDataProxy.GetDosDeliveryBrokerageCompletedEventArgs>(mDos_GetDosDeliveryBrokerageCompleted);
             if (e.UserState.Equals("Window Preview"))
                 {
+                if (!DeCompressor.ErrorHandle(e.Error, "", null, "")) return;
                 string lcBrokerageString = string.Empty;
                 if (usrReportDeliveryBrokerage.chkEntAcc.IsChecked == false)
                     {
@@ -1972,7 +1983,8 @@ namespace FenraTo.Master.BrokerageMaster
                             Values = new ObservableCollection<GetDeliveryBrokerageDetails>(loBrowseData);
                             loBrowse22 = Values;
                             GrConDelvBrok.ItemsSource = loBrowse22;
-                            LayoutRoot.DataContext = loDeliveryBrok[0];
+                            if (loDeliveryBrok.Count() > 0)
+                                LayoutRoot.DataContext = loDeliveryBrok[0];
                             lkpBrokCode.Focus();
                             }
                         else
@@ -2105,8 +2117,10 @@ namespace FenraTo.Master.BrokerageMaster
                         }
                     else if (CurrCRUDState.ToString() == "Inserted")
                         {
-                        // The context-menu handlers are attached again on every Add, Edit and
-                        // insert completion, and are removed only in Dispose.
+                        // The context-menu handlers are detached and attached again on every Add,
+                        // Edit and insert completion, so each is attached once.
+                        addRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
+                        deleteRowItem.ItemClick -= new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
                         addRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(addRowItem_ItemClick);
                         deleteRowItem.ItemClick += new DevExpress.Xpf.Bars.ItemClickEventHandler(deleteRowItem_ItemClick);
                         grVwDelvBrok.RowCellMenuCustomizations.Add(this.addRowItem);
