@@ -597,6 +597,8 @@ namespace FenraTo.Master.BrokerageMaster
         }
         private void btnAdd_Click(object sender, BasicButtonArgs e)
         {
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwNormalBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -629,6 +631,8 @@ namespace FenraTo.Master.BrokerageMaster
             }
             else
             {
+                addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                 addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                 deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
                 grVwNormalBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -827,7 +831,7 @@ namespace FenraTo.Master.BrokerageMaster
                     if (dxWindow != null) dxWindow.ShowDialog();
                 }
             };
-            mClient.GetNormalBrokerageViewAsync(null, bBrowseFilter, bisFilterString, "", "", "", lcOptionType, "Print");
+            mClient.GetNormalBrokerageViewAsync(null, bBrowseFilter, bisFilterString, "", "", lcOptionType, "Print", "Print");
         }
         void dxBillPrint_Opened(object sender, EventArgs e)
         {
@@ -1499,6 +1503,7 @@ namespace FenraTo.Master.BrokerageMaster
                     // entire range was chosen.
                     tWhere = usrReportNormalBrokerage.cboBrokA.Text + "|" + usrReportNormalBrokerage.cboBrokB.Text;
                 }
+                if (!DeCompressor.ErrorHandle(e.Error)) return;
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
                 NormalBrokerageReport report = new NormalBrokerageReport();
                 report.Parameters["pcTelnoFen"].Value = CurrentCompany.Telnofen;
@@ -1570,7 +1575,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             // A new client is created for every call, so the handler is detached once the reply
             // arrives to keep it from firing again.
-            mClient.GetNormalBrokerageViewCompleted -= mClient_GetNormalBrokerageViewCompleted;
+            ((MasterServiceClient)sender).GetNormalBrokerageViewCompleted -= mClient_GetNormalBrokerageViewCompleted;
             mListContainer = null;
             mSearchBox.GridControl.ShowLoadingPanel = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out mListContainer))
@@ -1616,8 +1621,11 @@ namespace FenraTo.Master.BrokerageMaster
                     GrConNormalBrok.ItemsSource = loBrowse22;
 
                     // The first match becomes the displayed record.
-                    this.LayoutRoot.DataContext = loNormalBrok[0];
-                    ctxtBrokCode.Text = loNormalBrok[0].BROKCODE;
+                    if (loNormalBrok.Count > 0)
+                    {
+                        this.LayoutRoot.DataContext = loNormalBrok[0];
+                        ctxtBrokCode.Text = loNormalBrok[0].BROKCODE;
+                    }
                     Dispatcher.BeginInvoke((() => { lkpNrmlBrokCode.Focus(); }));
 
                 }
@@ -1688,6 +1696,8 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                     else if (CurrCRUDState.ToString() == "Inserted")
                     {
+                        addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                        deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                         addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                         deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
                         grVwNormalBrok.RowCellMenuCustomizations.Add(addRowItem);
