@@ -41,6 +41,9 @@ namespace Model
         public bool FUTYPE1 { get; set; }
 
         [DataMember]
+        public bool FUTYPE3 { get; set; }
+
+        [DataMember]
         public bool OPTYPE { get; set; }
 
         [DataMember]

@@ -292,7 +292,7 @@ namespace FenraTo.Master.BrokerageMaster
                 lndrate3 = Convert.ToDouble(ntxtSB4DeliveryBrok.Text == string.Empty ? "0" : ntxtSB4DeliveryBrok.Text);
                 tcdtype3 = this._GetSpecialTermsSubBrokers.DSTYPE3 == false ? "Rs." : "%";
                 lnfrate3 = Convert.ToDouble(ntxtSB4FuturesBrok.Text == string.Empty ? "0" : ntxtSB4FuturesBrok.Text);
-                tcfuty3 = this._GetSpecialTermsSubBrokers.FUTYPE2 == false ? "Rs." : "%";
+                tcfuty3 = this._GetSpecialTermsSubBrokers.FUTYPE3 == false ? "Rs." : "%";
                 lnorate3 = Convert.ToDouble(ntxtSB4OptionsBrok.Text == string.Empty ? "0" : ntxtSB4OptionsBrok.Text);
                 tcopty3 = this._GetSpecialTermsSubBrokers.OPTYPE3 == false ? "Rs." : "%";
                 double lnEntireClients = chkEntireClients.IsChecked == true ? 1 : 0;
@@ -1029,7 +1029,7 @@ namespace FenraTo.Master.BrokerageMaster
                             lcfilter = "And Ldfibs.fibsacct like '" + RadioName + "%' ";
 
                     mAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
-                    mAddon.getClientlisttableAsync(tn_Firmnumber, lnRecord, "Ldfibs", "Fibsacct1", " and Ldfibs.code like 'In%' ", "", "Oracle", "Button");
+                    mAddon.getClientlisttableAsync(tn_Firmnumber, lnRecord, "Ldfibs", "Fibsacct1", lcfilter + " and Ldfibs.code like 'In%' ", "", "Oracle", "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
                 if (RadioName == "Refresh")
@@ -1037,7 +1037,7 @@ namespace FenraTo.Master.BrokerageMaster
                     if (RadioName == "All")
                         lcfilter = "";
                     mAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
-                    mAddon.getClientlisttableAsync(tn_Firmnumber, lnRecord, "Ldfibs", "Fibsacct1", lcfilter, "", "Button", null);
+                    mAddon.getClientlisttableAsync(tn_Firmnumber, lnRecord, "Ldfibs", "Fibsacct1", lcfilter, "", "Oracle", "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
             }
