@@ -596,11 +596,13 @@ namespace FenraTo.Master.BrokerageMaster
             lcFinancialYear = CurrentCompany.FinancialYear;
         }
         /// <summary>
-        /// Adding row menu items and subscribing again on every Add or Edit can stack ItemClick
-        /// handlers. The grid menu is only for editing slabs.
+        /// Every Add or Edit detaches the row menu ItemClick handlers before subscribing again, so
+        /// they do not stack. The grid menu is only for editing slabs.
         /// </summary>
         private void btnAdd_Click(object sender, BasicButtonArgs e)
         {
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwTermlBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -619,6 +621,8 @@ namespace FenraTo.Master.BrokerageMaster
                 ctxtBrokCode.Focus();
                 return;
             }
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwTermlBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -900,7 +904,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
             // The user state is the print option text passed in Function_chkCriteria, and it picks
             // the branch.
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error))
             {
                 object _Report = null;
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
@@ -960,6 +964,8 @@ namespace FenraTo.Master.BrokerageMaster
                 }
                 else if (CurrCRUDState.ToString() == "Inserted")
                 {
+                    addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                    deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                     addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                     deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
                     grVwTermlBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -1022,7 +1028,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// </summary>
         void mClient_GetTerminalBrokerageViewCompleted(object sender, GetTerminalBrokerageViewCompletedEventArgs e)
         {
-            mClient.GetTerminalBrokerageViewCompleted -= new EventHandler<GetTerminalBrokerageViewCompletedEventArgs>(mClient_GetTerminalBrokerageViewCompleted);
+            ((MasterServiceClient)sender).GetTerminalBrokerageViewCompleted -= new EventHandler<GetTerminalBrokerageViewCompletedEventArgs>(mClient_GetTerminalBrokerageViewCompleted);
             mListContainer = null;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute(e.Result, out mListContainer))
             {
@@ -1052,7 +1058,8 @@ namespace FenraTo.Master.BrokerageMaster
                     lkpBrokCode.ItemsSource = DeCompressor.Execute<List<GetTerminalBrokerage>>(mListContainer[0].ListItem);
                     lkpBrokCode.PopupWidth = 360;
                     lkpBrokCode.PopupHeight = 440;
-                    GrConTermlBrok.ItemsSource = DeCompressor.Execute<List<GetTerminalBrokerageDetails>>(mListContainer[1].ListItem);
+                    loBrowse22 = new ObservableCollection<GetTerminalBrokerageDetails>(DeCompressor.Execute<List<GetTerminalBrokerageDetails>>(mListContainer[1].ListItem));
+                    GrConTermlBrok.ItemsSource = loBrowse22;
                     lkpBrokCode.Focus();
                 }
                 else
