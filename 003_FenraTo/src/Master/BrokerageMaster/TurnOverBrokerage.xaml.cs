@@ -382,6 +382,8 @@ namespace FenraTo.Master.BrokerageMaster
             lkpBrokCode.Visibility = System.Windows.Visibility.Collapsed;
             ctxtBrokCode.Visibility = System.Windows.Visibility.Visible;
 
+            addRowItem.ItemClick -= addRowItem_ItemClick;
+            deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
             addRowItem.ItemClick += addRowItem_ItemClick;
             deleteRowItem.ItemClick += deleteRowItem_ItemClick;
             grVwTOBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -419,6 +421,8 @@ namespace FenraTo.Master.BrokerageMaster
                 lkpBrokCode.Visibility = System.Windows.Visibility.Collapsed;
                 ctxtBrokCode.Visibility = System.Windows.Visibility.Visible;
 
+                addRowItem.ItemClick -= addRowItem_ItemClick;
+                deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
                 addRowItem.ItemClick += addRowItem_ItemClick;
                 deleteRowItem.ItemClick += deleteRowItem_ItemClick;
                 grVwTOBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -567,6 +571,8 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                     else if (CurrCRUDState.ToString() == "Inserted")
                     {
+                        addRowItem.ItemClick -= addRowItem_ItemClick;
+                        deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
                         addRowItem.ItemClick += addRowItem_ItemClick;
                         deleteRowItem.ItemClick += deleteRowItem_ItemClick;
                         grVwTOBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -736,7 +742,7 @@ namespace FenraTo.Master.BrokerageMaster
             IsLoading = false;
             mDos.GetDosTurnOverBrokerageCompleted -= new EventHandler<ReportDataProxy.GetDosTurnOverBrokerageCompletedEventArgs>(mDos_GetDosTurnOverBrokerageCompleted);
 
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error) == true)
             {
                 string lcBroker = string.Empty;
 
@@ -1367,7 +1373,7 @@ namespace FenraTo.Master.BrokerageMaster
         {
             // Each request creates a new client, so the handler is detached on completion. This
             // stops a reused client from firing it twice.
-            mClient.GetTurnoverBrokerageViewCompleted -= new EventHandler<GetTurnoverBrokerageViewCompletedEventArgs>(mClient_GetTurnoverBrokerageViewCompleted);
+            ((MasterServiceClient)sender).GetTurnoverBrokerageViewCompleted -= new EventHandler<GetTurnoverBrokerageViewCompletedEventArgs>(mClient_GetTurnoverBrokerageViewCompleted);
 
             List<ListContainer> lo_result;
 
@@ -1410,16 +1416,16 @@ namespace FenraTo.Master.BrokerageMaster
                     lkpBrokCode.PopupWidth = 360;
                     lkpBrokCode.PopupHeight = 440;
 
-                    // This assumes the search returned at least one scheme. An empty list would
-                    // throw here.
-                    LayoutRoot.DataContext = loTurnOverBrok[0];
+                    if (loTurnOverBrok.Count > 0)
+                        LayoutRoot.DataContext = loTurnOverBrok[0];
 
                     // A value of 2 means a code was chosen from the lookup popup, so that code's
                     // slab details are loaded. Otherwise only the lookup list is filled and
                     // focused.
                     if (lnPopUpClosed == 2)
                     {
-                        GrConTOBrok.ItemsSource = DeCompressor.Execute<List<GetTurnOverBrokerageDetails>>(lo_result[1].ListItem);
+                        loBrowse22 = new ObservableCollection<GetTurnOverBrokerageDetails>(DeCompressor.Execute<List<GetTurnOverBrokerageDetails>>(lo_result[1].ListItem));
+                        GrConTOBrok.ItemsSource = loBrowse22;
                         ctxtBrokCode.Visibility = System.Windows.Visibility.Visible;
                         this.Dispatcher.BeginInvoke(() =>
                         {
