@@ -370,6 +370,8 @@ namespace FenraTo.Master.BrokerageMaster
             lkpBrokCode.Visibility = System.Windows.Visibility.Collapsed;
             ctxtBrokCode.Visibility = System.Windows.Visibility.Visible;
 
+            addRowItem.ItemClick -= addRowItem_ItemClick;
+            deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
             addRowItem.ItemClick += addRowItem_ItemClick;
             deleteRowItem.ItemClick += deleteRowItem_ItemClick;
 
@@ -395,6 +397,8 @@ namespace FenraTo.Master.BrokerageMaster
             lkpBrokCode.Visibility = System.Windows.Visibility.Collapsed;
             ctxtBrokCode.Visibility = System.Windows.Visibility.Visible;
 
+            addRowItem.ItemClick -= addRowItem_ItemClick;
+            deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
             addRowItem.ItemClick += addRowItem_ItemClick;
             deleteRowItem.ItemClick += deleteRowItem_ItemClick;
             grVwTOBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -537,9 +541,10 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                     else if (CurrCRUDState.ToString() == "Inserted")
                     {
-                        // The handlers are attached again here while Cancel only removes the menu
-                        // items, so the click handlers can pile up on addRowItem and
-                        // deleteRowItem.
+                        // The handlers are detached before being attached again, so each click
+                        // handler stays attached once on addRowItem and deleteRowItem.
+                        addRowItem.ItemClick -= addRowItem_ItemClick;
+                        deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
                         addRowItem.ItemClick += addRowItem_ItemClick;
                         deleteRowItem.ItemClick += deleteRowItem_ItemClick;
 
@@ -713,6 +718,8 @@ namespace FenraTo.Master.BrokerageMaster
             // IMXMLFile.
             if (e.UserState.Equals("Window Preview"))
             {
+                if (!DeCompressor.ErrorHandle(e.Error, "", null, ""))
+                    return;
                 string sqlstr1 = string.Empty;
                 if (usrReporTurnOverBrokerage.chkEntAcc.IsChecked == false && usrReporTurnOverBrokerage.cboBrokA.Text.Trim() != string.Empty && usrReporTurnOverBrokerage.cboBrokB.Text.Trim() != string.Empty)
                 {
@@ -1429,7 +1436,7 @@ namespace FenraTo.Master.BrokerageMaster
 
         void mClient_GetTurnoverBrokerageViewCompleted(object sender, GetTurnoverBrokerageViewCompletedEventArgs e)
         {
-            mClient.GetTurnoverBrokerageViewCompleted -= mClient_GetTurnoverBrokerageViewCompleted;
+            ((MasterServiceClient)sender).GetTurnoverBrokerageViewCompleted -= mClient_GetTurnoverBrokerageViewCompleted;
             List<ListContainer> loContainer = null;
 
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out loContainer, true, "", ""))
@@ -1472,7 +1479,8 @@ namespace FenraTo.Master.BrokerageMaster
                     // user can pick.
                     if (lnPopUpClosed == 2)
                     {
-                            GrConTOBrok.ItemsSource = DeCompressor.Execute<List<GetTurnOverBrokerageDetails>>(loContainer[1].ListItem, "");
+                            loBrowse22 = new ObservableCollection<GetTurnOverBrokerageDetails>(DeCompressor.Execute<List<GetTurnOverBrokerageDetails>>(loContainer[1].ListItem, ""));
+                            GrConTOBrok.ItemsSource = loBrowse22;
                             ctxtBrokCode.Visibility = System.Windows.Visibility.Visible;
                             MyExtendedMethods.BeginInvoke(this.Dispatcher, new Action(() =>
                             {
