@@ -1099,10 +1099,11 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
           try
           {
               object selectedItem = dataTabCtrl.SelectedItem;
-              // Selecting the Letter tab reloads the template from the server each time.
+              // Selecting the Letter tab fetches the template from the server when none is loaded yet.
               if (selectedItem == dxTabLetter)
               {
-                  LoadLetter();
+                  if (streamLetter == null)
+                      LoadLetter();
                   return richLetter;
               }
               else
@@ -1492,6 +1493,7 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
 
                   result = new DevExpress.XtraRichEdit.RichEditDocumentServer();
                   result1 = new DevExpress.XtraRichEdit.RichEditDocumentServer();
+                  streamLetter.Position = 0;
                   result.LoadDocument(streamLetter, DevExpress.XtraRichEdit.DocumentFormat.Doc);
                   // The data source is only the rows for this client code, so the nested merge
                   // yields that client's part alone.
@@ -1502,6 +1504,7 @@ namespace FenraTo.Master.ClientMaster.AccountClosureLetter
                   if (e.VariableName == "CCLIENTCODE")
                   {
 
+                      streamLetter.Position = 0;
                       result.LoadDocument(streamLetter, DevExpress.XtraRichEdit.DocumentFormat.Doc);
                       e.Value = GetDetails(e.Arguments[0].Value);
                       result.MailMerge(options, result1);
