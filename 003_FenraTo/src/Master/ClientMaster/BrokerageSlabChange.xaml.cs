@@ -240,7 +240,8 @@ namespace FenraTo.Master.ClientMaster
                     mOptionHistory.OptionHistoryAsync("Master", "Client Masters - Brokerage Slab Approval - Excel Click", 1776);
                     if (dGrid != null)
                     {
-                        dGrid.Columns["napprovedby"].FieldName = "_nApprovedBy";
+                        if (dGrid.Columns["napprovedby"] != null)
+                            dGrid.Columns["napprovedby"].FieldName = "_nApprovedBy";
                         for (int i = 0; i < dGrid.VisibleRowCount; i++)
                         {
                             int onApprovedby = Convert.ToInt32(dGrid.GetCellValue(i, "napprovedby"));
@@ -420,8 +421,8 @@ namespace FenraTo.Master.ClientMaster
                                 dCutOffDt = Convert.ToDateTime(row[5].Trim()),
                                 NPRODUCTCODE = Convert.ToInt32(row[6]),
                                 napprovedby = Convert.ToInt32(row[7]),
-                                CPRODUCTDESCRIPTION = _Prod.Where(x => x.NPRODUCTCODE == Convert.ToInt32(row[6].Trim())).FirstOrDefault().CPRODUCTDESCRIPTION,
-                                BookType = row[2] == "" ? "" : _Booktype.Where(x => x.GroupCode.Trim() == Convert.ToString(row[2].Trim())).FirstOrDefault().BookType
+                                CPRODUCTDESCRIPTION = _Prod.Where(x => x.NPRODUCTCODE == Convert.ToInt32(row[6].Trim())).Select(x => x.CPRODUCTDESCRIPTION).FirstOrDefault(),
+                                BookType = row[2] == "" ? "" : _Booktype.Where(x => x.GroupCode.Trim() == Convert.ToString(row[2].Trim())).Select(x => x.BookType).FirstOrDefault()
                             });
                         }
                     }
@@ -903,7 +904,7 @@ namespace FenraTo.Master.ClientMaster
             int rowHandle = grdBrokTypeChange.View.FocusedRowHandle;
             _lcBookType = (string)grdBrokTypeChange.GetCellValue(rowHandle, "BookType");
 
-            if (!string.IsNullOrWhiteSpace(e.Value.ToString()) && e.Column.FieldName == "cClientcode")
+            if (!string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && e.Column.FieldName == "cClientcode")
             {
                 lcclientcode = Convert.ToString(grdBrokTypeChange.GetCellValue(rowHandle, "cClientcode"));
                 if (string.IsNullOrWhiteSpace(lcclientcode))
@@ -921,7 +922,7 @@ namespace FenraTo.Master.ClientMaster
                     mClient.ClientCodeExistAsync(lcclientcode);
                 }
             }
-            else if (!string.IsNullOrWhiteSpace(e.Value.ToString()) && e.Column.FieldName == "CODE")
+            else if (!string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && e.Column.FieldName == "CODE")
             {
                 lcExchange = (string)grdBrokTypeChange.GetCellValue(rowHandle, "CODE");
                 mlstBooktype = DeCompressor.Execute<List<Booktype>>(mList[1].ListItem,"");
@@ -946,7 +947,7 @@ namespace FenraTo.Master.ClientMaster
                 grdBrokTypeChange.CurrentColumn = grdBrokTypeChange.Columns["cBrokCode"];
                 Dispatcher.BeginInvoke(() => { grVwBrokrageTypeChange.ShowEditor("cBrokCode"); });
             }
-            else if (!string.IsNullOrWhiteSpace(e.Value.ToString()) && e.Column.FieldName == "BookType")
+            else if (!string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && e.Column.FieldName == "BookType")
             {
                 lstGroupCode = null;
                 lcBookType = (string)grdBrokTypeChange.GetCellValue(grVwBrokrageTypeChange.FocusedRowHandle, "BookType");
@@ -961,7 +962,7 @@ namespace FenraTo.Master.ClientMaster
             }
 
 
-            else if (!string.IsNullOrWhiteSpace(e.Value.ToString()) && e.Column.FieldName == "CPRODUCTDESCRIPTION")
+            else if (!string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && e.Column.FieldName == "CPRODUCTDESCRIPTION")
             {
                 mnList = null;
                 string lcProduct = (string)grdBrokTypeChange.GetCellValue(grVwBrokrageTypeChange.FocusedRowHandle, "CPRODUCTDESCRIPTION");
@@ -1002,7 +1003,6 @@ namespace FenraTo.Master.ClientMaster
         }
         private void gcUds_RadioButtonChecked(object sender, EventArgs e)
         {
-            gcUds.RadioButtonChecked += new EventHandler(gcUds_RadioButtonChecked);
             gcUds.GridControl.ShowLoadingPanel = true;
             lcFilter = (((RadioButton)sender).Content).ToString();
             if (lcFilter != "Refresh" && lcFilter != "Confirm")
