@@ -180,7 +180,7 @@ namespace FenraTo.Master.ClientMaster
                             // The copy goes by visible row handle, so sorting or filtering decides
                             // which rows receive the value.
                             for (int i = copyindx; !(i > gridallcode.VisibleRowCount - 1); i++)
-                                gridallcode.SetCellValue(i, Columnname, e.Value.ToString());
+                                gridallcode.SetCellValue(i, Columnname, e.Value == null ? null : e.Value.ToString());
                         }
                     }
 
