@@ -1498,7 +1498,9 @@ namespace FenraTo.Master.ClientMaster
         }
         void loWebSrv_ClientQuerySaveCompleted(object sender, System.ComponentModel.AsyncCompletedEventArgs e)
         {
-            MessageHelper.Show("File UpLoaded Sucessfully");
+            IsLoading = false;
+            if (DeCompressor.ErrorHandle(e.Error, "Error Message", null, ""))
+                MessageHelper.Show("File UpLoaded Sucessfully");
 
         }
         /// <summary>
@@ -1599,7 +1601,7 @@ namespace FenraTo.Master.ClientMaster
                 grConLDDetails.Columns.Add(gc);
 
                 // Filter columns follow the fixed ones in mobj order. The first field maps to
-                // str10 with a zone filter, str8 with only a region filter, and str4 otherwise.
+                // str10 with a zone or region filter, and str4 otherwise.
                 // Field n then maps to that start plus n.
                 for (int loop = 0; loop < mobj.Count; loop++)
                 {
@@ -1610,7 +1612,7 @@ namespace FenraTo.Master.ClientMaster
                     if (lnEntireZone == 0)
                         gc.FieldName = "str" + (loop + 10);
                     else if (lnEntireRegion == 0)
-                        gc.FieldName = "str" + (loop + 8);
+                        gc.FieldName = "str" + (loop + 10);
 
                     gc.Width = 100;
 
