@@ -708,6 +708,7 @@ namespace FenraTo.Master.ClientMaster
                 }
                 else
                 {
+                    objmodCc = new List<ModClientCodeChange>();
                     for (int liIndex = 0; liIndex <= grConCodeChange.VisibleRowCount - 1; liIndex++)
                     {
                         objmodCc.Add(new ModClientCodeChange()
@@ -2010,7 +2011,7 @@ namespace FenraTo.Master.ClientMaster
                         mClient.GetClientScripnNameAsync("CLIENT", lcClientCode);
                     }
                 }
-                else if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)) && (e.Column).FieldName == "CNEWCLIENTCODE")
+                else if (!string.IsNullOrWhiteSpace(Convert.ToString(e.Value)) && (e.Column).FieldName == "CNEWCLIENTCODE")
                 {
                     string lcnewclientcode = (string)grConCodeChange.GetCellValue(grVwCodeChange.FocusedRowHandle, "CNEWCLIENTCODE");
                     if (lcnewclientcode.Trim() != string.Empty)
