@@ -15,6 +15,7 @@ namespace FenraTo.Master.ClientMaster.DalvezoClientMasterView
     {
         MasterServiceClient proxy;
         List<ModClient> _mClientList = null;
+        object _pendingDetailState = null;
         /// <summary>
         /// Loading of the client list starts when the screen is constructed, so paging depends on
         /// that response.
@@ -74,12 +75,17 @@ namespace FenraTo.Master.ClientMaster.DalvezoClientMasterView
 
             // The handler is added for each request and removed when it completes, so each
             // response is handled once.
+            object requestState = new object();
+            _pendingDetailState = requestState;
+            proxy.getClientDetailViewCompleted -= new EventHandler<getClientDetailViewCompletedEventArgs>(proxy_getClientDetailViewCompleted);
             proxy.getClientDetailViewCompleted += new EventHandler<getClientDetailViewCompletedEventArgs>(proxy_getClientDetailViewCompleted);
-            proxy.getClientDetailViewAsync(modClient, null);
+            proxy.getClientDetailViewAsync(modClient, requestState);
         }
 
         void proxy_getClientDetailViewCompleted(object sender, getClientDetailViewCompletedEventArgs e)
         {
+            if (e.UserState != _pendingDetailState)
+                return;
             proxy.getClientDetailViewCompleted -= new EventHandler<getClientDetailViewCompletedEventArgs>(proxy_getClientDetailViewCompleted);
             IsLoading = false;
             ModDalvezoCMView theResult = new ModDalvezoCMView();
