@@ -564,28 +564,28 @@ namespace FenraTo.Master.ClientMaster
                         case "gcMarginInd":
                             // Breaking this rule only shows a message. lbMarginIndicator stays
                             // true, so the row edit is not cancelled.
-                            if (Convert.ToInt16(e.CellValue) > 2)
+                            if (Convert.ToInt16(e.Value) > 2)
                                 MessageHelper.Show("Margin Indicator cannot be greater than 2 ");
                             break;
                         case "gceClmarginperc":
-                            // The check reads the row object, not e.Value, so it tests the value
-                            // the row already holds, not the value being typed.
-                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(loCurrentRow.nClienmarginperc) == 0 ? false : true) : true;
+                            // The check reads e.Value, so it tests the value being typed, not
+                            // the value the row already holds.
+                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(e.Value) == 0 ? false : true) : true;
                             if (!lbMarginIndicator)
                                 MessageHelper.Show("Client Margin should be greater than 0 when Margin Indicator is not 0 ");
                             break;
                         case "gceMTFMargperc":
-                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(loCurrentRow.nMTFMarginperc) == 0 ? false : true) : true;
+                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(e.Value) == 0 ? false : true) : true;
                             if (!lbMarginIndicator)
                                 MessageHelper.Show("MTF Margin should be greater than 0 when Margin Indicator is not 0 ");
                             break;
                         case "gcePTSTMargperc":
-                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(loCurrentRow.nPTSTMarginperc) == 0 ? false : true) : true;
+                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(e.Value) == 0 ? false : true) : true;
                             if (!lbMarginIndicator)
                                 MessageHelper.Show("PTST Margin should be greater than 0 when Margin Indicator is not 0 ");
                             break;
                         case "gceDelMargperc":
-                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(loCurrentRow.nDeliverymarginpercentage) == 0 ? false : true) : true;
+                            lbMarginIndicator = Convert.ToInt16(loCurrentRow.nMarginIndicator) > 0 ? (Convert.ToDouble(e.Value) == 0 ? false : true) : true;
                             if (!lbMarginIndicator)
                                 MessageHelper.Show("Delivery Margin should be greater than 0 when Margin Indicator is not 0 ");
                             break;
@@ -689,14 +689,15 @@ namespace FenraTo.Master.ClientMaster
 
         /// <summary>
         /// A plain O key applies the parameters. This handler reacts to KeyUp anywhere on the
-        /// screen, so typing the letter O into an editor also triggers it.
+        /// screen, but an O typed into a text editor is ignored.
         /// </summary>
         private void Form_Keydown(object sender, KeyEventArgs e)
         {
             switch (e.Key)
             {
                 case Key.O:
-                    RefreshData();
+                    if (!(e.OriginalSource is TextBox))
+                        RefreshData();
                     break;
             }
         }
@@ -1275,6 +1276,7 @@ namespace FenraTo.Master.ClientMaster
 
         void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
 
@@ -1292,6 +1294,8 @@ namespace FenraTo.Master.ClientMaster
                     loData.UpdatefrontndprefCompleted += new EventHandler<UpdatefrontndprefCompletedEventArgs>(loData_UpdatefrontndprefCompleted);
                     loData.UpdatefrontndprefAsync(lcXmlFileName);
                 }
+                else
+                    IsLoading = false;
                 myOperation.SetEnable(ButtonType.Save, false);
                 myOperation.SetEnable(ButtonType.Ok, true);
             }
