@@ -206,15 +206,14 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
 
         /// <summary>
         /// The accepted set depends on periodicity. Periodicities 1, 2, 7, 12 and 14 need -1 or
-        /// above. Periodicities 3, 4, 13 and 15 to 19 also exclude zero. Periodicity 6 needs zero
+        /// above. Periodicities 3 to 5, 13 and 15 to 19 also exclude zero. Periodicity 6 needs zero
         /// or above, and periodicities 8 to 11 reject only zero.
         /// </summary>
         public bool ValidateNetExposer(int periodicity, double NEMultiplier, System.Windows.Controls.Control txt = null)
         {
             bool validavariable_Name = false;
-            // Periodicity 5 has no case label in this switch. It falls through with the flag still
-            // false, so the call returns false and no message is shown. Any periodicity outside 1
-            // to 19 behaves the same way.
+            // A periodicity outside 1 to 19 has no case label in this switch. It falls through with
+            // the flag still false, so the call returns false and no message is shown.
             switch (periodicity)
             {
                 case 1:
@@ -248,6 +247,13 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     else
                         validavariable_Name = true;
                     break;               
+
+                case 5:
+                    if (NEMultiplier == 0 || NEMultiplier < -1)
+                        MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 5", "Message", txt);
+                    else
+                        validavariable_Name = true;
+                    break;
 
                 case 6:
                     // Any negative fails, -1 included, while zero passes.
@@ -342,7 +348,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                         validavariable_Name = true;
                     break;
             }
-            // Remains false when no case matched, including periodicity 5.
+            // Remains false when no case matched.
             return validavariable_Name;
         }
 
