@@ -183,10 +183,15 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
 
                 MarginParameterLimits selectedRow = gvExchangeSegment.FocusedRowData.Row as MarginParameterLimits;
                 lolist = new List<MarginParameterLimits>();
-                // This assumes the grid is bound to a List of MarginParameterLimits. It throws if
-                // ItemsSource is null, which happens before the first load or after a save clears
-                // the grid.
+                // This assumes the grid is bound to a List of MarginParameterLimits. ItemsSource is
+                // null before the first load or after a save clears the grid, and then nothing is
+                // ticked.
                 lolist = grEquateLimits.ItemsSource as List<MarginParameterLimits>;
+                if (lolist == null)
+                {
+                    IsLoading = false;
+                    return;
+                }
 
                 // When VisibleRowCount equals the list count, no filter is active, so every row
                 // can be ticked without looking at the view.
@@ -232,6 +237,11 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                 var selectedRow = gvExchangeSegment.FocusedRowData.Row as MarginParameterLimits;
                 lolist = new List<MarginParameterLimits>();
                 lolist = grFrontEndLimits.ItemsSource as List<MarginParameterLimits>;
+                if (lolist == null)
+                {
+                    IsLoading = false;
+                    return;
+                }
 
                 if (lolist.Count == grFrontEndLimits.VisibleRowCount)
                 {
@@ -273,6 +283,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                 var selectedRow = gvExchangeSegment.FocusedRowData.Row as MarginParameterLimits;
                 lolist = new List<MarginParameterLimits>();
                 lolist = grEquateLimits.ItemsSource as List<MarginParameterLimits>;
+                if (lolist == null) return;
 
                 lolist.ForEach(x => { x.Check = false; });
 
@@ -285,6 +296,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                 var selectedRow = gvExchangeSegment.FocusedRowData.Row as MarginParameterLimits;
                 lolist = new List<MarginParameterLimits>();
                 lolist = grFrontEndLimits.ItemsSource as List<MarginParameterLimits>;
+                if (lolist == null) return;
 
                 lolist.ForEach(x => { x.Check = false; });
 
@@ -329,10 +341,9 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                 case "colMarginOrderAllowed":
                     validationCheck = oGSHelper.ValidatTZTAllowed(Convert.ToDouble(e.Value), grEquateLimits);
                     grEquateLimits.CurrentColumn = grEquateLimits.Columns[e.Column.FieldName];
-                    // The edited cell is set back to 0 no matter what the check returns. The value
-                    // written on the following line is separate from e.Value, which is what the
-                    // grid commits.
-                    grEquateLimits.SetCellValue(grEquateLimits.View.FocusedRowHandle, grEquateLimits.Columns[e.Column.FieldName], 0);
+                    // The edited cell is set back to 0 only when the helper check fails.
+                    if (!validationCheck)
+                        grEquateLimits.SetCellValue(grEquateLimits.View.FocusedRowHandle, grEquateLimits.Columns[e.Column.FieldName], 0);
                     break;
             }
 
@@ -420,8 +431,12 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// <param name="e"></param>
         private void lookupFamily_PopupClosed(object sender, ClosePopupEventArgs e)
         {
-            // Unlike the other lookups, there is no null check here. Closing this popup before the
-            // family list has loaded throws.
+            // As with the other lookups, nothing is done if the family list has not loaded.
+            if (this.lookupFamily.ItemsSource == null)
+            {
+                return;
+            }
+
             listFamily = this.lookupFamily.ItemsSource as List<GetFamilyMaster>;
             selectedFamily = string.Join(",", listFamily.Where(x => x.NSelect).Select(y => y.OOWNCODE));
             this.lookupFamily.Text = selectedFamily;
@@ -525,8 +540,12 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// <param name="e"></param>
         private void lookUpRelation_PopupClosed(object sender, ClosePopupEventArgs e)
         {
-            // No null check is made here. This throws if the relation popup closes before the
-            // relation list has loaded.
+            // Nothing is done if the relation popup closes before the relation list has loaded.
+            if (this.lookUpRelation.ItemsSource == null)
+            {
+                return;
+            }
+
             listRelation = this.lookUpRelation.ItemsSource as List<GetRelationshipMaster>;
             selectedRelation = string.Join(",", listRelation.Where(x => x.NSelect).Select(y => y.OOWNCODE));
             this.lookUpRelation.Text = selectedRelation;
@@ -1767,6 +1786,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
 
                 lgMarginParam.DataContext = null;
                 this.grEquateLimits.ItemsSource = null;
+                this.grFrontEndLimits.ItemsSource = null;
 
                 _listRule = grExchangeSegment.ItemsSource as List<MarginParameterLimits>;
                 foreach (var item in _listRule)
@@ -1907,6 +1927,10 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                 proxy.GetMarginDetailsAsync(e.ItemInfo.Name, "", tcZFilter, tcZonefilter, tcRegionFilter, tcRegionfilter,
                                         tcbranchFilter, branchCode, tcFMFilter, familyCode, tcDFilter, tcDealerfilter, tcTeamFilter, tcTeamfilter,
                                         tcIntroFilter, tcIntrofilter, tcRelationFilter, tcRelationfilter, tcSGFilter, subFamilyCode, formtype, isIgnoe);
+            }
+            else
+            {
+                IsLoading = false;
             }
         }
 
