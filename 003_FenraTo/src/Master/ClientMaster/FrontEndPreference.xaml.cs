@@ -332,9 +332,9 @@ namespace FenraTo.Master.ClientMaster
                 case "nCrforsale":
                     flag = oGSHelper.ValidatTZTAllowed(Convert.ToDouble(e.Value), grEquatePreferenceDetails);
                     grEquatePreferenceDetails.CurrentColumn = grEquatePreferenceDetails.Columns[e.Column.FieldName];
-                    // The edited cell is set back to 0 after the helper check, whatever the helper
-                    // returned.
-                    grEquatePreferenceDetails.SetCellValue(grEquatePreferenceDetails.View.FocusedRowHandle, grEquatePreferenceDetails.Columns[e.Column.FieldName], 0);
+                    // The edited cell is set back to 0 only when the helper check fails.
+                    if (!flag)
+                        grEquatePreferenceDetails.SetCellValue(grEquatePreferenceDetails.View.FocusedRowHandle, grEquatePreferenceDetails.Columns[e.Column.FieldName], 0);
                     break;
             }
 
@@ -1348,7 +1348,7 @@ namespace FenraTo.Master.ClientMaster
                                 y.rowState = "U";
                                 // nAllowpoaQty and nStockforDelSell are parsed as Int16, so text
                                 // outside -32768..32767 or with a decimal part throws and the
-                                // catch below leaves the grid unbound.
+                                // catch below binds the grid again and shows the message.
                                 y.nAllowpoaQty = Convert.ToInt16(txtpoaqty.Text);
                                 y.nCrforsale = Convert.ToInt32(txtCrforSale.Text);
                                 y.nStockforDelSell = Convert.ToInt16(txtstkforDelcell.Text);
@@ -1368,7 +1368,9 @@ namespace FenraTo.Master.ClientMaster
             catch (Exception ex)
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                grEquatePreferenceDetails.ItemsSource = _listMarginDetailsResult;
                 grEquatePreferenceDetails.ShowLoadingPanel = false;
+                MessageHelper.Show(ex.Message);
             }
         }
         /// <summary>
