@@ -32,7 +32,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                 }
                 GridColumnGenerator();
                 //fill data of this User's Client Code
-                ControlDisable();
+                if (lc_Mode != "I") ControlDisable();
                 // Details load only when there is a client code and the mode is blank. In insert
                 // mode ("I") the fields stay empty.
                 if (!string.IsNullOrWhiteSpace(app.ClientCode) && string.IsNullOrWhiteSpace(lc_Mode))
