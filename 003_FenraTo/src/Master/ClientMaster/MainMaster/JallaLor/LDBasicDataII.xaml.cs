@@ -60,6 +60,8 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                 // calls do not stack handlers on one client.
                 lc_ServiceClient.getjallaLorIICompleted += (src, e) =>
                 {
+                    try
+                    {
                     List<Model.BackOfficeDataIISC> lc_clientDetails = new List<Model.BackOfficeDataIISC>();
                     // The && short-circuits, so Execute runs only when ErrorHandle reports no
                     // service error. If Execute fails, the controls keep whatever they showed
@@ -81,8 +83,8 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                                 // month: "05/03/2020" gives 5 March 2020, while "5/3/2020" throws
                                 // a FormatException, and a null string throws an
                                 // ArgumentNullException. This code runs later on completion,
-                                // outside the try block around the async call, so that catch does
-                                // not handle these exceptions.
+                                // outside the try block around the async call; the try inside
+                                // this handler logs these exceptions and skips the fields after.
                                 if (lc_clientDetails.FirstOrDefault().dtofissue != "")
                                 {
                                     dtpDateOfIssue.EditValue = DateTime.ParseExact(lc_clientDetails.FirstOrDefault().dtofissue, "dd/MM/yyyy", new CultureInfo("en-GB"));
@@ -143,6 +145,11 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                                 cboStatus.Text = lc_clientDetails.FirstOrDefault().cauthstatus;
                             }
                         }
+                    }
+                    }
+                    catch (Exception exc)
+                    {
+                        LDErrorWriter.LDErrorWriter.WriteToErrorLog(exc.Message, exc.StackTrace, MethodBase.GetCurrentMethod().Name);
                     }
                 };
                 lc_ServiceClient.getjallaLorIIAsync(tcClientCode);
@@ -278,10 +285,10 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                 txtFundsManagerCD.Text = ""; txtSEBI.Text = ""; txtExchCode.Text = "";
                 cboAuthorizationtype.Text = ""; cboStatus.Text = "";
                 chkPersonVerification.IsChecked = false; chkSTPTradeBreakUp.IsChecked = false;
-                dtpDateOfIssue.EditValue = false; dtpDateOfExp.EditValue = false;
-                dtpDlDateOfIssue.EditValue = false; dtpDlDateOfExp.EditValue = false;
-                dtpRationDateOfIssue.EditValue = false; dtpRDateOfIssue.EditValue = false;
-                dtpVDateOfIssue.EditValue = false;
+                dtpDateOfIssue.EditValue = null; dtpDateOfExp.EditValue = null;
+                dtpDlDateOfIssue.EditValue = null; dtpDlDateOfExp.EditValue = null;
+                dtpRationDateOfIssue.EditValue = null; dtpRDateOfIssue.EditValue = null;
+                dtpVDateOfIssue.EditValue = null;
 
             }
             catch (Exception ex)
