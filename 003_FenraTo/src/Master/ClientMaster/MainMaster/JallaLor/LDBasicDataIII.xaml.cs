@@ -50,17 +50,17 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                 // existing client. Changing app.Current_UserMode later does not update this
                 // screen.
                 lc_Mode = app.Current_UserMode;
+                // This runs before ReadOnlyFalse in every mode, so every field listed in
+                // ControlDisable starts read-only.
+                ControlDisable();
                 if (lc_Mode == "I")
                 {
                     #region LC_Mode is I
-                    // In insert mode the fields are cleared and given masks and hints before
+                    // In insert mode the fields are cleared and given masks and hints after
                     // ControlDisable runs.
                     ReadOnlyFalse();
                     #endregion
                 }
-                // This runs after ReadOnlyFalse in every mode, so every field listed in
-                // ControlDisable is read-only when the constructor finishes.
-                ControlDisable();
                 //// Client Code Set
                 if (!string.IsNullOrWhiteSpace(app.ClientCode) && string.IsNullOrWhiteSpace(lc_Mode))
                 {
@@ -114,9 +114,10 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                                 {
                                     // The date is parsed exactly as day/month/year with en-GB
                                     // rules. For example, "05/03/2021" becomes 5 March 2021. Text
-                                    // in any other layout makes ParseExact throw a
-                                    // FormatException.
-                                    dtpDateOfAgreement.EditValue = DateTime.ParseExact(FinalData.FirstOrDefault().dtofAggrement, "dd/MM/yyyy", new CultureInfo("en-GB")); ;
+                                    // in any other layout leaves the date editor as it was.
+                                    DateTime ldtAgreement;
+                                    if (DateTime.TryParseExact(FinalData.FirstOrDefault().dtofAggrement, "dd/MM/yyyy", new CultureInfo("en-GB"), DateTimeStyles.None, out ldtAgreement))
+                                        dtpDateOfAgreement.EditValue = ldtAgreement;
                                 }
                                 txtAdd1.Text = FinalData.FirstOrDefault().add1;
                                 txtAdd2.Text = FinalData.FirstOrDefault().add2;
@@ -181,7 +182,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
         #region ControlDisable
 
         /// <summary>
-        /// Makes every field on the screen read-only. The constructor calls this last in every
+        /// Makes every field on the screen read-only. The constructor calls this first in every
         /// mode.
         /// </summary>
         public void ControlDisable()
