@@ -33,10 +33,12 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                 {
                     ReadOnlyFalse();
                 }
-                // ControlDisable runs after ReadOnlyFalse, so every field ends up read-only even
-                // in insert mode. The editable state set by ReadOnlyFalse is overwritten here,
-                // which makes the screen read-only in every mode.
-                ControlDisable();
+                // ControlDisable runs only outside insert mode, so insert mode keeps the editable
+                // state set by ReadOnlyFalse and every other mode is read-only.
+                else
+                {
+                    ControlDisable();
+                }
                 
                 // Data is loaded only when a client code is present and no user mode is set. In
                 // insert mode ("I") nothing is fetched, so the cleared fields and input hints stay
@@ -100,15 +102,15 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                             cboNomPrefix.Text = BasicDataiv.FirstOrDefault().CPREFIX;
                             cboNRelationship.Text = BasicDataiv.FirstOrDefault().CRELATION;
                             txtNomPan.Text = BasicDataiv.FirstOrDefault().CPANNO;
-                            // An empty string skips the date, leaving the previous value in the
-                            // editor. A null string still passes this test and reaches ParseExact.
-                            if (BasicDataiv.FirstOrDefault().DDATEOFBIRTH != "")
+                            // An empty or null string skips the date, leaving the previous value in
+                            // the editor.
+                            if (!string.IsNullOrEmpty(BasicDataiv.FirstOrDefault().DDATEOFBIRTH))
                             {
                                 // The date must be exactly day/month/four-digit year, as in
-                                // "05/09/1990". Any other layout throws and is caught by the outer
-                                // catch of the handler's caller only if it runs synchronously, so
-                                // the remaining fields may stay unfilled.
-                                dtpNomDob.EditValue = DateTime.ParseExact(BasicDataiv.FirstOrDefault().DDATEOFBIRTH, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+                                // "05/09/1990". Any other layout leaves the date editor as it was.
+                                DateTime ldtNomDob;
+                                if (DateTime.TryParseExact(BasicDataiv.FirstOrDefault().DDATEOFBIRTH, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"), System.Globalization.DateTimeStyles.None, out ldtNomDob))
+                                    dtpNomDob.EditValue = ldtNomDob;
                             }
                             chkNomIs.IsChecked = BasicDataiv.FirstOrDefault().NMINORFLAG == 0 ? false : true;
                             txtNomAddress.Text = BasicDataiv.FirstOrDefault().CADD1;
@@ -150,7 +152,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
 
         /// <summary>
         /// Makes every editor on the screen read-only, including txtRelshipCode. The constructor
-        /// always calls this, so it runs in every mode.
+        /// calls this in every mode except insert mode.
         /// </summary>
         public void ControlDisable()
         {
