@@ -314,7 +314,10 @@ namespace FenraTo.Master.ClientMaster.MainMaster.LDKra
                             // Index 16 holds the default POS code. Its first entry's Str1 prefills
                             // the POS code box.
                             var Postcode = DeCompressor.Execute<List<tblld>>(GetQuery[16].ListItem);
-                            txtpPOSCode.Text = Postcode.FirstOrDefault().Str1;
+                            if (Postcode.Count > 0)
+                            {
+                                txtpPOSCode.Text = Postcode.FirstOrDefault().Str1;
+                            }
 
                         }
                     };
