@@ -78,7 +78,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.LDKra
                         {
                             // Only the first row of the result is shown, since this screen holds
                             // the details of a single second holder.
-                            if (loDlList != null)
+                            if (loDlList != null && loDlList.Count > 0)
                             {
                                 List<SecondHolder> loSH = loDlList;
                                 // Lookup combos are filled through Text rather than a selected
