@@ -88,7 +88,7 @@ namespace FenraTo.Master.ClientMaster.MainMaster.LDKra
                     List<SecondHolder> lst_SecondHolder = new List<SecondHolder>();
                     if (DeCompressor.ErrorHandle(e.Error, "", null) &&
                         DeCompressor.Execute(e.Result, out lst_SecondHolder, false))
-                        if (lst_SecondHolder != null)
+                        if (lst_SecondHolder != null && lst_SecondHolder.Count > 0)
                         {
                             var lst = lst_SecondHolder;
                             cbotCorrAddProofID.Text = lst.FirstOrDefault().ccorraddproof;
