@@ -294,6 +294,7 @@ namespace FenraTo.Master.ClientMaster.OrderPassonVariation
             }
             catch (Exception ex)
             {
+                IsLoading = false;
                 MessageHelper.Show(ex.Message);
             }
         }
@@ -319,8 +320,9 @@ namespace FenraTo.Master.ClientMaster.OrderPassonVariation
                         tcMainFileName = ofd.FileName;
                         IsLoading = true;
                         // Returns null if opening the file fails; the upload then never starts and
-                        // IsLoading stays set.
+                        // IsLoading is cleared.
                         iFleUploadName = UploadFile(new System.IO.FileInfo(ofd.FileName), ofd.FileName, UploadProgressBar, "btnPath1");
+                        if (iFleUploadName == null) IsLoading = false;
                     }
                     UploadProgressBar = null;
                     ofd = null;
@@ -423,6 +425,7 @@ namespace FenraTo.Master.ClientMaster.OrderPassonVariation
         private void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
 
