@@ -222,7 +222,7 @@ new REkycBankGridDetails()
                                 // from the stored CTEMP value in the same row. Rows where they
                                 // match keep the default background.
                                 FormatCondition fc = new FormatCondition();
-                                fc.FieldName = "CTEMPBANKNAME";
+                                fc.FieldName = "CBANKNAME";
                                 fc.Expression = "[CBANKNAME] != [CTEMPBANKNAME] ";
                                 fc.Format = new Format { Background = Brushes.Yellow };
                                 dgvBankDetails.FormatConditions.Add(fc);
@@ -266,9 +266,9 @@ new REkycBankGridDetails()
                             }
                         }
                     }
-                    // The grid is bound to the same list that is being filled. Rows added later in
-                    // the loop appear in the same list.
-                    BankDetailContext = _ListBankGridDEtails;
+                    // The grid is bound to a new copy of the list being filled, so each pass
+                    // rebinds it with every row added so far.
+                    BankDetailContext = _ListBankGridDEtails.ToList();
 
                 }
             }
@@ -659,22 +659,22 @@ new REkycBankGridDetails()
 
             if (Oldadd != Newadd)
             {
-                // Lookup fields hold codes but show descriptions. The requested code must be
-                // present in the matching list, because the first match is read without a check.
+                // Lookup fields hold codes but show descriptions. A requested code that is not
+                // present in the matching list is shown as it is.
                 if (controlname == "leCorrAddressProof" || controlname == "lePerAddressProof")
                 {
                     List<string> Selectedadd = _lisrleCorrAddressProof.Where(c => c.CCoraddressproofcode == Newadd).Select(c => c.CCoraddressproofdesc).ToList();
-                    Currentadd = Selectedadd[0];
+                    Currentadd = Selectedadd.Count > 0 ? Selectedadd[0] : Newadd;
                 }
                 else if (controlname == "leNationality")
                 {
                     List<string> Selectedadd = _listNationalitylookup.Where(c => c.Cnationalitycode == Newadd).Select(c => c.Cnationalitydesc).ToList();
-                    Currentadd = Selectedadd[0];
+                    Currentadd = Selectedadd.Count > 0 ? Selectedadd[0] : Newadd;
                 }
                 else if (controlname == "leResiStatus")
                 {
                     List<string> Selectedadd = _listresidentialstatus.Where(c => c.Cresdstatuscode == Newadd).Select(c => c.Cresdstatusdesc).ToList();
-                    Currentadd = Selectedadd[0];
+                    Currentadd = Selectedadd.Count > 0 ? Selectedadd[0] : Newadd;
                 }
                 else
                 {
@@ -709,7 +709,7 @@ new REkycBankGridDetails()
                 if (controlname == "leNationality")
                 {
                     List<string> Selectedadd = _listNationalitylookup.Where(c => c.Cnationalitycode == Oldadd).Select(c => c.Cnationalitydesc).ToList();
-                    Currentadd = Selectedadd[0];
+                    Currentadd = Selectedadd.Count > 0 ? Selectedadd[0] : Oldadd;
                 }
                 else
                     Currentadd = Oldadd;
