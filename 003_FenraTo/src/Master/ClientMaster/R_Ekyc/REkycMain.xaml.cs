@@ -95,6 +95,7 @@ namespace FenraTo.Master.ClientMaster.R_Ekyc
         void GridColumnGenerator(List<Model.REkycSC> mContainer)
         {
             gridEkycmain.Columns.Clear();
+            gridEkycmain.ItemsSource = null;
             GridColumn dgh = new GridColumn();
             string strHeader = string.Empty, strBindings = string.Empty, strWidth = string.Empty,
                     strDataType = string.Empty, strAllowEditing = string.Empty, strEditTemplate = string.Empty, strVisibility = string.Empty;
