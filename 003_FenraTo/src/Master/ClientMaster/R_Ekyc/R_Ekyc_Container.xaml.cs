@@ -84,7 +84,7 @@ namespace FenraTo.Master.ClientMaster.R_Ekyc
 
 					// A name such as "a.zip" becomes "a.pdf", so the archive is expected to hold a
 					// PDF with the same base name. A non-zip name is used unchanged.
-					DisplayPDF(bllBase.getDownloadPath() + e.Result.ZipName.Replace(".zip", ".pdf"));
+					DisplayPDF(bllBase.getDownloadPath() + System.Text.RegularExpressions.Regex.Replace(e.Result.ZipName, @"\.zip", ".pdf", System.Text.RegularExpressions.RegexOptions.IgnoreCase));
 				}
 		}
 
@@ -132,7 +132,7 @@ namespace FenraTo.Master.ClientMaster.R_Ekyc
 		private void _MasterProxy_SaveREkycDetailsCompleted(object sender, SaveREkycDetailsCompletedEventArgs e)
 		{
 			this.IsLoading = false;
-			_MasterProxy.SaveREkycDetailsCompleted -= new EventHandler<SaveREkycDetailsCompletedEventArgs>(_MasterProxy_SaveREkycDetailsCompleted);
+			((MasterServiceClient)sender).SaveREkycDetailsCompleted -= new EventHandler<SaveREkycDetailsCompletedEventArgs>(_MasterProxy_SaveREkycDetailsCompleted);
 			if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
 			{
 				MessageHelper.Show(e.Result, "Save Data");
