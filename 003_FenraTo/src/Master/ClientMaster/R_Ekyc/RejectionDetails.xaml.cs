@@ -43,7 +43,7 @@ namespace FenraTo.Master.ClientMaster.R_Ekyc
 		{
 			this.IsLoading = false;
 			// Unsubscribing here keeps a reused proxy from raising this handler twice.
-			_MasterProxy.SaveREkycDetailsCompleted -= new System.EventHandler<SaveREkycDetailsCompletedEventArgs>(_MasterProxy_SaveREkycDetailsCompleted);
+			((MasterServiceClient)sender).SaveREkycDetailsCompleted -= new System.EventHandler<SaveREkycDetailsCompletedEventArgs>(_MasterProxy_SaveREkycDetailsCompleted);
 			// The success message is shown only when ErrorHandle reports no error.
 			if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
 			{
