@@ -209,6 +209,7 @@ namespace FenraTo.Master.ClientMaster
             catch (Exception ex)
             {
 
+                IsLoading = false;
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
@@ -221,6 +222,7 @@ namespace FenraTo.Master.ClientMaster
         /// <param name="e"></param>
         private void UploadProgressBar_UploadError(object sender, UploadErrorEventArgs e)
         {
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
 
@@ -268,6 +270,11 @@ namespace FenraTo.Master.ClientMaster
             _MasterProxy = ServiceFactory.CreateMasterClient();
             getClientListCrietria vScanUploadDtl = new getClientListCrietria();
             vScanUploadDtl = gridScanDocumentDetail.SelectedItem as getClientListCrietria;
+            if (vScanUploadDtl == null)
+            {
+                IsLoading = false;
+                return;
+            }
             _MasterProxy.GetScanUploadImageCompleted += new EventHandler<GetScanUploadImageCompletedEventArgs>(_MasterProxy_GetScanUploadImageCompleted);
             // The third argument is FIBSACCT and PROOFID joined with " - ". For example, "A12" and
             // "P7" become "A12 - P7".
@@ -555,8 +562,8 @@ namespace FenraTo.Master.ClientMaster
         {
             GridColumnGenerator();
             gcSearch.IsRefreshClick = false;
-            // This is attached on every search, so after n searches one radio click sends n
-            // requests.
+            // Detached first, so one radio click sends one request however often search runs.
+            gcSearch.RadioButtonChecked -= new EventHandler(gc_RadioButtonChecked);
             gcSearch.RadioButtonChecked += new EventHandler(gc_RadioButtonChecked);
             gcSearch.ShowDialog();
         }
