@@ -108,7 +108,7 @@ namespace FenraTo.Master.ClientMaster
             {
                 viewScripvaluatn.CellValueChanged -= new CellValueChangedEventHandler(viewScripvaluatn_CellValueChanged);
                 viewScripvaluatn.FocusedColumnChanged -= new FocusedColumnChangedEventHandler(viewScripvaluatn_FocusedColumnChanged);
-                scripvalidcd(listScrip[rowhandle].CSCRIPCODE.ToString());
+                scripvalidcd(listScrip[rowhandle].CSCRIPCODE);
             }
             else if (e.Column.FieldName != "CSCRIPCODE")
             {
@@ -191,10 +191,15 @@ namespace FenraTo.Master.ClientMaster
                 rowhandle = ScripSelected.rowhandle;
             }
             viewScripvaluatn.FocusedColumnChanged -= new FocusedColumnChangedEventHandler(viewScripvaluatn_FocusedColumnChanged);
+            bool validating = false;
             if (e.OldColumn.FieldName == "CSCRIPCODE" && e.Source.FocusedRowData.Row != null)
             {
                 if (string.IsNullOrWhiteSpace(listScrip[rowhandle].CSCRIPNAME))
-                    scripvalidcd(listScrip[rowhandle].CSCRIPCODE.ToString());
+                {
+                    viewScripvaluatn.CellValueChanged -= new CellValueChangedEventHandler(viewScripvaluatn_CellValueChanged);
+                    validating = true;
+                    scripvalidcd(listScrip[rowhandle].CSCRIPCODE);
+                }
                 if (string.IsNullOrWhiteSpace(listScrip[rowhandle].CSCRIPCODE))
                 {
                     listScrip[rowhandle].CSCRIPNAME = string.Empty;
@@ -202,7 +207,8 @@ namespace FenraTo.Master.ClientMaster
                 }
             }
 
-            viewScripvaluatn.FocusedColumnChanged += new FocusedColumnChangedEventHandler(viewScripvaluatn_FocusedColumnChanged);
+            if (!validating)
+                viewScripvaluatn.FocusedColumnChanged += new FocusedColumnChangedEventHandler(viewScripvaluatn_FocusedColumnChanged);
             #endregion
         }
         /// <summary>
