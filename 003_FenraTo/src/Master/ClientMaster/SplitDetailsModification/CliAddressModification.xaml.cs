@@ -346,8 +346,8 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     if (loClientCodeCheck)
                     {
                         MessageHelper.Show("Client Code not Found ", "Message Box", this.txtClientcode);
-                        return;
                     }
+                    return;
                 }
 
                 //  Country
@@ -369,7 +369,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     }
                 }
 
-                if (cbocorcountry.ItemsSource != null && loTaxQues.Count == 0)
+                if (cbocorcountry.ItemsSource != null && loTaxQues.Count > 0)
                 {
                     loCountryName = loTaxQues[0].CORCOUNTRY.ToString().Trim();
                     List<getcliaddressmodification> lcCountry = cbocountry.ItemsSource as List<getcliaddressmodification>;
@@ -385,7 +385,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     }
                 }
 
-                if (cbocorCity.ItemsSource != null && loTaxQues.Count == 0)
+                if (cbocorCity.ItemsSource != null && loTaxQues.Count > 0)
                 {
                     string lcCityname = loTaxQues[0].CORCITY.ToString().Trim();
                     List<getcliaddressmodification> lcCity = cbocorCity.ItemsSource as List<getcliaddressmodification>;
@@ -403,7 +403,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     }
                 }
 
-                if (cboCity.ItemsSource != null && loTaxQues.Count == 0)
+                if (cboCity.ItemsSource != null && loTaxQues.Count > 0)
                 {
                     string lcCityname = loTaxQues[0].CITY.ToString().Trim();
                     List<getcliaddressmodification> lcCity = cboCity.ItemsSource as List<getcliaddressmodification>;
@@ -627,10 +627,10 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             // ParseExact accepts only the dd/MM/yyyy shape, after Helper.year4Dig has reshaped the
             // display text. Text in any other shape throws here, and the catch in
             // btnBasic_SaveClick stops the save.
-            DateTime lcDate = DateTime.ParseExact(Helper.year4Dig(dtproofdate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+            DateTime lcDate = string.IsNullOrWhiteSpace(dtproofdate.Text) ? new DateTime() : DateTime.ParseExact(Helper.year4Dig(dtproofdate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
             // This follows the same dd/MM/yyyy rule as the permanent proof date above, with the
             // same failure path.
-            DateTime lcAddDate = DateTime.ParseExact(Helper.year4Dig(dtaddressproofdate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
+            DateTime lcAddDate = string.IsNullOrWhiteSpace(dtaddressproofdate.Text) ? new DateTime() : DateTime.ParseExact(Helper.year4Dig(dtaddressproofdate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
             Int32 lnSameAdd = (chkSameAs.IsChecked == true) ? 1 : 0;
             CliAddModificationParam loData = new CliAddModificationParam()
             {
@@ -659,7 +659,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 iccorrcountry = lcCorCountry,
                 iccorrstate = lcCorState,
                 iccorrcity = lcCorCity,
-                incorrpincode = Convert.ToInt32(txtcorpin.Text),
+                incorrpincode = string.IsNullOrWhiteSpace(txtcorpin.Text) ? 0 : Convert.ToInt32(txtcorpin.Text),
                 inftpdir = txtftp.Text,
                 icemail = lcEmail,
                 icemailcc = lcEmailcc,
@@ -1028,6 +1028,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.OptionHistoryCompleted += new System.EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
                 mOptionHistory.OptionHistoryAsync("Master", "Master - Client Masters - Split Details Modification - Address Modification - Search Click", 1381);
+                gcSearch.RadioButtonChecked -= new System.EventHandler(gc_RadioButtonChecked);
                 gcSearch.RadioButtonChecked += new System.EventHandler(gc_RadioButtonChecked);
                 GridColumnGenerator();
                 gcSearch.ShowDialog();
@@ -1314,6 +1315,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     cboState.Text = cbocorstate.Text;
                     cboCity.Text = cbocorCity.Text;
                     ctxtState.Text = ctxtCorState.Text;
+                    ctxtCity.Text = ctxtCorCity.Text;
                 }
             }
             catch (Exception ex)
