@@ -89,7 +89,8 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         public void setCashMArAc(string paramVal)
         {
             txtCashMargin.Text = paramVal;
-            loDXWindow.Close();
+            if (loDXWindow != null)
+                loDXWindow.Close();
         }
 
         /// <summary>
@@ -942,6 +943,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 IsLoading = false;
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                MessageHelper.Show(ex.Message);
             }
         }
 
@@ -989,7 +991,6 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         public void Dispose()
         {
             _Branchcode = null;
-            mClient = null;
             leBranch.PopupClosed -= leBranch_PopupClosed;
             chkFamily.Checked -= chkFamily_Checked;
             chkFamily.Unchecked -= chkFamily_Unchecked;
