@@ -297,6 +297,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 mOptionHistory.OptionHistoryAsync("Master",
                        "Client Master - Split Modification - UCC Details - Search Click", 1382, null);
 
+                gcSearch.RadioButtonChecked -= new EventHandler(gc_RadioButtonChecked);
                 gcSearch.RadioButtonChecked += new EventHandler(gc_RadioButtonChecked);
                 GridColumnGenerator();
                 gcSearch.ShowDialog();
@@ -351,11 +352,10 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         void _MasterProxy_getMinorCompleted(object sender, getMinorCompletedEventArgs e)
         {
             List<ListContainer> md = null;
-            // The first nominee and guardian contexts are cleared before the reply is read. They
-            // get a new value only when their list has a row, so this method expects at least one
-            // row for them.
-            MinorNomineeContext = null;
-            MinorGuardianContext = null;
+            // The first nominee and guardian contexts are reset to empty objects before the reply
+            // is read. They take the first row of their list when it has one.
+            MinorNomineeContext = new Model.MinorandNomineeDetailsSC();
+            MinorGuardianContext = new Model.MinorGuardianDetailsSC();
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute(e.Result, out md, false, "", ""))
             {
@@ -389,7 +389,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 // The share and proof text are set on the editors directly. The proof lookups get
                 // their ItemsSource only after Edit loads the master lists, so at this point a
                 // bound value would have nothing to match against.
-                if (NomineeMinorContext.Count > 0)
+                if (NomineeMinorContext != null && NomineeMinorContext.Count > 0)
                 {
                     // The "n2" format gives two decimals with group separators, e.g. 33.3 shows as
                     // "33.30" and 1250 as "1,250.00".
@@ -407,7 +407,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     else if (NomineeMinorContext[0].cNomineeProofID == "05")
                         leproofid.Text = "Demat Account ID";
                 }
-                if (SecondNomineeContext.Count > 0)
+                if (SecondNomineeContext != null && SecondNomineeContext.Count > 0)
                 {
                     ctxtshareper2.Text = Convert.ToDouble(SecondNomineeContext[0].n2ndNomineesharepper).ToString("n2");
                     if (SecondNomineeContext[0].c2ndNomineeProofID == "01")
@@ -421,7 +421,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     else if (SecondNomineeContext[0].c2ndNomineeProofID == "05")
                         leproofid2.Text = "Demat Account ID";
                 }
-                if (ThirdNomineeContext.Count > 0)
+                if (ThirdNomineeContext != null && ThirdNomineeContext.Count > 0)
                 {
                     ctxtshareper3.Text = Convert.ToDouble(ThirdNomineeContext[0].n3rdNomineesharepper).ToString("n2");
                     if (ThirdNomineeContext[0].c3rdNomineeProofID == "01")
