@@ -166,6 +166,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             crud.CancelFunc = new Func<bool>(() =>
             {
                 CurrCRUDState = "Cancel";
+                _loDelFlag = null;
                 this.IsLoading = false;
                 txtclname.IsEnabled = true;
                 txtcode.IsEnabled = true;
@@ -1150,11 +1151,18 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                             if (re == ErrorWindow.Result.Yes)
                             {
 
-                                // The Delete key follows the same rules as the menu item, except
-                                // that it does not check for demat records.
+                                // The Delete key follows the same rules as the menu item.
                                 if (this.grVwdpid.FocusedRowHandle == 0)
                                 {
                                     MessageHelper.Show("You can’t Delete the First Entry in the Grid Control");
+                                    return;
+                                }
+
+                                string _delDpCode = grConClientDPID.GetCellDisplayText(this.grConClientDPID.View.FocusedRowHandle, "CDPCDGRID");
+                                string _delDpId = Convert.ToString(grConClientDPID.GetFocusedRowCellValue("CDPIDGRID")).Trim();
+                                if (_loDematDetails != null && _loDematDetails.Any(i => i.DpCode.Trim() == _delDpCode.Trim() && i.DpId.Trim() == _delDpId))
+                                {
+                                    MessageHelper.Show("Client Dp Details cannot be Deleted as Records Exist");
                                     return;
                                 }
 
