@@ -72,14 +72,14 @@ namespace FenraTo.MainReport.TransactionBook
                         // The token range is inclusive at both ends: from 5 to 10 keeps tokens 5
                         // and 10. The bounds come from the tnTokenfrom and tnTokento fields, not
                         // from the text boxes.
-                        if (!string.IsNullOrWhiteSpace(ntxtTokenfrom.Text) && !string.IsNullOrWhiteSpace(ntxtTokenfrom.Text)) DemReq = _DematReq.Where(x => x.NTOKENNUMBER >= tnTokenfrom && x.NTOKENNUMBER <= tnTokento).ToList();
+                        if (!string.IsNullOrWhiteSpace(ntxtTokenfrom.Text) && !string.IsNullOrWhiteSpace(ntxtTokenfrom.Text)) DemReq = DemReq.Where(x => x.NTOKENNUMBER >= tnTokenfrom && x.NTOKENNUMBER <= tnTokento).ToList();
                         
                         if (!string.IsNullOrWhiteSpace(ccboStatus.Text))
                         {
                             // Status matches only on exact equality with the upper-cased combo
                             // display text.
                             string lcStatus = ccboStatus.DisplayText.ToString().ToUpper();
-                            DemReq = _DematReq.Where(x => x.CSTATUS == lcStatus).ToList();
+                            DemReq = DemReq.Where(x => x.CSTATUS == lcStatus).ToList();
                         }
 
                         // Columns are addressed by position, so reordering or inserting grid
@@ -208,6 +208,7 @@ namespace FenraTo.MainReport.TransactionBook
                        // item's name used by the other branches.
                        this._DayToDay.OTPNonConfSqOffsaveAsync(lcXmlFileName, lcprodtype, ltPayoutDate, lmprodcode, lcExchcode, lcGroupname, lcGroupcode, lnVallan, lcOperation);
                    }
+                   else this.IsLoading = false;
                 }
             }
             else if(OptionType.Equals("brGeneralDed2895"))
@@ -236,12 +237,13 @@ namespace FenraTo.MainReport.TransactionBook
                     this.mClient.getDosBasketCompleted += new System.EventHandler<FenraTo.MainReportProxy.getDosBasketCompletedEventArgs>(mClient_getDosBasketCompleted);
                     this.mClient.getDosBasketAsync(e.ItemInfo.Name, this.dtTransaction.DateTime, this._PrintOptionsSC.OutputIndex, this.lnCopies, this._PrintOptionsSC.cFileName, this.OptionType);
                 }
+                else this.IsLoading = false;
             }
             else if (OptionType == "brDematStock822")
             {
                 // The start and end dates must fall within the company's financial year; otherwise
                 // nothing is sent.
-                if (!Helper.DateCheck(this.dtStart, this.dtEnd, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true)) return;
+                if (!Helper.DateCheck(this.dtStart, this.dtEnd, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true)) { this.IsLoading = false; return; }
                 this._DayToDay = ServiceFactory.CreateDayToDayClient();
                 this._DayToDay.setDeleteStockTransferCompleted += new System.EventHandler<FenraTo.DayToDayProxy.setDeleteStockTransferCompletedEventArgs>(this._DayToDay_setDeleteStockTransferCompleted);
                 this._DayToDay.setDeleteStockTransferAsync(e.ItemInfo.Name);
@@ -301,8 +303,9 @@ namespace FenraTo.MainReport.TransactionBook
                 this.tcXmlFile = e.ItemInfo.Name;
                 // No scrip code is sent; the allocation comes from the uploaded file.
                 this.tcScripcode = string.Empty;
-                // Precondition: txtMarketrate holds a number readable in the current culture.
-                double tnMarketrate = Convert.ToDouble(this.txtMarketrate.Text);
+                // txtMarketrate is read as a number in the current culture; any other text stops the upload.
+                double tnMarketrate;
+                if (!double.TryParse(this.txtMarketrate.Text, out tnMarketrate)) { this.IsLoading = false; MessageHelper.Show("Enter a valid market rate"); return; }
               
 
                 this._DayToDay.saveipoallocCompleted += new EventHandler<FenraTo.DayToDayProxy.saveipoallocCompletedEventArgs>(this._DayToDay_saveipoallocCompleted);
