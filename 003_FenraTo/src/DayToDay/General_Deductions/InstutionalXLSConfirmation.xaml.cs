@@ -567,7 +567,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     if (buttonstate == "All")
                         contain = "";
                     mAddon.getClientlisttableCompleted += new EventHandler<FenraTo.AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
-                    mAddon.getClientlisttableAsync(tableID, tmpbutton, "Ldfibs", "Fibsacct1", contain, string.Empty, "Button");
+                    mAddon.getClientlisttableAsync(tableID, tmpbutton, "Ldfibs", "Fibsacct1", contain, string.Empty, "Oracle", "Button");
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
             }
