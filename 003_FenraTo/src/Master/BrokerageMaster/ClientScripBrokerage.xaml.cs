@@ -1360,7 +1360,7 @@ namespace FenraTo.Master.BrokerageMaster
 
                     //on Refresh call mClientSearch DataContext
                     mAddon.getClientlisttableCompleted += new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
-                    mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Button");
+                    mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Oracle", "Button");
 
                     mClientSearch.GridControl.ShowLoadingPanel = true;
                 }
@@ -2317,7 +2317,7 @@ namespace FenraTo.Master.BrokerageMaster
 
                     //on Refresh call mPSearchBox DataContext
                     mAddon.getClientlisttableCompleted += new EventHandler<AddonProxy.getClientlisttableCompletedEventArgs>(mClient_getClientlisttableCompleted);
-                    mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Button");
+                    mAddon.getClientlisttableAsync(IbtnNo, lnCond, "Ldfibs", "Fibsacct1", lc_SqlStr, "", "Oracle", "Button");
 
                     mPSearchBox.GridControl.ShowLoadingPanel = true;
                 }
