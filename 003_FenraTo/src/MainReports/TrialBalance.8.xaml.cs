@@ -157,7 +157,7 @@ namespace FenraTo.MainReports
                         OptionType == "PeriodicBlZoom" ||
                         OptionType == "BranchWise391" ||
                         OptionType == "BranchWise395" ||
-                        OptionType == "brStockExcha169")
+                        OptionType == "StockExcha169")
                         cls.Parameters["lcFinancialYear"].Value = PreFinancialYear;
                     else
                         cls.Parameters["lcFinancialYear"].Value = CurrentCompany.FinancialYear;
