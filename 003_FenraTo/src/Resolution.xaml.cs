@@ -39,13 +39,13 @@ namespace FenraTo
 
             // The text is split on the individual newline characters and empty entries are
             // dropped. This also removes the blank first line that the initial write produces.
-            using (StreamReader stamReader = new StreamReader(new FileStream(_FilePath, FileMode.Open)))
+            using (StreamReader stamReader = new StreamReader(new FileStream(_FilePath, FileMode.Open, FileAccess.Read)))
                 _fileData = stamReader.ReadToEnd().Split(Environment.NewLine.ToCharArray(), StringSplitOptions.RemoveEmptyEntries);
 
 
             // The value is read with the current culture, the same culture string.Format used when
             // writing it.
-            if (_fileData.Contains("WIDTH=", new Comparer()))
+            if (_fileData.Contains("WIDTH=", new Comparer()) && _fileData.Contains("HEIGHT=", new Comparer()))
             {
                 string _data = _fileData.SingleOrDefault(x => x.StartsWith("WIDTH="));
                 double _width = Convert.ToDouble(_data.Substring(_data.IndexOf("=") + 1));
@@ -104,18 +104,18 @@ namespace FenraTo
         }
 
         /// <summary>
-        /// This reloads the last applied factors. If the file has no WIDTH line, normal size is
-        /// used instead.
+        /// This reloads the last applied factors. If the file has no WIDTH or no HEIGHT line,
+        /// normal size is used instead.
         /// </summary>
         private void Cancel()
         {
             string[] _fileData = null;
 
-            using (StreamReader stamReader = new StreamReader(new FileStream(_FilePath, FileMode.Open)))
+            using (StreamReader stamReader = new StreamReader(new FileStream(_FilePath, FileMode.Open, FileAccess.Read)))
                 _fileData = stamReader.ReadToEnd().Split(Environment.NewLine.ToCharArray(), StringSplitOptions.RemoveEmptyEntries);
 
 
-            if (_fileData.Contains("WIDTH=", new Comparer()))
+            if (_fileData.Contains("WIDTH=", new Comparer()) && _fileData.Contains("HEIGHT=", new Comparer()))
             {
                 string _data = _fileData.SingleOrDefault(x => x.StartsWith("WIDTH="));
                 SliderWidth.Value = Convert.ToDouble(_data.Substring(_data.IndexOf("=") + 1));
@@ -172,7 +172,7 @@ namespace FenraTo
         {
             string[] _fileData = null;
 
-            using (StreamReader stamReader = new StreamReader(new FileStream(_FilePath, FileMode.Open)))
+            using (StreamReader stamReader = new StreamReader(new FileStream(_FilePath, FileMode.Open, FileAccess.Read)))
                 _fileData = stamReader.ReadToEnd().Split(Environment.NewLine.ToCharArray(), StringSplitOptions.RemoveEmptyEntries);
 
 
