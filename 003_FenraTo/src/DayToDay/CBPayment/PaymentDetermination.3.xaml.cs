@@ -493,6 +493,7 @@ namespace FenraTo.DayToDay.CBPayment
         private void dtxtTransactiondate_LostFocus(object sender, RoutedEventArgs e)
         {
             // Whole days only: a change in time of day alone does not refetch the pay-in dates.
+            if (!(dtxtTransactiondate.EditValue is DateTime)) return;
             int difdate = (tdTransactiondate - (DateTime)dtxtTransactiondate.EditValue).Days;
             if (difdate != 0) FillDates();
         }
