@@ -665,9 +665,8 @@ namespace FenraTo.Master.BranchMaster
             mSearchBox.ItemsSource = lstDetails;
             
             tcSubString = string.Empty;
-            // The handler subscribes itself again here. For filters other than Refresh and Confirm
-            // it removes that subscription at the end. For Refresh and Confirm the added
-            // subscription stays.
+            // The handler subscribes itself again here and removes that subscription at the end,
+            // for Refresh and Confirm as for every other filter.
             this.mSearchBox.RadioButtonChecked += new System.EventHandler(this.mSearchBox_RadioButtonChecked);
 
             lcFilter = ((System.Windows.Controls.ContentControl)(sender)).Content.ToString();
@@ -709,6 +708,8 @@ namespace FenraTo.Master.BranchMaster
                 }
                 this.mSearchBox.RadioButtonChecked -= new System.EventHandler(this.mSearchBox_RadioButtonChecked);
             }
+            else
+                this.mSearchBox.RadioButtonChecked -= new System.EventHandler(this.mSearchBox_RadioButtonChecked);
 
             tcSubString = null;
             lcFilter = null;
