@@ -290,9 +290,10 @@ namespace FenraTo.Master.BrokerageMaster
         void btnAdd_Click(object sender, AppControls.BasicButtonArgs e)
         {
 
-            // The handler is attached again on every Add or Edit, while Cancel and Save only
-            // remove the menu items. Repeated Add or Edit therefore stacks handlers on the same
-            // BarButtonItem.
+            // The handlers are detached before being attached again on every Add or Edit, so
+            // repeated Add or Edit does not stack them on the same BarButtonItem.
+            this.addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            this.deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             this.addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             this.deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwOpWrBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -320,6 +321,8 @@ namespace FenraTo.Master.BrokerageMaster
                 ErrorWindow.Result loMsgRes = MessageHelper.Show("No Detail Found for Editing.", "No Data"); crud.CommitTransaction(); ctxtBrokCode.Focus(); return;
             }
 
+            this.addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            this.deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             this.addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             this.deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwOpWrBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -600,7 +603,7 @@ namespace FenraTo.Master.BrokerageMaster
         mDos.GetDosOptionWriterBrokerageCompleted -= mDos_GetDosOptionWriterBrokerageCompleted;
             this.IsLoading = false;
             
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error))
             {
                 string lcFilters = string.Empty;
                 if (!(bool)usrReportOptionWriterBrokerage.chkEntAcc.IsChecked)
@@ -1157,7 +1160,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// </summary>
         void mClient_GetOptionWriterBrokerageViewCompleted(object sender, GetOptionWriterBrokerageViewCompletedEventArgs e)
         {
-            mClient.GetOptionWriterBrokerageViewCompleted -= mClient_GetOptionWriterBrokerageViewCompleted;
+            ((MasterServiceClient)sender).GetOptionWriterBrokerageViewCompleted -= mClient_GetOptionWriterBrokerageViewCompleted;
             List<ListContainer> loRetVal;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out loRetVal))
             {
@@ -1187,12 +1190,13 @@ namespace FenraTo.Master.BrokerageMaster
                 }
                 else if (e.UserState.Equals("Search"))
                 {
-                    // In search mode the lookup gets every code. The slab grid gets a plain List,
-                    // so loBrowse22 is not replaced here.
+                    // In search mode the lookup gets every code. The slab rows replace loBrowse22,
+                    // so later row adds go to the collection the grid shows.
                     lkpBrokCode.ItemsSource = DeCompressor.Execute<List<GetOptionWriterBrokerage>>(loRetVal[0].ListItem);
                     lkpBrokCode.PopupWidth = 360;
                     lkpBrokCode.PopupHeight = 440;
-                    GrConOpWrBrok.ItemsSource = DeCompressor.Execute<List<GetOptionWriterBrokerageDetails>>(loRetVal[1].ListItem);
+                    loBrowse22 = new ObservableCollection<GetOptionWriterBrokerageDetails>(DeCompressor.Execute<List<GetOptionWriterBrokerageDetails>>(loRetVal[1].ListItem));
+                    GrConOpWrBrok.ItemsSource = loBrowse22;
                     lkpBrokCode.Focus();
                 }
                 else
@@ -1245,8 +1249,8 @@ namespace FenraTo.Master.BrokerageMaster
         }
 
         /// <summary>
-        /// Passing true makes the header read-only. Passing false opens the header for input but
-        /// turns off editing of the end, rate and Rs./% columns.
+        /// Passing true makes the header read-only. Passing false opens the header and the end,
+        /// rate and Rs./% columns for input.
         /// </summary>
         public object EnableDisableControls(bool tcEnable)
         {
@@ -1254,7 +1258,7 @@ namespace FenraTo.Master.BrokerageMaster
             ctxtBrokDescription.IsReadOnly = tcEnable;
             chkSetDefault.IsReadOnly = tcEnable;
             ntxtMinBrokerage.IsReadOnly = tcEnable;
-            if (tcEnable)
+            if (!tcEnable)
             {
                 GrConOpWrBrok.Columns[0].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 GrConOpWrBrok.Columns[1].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
