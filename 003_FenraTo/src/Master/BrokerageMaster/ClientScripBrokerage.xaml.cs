@@ -961,6 +961,8 @@ namespace FenraTo.Master.BrokerageMaster
         // Add, Edit, Delete, Save, Browse, Excel, Print and Discard
         private void btnAdd_Click(object sender, BasicButtonArgs e)
         {
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwCSBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -992,6 +994,8 @@ namespace FenraTo.Master.BrokerageMaster
                 return;
             }
 
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwCSBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -1444,7 +1448,7 @@ namespace FenraTo.Master.BrokerageMaster
 
             Int32 lnMode;
 
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error))
             {
                 DeCompressor.UnZipFile(e.Result, ".xml");
                 ClientScripBrokerageReport report = new ClientScripBrokerageReport();
@@ -1516,6 +1520,8 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                     else if (CurrCRUDState.ToString() == "Inserted")
                     {
+                        addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                        deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                         addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                         deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
                         grVwCSBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -1696,7 +1702,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// </summary>
         private void mClient_GetClientScripBrokerageViewCompleted(object sender, GetClientScripBrokerageViewCompletedEventArgs e)
         {
-            mClient.GetClientScripBrokerageViewCompleted -= new EventHandler<GetClientScripBrokerageViewCompletedEventArgs>(mClient_GetClientScripBrokerageViewCompleted);
+            ((MasterServiceClient)sender).GetClientScripBrokerageViewCompleted -= new EventHandler<GetClientScripBrokerageViewCompletedEventArgs>(mClient_GetClientScripBrokerageViewCompleted);
             List<ListContainer> mResults = null;
             
             if (DeCompressor.ErrorHandle(e.Error) &&
