@@ -611,7 +611,7 @@ namespace FenraTo.Master.BrokerageMaster
             }
 
        
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error))
             {
                 DeCompressor.UnZipFile(e.Result, ".xml");
                 CarryForwardBrokerageReport xtraReport = new CarryForwardBrokerageReport();
@@ -1180,7 +1180,7 @@ namespace FenraTo.Master.BrokerageMaster
         /// </summary>
         private void mClient_GetCarryForwardBrokerageViewCompleted(object sender, GetCarryForwardBrokerageViewCompletedEventArgs e)
         {
-            mClient.GetCarryForwardBrokerageViewCompleted -= mClient_GetCarryForwardBrokerageViewCompleted;
+            ((MasterServiceClient)sender).GetCarryForwardBrokerageViewCompleted -= mClient_GetCarryForwardBrokerageViewCompleted;
 
             List<ListContainer> loList = null;
 
