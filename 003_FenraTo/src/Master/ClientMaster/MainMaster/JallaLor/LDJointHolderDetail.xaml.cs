@@ -84,9 +84,11 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
               // replies arrive.
               MasterServiceClient lsrvMastCli = ServiceFactory.CreateMasterClient();
               // The handler runs when the reply arrives, after the surrounding try block has
-              // already ended. An exception thrown in here is not caught by that try/catch.
+              // already ended, so it has a try/catch of its own.
               lsrvMastCli.getJointHolderCompleted += (src, e) =>
                     {
+                        try
+                        {
                         // ErrorHandle returns true when the call may proceed; on a transport or
                         // service error nothing below runs and the fields keep their current
                         // values.
@@ -111,7 +113,9 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                                     // A date column holds either an empty string or a
                                     // day/month/year text. When it is empty, the date editor is
                                     // not touched and keeps any earlier value. A null string is
-                                    // not empty, so it would reach ParseExact and throw.
+                                    // not empty, so it reaches ParseExact, which throws; the
+                                    // handler's catch logs it and the later fields stay as
+                                    // they were.
                                     if (lObjJointHoldSC.FirstOrDefault().DDATEOFBIRTH != "")
                                     {
                                         // The exact format with the en-GB culture reads
@@ -204,6 +208,11 @@ namespace FenraTo.Master.ClientMaster.MainMaster.JallaLor
                                     }
                                 }
                             }
+                        }
+                        }
+                        catch (Exception exc)
+                        {
+                            LDErrorWriter.LDErrorWriter.WriteToErrorLog(exc.Message, exc.StackTrace, MethodBase.GetCurrentMethod().Name);
                         }
                     };
               // Starts the request; the handler above fills the editors when it completes.
