@@ -251,6 +251,10 @@ namespace FenraTo.MainReports
                 double lsfinalcond = 0;
                 double lssubtotaldbp = 0;
                 double lsFinalCond = 0;
+                // The running balances read only the first row of _Table3. With an empty
+                // _Table3 the book balance counts as zero, since the guard above lets an
+                // export through when only a grid has data.
+                double lsBookBalance = _Table3.Select(x => x.FINCLOSE).FirstOrDefault();
 
                 foreach (var item in _Table3)
                 {
@@ -291,10 +295,7 @@ namespace FenraTo.MainReports
                     }
                     lssubtotal = lssubtotal + item.Sum(x => x.VOUAMT);
                     lsTotaladd = lsTotaladd + item.Sum(x => x.VOUAMT);
-                    // The running balance reads only the first row of _Table3. With an empty
-                    // _Table3 the book balance counts as zero, since the guard above lets an
-                    // export through when only a grid has data.
-                    lsTotalCondition1 = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd;
+                    lsTotalCondition1 = lsBookBalance + lsTotaladd;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().DBDATE.Value.ToString("MMMyyyy"),
@@ -332,7 +333,7 @@ namespace FenraTo.MainReports
                     lssubtotaldbp = lssubtotaldbp + item.Sum(x => x.VOUAMT);
                     // lssubtotaldbp holds the receipts total from the section above, despite its
                     // name. The later sections reuse it unchanged.
-                    lsFinalCond = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp;
+                    lsFinalCond = lsBookBalance + lsTotaladd - lssubtotaldbp;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().DBDATE.Value.ToString("MMMyyyy"),
@@ -368,7 +369,7 @@ namespace FenraTo.MainReports
                     }
                     lssubtotal = lssubtotal + item.Sum(x => x.NCREDITAMOUNT);
                     lsDBdttotal = lsDBdttotal + item.Sum(x => x.NCREDITAMOUNT);
-                    lsaddtotal = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp + lsDBdttotal;
+                    lsaddtotal = lsBookBalance + lsTotaladd - lssubtotaldbp + lsDBdttotal;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().TRANDATE.Value.ToString("MMMyyyy"),
@@ -404,7 +405,7 @@ namespace FenraTo.MainReports
                     }
                     lssubtotal = lssubtotal + item.Sum(x => x.NDEBITAMOUNT);
                     lsDBptotal = lsDBptotal + item.Sum(x => x.NDEBITAMOUNT);
-                    lsfinalcond = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
+                    lsfinalcond = lsBookBalance + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
                     testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Total for " + item.FirstOrDefault().TRANDATE.Value.ToString("MMMyyyy"),
@@ -416,7 +417,7 @@ namespace FenraTo.MainReports
                 // This matches the formula behind txtNet in mClient_getBankrecoCompleted: book
                 // closing + payments − receipts + deposits − direct payments. The two must stay in
                 // step, or the sheet and the screen will disagree.
-                double lsBankStmt = _Table3.Select(x => x.FINCLOSE).FirstOrDefault() + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
+                double lsBankStmt = lsBookBalance + lsTotaladd - lssubtotaldbp + lsDBdttotal - lsDBptotal;
                 testExcel.Add(new NewExcelClass
                     {
                         ClientName = "Balance as Per Bank Statement",
