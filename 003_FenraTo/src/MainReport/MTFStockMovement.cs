@@ -450,15 +450,6 @@ namespace FenraTo.MainReport
                 {
                     ctrl.ShowPopup();
                 }
-                MyLookUp vlc = ctrl == null ? sender as MyLookUp : null;
-                if (vlc != null && vlc.IsPopupOpen == true)
-                {
-                    vlc.ClosePopup();
-                }
-                else if (vlc != null)
-                {
-                    vlc.ShowPopup();
-                }
             }
         }
 
