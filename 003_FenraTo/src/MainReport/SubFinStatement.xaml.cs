@@ -444,9 +444,6 @@ namespace FenraTo.MainReport
                     {
                         if (item.NSelect)
                         {
-                            // lcUDSstring collects the picked codes, but the print request reads
-                            // the codes from the text box.
-                            lcUDSstring = lcUDSstring + item.OOWNCODE + ",";
                             lcOWNCODE = lcOWNCODE + item.OOWNCODE + ",";
                         }
                     }
