@@ -48,7 +48,7 @@ namespace FenraTo
                     addonprop = str.ReadToEnd().Split(System.Environment.NewLine.ToCharArray(), StringSplitOptions.RemoveEmptyEntries);
                 }
 
-                if (addonprop.Contains("WIDTH=", new Comparer()) && addonprop.Any(x => x.StartsWith("HEIGHT=")))
+                if (addonprop.Contains("WIDTH=", new Comparer()) && addonprop.Contains("HEIGHT=", new Comparer()))
                 {
                     // Both WIDTH= and HEIGHT= must be present before either is read.
                     // SingleOrDefault also throws if a key appears twice.
