@@ -1581,6 +1581,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     grConBrokII.Columns[2].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                     grConBrokII.Columns[3].EditSettings = ValidDateCarrybroksettings;
                     grConBrokII.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    grVwBrokII.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwBrokII_CellValueChanged);
                     grVwBrokII.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwBrokII_CellValueChanged);
 
                     if (ClientRow != null)
@@ -1648,7 +1649,9 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     grConCarryBrok.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                     grConCarryBrok.Columns[4].EditSettings = ValidDateCarrybroksettings;
                     grConCarryBrok.Columns[4].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    grVwCarryBrok.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwCarryBrok_CellValueChanged);
                     grVwCarryBrok.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwCarryBrok_CellValueChanged);
+                    grVwCarryBrok.CellValueChanging -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwCarryBrok_CellValueChanging);
                     grVwCarryBrok.CellValueChanging += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwCarryBrok_CellValueChanging);
 
                     ValBrokCarrysettings.ItemsSource = DeCompressor.Execute<List<getbrokcodemaster>>(_ClientMasterList[2].ListItem);
@@ -1659,6 +1662,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     grConDelBrok.Columns[2].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                     grConDelBrok.Columns[3].EditSettings = ValidDateCarrybroksettings;
                     grConDelBrok.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    grVwDelbrok.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwDelbrok_CellValueChanged);
                     grVwDelbrok.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwDelbrok_CellValueChanged);
                 }
 
@@ -1673,6 +1677,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
 
                     grConTurnBrok.Columns[3].EditSettings = ValidDateCarrybroksettings;
                     grConTurnBrok.Columns[3].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    grVwTurnbrok.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwTurnbrok_CellValueChanged);
                     grVwTurnbrok.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwTurnbrok_CellValueChanged);
                 }
             }
@@ -1826,7 +1831,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             if (CurrCRUDState == null) return;
             int Rowid = grVwjobbingbrok.FocusedRowHandle;
             if (Rowid < 0) return;
-            string fieldName = e.OldColumn.FieldName;
+            string fieldName = e.OldColumn != null ? e.OldColumn.FieldName : "";
             string cbrokContent = ((object)grConJobBrok.GetCellValue(Rowid, "BROKCDJOBBROK")).ToString();
             if (fieldName == "BROKCDJOBBROK")
             {
@@ -1872,7 +1877,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             if (CurrCRUDState == null) return;
             int Rowid = grVwDelbrok.FocusedRowHandle;
             if (Rowid < 0) return;
-            string fieldName = e.OldColumn.FieldName;
+            string fieldName = e.OldColumn != null ? e.OldColumn.FieldName : "";
             string cbrokContent = ((object)grConDelBrok.GetCellValue(Rowid, "BROKCDDELBROK")).ToString();
             if (fieldName == "BROKCDDELBROK")
             {
@@ -1895,7 +1900,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             if (CurrCRUDState == null) return;
             int Rowid = grVwTurnbrok.FocusedRowHandle;
             if (Rowid < 0) return;
-            string fieldName = e.OldColumn.FieldName;
+            string fieldName = e.OldColumn != null ? e.OldColumn.FieldName : "";
             string cbrokContent = ((object)grConTurnBrok.GetCellValue(Rowid, "BROKCDTURNBROK")).ToString();
             if (fieldName == "BROKCDTURNBROK")
             {
@@ -2026,6 +2031,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (e.Key == Key.Tab)
             {
+                grVwCarryBrok.CellValueChanged -= new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwCarryBrok_CellValueChanged);
                 grVwCarryBrok.CellValueChanged += new DevExpress.Xpf.Grid.CellValueChangedEventHandler(this.grVwCarryBrok_CellValueChanged);
             }
 
