@@ -162,9 +162,9 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     grConContractSTP.Columns[i].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 }
 
-                // Columns 1 to 15 take the Y/N list. Column 8 is assigned here and then replaced
+                // Columns 1 to 14 take the Y/N list. Column 8 is assigned here and then replaced
                 // by the D/I list further down, so the D/I assignment has to stay after this loop.
-                for (int i = 1; i <= 15; i++)
+                for (int i = 1; i <= 14; i++)
                 {
                     grConContractSTP.Columns[i].EditSettings = settingsYN;
                 }
@@ -844,11 +844,14 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                         }
                     }
                     var gridResult = DeCompressor.Execute<List<getContractSTPGrid>>(lstResult[1].ListItem, "");
-                    // An empty grid result leaves the previously bound rows in place rather than
-                    // clearing them.
+                    // An empty grid result replaces the previously bound rows with an empty list.
                     if (gridResult.Count > 0)
                     {
                         grConContractSTP.ItemsSource = DeCompressor.Execute<List<getContractSTPGrid>>(lstResult[1].ListItem, "");
+                    }
+                    else
+                    {
+                        grConContractSTP.ItemsSource = gridResult;
                     }
                 }
             }
@@ -927,7 +930,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                         txtbsecurr.Text = getSettingsResult.FirstOrDefault().BSECURRCUSTODIAN;
                         txtnsecurr.Text = getSettingsResult.FirstOrDefault().NSECURRCUSTODIAN;
                     }
-                    // Unlike FetchingRecord's handler, this one always replaces the grid source,
+                    // Like FetchingRecord's handler, this one always replaces the grid source,
                     // even with an empty list.
                     grConContractSTP.ItemsSource = DeCompressor.Execute<List<getContractSTPGrid>>(lstResult[1].ListItem, "");
                 }
