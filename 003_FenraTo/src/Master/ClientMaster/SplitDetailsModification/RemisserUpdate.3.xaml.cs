@@ -32,7 +32,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldFuturerate4 == 0)
                                 RemissierDetail1Context.OldFuturerate4 = Convert.ToDouble(e.OldValue);
@@ -56,7 +56,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldFuturerate3 == 0)
                                 RemissierDetail1Context.OldFuturerate3 = Convert.ToDouble(e.OldValue);
@@ -78,7 +78,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldFuturerate2 == 0)
                                 RemissierDetail1Context.OldFuturerate2 = Convert.ToDouble(e.OldValue);
@@ -100,7 +100,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldFuturerate1 == 0)
                                 RemissierDetail1Context.OldFuturerate1 = Convert.ToDouble(e.OldValue);
@@ -122,7 +122,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldDeliveryrate4 == 0)
                                 RemissierDetail1Context.OldDeliveryrate4 = Convert.ToDouble(e.OldValue);
@@ -143,7 +143,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldDeliveryrate3 == 0)
                                 RemissierDetail1Context.OldDeliveryrate3 = Convert.ToDouble(e.OldValue);
@@ -164,7 +164,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldDeliveryrate2 == 0)
                                 RemissierDetail1Context.OldDeliveryrate2 = Convert.ToDouble(e.OldValue);
@@ -185,7 +185,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (RemissierDetail1Context != null)
                     {
-                        if (!string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                        if (!string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                         {
                             if (RemissierDetail1Context.OldDeliveryrate1 == 0)
                                 RemissierDetail1Context.OldDeliveryrate1 = Convert.ToDouble(e.OldValue);
@@ -203,7 +203,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         private void CtxtClientnotes_PopupClosed(object sender, ClosePopupEventArgs e)
         {
 
-            if (e.EditValue.ToString() != null)
+            if (e.EditValue != null)
                 RemissierDetail1Context.cClientnotes = e.EditValue.ToString();
         }
 
