@@ -501,9 +501,9 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             // sub-broker columns skip the lookup.
             if (e.Column == colvolbrok1 || e.Column == colvolbrok2 || e.Column == colvolbrok3 || e.Column == colvolbrok4)
             {
-                // e.Value.ToString() throws if the cell was cleared to null. A single space, as
+                // A null value from a cleared cell, or a single space, as
                 // written by SetGridDataZero, is treated as blank and is not checked.
-                if (!String.IsNullOrWhiteSpace(e.Value.ToString()))
+                if (!String.IsNullOrWhiteSpace(Convert.ToString(e.Value)))
                 {
                     // The column's control Name, not its FieldName, is passed to CheckVolBrokCode,
                     // so renaming a column element changes what the check receives.
