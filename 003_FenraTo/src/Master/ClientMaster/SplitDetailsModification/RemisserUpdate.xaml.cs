@@ -307,19 +307,19 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             // The string is rebuilt from empty on every save. Otherwise a second save would append
             // the rows again to the previous payload.
             lcExchBrokString = "";
-            // Only rows the grid counts as visible are serialised. Rows hidden by a filter or a
-            // collapsed group are left out of the saved string.
-            for (int a = 0; a <= this.grdRemiexch.VisibleRowCount - 1; a++)
+            // Every row of the grid's source list is serialised, whatever filter or grouping
+            // the grid currently shows.
+            for (int a = 0; this.RemissierExchDetailContext != null && a < this.RemissierExchDetailContext.Count; a++)
             {
                 // Convert.ToString turns a null cell into an empty string, so blank cells still
                 // produce an empty field and the '~' count stays fixed.
-                string Exchcode = Convert.ToString(this.grdRemiexch.GetCellValue(a, "Exchcode"));
-                string Ccashsegmentbusiness = Convert.ToString(this.grdRemiexch.GetCellValue(a, "Ccashsegmentbusiness"));
-                string Futuresbusiness = Convert.ToString(this.grdRemiexch.GetCellValue(a, "Futuresbusiness"));
-                string Optionbusiness = Convert.ToString(this.grdRemiexch.GetCellValue(a, "Optionbusiness"));
-                string Niftybaseorfloor = Convert.ToString(this.grdRemiexch.GetCellValue(a, "csdoNiftybaseorfloor"));
-                string Bankbaseorfloor = Convert.ToString(this.grdRemiexch.GetCellValue(a, "csdoBankbaseorfloor"));
-                string StockBaseorfloor = Convert.ToString(this.grdRemiexch.GetCellValue(a, "csdoStockBaseorfloor"));
+                string Exchcode = Convert.ToString(this.grdRemiexch.GetCellValueByListIndex(a, "Exchcode"));
+                string Ccashsegmentbusiness = Convert.ToString(this.grdRemiexch.GetCellValueByListIndex(a, "Ccashsegmentbusiness"));
+                string Futuresbusiness = Convert.ToString(this.grdRemiexch.GetCellValueByListIndex(a, "Futuresbusiness"));
+                string Optionbusiness = Convert.ToString(this.grdRemiexch.GetCellValueByListIndex(a, "Optionbusiness"));
+                string Niftybaseorfloor = Convert.ToString(this.grdRemiexch.GetCellValueByListIndex(a, "csdoNiftybaseorfloor"));
+                string Bankbaseorfloor = Convert.ToString(this.grdRemiexch.GetCellValueByListIndex(a, "csdoBankbaseorfloor"));
+                string StockBaseorfloor = Convert.ToString(this.grdRemiexch.GetCellValueByListIndex(a, "csdoStockBaseorfloor"));
                 // Each exchange row becomes seven '~'-separated fields followed by a trailing '~'
                 // and a '|' row terminator, e.g. "NSE~50~30~20~B~F~B~|". Any field added or
                 // reordered here must match the order the master service splits on, because the
@@ -336,7 +336,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 // The date is read once per sub-broker row, so every row carries the same
                 // valid-up-to date. If the check fails, valuedate stays null and string.Format
                 // writes it as an empty field, which keeps the field count at 42.
-                if (this.dtvaliduptodate.Text != null)
+                if (!string.IsNullOrEmpty(this.dtvaliduptodate.Text))
                     valuedate = dtvaliduptodate.DateTime.ToString("dd/MM/yyyy");
 
                 string Exchcode = Convert.ToString(this.grdSubBrok.GetCellValue(a, "Exchcode"));
