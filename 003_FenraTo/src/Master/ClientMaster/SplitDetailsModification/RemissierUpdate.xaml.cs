@@ -343,7 +343,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldOptionrate4 == 0.00 && RemissierDetail1Context.OldOptionrate4 == 0.00)
                             RemissierDetail1Context.OldOptionrate4 = Convert.ToDouble(e.OldValue);
@@ -363,7 +363,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldOptionrate3 == 0.00 && RemissierDetail1Context.OldOptionrate3 == 0.00)
                             RemissierDetail1Context.OldOptionrate3 = Convert.ToDouble(e.OldValue);
@@ -384,7 +384,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldOptionrate2 == 0.00 && RemissierDetail1Context.OldOptionrate2 == 0.00)
                             RemissierDetail1Context.OldOptionrate2 = Convert.ToDouble(e.OldValue);
@@ -405,7 +405,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldOptionrate1 == 0.00 && RemissierDetail1Context.OldOptionrate1 == 0.00)
                             RemissierDetail1Context.OldOptionrate1 = Convert.ToDouble(e.OldValue);
@@ -449,7 +449,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldJobbingrate4 == 0.00 && RemissierDetail1Context.OldJobbingrate4 == 0.00)
                             RemissierDetail1Context.OldJobbingrate4 = Convert.ToDouble(e.OldValue);
@@ -482,7 +482,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldJobbingrate3 == 0.00 && RemissierDetail1Context.OldJobbingrate3 == 0.00)
                             RemissierDetail1Context.OldJobbingrate3 = Convert.ToDouble(e.OldValue);
@@ -515,7 +515,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldJobbingrate2 == 0.00 && RemissierDetail1Context.OldJobbingrate2 == 0.00)
                             RemissierDetail1Context.OldJobbingrate2 = Convert.ToDouble(e.OldValue);
@@ -548,7 +548,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (!string.IsNullOrWhiteSpace(ClientMasterInst.UserAction.CrudState.ToString()))
                 {
-                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(e.OldValue.ToString()))
+                    if (RemissierDetail1Context != null && !string.IsNullOrWhiteSpace(Convert.ToString(e.OldValue)))
                     {
                         if (RemissierDetail1Context.OldJobbingrate1 == 0.00 && RemissierDetail1Context.OldJobbingrate1 == 0.00)
                             RemissierDetail1Context.OldJobbingrate1 = Convert.ToDouble(e.OldValue);
