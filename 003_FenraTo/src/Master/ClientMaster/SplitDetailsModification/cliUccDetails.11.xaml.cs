@@ -317,7 +317,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 // The code is taken from Str2 of the selected row. A blank Str2 keeps the earlier
                 // code, so an existing value can be replaced but not cleared from this list.
-                String My_String = ((Model.tblld)this.cbcListedExch.SelectedItem).Str2.ToString();
+                String My_String = this.cbcListedExch.SelectedItem == null ? null : Convert.ToString(((Model.tblld)this.cbcListedExch.SelectedItem).Str2);
                 if (!string.IsNullOrWhiteSpace(My_String))
                     FatcaDetailsContext.cListedExchCode = My_String;
             }
@@ -329,7 +329,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 // The address type code follows the same rule: a blank Str2 keeps the code already
                 // stored.
-                String My_String = ((Model.tblld)this.cbcAddressType.SelectedItem).Str2.ToString();
+                String My_String = this.cbcAddressType.SelectedItem == null ? null : Convert.ToString(((Model.tblld)this.cbcAddressType.SelectedItem).Str2);
                 if (!string.IsNullOrWhiteSpace(My_String))
                     FatcaDetailsContext.AddressTypeCode = My_String;
             }
@@ -340,7 +340,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             if (this.CurrCRUDState == "Updated")
             {
                 // The GIIN code follows the same rule: a blank Str2 keeps the code already stored.
-                String My_String = ((Model.tblld)this.cbcGIINno.SelectedItem).Str2.ToString();
+                String My_String = this.cbcGIINno.SelectedItem == null ? null : Convert.ToString(((Model.tblld)this.cbcGIINno.SelectedItem).Str2);
                 if (!string.IsNullOrWhiteSpace(My_String))
                     FatcaDetailsContext.GIINCodeCode = My_String;
             }
@@ -373,10 +373,10 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     // Matching uses Contains on ValueMember, so a code can match any entry whose
                     // value includes it. The first such entry in source order wins.
                     var DisplayName = from e1 in source
-                                      where e1.ValueMember.Contains(FatcaDetailsContext.CorpServicesCode)
+                                      where FatcaDetailsContext.CorpServicesCode != null && e1.ValueMember.Contains(FatcaDetailsContext.CorpServicesCode)
                                       select e1;
 
-                    if (DisplayName != null)
+                    if (DisplayName.FirstOrDefault() != null)
                         this.cbcCorpService.Text = DisplayName.FirstOrDefault().DisplayMember;
                 }
             }
@@ -502,7 +502,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 // The code comes from Str2 of the selected row, and a blank Str2 keeps the stored
                 // code.
-                String My_String = ((Model.tblld)this.cbcSHListedExch.SelectedItem).Str2.ToString();
+                String My_String = this.cbcSHListedExch.SelectedItem == null ? null : Convert.ToString(((Model.tblld)this.cbcSHListedExch.SelectedItem).Str2);
                 if (!string.IsNullOrWhiteSpace(My_String))
                     SHFatcaDetailsContext.cSHListedExchCode = My_String;
             }
@@ -512,7 +512,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (this.CurrCRUDState == "Updated")
             {
-                String My_String = ((Model.tblld)this.cbcSHAddressType.SelectedItem).Str2.ToString();
+                String My_String = this.cbcSHAddressType.SelectedItem == null ? null : Convert.ToString(((Model.tblld)this.cbcSHAddressType.SelectedItem).Str2);
                 if (!string.IsNullOrWhiteSpace(My_String))
                     SHFatcaDetailsContext.SHAddressTypeCode = My_String;
             }
@@ -618,7 +618,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (this.CurrCRUDState == "Updated")
                 {
-                    if (SHFatcaDetailsContext != null || e.EditValue != null)
+                    if (SHFatcaDetailsContext != null)
                     {
                         if (e.EditValue != null)
                             SHFatcaDetailsContext.SHCorpServicesCode = ReturnCorpServiceCode(Convert.ToString(e.EditValue));
@@ -627,10 +627,10 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                         // The first corporate service whose value contains the stored second
                         // holder code supplies the display text.
                         var DisplayName = from e1 in source
-                                          where e1.ValueMember.Contains(SHFatcaDetailsContext.SHCorpServicesCode)
+                                          where SHFatcaDetailsContext.SHCorpServicesCode != null && e1.ValueMember.Contains(SHFatcaDetailsContext.SHCorpServicesCode)
                                           select e1;
 
-                        if (DisplayName != null)
+                        if (DisplayName.FirstOrDefault() != null)
                             this.cbcSHCorpService.Text = DisplayName.FirstOrDefault().DisplayMember;
                     }
                 }
@@ -740,7 +740,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 // The code comes from Str2 of the selected row, and a blank Str2 keeps the stored
                 // code.
-                String My_String = ((Model.tblld)this.cbcTHListedExch.SelectedItem).Str2.ToString();
+                String My_String = this.cbcTHListedExch.SelectedItem == null ? null : Convert.ToString(((Model.tblld)this.cbcTHListedExch.SelectedItem).Str2);
                 if (!string.IsNullOrWhiteSpace(My_String))
                     THFatcaDetailsContext.cTHListedExchCode = My_String;
             }
@@ -750,7 +750,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (this.CurrCRUDState == "Updated")
             {
-                String My_String = ((Model.tblld)this.cbcTHAddressType.SelectedItem).Str2.ToString();
+                String My_String = this.cbcTHAddressType.SelectedItem == null ? null : Convert.ToString(((Model.tblld)this.cbcTHAddressType.SelectedItem).Str2);
                 if (!string.IsNullOrWhiteSpace(My_String))
                     THFatcaDetailsContext.THAddressTypeCode = My_String;
             }
