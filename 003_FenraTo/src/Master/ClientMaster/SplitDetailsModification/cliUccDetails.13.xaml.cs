@@ -354,7 +354,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 // Compares against today's date at midnight, so today and any later day are both
                 // rejected. For example, if today is 10 March, then 10 March and 11 March fail and
                 // 9 March passes.
-                if (Convert.ToDateTime(dtdeclaration.EditValue) >= DateTime.Now.Date)
+                if (Convert.ToDateTime(e.Value) >= DateTime.Now.Date)
                 {
                     MessageHelper.Show("Declaration Date can not be Future Date or System Date.", Title, dtdeclaration);
                     // On rejection the bound value is reset to the day before, which also keeps
