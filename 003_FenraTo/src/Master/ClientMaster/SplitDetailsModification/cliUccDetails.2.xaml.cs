@@ -205,13 +205,13 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 if (CurrCRUDState == "Updated")
                 {
                     // The condition uses ||. When e.EditValue is non-null, the body runs even if
-                    // FatcaDetailsIContext is null, and the assignment below then dereferences it.
+                    // FatcaDetailsIContext is null, so the assignment below checks the context again.
                     // The other three reason handlers have no context check at all.
                     if (FatcaDetailsIContext != null || e.EditValue != null)
                     {
                         // A null EditValue leaves the stored reason untouched. A blank or
                         // whitespace value is stored as string.Empty.
-                        if (e.EditValue != null) FatcaDetailsIContext.TaxPayReason1 = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
+                        if (e.EditValue != null && FatcaDetailsIContext != null) FatcaDetailsIContext.TaxPayReason1 = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
                         // Only reason "B" unlocks the matching free-text box. Every other value,
                         // including a cleared selection, locks it again. This differs from the
                         // rule applied on entering edit mode, which locks only for "A" or "C".
@@ -269,7 +269,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     // A blank selection is stored as string.Empty rather than null, so the saved
                     // nationality code is never null once the popup has closed in edit mode.
-                    if (FatcaDetailsIContext != null || e.EditValue != null) FatcaDetailsIContext.Cnationalitycodese = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
+                    if (FatcaDetailsIContext != null) FatcaDetailsIContext.Cnationalitycodese = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
                 }
             }
         }
@@ -280,7 +280,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (CurrCRUDState == "Updated")
                 {
-                    if (FatcaDetailsIContext != null || e.EditValue != null) FatcaDetailsIContext.Cnationalitycodeth = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
+                    if (FatcaDetailsIContext != null) FatcaDetailsIContext.Cnationalitycodeth = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
                 }
             }
         }
@@ -291,7 +291,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (CurrCRUDState == "Updated")
                 {
-                    if (FatcaDetailsIContext != null || e.EditValue != null) FatcaDetailsIContext.Cnationalitycodegur = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
+                    if (FatcaDetailsIContext != null) FatcaDetailsIContext.Cnationalitycodegur = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
                 }
             }
         }
