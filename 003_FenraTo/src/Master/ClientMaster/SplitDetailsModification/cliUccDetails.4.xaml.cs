@@ -46,7 +46,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     this.IsLoading = false;
                     if (string.IsNullOrWhiteSpace(txtClientcode.Text))
                     {
-                        crud.CommitTransaction();
+                        crud.CancelTransaction();
                         MessageHelper.Show("Please Enter Client Code", "Message Box", txtClientcode);
                         return;
                     }
@@ -88,7 +88,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                             expdate = DateTime.ParseExact(Helper.year4Dig(dttxtxp.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                         
                         //compare lssue date against Expiry date
-                        if ((expdate).Subtract(ssuedate).Days < 0)
+                        if (!string.IsNullOrWhiteSpace(dttxtxp.DisplayText) && (expdate).Subtract(ssuedate).Days < 0)
                         {
                             MessageHelper.Show("Passport Issue Date can not be greater than Expiry Date");
                             crud.CancelTransaction();
@@ -121,7 +121,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                             seasexpdate = DateTime.ParseExact(Helper.year4Dig(dttxtdrvxp.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                         
                         //compare lssue date against Expiry date
-                        if ((seasexpdate).Subtract(seasusedate).Days < 0)
+                        if (!string.IsNullOrWhiteSpace(dttxtdrvxp.DisplayText) && (seasexpdate).Subtract(seasusedate).Days < 0)
                         {
                             MessageHelper.Show("Driving Licence Issue Date can not be greater than Expiry Date");
                             crud.CancelTransaction();
