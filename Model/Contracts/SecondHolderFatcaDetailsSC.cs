@@ -122,6 +122,9 @@ namespace Model
         public string TaxPayReasonSH3Desc { get; set; }
 
         [DataMember]
+        public string TaxPayReasonSH4Desc { get; set; }
+
+        [DataMember]
         public string cSHNatureofbusiness { get; set; }
 
         [DataMember]

@@ -122,6 +122,9 @@ namespace Model
         public string TaxPayReasonTH3Desc { get; set; }
 
         [DataMember]
+        public string TaxPayReasonTH4Desc { get; set; }
+
+        [DataMember]
         public string cTHNatureofbusiness { get; set; }
 
         [DataMember]

@@ -288,7 +288,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 var TaxPayReasonSH1Desc = SHFatcaDetailsContext.TaxPayReasonSH1Desc;
                 var TaxPayReasonSH2Desc = SHFatcaDetailsContext.TaxPayReasonSH2Desc;
                 var TaxPayReasonSH3Desc = SHFatcaDetailsContext.TaxPayReasonSH3Desc;
-                var TaxPayReasonSH4Desc = SHFatcaDetailsContext.TaxPayReasonSH1Desc;
+                var TaxPayReasonSH4Desc = SHFatcaDetailsContext.TaxPayReasonSH4Desc;
                 // The second holder's CRS declaration date converts the same way, and a parse
                 // failure also aborts the save.
                 var dtSHcrsdeclaration = Convert.ToDateTime(SHFatcaDetailsContext.dtcrsdeclarationSH);
@@ -330,7 +330,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 var TaxPayReasonTH1Desc = THFatcaDetailsContext.TaxPayReasonTH1Desc;
                 var TaxPayReasonTH2Desc = THFatcaDetailsContext.TaxPayReasonTH2Desc;
                 var TaxPayReasonTH3Desc = THFatcaDetailsContext.TaxPayReasonTH3Desc;
-                var TaxPayReasonTH4Desc = THFatcaDetailsContext.TaxPayReasonTH1Desc;
+                var TaxPayReasonTH4Desc = THFatcaDetailsContext.TaxPayReasonTH4Desc;
                 // The third holder's CRS declaration date converts the same way, and a parse
                 // failure aborts the save.
                 var dtTHcrsdeclaration = Convert.ToDateTime(THFatcaDetailsContext.dtcrsdeclarationTH);
