@@ -506,6 +506,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
                 else
                 {
                     MessageHelper.Show("You do not have rights to Access this Option", "Client Modification");
+                    crud.CancelTransaction();
                     return;
                 }
             }
