@@ -527,10 +527,10 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             base.IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error))
             {
-                if (DeCompressor.Execute(e.Result, e.Error, out mClientMaster))
+                if (DeCompressor.Execute(e.Result, e.Error, out mClientMaster) && mClientMaster.Count > 0)
                 {
-                    // Only the first record drives the form. An empty list would throw here,
-                    // because nothing checks Count first.
+                    // Only the first record drives the form. An empty list never reaches here,
+                    // because Count is checked first.
                     UserDefineDetailContext = mClientMaster[0];
                     // Both groups get the list itself, not mClientMaster[0], so the generated
                     // editors bind through its current item.
