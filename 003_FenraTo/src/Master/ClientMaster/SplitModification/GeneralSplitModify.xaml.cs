@@ -289,6 +289,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             if (ilist1 == null)
                 ilist1 = new List<getReferenceMasterSC>();
             List<getReferenceMasterSC> ilis = (List<getReferenceMasterSC>)this.grdRefMaster.ItemsSource;
+            ilist1 = ilis ?? new List<getReferenceMasterSC>();
             if (ilis == null || ilis.Count == 0)
                 index = 0;
             else
@@ -396,7 +397,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
                     // filled, the rows get 1 and 4.
                     for (int j = 0; j <= 19; j++)
                     {
-                        if (!string.IsNullOrWhiteSpace(itemsrefcode.GetValue(j).ToString()) && !string.IsNullOrWhiteSpace(itemsrefname.GetValue(j).ToString()))
+                        if (!string.IsNullOrWhiteSpace(itemsrefcode[j]) && !string.IsNullOrWhiteSpace(itemsrefname[j]))
                         {
                             test2.Add(new getReferenceMasterSC
                             {
@@ -438,26 +439,42 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out objListContiner))
             {
+                string tempgender = cbcGender.Text;
+                string tempmarital = cbcMarital.Text;
+                string tempservice = cbcUccService.Text;
+                string tempnationality = cbcNationality.Text;
                 //cbcGender 
                 cbcGender.ItemsSource = _static.CGender;
                 cbcGender.DisplayMember = "DisplayMember";
                 cbcGender.ValueMember = "CValueMember";
-                cbcGender.SelectedIndex = 0;
+                if (string.IsNullOrWhiteSpace(tempgender))
+                    cbcGender.SelectedIndex = 0;
+                else
+                    cbcGender.Text = tempgender;
                 //cbcMarital 
                 cbcMarital.ItemsSource = _static.MaritalStatus;
                 cbcMarital.DisplayMember = "DisplayMember";
                 cbcMarital.ValueMember = "CValueMember";
-                cbcMarital.SelectedIndex = 0;
+                if (string.IsNullOrWhiteSpace(tempmarital))
+                    cbcMarital.SelectedIndex = 0;
+                else
+                    cbcMarital.Text = tempmarital;
                 //cbcUccService 
                 cbcUccService.ItemsSource = _static.UCCService;
                 cbcUccService.DisplayMember = "DisplayMember";
                 cbcUccService.ValueMember = "CValueMember";
-                cbcUccService.SelectedIndex = 0;
+                if (string.IsNullOrWhiteSpace(tempservice))
+                    cbcUccService.SelectedIndex = 0;
+                else
+                    cbcUccService.Text = tempservice;
                 //cbcNationality 
                 cbcNationality.ItemsSource = DeCompressor.Execute<List<getNationilitylookupSC>>(objListContiner[15].ListItem);
                 cbcNationality.DisplayMember = "Cnationalitydesc";
                 cbcNationality.ValueMember = "Cnationalitycode";
-                cbcNationality.SelectedIndex = 0;
+                if (string.IsNullOrWhiteSpace(tempnationality))
+                    cbcNationality.SelectedIndex = 0;
+                else
+                    cbcNationality.Text = tempnationality;
                 //cbcUccCategory 
                 List<ClientUccCategoryMasterSC> re = DeCompressor.Execute<List<ClientUccCategoryMasterSC>>(objListContiner[30].ListItem);
                 // Duplicate category descriptions are collapsed by keeping the first entry of
@@ -842,14 +859,14 @@ namespace FenraTo.Master.ClientMaster.SplitModification
                 
                 mClient = ServiceFactory.CreateMasterClient();
                 List<getReferenceMasterSC> refendptgroup = this.grdRefMaster.ItemsSource as List<getReferenceMasterSC>;
+                splitmodify.icreferredcode = string.Empty;
                 if (refendptgroup != null)
                 {
                     foreach (getReferenceMasterSC item in refendptgroup)
                     {
                         // The referred codes are joined with "~" after each one, in grid order.
-                        // For example, codes A and B give "A~B~". Because the field is appended to
-                        // and never reset in this method, a second save in the same session adds
-                        // to the first value.
+                        // For example, codes A and B give "A~B~". The field is reset before each
+                        // save, so earlier saves do not carry over.
                         splitmodify.icreferredcode += item.ReferredCode + "~";
                     }
                 }
