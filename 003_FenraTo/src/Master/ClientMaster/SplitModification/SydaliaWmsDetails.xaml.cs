@@ -265,8 +265,9 @@ namespace FenraTo.Master.ClientMaster.SplitModification
         }
         private void grVwWMSDet_CellValueChanged(object sender, CellValueChangedEventArgs e)
         {
-            var data = (SydaliaWMSdetSC)grWMSDet.SelectedItem;
-            data.CHANGEFLAG = true;
+            var data = grWMSDet.GetRow(e.RowHandle) as SydaliaWMSdetSC;
+            if (data != null)
+                data.CHANGEFLAG = true;
         }
         private void grVwWMSDet_ShowingEditor(object sender, DevExpress.Xpf.Grid.ShowingEditorEventArgs e)
         {
