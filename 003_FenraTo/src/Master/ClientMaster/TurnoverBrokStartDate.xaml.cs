@@ -232,6 +232,10 @@ namespace FenraTo.Master.ClientMaster
                     MessageHelper.Show("Start date cannot be left empty", "Error Message", dtSatrtDate);
                     crud.SetEnable(ButtonType.Add, true);
                 }
+                else if (UserAction == "Inserted" && flag)
+                {
+                    MessageHelper.Show("Client code is not valid", "Error Message", ctxtClientCode);
+                }
                 else
                 {
                 DateTime dtActualStDate = DateTime.ParseExact(dtSatrtDate.DateTime.ToString("dd/MM/yyyy"), "dd/MM/yyyy", new CultureInfo("en-GB"));
@@ -369,7 +373,7 @@ namespace FenraTo.Master.ClientMaster
 
         private void grdSearchBox_GridDoubleClickHandler(int SelectedRecordNo)
         {
-            SelectedRecordNo = grdSearchBox.GridControl.View.FocusedRowHandle;
+            SelectedRecordNo = grdSearchBox.GridControl.GetListIndexByRowHandle(grdSearchBox.GridControl.View.FocusedRowHandle);
             TabControl.SelectedIndex = 0;
             SelectedRecordNo = SelectedRecordNo + 1;
             myPager.TxtTop.Text = Convert.ToString(SelectedRecordNo);
