@@ -190,6 +190,7 @@ namespace FenraTo.Master.CompanyGroupMaster
                 Byte[] saveData = DeCompressor.ExecuteCompressInByte(_CompanyBk);
                 oUpload = new Uploader(string.Empty, saveData);
                 oUpload.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(objUploader_FileUploadCompleted);
+                oUpload.UploadError += new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
                 oUpload.StartUpload();
                 IsLoading = true;
             }
@@ -349,6 +350,7 @@ namespace FenraTo.Master.CompanyGroupMaster
                     Byte[] saveData = DeCompressor.GetCompressedByteArray(serializedData);
                     oUpload = new Uploader(lcXmlFileName, saveData);
                     oUpload.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(objUploader_FileUploadCompleted);
+                    oUpload.UploadError += new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
                     oUpload.StartUpload();
                     IsLoading = true;
                 }
@@ -740,6 +742,12 @@ namespace FenraTo.Master.CompanyGroupMaster
                     mClient.InsertUpCorierDispatchCompleted += new EventHandler<InsertUpCorierDispatchCompletedEventArgs>(mClient_InsertUpCorierDispatchCompleted);
                 }
             }
+        }
+        void objUploader_UploadError(object sender, UploadErrorEventArgs e)
+        {
+            IsLoading = false;
+            if (OptionName.Equals("brCompanyGro33")) { btnBasic.CancelTransaction(); }
+            MessageHelper.Show(e.Message);
         }
         void mClient_InsertUpCorierDispatchCompleted(object sender, InsertUpCorierDispatchCompletedEventArgs e)
         {
