@@ -313,6 +313,7 @@ namespace FenraTo.Master.CompanyMaster
 
             mSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(UdsSearch_SearchDone);
             mSearchBox.Closed += new EventHandler(UdsSearch_Closed);
+            mSearchBox.RadioButtonChecked += new EventHandler(UdsSearch_RadioButtonChecked);
             SearchColumnGenerator();
             mSearchBox.Show();
         }
@@ -320,7 +321,10 @@ namespace FenraTo.Master.CompanyMaster
         {
             mSearchBox.SearchDone -= new LDSearchWindow.WorkDoneEventHandler(UdsSearch_SearchDone);
             mSearchBox.Closed -= new EventHandler(UdsSearch_Closed);
+            mSearchBox.RadioButtonChecked -= new EventHandler(UdsSearch_RadioButtonChecked);
             mSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
+            mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
+            mSearchBox.Closed += new EventHandler(mSearchBox_Closed);
         }
         private void UdsSearch_SearchDone(bool completedWork)
         {
@@ -649,7 +653,8 @@ namespace FenraTo.Master.CompanyMaster
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
                 GetSectorLookup obj = lkpSectorCode.SelectedItem as GetSectorLookup;
-                lnSectorCode = int.Parse(obj.NSECTOR.ToString());
+                if (obj != null)
+                    lnSectorCode = int.Parse(obj.NSECTOR.ToString());
             }
         }
 
@@ -1319,11 +1324,11 @@ namespace FenraTo.Master.CompanyMaster
             {
                 tcErrorMessage = tcErrorMessage + "Bonus Ratio cannot be Less than Zero" + System.Environment.NewLine; ;
             }
-            if (Convert.ToDouble(ntxtBonusRatio2.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio1.Text) == 0 && Convert.ToDouble(ntxtBonusRatio2.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio1.Text) > 0)
+            if (Convert.ToDouble(ntxtBonusRatio1.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio1.Text) == 0 && Convert.ToDouble(ntxtBonusRatio2.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio2.Text) > 0)
             {
                 tcErrorMessage = tcErrorMessage + "Invalid Bonus Ratio entered by the User" + System.Environment.NewLine; ;
             }
-            if (Convert.ToDouble(ntxtBonusRatio2.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio1.Text) > 0 && Convert.ToDouble(ntxtBonusRatio2.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio1.Text) == 0)
+            if (Convert.ToDouble(ntxtBonusRatio1.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio1.Text) > 0 && Convert.ToDouble(ntxtBonusRatio2.Text.Trim() == string.Empty ? "0" : ntxtBonusRatio2.Text) == 0)
             {
                 tcErrorMessage = tcErrorMessage + "Invalid Bonus Ratio entered by the User" + System.Environment.NewLine; ;
             }
@@ -1367,7 +1372,7 @@ namespace FenraTo.Master.CompanyMaster
             
             IsLoading = false;
             mDos.GetDosCashCompanyMasterCompleted -= new EventHandler<ReportDataProxy.GetDosCashCompanyMasterCompletedEventArgs>(mDos_GetDosCashCompanyMasterCompleted);
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error, "") == true)
             {
                     DeCompressor.UnZipFile(e.Result, ".xml", false);
                     FenraTo.Web.Reports.CashCompanyMaster Cd = new FenraTo.Web.Reports.CashCompanyMaster();
@@ -1434,8 +1439,11 @@ namespace FenraTo.Master.CompanyMaster
                     myPager._CurrRec = (int)CurrentRecordNumber;
                     myPager.TxtTop.Text = Convert.ToString(CurrentRecordNumber);
                 }
-                lcOowncode = loCashCompanyHeader[0].COMPANYCODE;
-                lcInternalCode = loCashCompanyHeader[0].INTERNALCODE;
+                if (loCashCompanyHeader.Count > 0)
+                {
+                    lcOowncode = loCashCompanyHeader[0].COMPANYCODE;
+                    lcInternalCode = loCashCompanyHeader[0].INTERNALCODE;
+                }
 
                 if (e.UserState.Equals("Browse"))
                 {
@@ -1468,7 +1476,7 @@ namespace FenraTo.Master.CompanyMaster
                     string loErrorMessage = ExportToExcel.ExportDataGrid(mBrowseBox.GridControl, "CashCompanyMaster", "CashCompanyMaster", tcReportTitle, CurrentCompany.Telnofen, tcExcelFormatFor, tcExcelColor, AppResources.XLVersion);
                     if (!String.IsNullOrWhiteSpace(loErrorMessage)) MessageHelper.Show(loErrorMessage, "Export Done","");
                 }
-                else
+                else if (loCashCompanyHeader.Count > 0)
                 {
                     LayoutRoot.DataContext = loCashCompanyHeader[0];
                     chkExcludeSTT.IsChecked = loCashCompanyHeader[0].EXCLUDESTT == "Y" ? true : false;
