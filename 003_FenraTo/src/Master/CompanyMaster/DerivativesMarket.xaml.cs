@@ -668,7 +668,7 @@ namespace FenraTo.Master.CompanyMaster
 
         private bool SendBool()
         {
-            bool Value = ccboInstrument.SelectedItem.Equals(ccboInstrument.SelectedItem.Equals("FUTCOM") || ccboInstrument.SelectedItem.Equals("FWDCOM") || ccboInstrument.SelectedItem.Equals("FUTCUR") || ccboInstrument.SelectedItem.Equals("SPTCOM") || ccboInstrument.SelectedItem.Equals("COMSPT") || ccboInstrument.SelectedItem.Equals("USDFUT") || ccboInstrument.SelectedItem.Equals("OPTCOM") || ccboInstrument.SelectedItem.Equals("OPTFUT") || ccboInstrument.SelectedItem.Equals("FUTIRC") || ccboInstrument.SelectedItem.Equals("FUTIRF") || ccboInstrument.SelectedItem.Equals("FWDCOM"));
+            bool Value = ccboInstrument.Text.Equals("FUTCOM") || ccboInstrument.Text.Equals("FWDCOM") || ccboInstrument.Text.Equals("FUTCUR") || ccboInstrument.Text.Equals("SPTCOM") || ccboInstrument.Text.Equals("COMSPT") || ccboInstrument.Text.Equals("USDFUT") || ccboInstrument.Text.Equals("OPTCOM") || ccboInstrument.Text.Equals("OPTFUT") || ccboInstrument.Text.Equals("FUTIRC") || ccboInstrument.Text.Equals("FUTIRF") || ccboInstrument.Text.Equals("FWDCOM");
             return Value;
         }
 
