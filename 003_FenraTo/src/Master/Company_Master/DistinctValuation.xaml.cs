@@ -63,11 +63,7 @@ namespace FenraTo.Master.Company_Master
                     // id, joined with a pipe, e.g. 0.125 and "A1" give "0.125|A1".
                     mClient.UpDelDistinctValuationAsync(null, HairCut + "|" + obj.ROWID);
 
-                    // The reload is started right after the delete request, on the same client,
-                    // without waiting for the delete to finish, so the refreshed list can come
-                    // back before the row is gone.
-                    mClient.GetDistinctValuationCompleted += new EventHandler<GetDistinctValuationCompletedEventArgs>(mClient_GetDistinctValuationCompleted);
-                    mClient.GetDistinctValuationAsync(null);
+                    // The reload is started on the same client once the delete has finished.
                 }
             }
         }
@@ -146,9 +142,10 @@ namespace FenraTo.Master.Company_Master
         private void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
             MessageHelper.Show(e.Message);
-            // Only the error handler is detached here; on error IsLoading is not reset by this
-            // handler.
+            // Only the error handler is detached here; IsLoading is reset so the screen is usable
+            // again.
             objUploader.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
+            this.IsLoading = false;
         }
 
         private void objUploader_FileUploadCompletedForInsertMail(object sender, DevExpress.Xpf.Controls.UploadItemEventArgs e)
@@ -255,10 +252,15 @@ namespace FenraTo.Master.Company_Master
             mClient.UpDelDistinctValuationCompleted -= new EventHandler<UpDelDistinctValuationCompletedEventArgs>(mClient_UpDelDistinctValuationCompleted);
             // A null result means the delete succeeded; any other text is a message from the
             // service and is shown as it is.
-            if (e.Result == null)
-                MessageHelper.Show("Row Deleted Successfully");
-            else
-                MessageHelper.Show(e.Result);
+            if (DeCompressor.ErrorHandle(e.Error))
+            {
+                if (e.Result == null)
+                    MessageHelper.Show("Row Deleted Successfully");
+                else
+                    MessageHelper.Show(e.Result);
+            }
+            mClient.GetDistinctValuationCompleted += new EventHandler<GetDistinctValuationCompletedEventArgs>(mClient_GetDistinctValuationCompleted);
+            mClient.GetDistinctValuationAsync(null);
         }
 
         #endregion
