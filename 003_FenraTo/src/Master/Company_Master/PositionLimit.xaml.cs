@@ -128,6 +128,7 @@ namespace FenraTo.Master.Company_Master
                 // and aborts only the last one created.
                 mClient = ServiceFactory.CreateMasterClient();
                 mClient.getPosLimitCompleted += new EventHandler<getPosLimitCompletedEventArgs>(mClient_getPosLimitCompleted);
+                ccbomonth.DoValidate();
                 mClient.getPosLimitAsync(SelectedExch, ldOpendate);
             }
             return true;
@@ -209,8 +210,8 @@ namespace FenraTo.Master.Company_Master
         private void ccbomonth_LostFocus(object sender, DevExpress.Xpf.Editors.ValidationEventArgs e)
         {
             _lfyear = CurrentCompany.FinancialYear;
-            // ldOpendate is set only when the month combo validates, so a refresh or save run
-            // before that validation sends the default DateTime.
+            // ldOpendate is set only when the month combo validates, so a refresh validates the
+            // combo before it sends the date.
             if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.DoValidate)
             {
                 // Months 04 to 12 take the first four characters of the financial year and months
