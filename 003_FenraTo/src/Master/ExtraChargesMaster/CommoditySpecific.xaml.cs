@@ -1145,6 +1145,8 @@ namespace FenraTo.Master.ExtraChargesMaster
         private void btnAdd_Click(object sender, BasicButtonArgs e)
         {
             #region ADD Row Item Bind
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
 
@@ -1182,6 +1184,8 @@ namespace FenraTo.Master.ExtraChargesMaster
             else
             {
                 #region ADD Row Item Bind
+                addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                 addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                 deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
 
@@ -1485,7 +1489,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 lcFilterCriteria = usrReporCommSpecific.cboBrokA.Text + "|" + usrReporCommSpecific.cboBrokB.Text;
             }
             //Accepting the Output Stream of the report as per the output file type
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error, ""))
             {
                 //For Window Preview, we need to UnZip the File before loading it to the report
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
@@ -1588,7 +1592,8 @@ namespace FenraTo.Master.ExtraChargesMaster
                 else if (e.UserState.Equals("Search1"))
                 {
                     #region search1
-                    GrConCommSpecific.ItemsSource = DeCompressor.Execute<List<GetCommoditySpecificDetails>>(mListContainer[1].ListItem);
+                    loBrowse22 = new ObservableCollection<GetCommoditySpecificDetails>(DeCompressor.Execute<List<GetCommoditySpecificDetails>>(mListContainer[1].ListItem));
+                    GrConCommSpecific.ItemsSource = loBrowse22;
                     lsChargesCode.IsEnabled = false;
                     lsChargesCode.Focus();
                     #endregion
