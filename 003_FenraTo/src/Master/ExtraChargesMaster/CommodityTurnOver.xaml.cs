@@ -909,24 +909,9 @@ namespace FenraTo.Master.ExtraChargesMaster
 
         private void btnExcel_Click(object sender, BasicButtonArgs e) {
             try {
-                BrowseRecords("Excel"); GenerateBrowseWindow("Excel");
+                GenerateBrowseWindow("Excel");
                 mSearchBox.GenerateGridColumns();
-                mSearchBox.GridControl.ItemsSource = loCommSpecific;
-                if (mSearchBox.GridControl.VisibleRowCount > 0) {
-                    this.Cursor = Cursors.Wait;
-                    sRepHdr = "Commodity Specific Charges Mastr Details For F.Y." + CurrentCompany.FinancialYear;
-                    lcFieldname = "CSTAMPDESC|CCOMPNAME|";
-                    lcColorStyle = "Cyan|Yellow|";
-                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(mSearchBox.GridControl, "CommodityTurnOver", "CommodityTurnOver", sRepHdr, CurrentCompany.Telnofen, lcFieldname, lcColorStyle, AppResources.XLVersion, 0, null);
-                    if (!string.IsNullOrWhiteSpace(lcStr)) {
-                        MessageHelper.Show(lcStr, "Excel");
-                    }
-                    this.Cursor = Cursors.Arrow;
-                }
-                else {
-                    MessageHelper.Show("No records found for Export to Excel");
-                }
-                mSearchBox.Close();
+                BrowseRecords("Excel");
             }
             catch (Exception ex) {
                 MessageHelper.Show(ex.Message);
@@ -1036,6 +1021,8 @@ namespace FenraTo.Master.ExtraChargesMaster
 
         private void btnAdd_Click(object sender, BasicButtonArgs e)
           {
+            addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+            deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
             addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
             deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
             grVwCommTurnOver.RowCellMenuCustomizations.Add(addRowItem);
@@ -1062,6 +1049,8 @@ namespace FenraTo.Master.ExtraChargesMaster
               }
             else
               {
+                addRowItem.ItemClick -= new ItemClickEventHandler(addRowItem_ItemClick);
+                deleteRowItem.ItemClick -= new ItemClickEventHandler(deleteRowItem_ItemClick);
                 addRowItem.ItemClick += new ItemClickEventHandler(addRowItem_ItemClick);
                 deleteRowItem.ItemClick += new ItemClickEventHandler(deleteRowItem_ItemClick);
                 grVwCommTurnOver.RowCellMenuCustomizations.Add(addRowItem);
@@ -1306,7 +1295,7 @@ namespace FenraTo.Master.ExtraChargesMaster
               {
                 lcFilterString = usrReporCommSpecific.cboBrokA.Text + "|" + usrReporCommSpecific.cboBrokB.Text;
               }
-            if (e.UserState.Equals("Window Preview")) {
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error, "", null, "")) {
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
                 objrep = new FenraTo.Web.Reports.CommoditySpecific();
                 objrep.Parameters["lcFinancialYear"].Value = CurrentCompany.FinancialYear;
@@ -1347,6 +1336,26 @@ namespace FenraTo.Master.ExtraChargesMaster
                 }
                 else if (e.UserState.Equals("Excel")) {
                     mSearchBox.GridControl.FilterString = string.Empty;
+                    try {
+                        if (mSearchBox.GridControl.VisibleRowCount > 0) {
+                            this.Cursor = Cursors.Wait;
+                            sRepHdr = "Commodity Specific Charges Mastr Details For F.Y." + CurrentCompany.FinancialYear;
+                            lcFieldname = "CSTAMPDESC|CCOMPNAME|";
+                            lcColorStyle = "Cyan|Yellow|";
+                            lcStr = TalteTra.ExportToExcel.ExportDataGrid(mSearchBox.GridControl, "CommodityTurnOver", "CommodityTurnOver", sRepHdr, CurrentCompany.Telnofen, lcFieldname, lcColorStyle, AppResources.XLVersion, 0, null);
+                            if (!string.IsNullOrWhiteSpace(lcStr)) {
+                                MessageHelper.Show(lcStr, "Excel");
+                            }
+                            this.Cursor = Cursors.Arrow;
+                        }
+                        else {
+                            MessageHelper.Show("No records found for Export to Excel");
+                        }
+                        mSearchBox.Close();
+                    }
+                    catch (Exception ex) {
+                        MessageHelper.Show(ex.Message);
+                    }
                 }
             }
         }
