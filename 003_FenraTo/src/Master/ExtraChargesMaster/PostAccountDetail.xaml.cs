@@ -524,6 +524,11 @@ namespace FenraTo.Master.ExtraChargesMaster
                 else if (e.UserState.Equals("Excel"))
                 {
                     mExcelBox.GridControl.ItemsSource = loPostingAccount;
+                    sRepHdr = "Scrip Charges Exception for Financial Year : " + CurrentCompany.FinancialYear;
+                    lcFieldname = "SCODE" + "|" + "SNAME" + "|";
+                    lcColorStyle = "Cyan" + "|" + "Yellow" + "|";
+                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(mExcelBox.GridControl, "ScripChgException", "ScripChgException", sRepHdr, CurrentCompany.Telnofen, lcFieldname, lcColorStyle, AppResources.XLVersion, 0, null);
+                    if (!string.IsNullOrWhiteSpace(lcStr)) MessageHelper.Show(lcStr, "Export Done", "");
                 }
                 else
                 {
