@@ -180,7 +180,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                         }
                         else
                         {
-                            EnableDisable(false);
+                            EnableDisable(true);
                             MessageBox.Show("User has not rights to access this option");
                         }
                     }                    
@@ -1334,7 +1334,7 @@ namespace FenraTo.Master.ExtraChargesMaster
 
                         ccboExchange.SelectedIndex = 0;
                         leChargesCode.SelectedIndex = 0;
-                        txtbuybuyrate.Text = string.Empty; txtcutofrate.Text = string.Empty; chkledgercredit.IsChecked = false; chkonlypoa.IsChecked = false; txtblockpercentage.Text = string.Empty;
+                        txtbuybuyrate.Text = "0"; txtcutofrate.Text = "0"; chkledgercredit.IsChecked = false; chkonlypoa.IsChecked = false; txtblockpercentage.Text = "0";
                         Dispatcher.BeginInvoke(() =>
                         {
                             ccboExchange.Focus();
