@@ -109,7 +109,7 @@ namespace FenraTo.Master.FirmIncorporation
                 icDescription = icDescription + Country + "~";
 
                 ExtraDescription = String.Empty;
-                ExtraDescription = gcDescription.GetCellValue(i, "CExtracChgDescription").ToString().Trim();
+                ExtraDescription = Convert.ToString(gcDescription.GetCellValue(i, "CExtracChgDescription")).Trim();
 
                 // An empty description still writes its "~" separator, so every row keeps three
                 // fields before its "|" terminator.
@@ -244,7 +244,7 @@ namespace FenraTo.Master.FirmIncorporation
             if (e.Key == Key.Space)
             {
                 if (control is CheckEdit)
-                    control.IsEnabled = !control.IsEnabled;
+                    ((CheckEdit)control).IsChecked = ((CheckEdit)control).IsChecked != true;
                 else if (control is ComboBoxEdit)
                 {
                     ((ComboBoxEdit)control).IsPopupOpen = true;
@@ -346,7 +346,7 @@ namespace FenraTo.Master.FirmIncorporation
             if (DeCompressor.ErrorHandle(e.Error, "") && DeCompressor.Execute(e.Result, out _listset))
             {
                 // For this option the Save flag is applied again after the result is decoded.
-                if (OptionType == "brparaset2046")
+                if (OptionType == "brparaset2046" && e.RoleButton != null && e.RoleButton.Count > 0)
                     crud.SetEnable(ButtonType.Save, Convert.ToBoolean(e.RoleButton[0]));
 
                 // The decoded result is read by position. Index 0 holds the parameters, 1 the
@@ -368,12 +368,10 @@ namespace FenraTo.Master.FirmIncorporation
                 {
                     if (_listsetup[0].CDelRequestEndTime == "12:00:00")
                         _listsetup[0].CDelRequestEndTime = "00:00:00";
-                    else if (_listsetup[0].CDelRequestEndTime.Equals(""))
-                        if (_listsetup[0].cPledgerequeststarttime == "12:00:00")
-                            _listsetup[0].cPledgerequeststarttime = "00:00:00";
-                        else if (_listsetup[0].cPledgerequeststarttime.Equals(""))
-                            if (_listsetup[0].cPledgerequestendtime == "12:00:00")
-                                _listsetup[0].cPledgerequestendtime = "00:00:00";
+                    if (_listsetup[0].cPledgerequeststarttime == "12:00:00")
+                        _listsetup[0].cPledgerequeststarttime = "00:00:00";
+                    if (_listsetup[0].cPledgerequestendtime == "12:00:00")
+                        _listsetup[0].cPledgerequestendtime = "00:00:00";
 
                     // The service's "12:00:00" is shown as "00:00:00" so that the save step turns
                     // it into an empty value.
