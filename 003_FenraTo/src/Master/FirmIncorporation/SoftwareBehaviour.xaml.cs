@@ -363,8 +363,8 @@ namespace FenraTo.Master.FirmIncorporation
         }
 
         /// <summary>
-        /// This is a shared key handler attached in XAML to every CheckEdit. Space acts on the
-        /// control's IsEnabled or opens a ComboBoxEdit popup. Return closes a ComboBoxEdit popup.
+        /// This is a shared key handler attached in XAML to every CheckEdit. Space toggles the
+        /// control's IsChecked or opens a ComboBoxEdit popup. Return closes a ComboBoxEdit popup.
         /// Other keys pass through untouched.
         /// </summary>
         private void chknThirdPartycheque_KeyDown(object sender, System.Windows.Input.KeyEventArgs e)
@@ -375,7 +375,7 @@ namespace FenraTo.Master.FirmIncorporation
             if (e.Key == Key.Space)
             {
                 if (ctrl is DevExpress.Xpf.Editors.CheckEdit)
-                    ctrl.IsEnabled = !ctrl.IsEnabled;
+                    ((DevExpress.Xpf.Editors.CheckEdit)ctrl).IsChecked = !(((DevExpress.Xpf.Editors.CheckEdit)ctrl).IsChecked == true);
                 else
                     if (ctrl is DevExpress.Xpf.Editors.ComboBoxEdit)
                     {
