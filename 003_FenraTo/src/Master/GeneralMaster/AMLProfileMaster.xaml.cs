@@ -271,11 +271,13 @@ namespace FenraTo.Master.GeneralMaster
             AMLProfilePrint.Close();
             mobject.getAMLDosFileCompleted -= mobject_getAMLDosFileCompleted;
             _listPrinting = new List<GetAMLProfileCode>();
-            // The Window Preview path reads e1.Result without first checking e1.Error, unlike the
+            // The Window Preview path checks e1.Error before reading e1.Result, like the
             // other outputs.
             if (e1.UserState.Equals("Window Preview"))
             {
                 biPrintPropertiesView.IsBusy = false;
+                if (!DeCompressor.ErrorHandle(e1.Error, ""))
+                    return;
                 DeCompressor.UnZipFile(e1.Result, ".xml", false);
                 FenraTo.Web.Reports.AMLProfileMaster report = new FenraTo.Web.Reports.AMLProfileMaster();
                 report.Parameters["pTelnoFen"].Value = CurrentCompany.Telnofen;
