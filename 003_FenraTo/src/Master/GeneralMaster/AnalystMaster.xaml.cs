@@ -499,12 +499,11 @@ namespace FenraTo.Master.GeneralMaster
                         this.cbCallType.Text = (this.lkpCode1.SelectedItem as getScripAnalystMaster).CCALLTYPE;
                         this.cbBuySell.Text = (this.lkpCode1.SelectedItem as getScripAnalystMaster).CBUYSELL;
                         this.ntxtStopLoss.Text = Convert.ToString((this.lkpCode1.SelectedItem as getScripAnalystMaster).NSTOPLOSS);
-                        // Target price and start and end time are read from the first row of
-                        // lo_ScripAnalystList, not from the selected lookup item, so they match
-                        // the selection only when that row is selected.
-                        this.ntxtTargetPrice.Text = Convert.ToString(lo_ScripAnalystList[0].NTARGETPRICE);
-                        this.ddpStartTime.DateTime = Convert.ToDateTime(lo_ScripAnalystList[0].DSTARTTIME);
-                        this.ddpEndTime.DateTime = Convert.ToDateTime(lo_ScripAnalystList[0].DENDTTIME);
+                        // Target price and start and end time are read from the selected lookup
+                        // item, like the other fields.
+                        this.ntxtTargetPrice.Text = Convert.ToString((this.lkpCode1.SelectedItem as getScripAnalystMaster).NTARGETPRICE);
+                        this.ddpStartTime.DateTime = Convert.ToDateTime((this.lkpCode1.SelectedItem as getScripAnalystMaster).DSTARTTIME);
+                        this.ddpEndTime.DateTime = Convert.ToDateTime((this.lkpCode1.SelectedItem as getScripAnalystMaster).DENDTTIME);
                     }
                 }
                 else
@@ -536,9 +535,9 @@ namespace FenraTo.Master.GeneralMaster
                             this.cbCallType.Text = (this.lkpCode1.SelectedItem as getScripAnalystMaster).CCALLTYPE;
                             this.cbBuySell.Text = (this.lkpCode1.SelectedItem as getScripAnalystMaster).CBUYSELL;
                             this.ntxtStopLoss.Text = Convert.ToString((this.lkpCode1.SelectedItem as getScripAnalystMaster).NSTOPLOSS);
-                            this.ntxtTargetPrice.Text = Convert.ToString(lo_ScripAnalystList[0].NTARGETPRICE);
-                            this.ddpStartTime.DateTime = Convert.ToDateTime(lo_ScripAnalystList[0].DSTARTTIME);
-                            this.ddpEndTime.DateTime = Convert.ToDateTime(lo_ScripAnalystList[0].DENDTTIME);
+                            this.ntxtTargetPrice.Text = Convert.ToString((this.lkpCode1.SelectedItem as getScripAnalystMaster).NTARGETPRICE);
+                            this.ddpStartTime.DateTime = Convert.ToDateTime((this.lkpCode1.SelectedItem as getScripAnalystMaster).DSTARTTIME);
+                            this.ddpEndTime.DateTime = Convert.ToDateTime((this.lkpCode1.SelectedItem as getScripAnalystMaster).DENDTTIME);
                         }
                     }
                     else
@@ -650,8 +649,7 @@ namespace FenraTo.Master.GeneralMaster
                         mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                         mOptionHistory.OptionHistoryCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
                         // The scrip export completes in mOptionHistory_OptionHistoryCompleted,
-                        // which always writes the "AnalystMaster" sheet and header, not the scrip
-                        // names used in Excel mode.
+                        // which writes the scrip sheet and header in this mode.
                         mOptionHistory.OptionHistoryAsync("Masters", "General Master III - Scrip Analyst Master - Excel Click", 2783, null);
                     }
                     else
@@ -1009,10 +1007,16 @@ namespace FenraTo.Master.GeneralMaster
         {
             // Unsubscribed first because GenerateExcelFile adds the handler on every export click.
             mOptionHistory.OptionHistoryCompleted -= new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
-            sRepHdr = "Analyst Master For Financial Year : " + CurrentCompany.FinancialYear;
-            // This exports whatever the browse grid currently holds, so Browse or a one-row Excel
-            // fetch must have filled it first.
-            lcStr = TalteTra.ExportToExcel.ExportDataGrid(this.lo_BrwsGrid.GridControl, "AnalystMaster", "AnalystMaster", sRepHdr, CurrentCompany.Telnofen, "CNAME", "Cyan", AppResources.XLVersion, 0);
+            if (lo_BrwsGrid.GridControl.ItemsSource == null)
+            {
+                lo_BrwsGrid = new SearchBox();
+                GenerateBrowseWindow();
+                lo_BrwsGrid.Open(true);
+            }
+            // The browse grid is filled with the currently loaded list of this mode before export.
+            lo_BrwsGrid.GridControl.ItemsSource = lcOptionType == "ScripAnalyst" ? (object)lo_ScripAnalystList : lo_AnalystEntLst;
+            sRepHdr = (lcOptionType == "ScripAnalyst" ? "Scrip Analyst Master" : "Analyst Master") + " For Financial Year : " + CurrentCompany.FinancialYear;
+            lcStr = TalteTra.ExportToExcel.ExportDataGrid(this.lo_BrwsGrid.GridControl, lcOptionType == "ScripAnalyst" ? "ScripAnalystMaster" : "AnalystMaster", lcOptionType == "ScripAnalyst" ? "ScripAnalystMaster" : "AnalystMaster", sRepHdr, CurrentCompany.Telnofen, "CNAME", "Cyan", AppResources.XLVersion, 0);
             this.lo_BrwsGrid.GridControl.FilterString = string.Empty;
             if (!string.IsNullOrWhiteSpace(lcStr)) MessageHelper.Show(lcStr, "Export Done", "");
         }
