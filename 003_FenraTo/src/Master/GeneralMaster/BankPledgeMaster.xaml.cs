@@ -651,12 +651,18 @@ namespace FenraTo.Master.GeneralMaster
         {
             lcPledgeCode=ctxtPledgeCode.Text;
             lcPledgeName=ctxtPledgeName.Text;
-            double lcAllowedFunding=Convert.ToDouble( ntxtFundingAllowed.Text);
+            double lcAllowedFunding;
             lcAgreementNo=ctxtAgreementNumber.Text;
             DateTime lcClosureDate=ddpClosureDate.DateTime;
             lcDPCode=ctxtClientDPcode.Text;
             lcDpId =ctxtClientDPID.Text;
-            int lcPreference=Convert.ToInt32( ntxtPreference.Text);
+            int lcPreference;
+            if (!double.TryParse(ntxtFundingAllowed.Text, out lcAllowedFunding) || !int.TryParse(ntxtPreference.Text, out lcPreference))
+            {
+                crud.CancelTransaction();
+                MessageHelper.Show("Funding Allowed and Preference must be numeric");
+                return;
+            }
 
             mClient = ServiceFactory.CreateMasterClient();
             mClient.BankPledgeUpdateDeleteCompleted += (src, s) =>
@@ -749,6 +755,11 @@ namespace FenraTo.Master.GeneralMaster
                         MessageHelper.Show(s.Error);
                         crud.CancelTransaction();
                     }
+                    else if (!string.IsNullOrWhiteSpace(s.Result) && s.Result.Substring(0, 2) != "99")
+                    {
+                        crud.CancelTransaction();
+                        MessageHelper.Show(s.Result.Substring(3));
+                    }
                     else
                     {
 
@@ -776,8 +787,11 @@ namespace FenraTo.Master.GeneralMaster
             else
             {
                 this.mSearchBox.Title = "Account Search";
+                this.mSearchBox.Closed -= mSearchBox_Closed;
                 this.mSearchBox.Closed += mSearchBox_Closed;
+                mSearchBox.SearchDone -= mSearchBox_SearchDone;
                 mSearchBox.SearchDone += mSearchBox_SearchDone;
+                mSearchBox.RadioButtonChecked -= mSearchBox_RadioButtonChecked;
                 mSearchBox.RadioButtonChecked += mSearchBox_RadioButtonChecked;
                 mSearchBox.ShowDialog();
             }
