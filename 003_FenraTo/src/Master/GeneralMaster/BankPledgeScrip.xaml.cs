@@ -282,6 +282,8 @@ namespace FenraTo.Master.GeneralMaster
                 FileInfo f = new FileInfo(objOFD.FileName);
                 lcFileNm = f.FullName;
                 loBankPledgeScripImport = new StreamReader(lcFileNm);
+                try
+                {
                 text = loBankPledgeScripImport.ReadLine();
                 // An empty file returns at once and leaves the grid unchanged.
                 if (text == null)
@@ -322,6 +324,16 @@ namespace FenraTo.Master.GeneralMaster
                 grConHoldingSt.ItemsSource = _PledgeScrip;
                 grConHoldingSt.RefreshData();
                 IsLoading = false;
+                }
+                catch (Exception ex)
+                {
+                    MessageHelper.Show(ex.Message);
+                    IsLoading = false;
+                }
+                finally
+                {
+                    loBankPledgeScripImport.Close();
+                }
             }
         }
 
@@ -460,8 +472,9 @@ namespace FenraTo.Master.GeneralMaster
 
         void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
-            // The error handler unsubscribes itself, and IsLoading is left as it is.
+            // The error handler unsubscribes itself and clears IsLoading.
             objUploader.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
 
