@@ -709,9 +709,9 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
                 {
                     _lstPayment = new List<getPaymentDetermination>();
                     _lstPayment = _listfinal.Where(p => p.NROWNUMBER.Equals(RecordNumber)).ToList();
-                    if (_list != null && _list.Count > 0)
+                    if (_lstPayment != null && _lstPayment.Count > 0)
                     {
-                        DisplayText(_list[0]);
+                        DisplayText(_lstPayment[0]);
                         ln_RecNo = RecordNumber;
                         myPager._CurrRec = ln_RecNo.Value;
                     }
@@ -888,6 +888,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             if (e1.UserState.Equals("Window Preview"))
             {
                 PmtDeterminePrint.Hide();
+                if (!DeCompressor.ErrorHandle(e1.Error, "")) return;
                 // The zip is unpacked to XML before the report is built, because the report
                 // parameter points at that file.
                 DeCompressor.UnZipFile(e1.Result, ".xml", false);
