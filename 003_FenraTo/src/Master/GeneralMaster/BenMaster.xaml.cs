@@ -297,9 +297,9 @@ namespace FenraTo.Master.GeneralMaster
                 if (lRowHandle >= 0)
                 {
                     GetBeneficiaryMaster loBenSearch = mSearchBox.GridControl.SelectedItem as GetBeneficiaryMaster;
-                    // The pager is shown the grid's list index only for display; the actual fetch
+                    // The pager is set to the chosen row's stored record number; the actual fetch
                     // uses the keys.
-                    ln_RecNo = lRowHandle;
+                    ln_RecNo = Convert.ToInt32(mSearchBox.GridControl.GetCellValue(mSearchBox.TableView.FocusedRowHandle, "NRECORDNO"));
                     myPager.TxtTop.Text = Convert.ToString(ln_RecNo);
                     myPager._CurrRec = ln_RecNo.Value;
                     string lcBendpid = loBenSearch.CBENDPID.Trim();
