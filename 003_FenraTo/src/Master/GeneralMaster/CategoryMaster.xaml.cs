@@ -533,7 +533,9 @@ namespace FenraTo.Master.GeneralMaster
             {
                 // This branch treats nRecordNo as one-based and reads nRecordNo - 1, unlike the
                 // Category and HO branches, which read nRecordNo directly. The test is <= so that
-                // nRecordNo equal to Count still reaches the last element.
+                // nRecordNo equal to Count still reaches the last element. The pager reports 0
+                // before it has moved (Up pressed first), which is taken as the first record.
+                if (nRecordNo == 0) nRecordNo = 1;
                 if (nRecordNo <= listChequeStatus.Count)
                 {
                     ctxtCatcode.EditValue = listChequeStatus[nRecordNo - 1].CCHQRETCODE;
@@ -662,7 +664,7 @@ namespace FenraTo.Master.GeneralMaster
                         mSearchBox.GridControl.ShowLoadingPanel = false;
                         base.IsLoading = false;
                     }
-                    else base.SelectedTabIndex = 1;
+                    else { base.IsLoading = false; base.SelectedTabIndex = 1; }
                 }
                 else
                 {
