@@ -270,7 +270,7 @@ namespace FenraTo.Master.GeneralMaster
                                     // outside uppercase A–Z, so lowercase letters and punctuation
                                     // land here as well as digits. The list is sorted by group
                                     // code.
-                                    var obje = from x in deriv.Select(p => new { p, Code = (int)p.CTCLGroupCode.Substring(0, 1).ToCharArray().First() }) where x.Code < (int)'A' || x.Code > (int)'Z' orderby x.p.CTCLGroupCode select x.p;
+                                    var obje = from x in deriv.Select(p => new { p, Code = string.IsNullOrEmpty(p.CTCLGroupCode) ? 0 : (int)p.CTCLGroupCode.Substring(0, 1).ToCharArray().First() }) where x.Code < (int)'A' || x.Code > (int)'Z' orderby x.p.CTCLGroupCode select x.p;
                                     frmsearch.ItemsSource = obje.ToList();
                                 }
                                 else
@@ -566,11 +566,11 @@ namespace FenraTo.Master.GeneralMaster
         private void mClient_GetCorporateCTCLDealerCompleted(object sender, GetCorporateCTCLDealerCompletedEventArgs e)
         {
             IsLoading = false;
-            // Role-based button rights are reapplied on every load.
-            Helper.RoleButton(crud, e.RoleButton);
             mClient.GetCorporateCTCLDealerCompleted -= new EventHandler<GetCorporateCTCLDealerCompletedEventArgs>(mClient_GetCorporateCTCLDealerCompleted);
             if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
             {
+                // Role-based button rights are reapplied on every successful load.
+                Helper.RoleButton(crud, e.RoleButton);
                 if (DeCompressor.Execute(e.Result, out listCorporate, true, "", ""))
                 {
                     if (listCorporate.Count == 0)
