@@ -334,9 +334,12 @@ namespace FenraTo.Master.GeneralMaster
         {
             
             IsLoading = true;
-            lo_BrwsGrid = new SearchBox();
-            lo_BrwsGrid.GridDoubleClickHandler += lo_BrwsGrid_GridDoubleClickHandler;
-            GenerateBrowseWindow();
+            if (!ContainsTab(string.Format("{0}-Browse Window", TitleHint)))
+            {
+                lo_BrwsGrid = new SearchBox();
+                lo_BrwsGrid.GridDoubleClickHandler += lo_BrwsGrid_GridDoubleClickHandler;
+                GenerateBrowseWindow();
+            }
             lo_BrwsGrid.Open(true);
             this.lo_BrwsGrid.GridControl.ShowLoadingPanel = true;
             FillData(null, true, "", "Browse", false);
@@ -741,9 +744,14 @@ namespace FenraTo.Master.GeneralMaster
 
             // Excel report
             sRepHdr = "Courier Master For Financial Year : " + CurrentCompany.FinancialYear;
-            // The export reads whatever the browse grid currently holds. On this path the grid is
-            // the one filled by the last Browse, and any filter the user applied there is exported
-            // along with it.
+            // The export reads the browse grid, loaded here with the records of the last Search or
+            // Browse, and any filter the user applied there is exported along with it.
+            if (lo_BrwsGrid.GridControl.Columns.Count == 0)
+            {
+                GenerateBrowseWindow();
+                lo_BrwsGrid.Open(true);
+            }
+            lo_BrwsGrid.GridControl.ItemsSource = lo_CourierEntLst;
             lcStr = TalteTra.ExportToExcel.ExportDataGrid(lo_BrwsGrid.GridControl, "CourierMaster", "CourierMaster", sRepHdr, CurrentCompany.Telnofen, "CNAME", "Cyan", AppResources.XLVersion);
             // The filter is cleared after the export, so a filter set in the browse window affects
             // only this one export.
@@ -842,7 +850,7 @@ namespace FenraTo.Master.GeneralMaster
         {
             // The handler is detached first because every FillData call creates a new client and
             // attaches again. Without this, the old client would keep a reference to the form.
-            mClient.GetCourierMasterCompleted -= new EventHandler<MasterProxy.GetCourierMasterCompletedEventArgs>(mClient_GetCourierMasterCompleted);
+            ((MasterProxy.MasterServiceClient)sender).GetCourierMasterCompleted -= new EventHandler<MasterProxy.GetCourierMasterCompletedEventArgs>(mClient_GetCourierMasterCompleted);
             // The list is reset before decoding so that a failed decode leaves it null rather than
             // holding the previous result. The later Count check relies on the decode having
             // succeeded, because it is only reached inside the success branch.
