@@ -400,6 +400,11 @@ namespace FenraTo.Master.GeneralMaster
                                 MessageHelper.Show(s.Error);
                                 crud.CancelTransaction();
                             }
+                            else if (!string.IsNullOrWhiteSpace(s.Result) && !s.Result.StartsWith("99"))
+                            {
+                                crud.CancelTransaction();
+                                MessageHelper.Show(s.Result.Substring(Math.Min(3, s.Result.Length)));
+                            }
                             else
                             {
                                 MessageHelper.Show("Record " + CurrCRUDState + " Successfully",
@@ -1393,7 +1398,7 @@ namespace FenraTo.Master.GeneralMaster
 
             IsLoading = false;
             mclient.GetCTCLTerminalOprCompleted -= new EventHandler<GetCTCLTerminalOprCompletedEventArgs>(mclient_GetCTCLTerminalOprCompleted1);
-            if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
+            if (DeCompressor.ErrorHandle(e.Error, "", null, "") && e.Result == null)
             {
                 MessageHelper.Show("Record Deleted Successfully.", "Delete", MsgBoxBtnType.Ok);
                 crud.CommitTransaction();
