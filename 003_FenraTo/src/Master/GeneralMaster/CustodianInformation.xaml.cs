@@ -637,7 +637,7 @@ namespace FenraTo.Master.GeneralMaster
                             ctxtCountry.DisplayMember = "Ccountry";
                             ctxtCountry.ValueMember = "Ccountry";
                             if (CurrCRUDState != "Updated")
-                                ctxtCountry.Text = "INDIA";
+                                ctxtCountry.Text = string.IsNullOrWhiteSpace(_Custodianlist.FirstOrDefault().CCUSTODIANCOUNTRY) ? "INDIA" : _Custodianlist.FirstOrDefault().CCUSTODIANCOUNTRY;
                             _citystate = DeCompressor.Execute<List<getCityStateLookupSC>>(mContainer[3].ListItem, string.Empty);
                             cbcCorrState.ItemsSource = _citystate;
                             cbcCorrState.ValueMember = "Cstate";
