@@ -230,9 +230,9 @@ namespace FenraTo.Master.GeneralMaster
             string lcCTCLIPAddress = ctxtCTCLIPAddress.Text.Trim() == String.Empty ? " " : ctxtCTCLIPAddress.Text;
             GetCategory SelectedNCategory = (GetCategory)cbCategory.SelectedItem;
             int lnCategory = SelectedNCategory.CATEGORYNO;
-            int lnMapping1 = Convert.ToInt16(spnCNTMapping.Text);
-            double lnfsharepercent = Convert.ToDouble(ntxtFirstYear.Text);
-            double lnssharepercent = Convert.ToDouble(ntxtSecondYear.Text);
+            int lnMapping1 = lnMapping == string.Empty ? 0 : Convert.ToInt16(lnMapping);
+            double lnfsharepercent = lnFirstYear == string.Empty ? 0 : Convert.ToDouble(lnFirstYear);
+            double lnssharepercent = lnSecondYear == string.Empty ? 0 : Convert.ToDouble(lnSecondYear);
             GrConrDealerProduct.View.CommitEditing();
             GrConrDealerProduct.RefreshData();
             int i = 0;
@@ -1020,8 +1020,8 @@ namespace FenraTo.Master.GeneralMaster
                 }
                 if (usrReportDealerMaster.ctxtClientFrom.Text.Trim() != string.Empty && usrReportDealerMaster.ctxtClientTo.Text.Trim() != string.Empty)
                 {
-                    rep.Parameters["FromDealerName"].Value = _PrintOptionsSC.AlphaSelFrom;
-                    rep.Parameters["ToDealerName"].Value = _PrintOptionsSC.AlphaSelTo;
+                    rep.Parameters["FromDealerName"].Value = usrReportDealerMaster.ctxtClientFrom.Text.Trim();
+                    rep.Parameters["ToDealerName"].Value = usrReportDealerMaster.ctxtClientTo.Text.Trim();
                 }
                 else
                 {
@@ -1265,6 +1265,8 @@ namespace FenraTo.Master.GeneralMaster
         }
         private void OnEditValueChanging(object sender, EditValueChangingEventArgs e)
         {
+            if (e.NewValue == null || e.NewValue.ToString().Trim() == string.Empty)
+                return;
             decimal value = Convert.ToDecimal(e.NewValue);
 
             if (value == 4 || value == 5 || value == 6 || value == 7)     
