@@ -69,7 +69,7 @@ namespace FenraTo.Master.GeneralMaster
             DirectClientParam.icfirmnumber = CurrentCompany.Firmnumber;
             DirectClientParam.icclientcode = ctxtClientCode.Text;
             DirectClientParam.icclientname = ctxtClientName.Text;
-            DirectClientParam.icdpcode = ctxtClientDPcode.Text == string.Empty ? " " : ctxtClientCode.Text;
+            DirectClientParam.icdpcode = ctxtClientDPcode.Text == string.Empty ? " " : ctxtClientDPcode.Text;
 
             DirectClientParam.icdpid = ctxtClientDPID.Text == string.Empty ? " " : ctxtClientDPID.Text;
             DirectClientParam.icmainclientcode = ctxtMainClientCode.Text;
@@ -523,6 +523,7 @@ namespace FenraTo.Master.GeneralMaster
                     mClient.GetDiectDPmasterCompleted += new EventHandler<MasterProxy.GetDiectDPmasterCompletedEventArgs>(mClient_GetDiectDPmasterCompleted);
                     mClient.GetDiectDPmasterAsync(" and tblDpmaster.cdpcode = '" + ctxtClientDPID.Text.Trim().Replace("'", "''") + "' ", "SaveLost");
                     IsLoading = true;
+                    return;
                 }
             }
 
@@ -545,6 +546,7 @@ namespace FenraTo.Master.GeneralMaster
                     mClient.GetMainClientCompleted += new EventHandler<MasterProxy.GetMainClientCompletedEventArgs>(mClient_GetMainClientCompleted);
                     mClient.GetMainClientAsync(" and oowncode='" + ctxtMainClientCode.Text.Trim().Replace("'", "''") + "' ", "SaveLost");
                     IsLoading = true;
+                    return;
                 }
             }
 
@@ -986,12 +988,21 @@ namespace FenraTo.Master.GeneralMaster
                                         mClient.GetMainClientCompleted += new EventHandler<MasterProxy.GetMainClientCompletedEventArgs>(mClient_GetMainClientCompleted);
                                         mClient.GetMainClientAsync(" and oowncode='" + ctxtMainClientCode.Text.Trim().Replace("'", "''") + "' ", "SaveLost");
                                         IsLoading = true;
+                                        return;
                                     }
+                                }
+                                if (!string.IsNullOrEmpty(ctxtClientCode.Text) && !string.IsNullOrEmpty(ctxtClientName.Text))
+                                {
+                                    mClient = ServiceFactory.CreateMasterClient();
+                                    mClient.ExProcDirectClientMastCompleted += new EventHandler<MasterProxy.ExProcDirectClientMastCompletedEventArgs>(mExcecuteProc_ExProcDirectClientMastCompleted);
+                                    mClient.ExProcDirectClientMastAsync(Assign(), Convert.ToString(CurrCRUDState));
+                                    IsLoading = true;
                                 }
                             }
                         }
                         else
                         {
+                            if (Convert.ToString(e.UserState) == "SaveLost") btnBasic.CancelTransaction();
                             ctxtDPname.Text = string.Empty;
                             MessageHelper.Show("DPID '" + ctxtClientDPID.Text + "' not found", "No Data", ctxtClientDPID);
                             return;
@@ -1045,6 +1056,7 @@ namespace FenraTo.Master.GeneralMaster
                         }
                         else
                         {
+                            if (Convert.ToString(e.UserState) == "SaveLost") btnBasic.CancelTransaction();
                             ctxtMainClientname.Text = string.Empty;
                             MessageHelper.Show("Main Client Code '" + ctxtMainClientCode.Text + "' not found", "No Data", ctxtMainClientCode);
                             return;
