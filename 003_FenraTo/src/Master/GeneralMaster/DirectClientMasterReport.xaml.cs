@@ -661,12 +661,12 @@ namespace FenraTo.Master.GeneralMaster
         /// </summary>
         private void BasicButtons_OkClick()
         {
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1)
+            if ((ccboOutputdevice.SelectedIndex == 1)
                 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 MessageHelper.Show("File Name cannot be left empty", "Empty File Name", ctxtFilename);
             }
-            else if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1)
+            else if ((ccboOutputdevice.SelectedIndex == 1)
                 && ctxtFilename.Text == ".")
             {
                 MessageHelper.Show(". and extension should not be given", "File Name Problem", ctxtFilename);
