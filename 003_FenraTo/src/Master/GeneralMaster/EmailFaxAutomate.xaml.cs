@@ -536,7 +536,9 @@ namespace FenraTo.Master.GeneralMaster
                 {
                     if (DeCompressor.Execute<List<Model.ListContainer>>(e.Result, e.Error, out mContainer))
                     {
-                        _EmailAutomate = DeCompressor.Execute<List<EmailFaxAutomateSC>>(mContainer[0].ListItem);
+                        List<EmailFaxAutomateSC> lstGridRows = DeCompressor.Execute<List<EmailFaxAutomateSC>>(mContainer[0].ListItem);
+                        if (Convert.ToString(e.UserState) != "Excel")
+                            _EmailAutomate = lstGridRows;
 
                         if (Convert.ToString(e.UserState) == "LostEmailChk")
                         {
@@ -544,11 +546,11 @@ namespace FenraTo.Master.GeneralMaster
                             if (_EmailAutomate != null && _EmailAutomate.Count > 0)
                             {
                                 // Add mode rejects a client that already has automation rows. The
-                                // comparison trims only the stored code and not the typed text,
-                                // unlike the edit branch below.
+                                // comparison trims both the stored code and the typed text,
+                                // like the edit branch below.
                                 if (ValueAddEdit == true)
                                 {
-                                    emailChk = _EmailAutomate.Where(x => x.CCLIENTCODE.Trim() == ctxtClientCode.Text).Select(x => x.CCLIENTCODE).FirstOrDefault();
+                                    emailChk = _EmailAutomate.Where(x => x.CCLIENTCODE.Trim() == ctxtClientCode.Text.Trim()).Select(x => x.CCLIENTCODE).FirstOrDefault();
                                     if (emailChk != null)
                                     {
                                         ctxtClientCode.Text = "";
@@ -586,7 +588,7 @@ namespace FenraTo.Master.GeneralMaster
                                         // fields.
                                         grdEmailFax.Columns[2].EditSettings = Emailcombo;
 
-                                        SpinValDay.MaskType = MaskType.RegEx;
+                                        SpinValDay.MaskType = MaskType.Numeric;
                                         SpinValDay.Increment = 1;
                                         // The mask "##;" limits the days entry to at most two
                                         // digits, so 0 to 99 can be typed; the 1 to 30 limit is
@@ -640,7 +642,7 @@ namespace FenraTo.Master.GeneralMaster
                                         Emailcombo.ImmediatePopup = true;
                                         grdEmailFax.Columns[2].EditSettings = Emailcombo;
 
-                                        SpinValDay.MaskType = MaskType.RegEx;                                        
+                                        SpinValDay.MaskType = MaskType.Numeric;                                        
                                         SpinValDay.Mask = "##;";
                                         grdEmailFax.Columns[3].EditSettings = SpinValDay;
 
@@ -701,7 +703,7 @@ namespace FenraTo.Master.GeneralMaster
                                         Emailcombo.ImmediatePopup = true;
                                         grdEmailFax.Columns[2].EditSettings = Emailcombo;
 
-                                        SpinValDay.MaskType = MaskType.RegEx;
+                                        SpinValDay.MaskType = MaskType.Numeric;
                                         SpinValDay.Mask = "##;";
                                         grdEmailFax.Columns[3].EditSettings = SpinValDay;
 
@@ -735,13 +737,13 @@ namespace FenraTo.Master.GeneralMaster
                         }
                         if (e.UserState == "Excel")
                         {
-                            if (_EmailAutomate != null && _EmailAutomate.Count > 0)
+                            if (lstGridRows != null && lstGridRows.Count > 0)
                             {
                                 GenerateBrowseWindow();
                                 mSearchBox.Open(true);
                                 // Rows are sorted by account name concatenated with report code,
                                 // so all reports for one account stay together in the export.
-                                mSearchBox.GridControl.ItemsSource = _EmailAutomate.OrderBy(x => x.FIBSACCT + x.CREPORTCODE).ToList();
+                                mSearchBox.GridControl.ItemsSource = lstGridRows.OrderBy(x => x.FIBSACCT + x.CREPORTCODE).ToList();
 
                                 if (mSearchBox.GridControl.VisibleRowCount > 0)
                                 {
