@@ -159,14 +159,16 @@ namespace FenraTo.Master.GeneralMaster
         #region Crud event
 
         /// <summary>
-        /// Export builds its own grid, without row events, only to hold the data for the file. The
+        /// Export builds its own grid, without row events, only to hold the data for the file,
+        /// unless the browse tab is open, in which case that tab's grid is used. The
         /// export itself runs in the load handler because CurrCRUDState is "Excel".
         /// </summary>
         void ExcelClick()
         {
             if (this.LayoutRoot.DataContext != null)
             {
-                browsebox = new MyBrowseWindow();
+                if (browsebox == null || !ContainsTab(string.Format("{0}-Browse Window", TitleHint)))
+                    browsebox = new MyBrowseWindow();
                 CreateBrowseWindow();
                 browsebox.GenerateGridColumns();
                 FillRecords("Excel");
@@ -681,7 +683,7 @@ namespace FenraTo.Master.GeneralMaster
                         chkCommodity.IsChecked = false;
                         ccboApplicable.SelectedIndex = ccboAgeingClient.SelectedIndex = ccboAuthorizationType.SelectedIndex = ccboInitialMargin.SelectedIndex = ccboLASClient.SelectedIndex = ccboMargin.SelectedIndex =
                         ccboMarginPlus.SelectedIndex = ccboNRIClient.SelectedIndex = ccboPTST.SelectedIndex = ccboNPOABENEFIT.SelectedIndex = 0;
-                        ReadOnly(true);
+                        ReadOnly(false);
                         EnableDisable(true);
                     }
                     else if (CurrCRUDState.ToString() == "Updated")
