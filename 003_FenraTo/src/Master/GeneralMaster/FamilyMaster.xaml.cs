@@ -1011,16 +1011,6 @@ namespace FenraTo.Master.GeneralMaster
                         GenerateBrowseWindow1();
                         lo_BrwsGrid.Open();
                         lo_BrwsGrid.GridControl.ItemsSource = loFmailyMst;
-                        if (lo_BrwsGrid.GridControl.VisibleRowCount > 0)
-                        {
-                            IsLoading = true;
-                            lcStr = TalteTra.ExportToExcel.ExportDataGrid(lo_BrwsGrid.GridControl, "RealFamilyMaster", "RealFamilyMaster", sRepHdr, CurrentCompany.Telnofen, "CFIBSACCT", "Cyan", AppResources.XLVersion);
-                            if (!string.IsNullOrWhiteSpace(lcStr))
-                            {
-                                MessageHelper.Show(lcStr, "Export Done");
-                            }
-                            IsLoading = false;
-                        }
                     }
                 }
                 else
@@ -1034,16 +1024,6 @@ namespace FenraTo.Master.GeneralMaster
                             GenerateBrowseWindow();
                             lo_BrwsGrid.GridControl.ItemsSource = loFmailyMst;
                             lo_BrwsGrid.Open();
-                            if (lo_BrwsGrid.GridControl.VisibleRowCount > 0)
-                            {
-                                IsLoading = true;
-                                lcStr = TalteTra.ExportToExcel.ExportDataGrid(lo_BrwsGrid.GridControl, "FamilyMaster", "FamilyMaster", sRepHdr, CurrentCompany.Telnofen, "CFIBSACCT", "Cyan", AppResources.XLVersion);
-                                if (!string.IsNullOrWhiteSpace(lcStr))
-                                {
-                                    MessageHelper.Show(lcStr, "Export Done");
-                                }
-                                IsLoading = false;
-                            }
                         }
                         else
                         {
@@ -1068,6 +1048,21 @@ namespace FenraTo.Master.GeneralMaster
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace,
                     System.Reflection.MethodBase.GetCurrentMethod().Name);
+            }
+        }
+
+        private void ExportFmlyGrid()
+        {
+            if (lo_BrwsGrid.GridControl.VisibleRowCount > 0)
+            {
+                IsLoading = true;
+                string lcSheet = tcopt == "brGeneralMas2897" ? "RealFamilyMaster" : "FamilyMaster";
+                lcStr = TalteTra.ExportToExcel.ExportDataGrid(lo_BrwsGrid.GridControl, lcSheet, lcSheet, sRepHdr, CurrentCompany.Telnofen, "CFIBSACCT", "Cyan", AppResources.XLVersion);
+                if (!string.IsNullOrWhiteSpace(lcStr))
+                {
+                    MessageHelper.Show(lcStr, "Export Done");
+                }
+                IsLoading = false;
             }
         }
 
@@ -1667,6 +1662,8 @@ namespace FenraTo.Master.GeneralMaster
             mDos.GetDosFamilyMasterCompleted += new EventHandler<ReportDataProxy.GetDosFamilyMasterCompletedEventArgs>(mDos_GetDosFamilyMasterCompleted);
             if (e.UserState.Equals("Window Preview"))
             {
+                if (!FenraTo.DeCompressor.ErrorHandle(e.Error))
+                    return;
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
                 FenraTo.Web.Reports.FamilyMaster rpt = new Web.Reports.FamilyMaster();
                 rpt.Parameters["cRptReportType"].Value = "FamilyMaster";
@@ -1824,6 +1821,8 @@ namespace FenraTo.Master.GeneralMaster
 
                                 lo_BrwsGrid.GridControl.ItemsSource = FmlyLst;
                                 if (tcopt != "brGeneralMas2897") lo_BrwsGrid.GridView.FocusedRowHandle = i;
+                                if (e.UserState.Equals("Excel"))
+                                    ExportFmlyGrid();
                                 if (e.UserState.Equals("Browse"))
                                 {
                                     IsLoading = false;
