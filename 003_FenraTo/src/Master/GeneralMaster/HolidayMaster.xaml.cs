@@ -470,7 +470,7 @@ namespace FenraTo.Master.GeneralMaster
 
             // The mask allows at most two digits, and with a minimum of 1 the copy count stays
             // between 1 and 99.
-            spnNosCopy.spnNoCpy.Mask = @"##";
+            spnNosCopy.spnNoCpy.Mask = @"\d{1,2}";
             spnNosCopy.spnNoCpy.MaskType = MaskType.RegEx;
             spnNosCopy.spnNoCpy.AllowRoundOutOfRangeValue = true;
             spnNosCopy.spnNoCpy.MinValue = 1;
@@ -604,7 +604,7 @@ namespace FenraTo.Master.GeneralMaster
 
                 LayoutRoot.DataContext = vHolidayMaster;
 
-                ccboHolidayMarket.Text = vHolidayMaster.HolidayMarket;
+                ccboHolidayMarket.SelectedIndex = Convert.ToInt32(vHolidayMaster.HolidayMarket);
                 ctxtHolidayDesc.Text = vHolidayMaster.HolidayDescription;
                 dtHolidayDate.DateTime = vHolidayMaster.HolidayDate;
                 // Switching back to the main tab is deferred until the grid event has finished.
@@ -750,7 +750,7 @@ namespace FenraTo.Master.GeneralMaster
             // The service sends back which CRUD buttons this user may use, and they are applied on
             // every fetch.
             IsLoading = false;
-            Helper.RoleButton(crud, e.RoleButton);
+            if (e.Error == null) Helper.RoleButton(crud, e.RoleButton);
             // mclient is created again on every call and a handler is attached each time, so it is
             // detached as soon as it fires to keep one callback per request.
             mclient.GetHolidayCompleted -= mclient_GetHolidayCompleted;
@@ -829,6 +829,7 @@ namespace FenraTo.Master.GeneralMaster
             if (e1.UserState.Equals("Window Preview"))
             {
                 biPrintPropertiesView.IsBusy = false;
+                if (!DeCompressor.ErrorHandle(e1.Error)) return;
                 // The zipped XML is extracted before the report is built, because the report reads
                 // that file.
                 DeCompressor.UnZipFile(e1.Result, ".xml");
@@ -949,6 +950,8 @@ namespace FenraTo.Master.GeneralMaster
         /// </summary>
         public void Dispose()
         {
+            if (_Timer != null) _Timer.Stop();
+            _Timer = null;
             if (mclient != null)
             {
                 mclient.Abort();
