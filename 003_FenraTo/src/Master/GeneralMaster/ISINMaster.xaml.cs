@@ -464,6 +464,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             else
             {
+                IsLoading = false;
                 MessageHelper.Show("No Data For Browse", "No Data");
             }
 
