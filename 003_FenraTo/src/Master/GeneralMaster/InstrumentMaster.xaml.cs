@@ -221,6 +221,10 @@ namespace FenraTo.Master.GeneralMaster {
 
             }
             else if (OptionTyp.Equals("brGeneralMas2312")) {
+                MyControlManager.SetIsRequired(ntxtHSNCode, false);
+                MyControlManager.SetIsRequired(ntxtSACCode, false);
+                MyControlManager.SetIsRequired(ctxtInsttyp, false);
+                MyControlManager.SetIsRequired(ccboInstexpday, false);
                 layoutGroup1.Header = "Cheque Bounce Box";
                 layoutGroup2.Header = "Cheque Bounce Box Master";
                 btnBasic.ShowPrint = false;
@@ -639,7 +643,7 @@ namespace FenraTo.Master.GeneralMaster {
                     myPager.IsEnabled = false;
                     mInstDet = ServiceFactory.CreateMasterClient();
                     mInstDet.InsertHSNDetailsCompleted += new EventHandler<MasterProxy.InsertHSNDetailsCompletedEventArgs>(mInstDet_InsertHSNDetailsCompleted);
-                    mInstDet.InsertHSNDetailsAsync(Convert.ToDouble(ntxtHSNCode.Text), Convert.ToDouble(ntxtHSNCode.Text), Convert.ToDouble(spnCGSTPercentage.Text),
+                    mInstDet.InsertHSNDetailsAsync(Convert.ToDouble(ntxtHSNCode.Text), Convert.ToDouble(ntxtSACCode.Text), Convert.ToDouble(spnCGSTPercentage.Text),
                                                     Convert.ToDouble(spnSGSTPercentage.Text), Convert.ToDouble(spnIGSTPercentage.Text), Convert.ToDouble(spnUGSTPercentage.Text), CurrCRUDState.Substring(0, 1));
                     IsLoading = true;
                 }
