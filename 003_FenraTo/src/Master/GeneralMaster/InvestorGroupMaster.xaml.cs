@@ -795,6 +795,8 @@ namespace FenraTo.Master.GeneralMaster
             if (e1.UserState.Equals("Window Preview"))
             {
                 this.biPrintPropertiesView.IsBusy = false;
+                if (!DeCompressor.ErrorHandle(e1.Error))
+                    return;
                 DeCompressor.UnZipFile(e1.Result, ".xml", false);
                 FenraTo.Web.Reports.Master.GeneralMaster.InvestorGroupMaster rptInvestorgrp = new Web.Reports.Master.GeneralMaster.InvestorGroupMaster();
                 rptInvestorgrp.Parameters["pTelnoFen"].Value = CurrentCompany.Telnofen;
@@ -829,7 +831,7 @@ namespace FenraTo.Master.GeneralMaster
         {
             // The handler is detached on first run. A client created later for another request
             // then does not route its reply here as well.
-            mclient.GetInvestorGroupCompleted -= new EventHandler<GetInvestorGroupCompletedEventArgs>(mclient_GetInvestorGroupCompleted1);
+            ((MasterServiceClient)sender).GetInvestorGroupCompleted -= new EventHandler<GetInvestorGroupCompletedEventArgs>(mclient_GetInvestorGroupCompleted1);
             _listInvestor = new List<ListContainer>();
             if (
             DeCompressor.ErrorHandle(e.Error) &&
