@@ -765,9 +765,9 @@ namespace FenraTo.Master.GeneralMaster
 
         private void ClientBtn_Click(object sender, RoutedEventArgs e)
         {
-            ctxtClientcode.Text = string.Empty;
             if (AddEditFlag == 0 || AddEditFlag == 2)
                 return;
+            ctxtClientcode.Text = string.Empty;
             search.RadioButtonChecked += new EventHandler(search_RadioButtonChecked);
             SearchGridColumnGenerator();
             search.ShowDialog();
@@ -912,8 +912,7 @@ namespace FenraTo.Master.GeneralMaster
                     MessageHelper.Show("Record " + CurrCRUDState + " Successfully.", "NBFC Poa Slip Book Master", ctxtClientcode);
                     if (Convert.ToString(CurrCRUDState) != "Inserted")
                     {
-                        if (Convert.ToString(CurrCRUDState) != "Updated")
-                            FillViewData();
+                        FillViewData();
                       
                         btnBasic.CommitTransaction();
                         CurrCRUDState = string.Empty;
