@@ -642,9 +642,9 @@ namespace FenraTo.Master.GeneralMaster
         }
         private void BasicButtons_OkClick()
         {
-            // A file name is required only for Print (index 0) and File (index 1). Only a lone "."
+            // A file name is required only for File (index 1). Only a lone "."
             // is rejected, so names with an extension still pass.
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 AppControls.MessageHelper.Show("Insert file name", "Empty File Name", ctxtFilename);
                 return;
@@ -1126,6 +1126,8 @@ namespace FenraTo.Master.GeneralMaster
                         ctxtNarrationCode.Text = ctxtResonName.Text = ctxtResonShortName.Text = ctxtNarration1.Text = ctxtNarration2.Text = ctxtNarration3.Text = ctxtNarration4.Text = ctxtPostingAcc.Text = String.Empty;
                         ntxtChargamt.EditValue = 0; chkDefaultMark.EditValue = false;
                     }
+                    if (Convert.ToString(CurrCRUDState) == "Inserted")
+                        AddFunction();
                 }
             }
             catch (Exception ex)
@@ -1145,12 +1147,11 @@ namespace FenraTo.Master.GeneralMaster
                     AppControls.MessageHelper.Show("Record " + CurrCRUDState + " Successfully.", OptionName == "brGeneralMas58" ? "Narration Master" : "Cheque Bonuce Master", ctxtNarrationCode);
                     // Inserting keeps the form in add mode with cleared fields for the next entry,
                     // and the transaction is cancelled rather than committed. Update and delete
-                    // commit, and only delete reloads, so an updated record stays as it is in the
-                    // local list until the next reload.
+                    // commit. Every successful save reloads the local list, and after an insert
+                    // the reload returns the form to add mode.
+                    FillViewData();
                     if (Convert.ToString(CurrCRUDState) != "Inserted")
                     {
-                        if (Convert.ToString(CurrCRUDState) != "Updated")
-                            FillViewData();
 
                         btnBasic.CommitTransaction();//Added for Transaction
 
@@ -1216,6 +1217,8 @@ namespace FenraTo.Master.GeneralMaster
                     {
                         ctxtNarrationCode.Text = cboPurpose.Text = ctxtNarration1.Text = ctxtNarration2.Text = ctxtNarration3.Text = ctxtNarration4.Text = string.Empty;
                     }
+                    if (Convert.ToString(CurrCRUDState) == "Inserted")
+                        AddFunction();
                 }
             }
             catch (Exception ex)
