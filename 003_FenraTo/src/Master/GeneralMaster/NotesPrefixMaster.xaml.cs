@@ -546,9 +546,9 @@ namespace FenraTo.Master.GeneralMaster
         private void btnBasic_AddClick(object sender, AppControls.BasicButtonArgs e)
         {
             LayoutRoot.DataContext = new GetNotesPrefixMaster();
-            // Add reads the cached container. If the last load failed, _listNotes is null and this
-            // line throws.
-            _listExchange = DeCompressor.Execute<List<getExchangemaster>>(_listNotes[1].ListItem, "");
+            // Add reads the cached container. If no load has succeeded yet, _listNotes is null and
+            // the combos are left empty.
+            _listExchange = _listNotes != null ? DeCompressor.Execute<List<getExchangemaster>>(_listNotes[1].ListItem, "") : new List<getExchangemaster>();
             if (_listExchange.Count > 0)
             {
                 _listBookType = DeCompressor.Execute<List<Booktype>>(_listNotes[2].ListItem, "");
@@ -633,9 +633,9 @@ namespace FenraTo.Master.GeneralMaster
                 mobj = ccboBookType.ItemsSource as List<Booktype>;
                 mobj = _listBookType.Where(obj => obj.Code == ccboExchange.Text && obj.BookType == ccboBookType.Text).ToList();
                 // Delete skips the settlement check and sends the on-screen values directly.
-                // mobj[0] throws when no book type matches the exchange and book type text, and an
-                // empty settlement makes Convert.ToInt32 throw.
-                mclient.SetNotesPrefixAsync(ccboExchange.Text, ccboBookType.Text, mobj[0].GroupCode, Convert.ToInt32(ctxtSettlement.Text), ctxtBillPrefix.Text, ctxtContractPrefix.Text, ctxtDeliNotePrefix.Text, Convert.ToString(CurrCRUDState), null);
+                // An empty group code is sent when no book type matches the exchange and book type
+                // text, and an empty settlement is sent as 0.
+                mclient.SetNotesPrefixAsync(ccboExchange.Text, ccboBookType.Text, (mobj.Count > 0 ? mobj[0].GroupCode : ""), (string.IsNullOrWhiteSpace(ctxtSettlement.Text) ? 0 : Convert.ToInt32(ctxtSettlement.Text)), ctxtBillPrefix.Text, ctxtContractPrefix.Text, ctxtDeliNotePrefix.Text, Convert.ToString(CurrCRUDState), null);
             }
             else
                 MessageHelper.Show("Tables does not contain any record for Deletion.");
@@ -887,11 +887,10 @@ namespace FenraTo.Master.GeneralMaster
             if (DeCompressor.ErrorHandle(e.Error, "") && DeCompressor.Execute<List<ListContainer>>(e.Result, out _listNotes))
             {
                 // The payload is a list of containers: index 0 holds the prefix rows, 1 the
-                // exchanges, 2 the book types. The read from index 0 comes before the Count check,
-                // so an empty container list throws here rather than being skipped, and an empty
-                // row list throws at lst[0] below.
-                lst = DeCompressor.Execute<List<GetNotesPrefixMaster>>(_listNotes[0].ListItem, "");
-                if (_listNotes.Count > 0)
+                // exchanges, 2 the book types. An empty container list or an empty row list is
+                // skipped.
+                lst = _listNotes.Count > 0 ? DeCompressor.Execute<List<GetNotesPrefixMaster>>(_listNotes[0].ListItem, "") : new List<GetNotesPrefixMaster>();
+                if (lst.Count > 0)
                 {
                     _listExchange = DeCompressor.Execute<List<getExchangemaster>>(_listNotes[1].ListItem, "");
                     _listBookType = DeCompressor.Execute<List<Booktype>>(_listNotes[2].ListItem, "");
