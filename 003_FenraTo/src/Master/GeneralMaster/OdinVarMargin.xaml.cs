@@ -448,9 +448,9 @@ namespace FenraTo.Master.GeneralMaster
                 strValErrMsg = strValErrMsg + "Group Code cannot be more than 2 Charater..." + Environment.NewLine; 
             }
 
-            // Blank-only margin text passes this check, unlike the group-code check, which trims
+            // Blank-only margin text fails this check, like the group-code check, which trims
             // whitespace.
-            if (ntxtMarginAmt.Text == null || ntxtMarginAmt.Text == "")
+            if (string.IsNullOrWhiteSpace(ntxtMarginAmt.Text))
             {
                 strValErrMsg = strValErrMsg + "Margin Amount cannot be Left Empty..." + Environment.NewLine; 
             }
@@ -495,7 +495,7 @@ namespace FenraTo.Master.GeneralMaster
             {
                 // Each fetch builds a new client, so the handler detaches itself first. Otherwise
                 // a later completion on this client would run it a second time.
-                mClient.OdinMarginDataViewCompleted -= new EventHandler<OdinMarginDataViewCompletedEventArgs>(mClient_OdinMarginDataViewCompleted);
+                ((MasterServiceClient)sender).OdinMarginDataViewCompleted -= new EventHandler<OdinMarginDataViewCompletedEventArgs>(mClient_OdinMarginDataViewCompleted);
                 List<modOdionVarMargin> stocklist = null;
                 IsLoading = false;
                 if (DeCompressor.ErrorHandle(e.Error))
