@@ -296,9 +296,9 @@ namespace FenraTo.Master.GeneralMaster
 
         void fnRefresh()
         {
-            // A blank or whitespace file name is rejected for indexes 0 and 1, and a name that is
-            // exactly "." is rejected as well. The previews skip both checks.
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            // A blank or whitespace file name is rejected for index 1, and a name that is
+            // exactly "." is rejected for indexes 0 and 1. The previews skip both checks.
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
                 MessageHelper.Show("Insert file name", "Empty File Name", ctxtFilename);
             else if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && ctxtFilename.Text == ".")
                 MessageHelper.Show(". and extension should not be given", "File Name Problem", ctxtFilename);
@@ -314,7 +314,7 @@ namespace FenraTo.Master.GeneralMaster
                                                         OutputIndex = ccboOutputdevice.SelectedIndex,
                                                         cFileName = ctxtFilename.Text,
                                                         NoofCopies = nNoofcopies,
-                                                        AlphaSelFrom = ((getExchangemaster)ccboExch.SelectedItem).CODE,
+                                                        AlphaSelFrom = ccboExch.SelectedItem != null ? ((getExchangemaster)ccboExch.SelectedItem).CODE : string.Empty,
                                                         AlphaSelTo = ccboBranch.Text,
                                                         IsAlphabeticalSelected = (nchkentExch == 1 ? true : false),
                                                         IsClientEntire = (nchkentBranch == 1 ? true : false),
