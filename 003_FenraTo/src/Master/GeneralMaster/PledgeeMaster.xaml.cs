@@ -230,6 +230,8 @@ namespace FenraTo.Master.GeneralMaster
 
             catch (Exception Ex)
             {
+                IsLoading = false;
+                MessageHelper.Show(Ex.Message);
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(Ex.Message, Ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
@@ -808,7 +810,7 @@ namespace FenraTo.Master.GeneralMaster
                     MessageHelper.Show(lcOption + " DP ID cannot be Left Empty.", "Dp Id Problem", ctxtPledgeedpid);
                     return false;
                 }
-                else if ((OptionType != "brGeneralMas1565" ? POAIdList.Where(x => x.transid.ToString() == ctxtPledgeedpcode.Text).ToList().Count > 0 && CurrCRUDState.ToString() == "Inserted" : false)
+                else if ((OptionType != "brGeneralMas1565" ? POAIdList.Where(x => x.transid.ToString() == ctxtTranscode.Text).ToList().Count > 0 && CurrCRUDState.ToString() == "Inserted" : false)
                     && (lcOption == "Setup code"))
                 {
                     MessageHelper.Show("Duplicate Record");
@@ -1060,14 +1062,14 @@ namespace FenraTo.Master.GeneralMaster
         /// </summary>
         private Model.SubProductMasterSC SubProductAssign()
         {
-            // NPRODUCTCODE is parsed from the product combo's display text, not from the hidden
-            // main product text box. The combo is the editor shown in add mode. icuact again takes
+            // On insert NPRODUCTCODE is parsed from the product combo's display text, the editor
+            // shown in add mode. Otherwise it comes from the main product text box. icuact again takes
             // the first letter of CurrCRUDState.
             SubProdMast = new Model.SubProductMasterSC()
             {
                 oresult = " ",
                 NSUBPRODUCTCODE = Convert.ToInt32(ntxtProductCode.Text),
-                NPRODUCTCODE = Convert.ToInt32(cboProduct.DisplayText),
+                NPRODUCTCODE = Convert.ToInt32(CurrCRUDState == "Inserted" ? cboProduct.DisplayText : ntxtMainProductCode.Text),
                 CPRODUCTDESCRIPTION = ctxtProductDesc.Text,
                 icuact = Convert.ToString(CurrCRUDState).Substring(0, 1)
             };
@@ -1289,7 +1291,7 @@ namespace FenraTo.Master.GeneralMaster
                 }
                 else
                 {
-                    MessageHelper.Show(e.Error.Message);
+                    MessageHelper.Show(e.Result);
                 }
             }
             else
@@ -1311,6 +1313,7 @@ namespace FenraTo.Master.GeneralMaster
             {
                 biPrintPropertiesView.IsBusy = false;
                 PldgeeMastPrint.Close();
+                if (!DeCompressor.ErrorHandle(e1.Error)) return;
                 DeCompressor.UnZipFile(e1.Result, ".txt");
                 FenraTo.Web.Reports.PledgeeMaster xrPledge = new FenraTo.Web.Reports.PledgeeMaster();
                 xrPledge.Parameters["pTelnoFen"].Value = CurrentCompany.Telnofen;
@@ -1351,6 +1354,7 @@ namespace FenraTo.Master.GeneralMaster
             {
                 biPrintPropertiesView.IsBusy = false;
                 PldgeeMastPrint.Close();
+                if (!DeCompressor.ErrorHandle(e.Error)) return;
                 DeCompressor.UnZipFile(e.Result, ".txt");
                 FenraTo.Web.Reports.POAIDMaster xrPOA = new FenraTo.Web.Reports.POAIDMaster();
                 xrPOA.Parameters["pTelnoFen"].Value = CurrentCompany.Telnofen;
@@ -1619,7 +1623,7 @@ namespace FenraTo.Master.GeneralMaster
                 }
                 else
                 {
-                    MessageHelper.Show(e.Error.Message);
+                    MessageHelper.Show(Convert.ToString(e.Result));
                 }
             }
             else
