@@ -323,6 +323,13 @@ namespace FenraTo.Master.GeneralMaster
             // USERACTION takes the first letter of the CRUD state, so "Inserted" sends "I" and
             // "Updated" sends "U". Any new state name must start with the letter the service
             // expects.
+            if (!Validate()) return;
+            Int32 lnPrdctCode;
+            if (!Int32.TryParse(txtPrdctCode.Text, out lnPrdctCode))
+            {
+                MessageHelper.Show("Product Code must be numeric.", "Product Code", MsgBoxBtnType.Ok);
+                return;
+            }
             vProductParam = new GetProductMaster
                 {
                     CFIRMNUMBER = CurrentCompany.Firmnumber,
@@ -672,8 +679,10 @@ namespace FenraTo.Master.GeneralMaster
                 }
             }
             else
+            {
                 FillData(null, false, "", "Normal", true);
-            this.crud.CommitTransaction();
+                this.crud.CommitTransaction();
+            }
         }
 
 
