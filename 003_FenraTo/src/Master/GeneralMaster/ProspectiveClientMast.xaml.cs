@@ -512,6 +512,8 @@ namespace FenraTo.Master.GeneralMaster
         void mOptionHistory_2OptionHistoryCompleted(object sender, AsyncCompletedEventArgs e)
         {
             mOptionHistory.OptionHistoryCompleted -= new EventHandler<AsyncCompletedEventArgs>(mOptionHistory_2OptionHistoryCompleted);
+            MyBrowseWindow browseTabWindow = mSearchBox;
+            mSearchBox = new MyBrowseWindow();
             GenerateBrowseWindow();
             mSearchBox.GenerateGridColumns();
             mSearchBox.ItemsSource = _ProsClientlist;
@@ -537,6 +539,7 @@ namespace FenraTo.Master.GeneralMaster
             }
 
             mSearchBox.Close();
+            mSearchBox = browseTabWindow;
         }
 
         void mOptionHistory_OptionHistoryCompleted(object sender, AsyncCompletedEventArgs e)
