@@ -597,6 +597,7 @@ namespace FenraTo.Master.GeneralMaster
                 // butAdd_Click filled.
                 if (CurrCRUDState.ToString() != "Inserted")
                 {
+                    lcRetfldvalue = string.Empty;
                     if (loFIILookUp.Where(x => x.CSELECTION == lcSeleStr).ToList() != null && loFIILookUp.Where(x => x.CSELECTION == lcSeleStr).ToList().Count > 0)
                     {
                         if (lcsegment == "Cash Segment")
@@ -1101,6 +1102,8 @@ namespace FenraTo.Master.GeneralMaster
         private void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
             MessageHelper.Show(e.Message);
+            IsLoading = false;
+            crud.CancelTransaction();
             objUploader.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
         }
 
@@ -1210,7 +1213,9 @@ namespace FenraTo.Master.GeneralMaster
                 ctxtClientName.Text = CurrCRUDState.ToString() == "Inserted" ? string.Empty : ctxtClientName.Text;
                 mSearchBox.Columns.Clear();
                 SearchColumnGenerator();
+                mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
                 mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
+                mSearchBox.SearchDone -= new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
                 mSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone); mSearchBox.ShowDialog();
                 mSearchBox.GridControl.FilterString = string.Empty;
                 mSearchBox.Title = "Account Search";
@@ -1224,7 +1229,9 @@ namespace FenraTo.Master.GeneralMaster
                 lcSearchType = "AllProfileClients";
                 mSearchBox.Columns.Clear();
                 SearchColumnGenerator();
+                mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
                 mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
+                mSearchBox.SearchDone -= new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
                 mSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
                 mSearchBox.GridControl.FilterString = string.Empty;
                 mSearchBox.Title = "Account Search";
@@ -1302,8 +1309,11 @@ namespace FenraTo.Master.GeneralMaster
         {
             lnSearchNo = 1;
             SearchColumnGenerator();
+            mSearchBox.Closed -= new EventHandler(mSearchBox_Closed);
             mSearchBox.Closed += new EventHandler(mSearchBox_Closed);
+            mSearchBox.SearchDone -= new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
             mSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
+            mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
             mSearchBox.ShowDialog();
         }
@@ -1432,8 +1442,11 @@ namespace FenraTo.Master.GeneralMaster
 
         private void cbSegment_LostFocus(object sender, RoutedEventArgs e)
         {
-            CheckGet_Details(ctxtClientCode.Text, cbSegment.Text, 0, "Get_ExchangeFieldValue");
-            CheckGet_Details(ctxtClientCode.Text, cbSegment.Text, 0, "Get_ExchangeFieldValue1");
+            if (CurrCRUDState == "Inserted")
+            {
+                CheckGet_Details(ctxtClientCode.Text, cbSegment.Text, 0, "Get_ExchangeFieldValue");
+                CheckGet_Details(ctxtClientCode.Text, cbSegment.Text, 0, "Get_ExchangeFieldValue1");
+            }
         }
         #endregion
 
@@ -1460,7 +1473,7 @@ namespace FenraTo.Master.GeneralMaster
 
         private void ctxtClientCode_EditValueChanged(object sender, EditValueChangedEventArgs e)
         {
-            if (!string.IsNullOrWhiteSpace(ctxtClientCode.Text))
+            if (CurrCRUDState == "Inserted" && !string.IsNullOrWhiteSpace(ctxtClientCode.Text))
             {
                 CheckGet_Details(ctxtClientCode.Text, "", 0, "ClientCode_Exist");
             }
