@@ -137,6 +137,7 @@ namespace FenraTo.Master.GeneralMaster
                 ColumnWidth = "100|250|100|100|100";
                 DataType = "C|C|C|C|C";
                 ColumnSummary = "N|N|N|N|N";
+                mSearchBox.Generate(FieldHeader, FieldName, ColumnVisible, ColumnWidth, DataType, ColumnSummary, mClientSearch.GridControl);
             }
             catch (Exception ex)
             {
