@@ -642,11 +642,11 @@ namespace FenraTo.Master.GeneralMaster
             RiskProfilePrint.Close();
             objService.getRiskProfileDosFileCompleted -= new EventHandler<ReportDataProxy.getRiskProfileDosFileCompletedEventArgs>(objService_getRiskProfileDosFileCompleted);
 
-            // For Window Preview, e1.Error is never checked and the busy flag is cleared before
-            // the result is used.
+            // For Window Preview, the busy flag is cleared before the result is used.
             if (e1.UserState.Equals("Window Preview"))
             {
                 biPrintPropertiesView.IsBusy = false;
+                if (!DeCompressor.ErrorHandle(e1.Error)) return;
                 DeCompressor.UnZipFile(e1.Result, ".xml", false);
 
                 FenraTo.Web.Reports.Master.GeneralMaster.RiskProfileMaster rpt = new FenraTo.Web.Reports.Master.GeneralMaster.RiskProfileMaster();
