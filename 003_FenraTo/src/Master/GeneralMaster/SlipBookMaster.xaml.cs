@@ -524,13 +524,13 @@ namespace FenraTo.Master.GeneralMaster
             }
         }
         /// <summary>
-        /// Print (0) and File (1) both require a file name. A name that is exactly "." is refused
+        /// File (1) requires a file name. A name that is exactly "." is refused
         /// because the extension is not to be typed. Copies are used only for these two devices;
         /// the others always send 1.
         /// </summary>
         private void BasicButtons_OkClick()
         {
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 MessageHelper.Show("Insert file name", "Empty File Name", ctxtFilename);
                 return;
@@ -1018,12 +1018,14 @@ namespace FenraTo.Master.GeneralMaster
                 //Double Click The Grid And Enter The Records In Main Window
                 if (SelectedRecordNo > -1)
                 {
-                    Int32 _RecNo = Convert.ToInt32(mSearchBox.GridControl.GetListIndexByRowHandle(mSearchBox.GridView.FocusedRowHandle));
+                    Int32 _RecNo = loslipMaster.IndexOf((Model.getSlipBookMaster)mSearchBox.GridControl.GetRow(mSearchBox.GridView.FocusedRowHandle));
+                    // A row from a list that a later reload replaced is no longer in loslipMaster.
+                    if (_RecNo < 0) return;
                     ln_RecNo = _RecNo;
-                    // The pager's display is kept in step with the selected row, which is
-                    // zero-based in the grid and one-based in the text box.
-                    myPager._CurrRec = SelectedRecordNo;
-                    myPager.TxtTop.Text = Convert.ToString(SelectedRecordNo + 1);
+                    // The pager's display is kept in step with the loaded record, which is
+                    // zero-based in the list and one-based in the text box.
+                    myPager._CurrRec = _RecNo;
+                    myPager.TxtTop.Text = Convert.ToString(_RecNo + 1);
                     FetchingRecord(_RecNo);
                 }
             }
