@@ -207,6 +207,7 @@ namespace FenraTo.Master.GeneralMaster
             {
 
 
+                _SpanPickupData = new List<SpanPickup>();
                 _SpanPickupData.Add(new SpanPickup()
                 {
                     cChargeCode = this.txtChargeCode.Text
@@ -727,6 +728,11 @@ namespace FenraTo.Master.GeneralMaster
                             this.txtChargeCode.Focus();
                         });
                     }
+                    else
+                    {
+                        MessageHelper.Show(e.Result);
+                        this.FillSpanData(null, false);
+                    }
                 }
                 else
                 {
@@ -747,7 +753,7 @@ namespace FenraTo.Master.GeneralMaster
         {
             try
             {
-                base.IsLoading = true;
+                base.IsLoading = false;
                 this.mClient.SpanPickupCompleted -= new EventHandler<SpanPickupCompletedEventArgs>(this.mClient_SpanPickupCompleted);
                 mContainer = null;
                 if (DeCompressor.ErrorHandle(e.Error) == true)
