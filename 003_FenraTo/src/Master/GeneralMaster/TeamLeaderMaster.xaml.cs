@@ -205,7 +205,7 @@ namespace FenraTo.Master.GeneralMaster
 
         /// <summary>
         /// Returns false after showing all collected messages when the code is empty or over 10
-        /// characters, or when the name is empty. Empty optional fields are filled with a single
+        /// characters, when the name is empty, or when the pincode is not a number. Empty optional fields are filled with a single
         /// space, and the pincode with "0", so btnSave_Click can convert and send them. Those fills
         /// happen even when validation fails.
         /// </summary>
@@ -247,8 +247,13 @@ namespace FenraTo.Master.GeneralMaster
             if (txtPinCode.Text == null || txtPinCode.Text == "")
             {
                 // btnSave_Click runs Convert.ToInt32 on this text, so it must not be empty.
-                // Non-numeric text still throws there.
+                // Non-numeric text is reported below instead.
                 txtPinCode.Text = "0";
+            }
+            Int32 lnPinCode;
+            if (!Int32.TryParse(txtPinCode.Text, out lnPinCode))
+            {
+                lo_MsgStr = lo_MsgStr + "Pincode must be numeric..." + Environment.NewLine;
             }
 
             if(txtState.Text == null  || txtState.Text == "") 
