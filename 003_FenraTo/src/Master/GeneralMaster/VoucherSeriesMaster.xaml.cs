@@ -1070,7 +1070,8 @@ namespace FenraTo.Master.GeneralMaster
         private void ntxtLastseriesno_EditValueChanging(object sender, DevExpress.Xpf.Editors.EditValueChangingEventArgs e)
         {
             // This only warns. The negative value is not rejected here; save enforces the range.
-            if (int.Parse(ntxtLastseriesno.Text) < 0)
+            decimal lnNewValue;
+            if (decimal.TryParse(Convert.ToString(e.NewValue), out lnNewValue) && lnNewValue < 0)
             {
                 MessageHelper.Show("Last Series Number cannot be Less than Zero", "Last Number Problem");
             }
