@@ -43,6 +43,7 @@ namespace FenraTo.Master.General_Master
         int CurrentRecordNumber = 1;
         int MaxRecordNumber = 0;
         string CurrCRUDState = string.Empty;
+        string lcResearchId = string.Empty;
         string errorMsg = String.Empty, lcSelBank = string.Empty, lcCBankCode = string.Empty, lcBankName = string.Empty,
             lcBankType = string.Empty, lcCMSType = string.Empty, lccmsbankcode = string.Empty, lcType = string.Empty,
             lcCMSBankType = string.Empty;
@@ -968,6 +969,7 @@ namespace FenraTo.Master.General_Master
             if (lcOptionName == "brGeneralMas2931" || lcOptionName == "brGeneralMas2932")
             {
                 loSelRec = searchbox.GridControl.SelectedItem as modCMSBank;
+                lcResearchId = loSelRec.CRESEARCHID;
                 if (lcOptionName == "brGeneralMas2931")
                     txtIdeaType.Text = loSelRec.CIDEATYPE;
                 else
@@ -1283,7 +1285,7 @@ namespace FenraTo.Master.General_Master
             else if (lcOptionName == "brGeneralMas2931" || lcOptionName == "brGeneralMas2932")
             {
                 Param = new modCMSBank();
-                Param.CCIRCULARID = CurrCRUDState == "Inserted" ? "" : _modCMSBank[0].CRESEARCHID;
+                Param.CCIRCULARID = CurrCRUDState == "Inserted" ? "" : lcResearchId;
                 Param.CIDEATYPE = txtIdeaType.Text;
                 Param.DIDEARECOMMENDDATE = ddpIdeaDt.DateTime;
                 Param.DIDEAVALIDUPTODATE = ddpIdeaValidDt.DateTime;
@@ -1707,6 +1709,7 @@ namespace FenraTo.Master.General_Master
                                     MessageHelper.Show(lcError, "Excel");
                                 }
                             }
+                            IsLoading = false;
                         }
                         else
                         {
@@ -1755,6 +1758,7 @@ namespace FenraTo.Master.General_Master
                     myPager.InitializePager((int)MaxRecordNumber);
                     myPager._CurrRec = Convert.ToInt16(_modCMSBank.FirstOrDefault().nRownumber);
                     myPager.TxtTop.Text = Convert.ToString(_modCMSBank.FirstOrDefault().nRownumber);
+                    lcResearchId = _modCMSBank[0].CRESEARCHID;
                     LayoutRoot.DataContext = _modCMSBank;
                     if (CurrCRUDState == "" || CurrCRUDState == "Search" || CurrCRUDState == "Updated" || CurrCRUDState == "Browse")
                     {
