@@ -217,8 +217,9 @@ namespace FenraTo.Master.General_Master
         {
             Readonly(false);
             myPager.IsEnabled = false;
-            // Clearing the fields leaves DataContext pointing at the shown record, so typed values
-            // flow into that bound object.
+            // The shown record is unbound before the fields are cleared, so typed values do not
+            // flow into that record.
+            LayoutRoot.DataContext = null;
             ctxtDescCode.Text = ctxtDescname.Text = string.Empty;
             chkReProcess.IsChecked = chkHOReProcess.IsChecked = false;
             ctxtDescCode.Focus();
@@ -239,8 +240,8 @@ namespace FenraTo.Master.General_Master
         /// </summary>
         private void btnBasic_DeleteClick()
         {
-            // Throws if the initial load has not yet filled the list.
-            if (_ReciptExsiting.Count > 0)
+            // A list not yet filled by the initial load counts as empty.
+            if (_ReciptExsiting != null && _ReciptExsiting.Count > 0)
             {
                 myPager.IsEnabled = false;
                 if (string.IsNullOrWhiteSpace(ctxtDescCode.Text))
