@@ -14,7 +14,7 @@ namespace FenraTo.Master.General_Master
     {
         MasterServiceClient mClient = null;
         /// <summary>
-        /// "I" is sent to the service until a stored record has been loaded, and "U" after that.
+        /// "I" is sent to the service until a stored record has been loaded or saved, and "U" after that.
         /// The server gets one of these two with every save.
         /// </summary>
         String useraction = "I";
@@ -145,6 +145,7 @@ namespace FenraTo.Master.General_Master
                 {
                     if (e.Result != null)
                         AppControls.MessageHelper.Show(e.Result.ToString());
+                    useraction = "U";
                     // CRUD is re-enabled only when ErrorHandle accepts the result. It is not
                     // re-enabled on the exception path.
                     CRUD.IsEnabled = true;
