@@ -210,8 +210,8 @@ namespace FenraTo.Master.General_Master
 			IsLoading = true;
 			IsReadOnlyControls(true);
 			// A new client is created per request and the handler is attached to that client. The
-			// completion handler detaches itself from the current mClient, so starting a second
-			// request before the first completes replaces the field the handler reads.
+			// completion handler detaches itself from the client that raised it, so a second
+			// request started before the first completes keeps its own handler.
 			mClient = ServiceFactory.CreateMasterClient();
 			mClient.GetDetailCompleted += new EventHandler<GetDetailCompletedEventArgs>(mClient_GetDetailCompleted);
 			mClient.GetDetailAsync(tcOption, tnRowNum, lcCallingfrom, null);
@@ -477,7 +477,8 @@ namespace FenraTo.Master.General_Master
 			IsLoading = false;
 			// The handler is removed on completion so a reused client does not raise it again for
 			// a later call.
-			mClient.GetDetailCompleted -= new EventHandler<GetDetailCompletedEventArgs>(mClient_GetDetailCompleted);
+			MasterServiceClient lo_Client = sender as MasterServiceClient ?? mClient;
+			lo_Client.GetDetailCompleted -= new EventHandler<GetDetailCompletedEventArgs>(mClient_GetDetailCompleted);
 			try
 			{
 				mListContainer = null;
