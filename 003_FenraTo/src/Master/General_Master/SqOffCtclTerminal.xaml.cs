@@ -441,7 +441,7 @@ namespace FenraTo.Master.General_Master
         {
             // Delete sends the fields of the record on screen, with action code "D", to the same
             // procedure that saves records.
-            if (_SqOffCtclTerminal.Count > 0 && _SqOffCtclTerminal != null)
+            if (_SqOffCtclTerminal != null && _SqOffCtclTerminal.Count > 0)
             {
                 mClient = ServiceFactory.CreateMasterClient();
                 mClient.ExProcSqOffTermMastCompleted += new EventHandler<ExProcSqOffTermMastCompletedEventArgs>(mClient_ExProcSqOffTermMastCompleted);
