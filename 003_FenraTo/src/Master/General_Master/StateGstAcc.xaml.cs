@@ -89,6 +89,8 @@ namespace FenraTo.Master.General_Master
         void search_SearchDone(bool completedWork)
         {
             modStateGstAcc param = (search.TableView.DataControl.SelectedItem as modStateGstAcc);
+            if (!completedWork || param == null)
+                return;
             cboState.Text = param.cState;
             ctxtAcccode.Text = param.cAccCode;
             cboAccType.Text = param.cAccType;
@@ -838,7 +840,7 @@ namespace FenraTo.Master.General_Master
                         tcMainstring = " And fibsacct like '" + lcFilter.Replace("'", "''") + "%' ";
                     mProxy = ServiceFactory.CreateMasterClient();
                     mProxy.GetStateAccDetailsCompleted += new EventHandler<GetStateAccDetailsCompletedEventArgs>(mProxy_GetStateAccDetailsCompleted);
-                    mProxy.GetStateAccDetailsAsync(ln_RecNo, true, "Find", "Find");
+                    mProxy.GetStateAccDetailsAsync(ln_RecNo, true, "Find", tcOptionName, "Find");
                     search.GridControl.ShowLoadingPanel = true;
                 }
                 if (lcFilter == "Refresh")
