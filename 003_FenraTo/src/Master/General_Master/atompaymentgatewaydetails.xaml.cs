@@ -194,8 +194,9 @@ namespace FenraTo.Master.General_Master
                 // Removing the handler stops a grid double-click from overwriting the fields and
                 // the sub-option id while a new entry is typed.
                 this.dgvekychelperfile.RowDoubleClick -= new RowDoubleClickEventHandler(tableView1_RowDoubleClick);
-                // lnsuboptionid is not reset here, so it keeps the id of the last double-clicked
-                // row.
+                // lnsuboptionid is reset so the new entry does not keep the id of the last
+                // double-clicked row.
+                lnsuboptionid = 0;
                 txtsuboption.Text = string.Empty;
                 txtDescription.Text = string.Empty;
             }
@@ -298,11 +299,11 @@ namespace FenraTo.Master.General_Master
         /// </summary>
         private void btnBrws_Click(object sender, BasicButtonArgs e)
         {
-            brwsclick = true;
             // DataContext is set only after a non-empty fetch, so Browse is refused until the
             // first load has returned rows.
             if (Layoutroot.DataContext != null)
             {
+                brwsclick = true;
                 if (mSearchBox == null)
                 {
                     mSearchBox = new SearchBox();
@@ -442,9 +443,9 @@ namespace FenraTo.Master.General_Master
                 else
                 {
                     // The check uses the firm text and merchant id against the last fetched list
-                    // and rejects only when more than one row already matches, so a single
-                    // existing match does not block the save.
-                    if (loatomlist.Where(x => x.CFIRMNUMBER == ccboFirm.Text && x.CMERCHANTID == this.txtMerchantId.Text).ToList().Count > 1)
+                    // and rejects an insert when any row already matches, and an update when
+                    // more than one row matches.
+                    if (loatomlist.Where(x => x.CFIRMNUMBER == ccboFirm.Text && x.CMERCHANTID == this.txtMerchantId.Text).ToList().Count > (CurrCRUDState == "Inserted" ? 0 : 1))
                     {
                         MessageHelper.Show("Duplicate Record");
                         // Cancelling the transaction here returns the operations bar to its idle
@@ -497,7 +498,7 @@ namespace FenraTo.Master.General_Master
             try
             {
                 // e.Result is read before the catch can log a service error; a failed call throws
-                // here, is only logged, and leaves the transaction uncommitted.
+                // here, is logged and shown, and the transaction is cancelled.
                 MessageHelper.Show(e.Result);
                 FillAtomPaymentGateway();
                 // The commit runs only after a successful result and the list refresh request, so
@@ -505,7 +506,12 @@ namespace FenraTo.Master.General_Master
                 crud.CommitTransaction();
 
             }
-            catch (Exception ex) { LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name); }
+            catch (Exception ex)
+            {
+                LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                MessageHelper.Show(e.Error ?? ex);
+                crud.CancelTransaction();
+            }
           
         }
 
@@ -571,11 +577,11 @@ namespace FenraTo.Master.General_Master
                 // for duplicates, so that check only sees rows as of the last fetch.
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ModAtomPaymentGateway>>(e.Result, out loatomlist))
                 {
-                    // brwsclick is set by Browse and never cleared here, so after one browse every
-                    // later refresh, including those after save or cancel, fills the browse grid
-                    // instead of the form.
+                    // brwsclick is set by Browse and cleared once the browse grid is filled, so
+                    // later refreshes, including those after save or cancel, fill the form.
                     if (brwsclick)
                     {
+                        brwsclick = false;
                         this.AddTabItem(mSearchBox.GridControl, string.Format("{0}-Browse Window", this.TitleHint));
                         mSearchBox.GridControl.ItemsSource = loatomlist;
                         mSearchBox.GridControl.Focus();
