@@ -252,13 +252,16 @@ namespace FenraTo.Master
                     // Finds where the record's current zone sits in the zone list so that the
                     // selection survives rebinding the ItemsSource. If the zone is not found, the
                     // selection is left as it is.
-                    var qurPartyCode = _Zonal.Select((value, index) => new { index, value }).
-                        Where(k => k.value.CZOCODE == ccboZonalCode.Text).FirstOrDefault();
+                    if (_Zonal != null)
+                    {
+                        var qurPartyCode = _Zonal.Select((value, index) => new { index, value }).
+                            Where(k => k.value.CZOCODE == ccboZonalCode.Text).FirstOrDefault();
 
-                    ccboZonalCode.ItemsSource = _Zonal.ToList();
-                    ccboZonalCode.DisplayMember = "CZOCODE";
-                    ccboZonalCode.ValueMember = "CZOCODE";
-                    if (qurPartyCode != null) ccboZonalCode.SelectedIndex = qurPartyCode.index;
+                        ccboZonalCode.ItemsSource = _Zonal.ToList();
+                        ccboZonalCode.DisplayMember = "CZOCODE";
+                        ccboZonalCode.ValueMember = "CZOCODE";
+                        if (qurPartyCode != null) ccboZonalCode.SelectedIndex = qurPartyCode.index;
+                    }
             }
             else
             {
@@ -706,8 +709,8 @@ namespace FenraTo.Master
 
         /// <summary>
         /// Runs after a save or delete. On success, an insert cancels the toolbar transaction and
-        /// calls AddFunction so the form is cleared for the next new region. An update commits and
-        /// locks the fields again. A delete commits and reloads the list. On error the transaction
+        /// calls AddFunction so the form is cleared for the next new region. An update commits,
+        /// locks the fields again and reloads the list. A delete commits and reloads the list. On error the transaction
         /// is cancelled and focus returns to the code field.
         /// </summary>
         void mProcMaster_ExProcRegionalMastCompleted(object sender, FenraTo.MasterProxy.ExProcRegionalMastCompletedEventArgs e)
@@ -727,15 +730,15 @@ namespace FenraTo.Master
                     if (Convert.ToString(CurrCRUDState) != "Inserted")
                     {
                         btnBasic.CommitTransaction();
-                        // Only a delete reloads from the server. After an update, _Regional is not
-                        // refreshed, so the pager and Browse keep showing the values from before
-                        // the edit until the next reload.
+                        // Both a delete and an update reload from the server, so the pager and
+                        // Browse show the saved values.
                         if (Convert.ToString(CurrCRUDState) != "Updated")
                             FillDataView();
 
                         if (Convert.ToString(CurrCRUDState) == "Updated")
                         {
                             ctxtRegName.IsReadOnly = ccboZonalCode.IsReadOnly = ctxtAdd1.IsReadOnly = ctxtAdd2.IsReadOnly = ctxtAdd3.IsReadOnly = true;
+                            FillDataView();
                         }
                         CurrCRUDState = string.Empty;
                     }
