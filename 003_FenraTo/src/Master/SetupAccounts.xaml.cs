@@ -449,7 +449,7 @@ namespace FenraTo.Master
                 if (cCalledFor == "Browse" || cCalledFor == "Excel")
                 {
 
-                    if (loSetupHeader.Count > 1)
+                    if (cCalledFor == "Browse" && loSetupHeader.Count > 1)
                     {
                         IsLoading = false;
                         if (cCalledFor == "Browse")
@@ -801,7 +801,7 @@ namespace FenraTo.Master
 
         private bool ShouldCreateNewRow(GridControl grid, TableView view, KeyEventArgs e)
         {
-            return view.FocusedRowHandle == grid.VisibleRowCount - 1 && grid.CurrentColumn.Visible && grid.CurrentColumn.VisibleIndex == view.VisibleColumns.Count && (e.Key == Key.Tab || e.Key == Key.Return);
+            return view.FocusedRowHandle == grid.VisibleRowCount - 1 && grid.CurrentColumn.Visible && grid.CurrentColumn.VisibleIndex == view.VisibleColumns.Count - 1 && (e.Key == Key.Tab || e.Key == Key.Return);
         }
 
         private void lkpBankName_LostFocus(object sender, RoutedEventArgs e)
@@ -1001,10 +1001,11 @@ namespace FenraTo.Master
         {
             if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
             {
-                if (String.IsNullOrWhiteSpace(loBrowse22[grVwSetupAccounts.FocusedRowHandle].BankName) && String.IsNullOrWhiteSpace(loBrowse22[grVwSetupAccounts.FocusedRowHandle].BANKACCOUNTNUMBER))
+                GetSetupAccountsDetails loRow = (GetSetupAccountsDetails)GrConSetupAccounts.GetRow(grVwSetupAccounts.FocusedRowHandle);
+                if (String.IsNullOrWhiteSpace(loRow.BankName) && String.IsNullOrWhiteSpace(loRow.BANKACCOUNTNUMBER))
                     grVwSetupAccounts.DeleteRow(grVwSetupAccounts.FocusedRowHandle);
                 else
-                    loBrowse22[grVwSetupAccounts.FocusedRowHandle].ADDDEL = "Y";
+                    loRow.ADDDEL = "Y";
             }
         }
         #endregion
@@ -1257,6 +1258,7 @@ namespace FenraTo.Master
                             {
                                 chkRestrictBranchAccess.IsChecked = false;
                             }
+                            if (loSetupDetail == null) loSetupDetail = new List<GetSetupAccountsDetails>();
                             GrConSetupAccounts.ItemsSource = loSetupDetail.OrderByDescending(x => x.TRANSACTIONNO);
                             var loData = new ObservableCollection<GetSetupAccountsDetails>(loSetupDetail);
                             loBrowse22 = loData;
@@ -2367,7 +2369,7 @@ namespace FenraTo.Master
         private void lkpBankName_PopupClosed(object sender, RoutedEventArgs e)
         {
             if (lkpBankName.SelectedItem != null && lkpBankName.Text.Trim() != string.Empty)
-                lcBankCode = ((GetAccountBank)lkpBankName.SelectedItemValue).Bankcode.ToString();
+                lcBankCode = ((GetAccountBank)lkpBankName.SelectedItem).Bankcode.ToString();
         }
 
         private void lkpSourceBank_Validate(object sender, DevExpress.Xpf.Editors.ValidationEventArgs e)
