@@ -628,9 +628,9 @@ namespace FenraTo.Master.TerminalMaster
         }
         void BasicButtons_OkClick()
         {
-            // A file name is required for Print and File, indexes 0 and 1. Preview choices do not
+            // A file name is required for File, index 1. Print and the preview choices do not
             // check it.
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 MessageHelper.Show("Insert file name", "Empty File Name", ctxtFilename);
             }
@@ -825,7 +825,7 @@ namespace FenraTo.Master.TerminalMaster
             ctxtOtherpaym.IsReadOnly = true;
             ctxtOtherNCFMreg.IsReadOnly = true;
             dtxtOthervalidupdate.IsReadOnly = true;
-            ccboOtherpurpus.IsReadOnly = true;
+            ccboOtherpurpus.IsEnabled = false;
             ctxtOthersubbroker.IsReadOnly = true;
             ctxtOthersubbrokregno.IsReadOnly = true;
             ctxtOtherauthoperson.IsReadOnly = true;
