@@ -192,9 +192,8 @@ namespace FenraTo.Master
                     filedirectory lo_file = new filedirectory();
                     lo_file.cFiletype = cbFileType.Text;
                     lo_file.cExchcode = cboExchange.Text;
-                    // EditValue is read without a null check. A record with no book type would
-                    // throw here, while the save path swaps in a single space.
-                    lo_file.cBooktypecode = cboBookType.EditValue.ToString();
+                    // A record with no book type gets a single space, as in the save path.
+                    lo_file.cBooktypecode = cboBookType.EditValue == null ? " " : cboBookType.EditValue.ToString();
                     lo_file.cfiledirectory = ctxtfiledirectory.Text;
                     lo_file.cfileName = ctxtfilename.Text;
                     lo_file.cbankcode = ctxtbankcode.Text;
