@@ -154,7 +154,7 @@ namespace FenraTo.Master
                 lo_BrwsGrid.GridView.ShowGroupPanel = false;
                 lo_BrwsGrid.KeepPosition = false;
                 lo_BrwsGrid.SetTitle("Browse File Directories");
-                if (brwdata = true)
+                if (brwdata)
                 {
                     // This layout has eight columns and adds the output file name to the seven
                     // used by the other layout.
