@@ -440,10 +440,10 @@ namespace FenraTo.Master
                             {
                                 if (lcCallingfrom == "Normal" || lcCallingfrom == "Fetching")
                                 {
-                                    // The pager is sized from mlist2 (slot 4), even though this
-                                    // branch shows _listloginmessage.
+                                    // The pager is sized from _listloginmessage (slot 5), the list
+                                    // this branch shows.
                                     if (lcCallingfrom != "Fetching")
-                                        myPager.InitializePager(mlist2.Count);
+                                        myPager.InitializePager(_listloginmessage.Count);
                                     _LoginMessageMaster = _listloginmessage[0];
                                     if (tcOptionname == "brGeneralMas2913")
                                     {
