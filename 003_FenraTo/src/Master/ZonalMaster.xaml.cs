@@ -558,7 +558,7 @@ namespace FenraTo.Master
         {
             // Detaching first keeps the handler from firing twice if this client instance is used
             // again.
-            mClient.GetZonalCompleted -= new EventHandler<MasterProxy.GetZonalCompletedEventArgs>(mClient_GetZonalCompleted);
+            ((MasterProxy.MasterServiceClient)sender).GetZonalCompleted -= new EventHandler<MasterProxy.GetZonalCompletedEventArgs>(mClient_GetZonalCompleted);
             this.IsLoading = false;
             Zones = null;
 
