@@ -413,6 +413,7 @@ namespace FenraTo.Master
                 searchbox.Open(true);
                 searchbox.GridView.ShowGroupPanel = searchbox.KeepPosition = false;
                 searchbox.GridView.CellValueChanging += new CellValueChangedEventHandler(GridView_CellValueChanging);
+                searchbox.GridDoubleClickHandler += new SearchBox.GridRowSelected(searchbox_GridDoubleClickHandler);
                 FillDetails("Browse", "Browse");
             }
             else
@@ -834,7 +835,7 @@ namespace FenraTo.Master
         /// </summary>
         private void LayoutRoot_KeyUp(object sender, KeyEventArgs e)
         {
-            if (e.Key == Key.V && DevExpress.Xpf.Core.Keyboard2.IsControlPressed && DevExpress.Xpf.Core.Keyboard2.IsShiftPressed)
+            if (e.Key == Key.V && DevExpress.Xpf.Core.Keyboard2.IsControlPressed && DevExpress.Xpf.Core.Keyboard2.IsShiftPressed && (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated"))
             {
                 SaveClick();
             }
