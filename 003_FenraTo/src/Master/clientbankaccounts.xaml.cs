@@ -937,7 +937,7 @@ namespace FenraTo.Master
                     strParam += _list[i].BrokTransNo;
                     strParam += "~";
 
-                    strParam += _list[i].BankName != null ? _listBankNames.Where(x => x.BankCode.Trim() == _list[i].BankCode.Trim()).FirstOrDefault().BankName : " ";
+                    strParam += _list[i].BankName != null ? (_listBankNames.Where(x => x.BankCode.Trim() == _list[i].BankCode.Trim()).Select(x => x.BankName).FirstOrDefault() ?? " ") : " ";
                     strParam += "~";
 
                     strParam += _list[i].BranchCode != null ? _list[i].BranchCode : " ";
@@ -970,6 +970,7 @@ namespace FenraTo.Master
             catch (Exception ex)
             {
                 LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                throw;
             }
             return strParam;
         }
