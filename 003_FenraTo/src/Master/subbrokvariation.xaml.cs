@@ -1220,6 +1220,15 @@ namespace FenraTo.Master
             }
         }
 
+        private MySearchEdit GetSubCodeBox(string tName)
+        {
+            if (tName == "txtSubCode1") return txtSubCode1;
+            if (tName == "txtSubCode2") return txtSubCode2;
+            if (tName == "txtSubCode3") return txtSubCode3;
+            if (tName == "txtSubCode4") return txtSubCode4;
+            return txtDummyCode;
+        }
+
         private void _MasterProxy_getSubBrokFillMasterCompleted6(object sender, getSubBrokFillMasterCompletedEventArgs e)
         {
             List<ListContainer> lst;
@@ -1258,10 +1267,10 @@ namespace FenraTo.Master
                         }
                         else
                         {
-                            // An empty list reports the message against the branch box and clears
-                            // the branch code, not the sub code.
-                            MessageHelper.Show("Sub code details does not exist", "Message", txtBranchCode);
-                            txtBranchCode.Text = string.Empty;
+                            // An empty list reports the message against the sub code box and clears
+                            // the sub code, not the branch code.
+                            MessageHelper.Show("Sub code details does not exist", "Message", GetSubCodeBox(e.UserState.ToString()));
+                            GetSubCodeBox(e.UserState.ToString()).Text = string.Empty;
                         }
                     }
                 }
@@ -1290,8 +1299,8 @@ namespace FenraTo.Master
                         }
                         else
                         {
-                            MessageHelper.Show("Sub code details does not exist", "Message", txtBranchCode);
-                            txtBranchCode.Text = string.Empty;
+                            MessageHelper.Show("Sub code details does not exist", "Message", GetSubCodeBox(e.UserState.ToString()));
+                            GetSubCodeBox(e.UserState.ToString()).Text = string.Empty;
                         }
                     }
                 }
@@ -1558,13 +1567,13 @@ namespace FenraTo.Master
                     {
                         List<ClientDetailSC> _Client = DeCompressor.Execute<List<ClientDetailSC>>(Lstcontainer[0].ListItem);
                         if (_Client.Count > 0) gcSearchClientList.ItemsSource = DeCompressor.Execute<List<ClientDetailSC>>(Lstcontainer[0].ListItem);
-                        else { MessageHelper.Show("Sub code details does not exist", "Message", txtBranchCode); txtBranchCode.Text = string.Empty; }
+                        else { MessageHelper.Show("Sub code details does not exist", "Message", GetSubCodeBox(lcSearchType)); GetSubCodeBox(lcSearchType).Text = string.Empty; }
                     }
                     else if (lcSearchType == "txtSubCode3" || lcSearchType == "txtSubCode4")
                     {
                         List<ClientDetailSC> _Client = DeCompressor.Execute<List<ClientDetailSC>>(Lstcontainer[1].ListItem);
                         if (_Client.Count > 0) gcSearchClientList.ItemsSource = DeCompressor.Execute<List<ClientDetailSC>>(Lstcontainer[1].ListItem);
-                        else { MessageHelper.Show("Sub code details does not exist", "Message", txtBranchCode); txtBranchCode.Text = string.Empty; }
+                        else { MessageHelper.Show("Sub code details does not exist", "Message", GetSubCodeBox(lcSearchType)); GetSubCodeBox(lcSearchType).Text = string.Empty; }
                     }
                 }
             }
