@@ -366,6 +366,7 @@ namespace FenraTo.MasterProxy {
                     if ((this.TwoTier == true)) {
                         BLL.bllExchangeParameterList objbll = new BLL.bllExchangeParameterList(CurrentUserObj);
                         mResult = objbll.GetExchangeCode(ref mResultStr, tcOptionType, ref this.RoleButtonArrey);
+                        this.RoleButton = new System.Collections.Generic.List<string>(this.RoleButtonArrey);
                     }
                     else {
                         FenraTo.MasterProxy.MasterServiceClient objClient = ServiceFactory.CreateMasterClient();
