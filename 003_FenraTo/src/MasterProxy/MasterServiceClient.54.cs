@@ -66,12 +66,12 @@ public partial class MasterServiceClient : System.ServiceModel.ClientBase<FenraT
                     mResult = client.GetCourierMaster(out vCount, out RoleButton, vRecordnumber, AllRecords, vCourierCode, tcOptionType);
                 }
             } catch (Exception ex) { _Exception = ex; }
-            // RoleButton is read when this delegate runs, not when the call finished. Another Get
-            // call that finishes in between overwrites the shared field, and its list is the one
-            // passed on.
+            // RoleButton is captured here, when the call finished, so another Get call that
+            // finishes before this delegate runs does not change the list passed on.
+            var vRoleButton = RoleButton;
             System.Windows.Application.Current.Dispatcher.BeginInvoke((Action)delegate {
                 if (this.GetCourierMasterCompleted != null)
-                    this.GetCourierMasterCompleted(this, new FenraTo.MasterProxy.GetCourierMasterCompletedEventArgs(new object[] { mResult, vCount,RoleButton }, _Exception, false, userState));
+                    this.GetCourierMasterCompleted(this, new FenraTo.MasterProxy.GetCourierMasterCompletedEventArgs(new object[] { mResult, vCount,vRoleButton }, _Exception, false, userState));
             });
         });
     }
