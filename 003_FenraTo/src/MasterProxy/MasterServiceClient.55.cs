@@ -116,31 +116,32 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 int vCount = 0;
+                var roleButtonArrey = client.RoleButtonArrey;
+                var roleButton = client.RoleButton;
                 try {
                     if (client.TwoTier)
                     {
-                        // The local layer fills the shared RoleButtonArrey field by reference, and
-                        // the next line copies it into RoleButton. Completion handlers only ever
-                        // read RoleButton, so both tiers must end with that field set.
-                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetReferenceMaster(vRecordnumber, AllRecords, vCourierCode, ref vCount, ref client.RoleButtonArrey);
+                        // The local layer fills this call's copy of RoleButtonArrey by reference,
+                        // and the next line builds RoleButton from it. Completion handlers only ever
+                        // read RoleButton, so both tiers must end with that value set.
+                        mResult = new BLL.bllReferenceMaster(client.CurrentUserObj).GetReferenceMaster(vRecordnumber, AllRecords, vCourierCode, ref vCount, ref roleButtonArrey);
                         // If the layer throws before this line, RoleButton keeps whatever an
                         // earlier call left in it, and the completion still passes that value on.
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                        roleButton = new System.Collections.Generic.List<string>(roleButtonArrey);
+                        client.RoleButtonArrey = roleButtonArrey;
                     }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
-                        // In the remote tier the out parameter writes straight into the RoleButton
-                        // field. This call and GetCmsBankAsync share that one field, so running
-                        // both at once can mix their role lists.
-                        mResult = channel.GetReferenceMaster(out vCount, out client.RoleButton, vRecordnumber, AllRecords, vCourierCode);
+                        // In the remote tier the out parameter writes into this call's own copy,
+                        // which is then stored in the RoleButton field.
+                        mResult = channel.GetReferenceMaster(out vCount, out roleButton, vRecordnumber, AllRecords, vCourierCode);
                     }
+                    client.RoleButton = roleButton;
                 }
                 catch (System.Exception ex) { _Exception = ex; }
-                // client.RoleButton is read when this UI-thread delegate runs, not when the work
-                // item finishes. It therefore holds the latest value written by any call that uses
-                // the field.
-                System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Action)(() => { if (this.GetReferenceMasterCompleted != null) this.GetReferenceMasterCompleted(this, new GetReferenceMasterCompletedEventArgs(new object[] { mResult, vCount, client.RoleButton }, _Exception, false, userState)); }));
+                // The role list passed on is this call's own copy, captured by the delegate.
+                System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Action)(() => { if (this.GetReferenceMasterCompleted != null) this.GetReferenceMasterCompleted(this, new GetReferenceMasterCompletedEventArgs(new object[] { mResult, vCount, roleButton }, _Exception, false, userState)); }));
             });
         }
         
@@ -538,28 +539,31 @@ namespace FenraTo.MasterProxy {
                 System.Exception _Exception = null;
                 Model.clsZipFile mResult = null;
                 int vCount = 0;
+                var roleButtonArrey = client.RoleButtonArrey;
+                var roleButton = client.RoleButton;
                 try {
                     if (client.TwoTier)
                     {
                         // This follows the same rule as GetReferenceMasterAsync. The local layer
                         // fills RoleButtonArrey by reference, and RoleButton is rebuilt from it so
                         // the completion sees a list.
-                        mResult = new BLL.bllCmsBank(client.CurrentUserObj).GetCMSBank(vRecordnumber, AllRecords, tcOptionName, ref vCount, ref client.RoleButtonArrey);
-                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
+                        mResult = new BLL.bllCmsBank(client.CurrentUserObj).GetCMSBank(vRecordnumber, AllRecords, tcOptionName, ref vCount, ref roleButtonArrey);
+                        roleButton = new System.Collections.Generic.List<string>(roleButtonArrey);
+                        client.RoleButtonArrey = roleButtonArrey;
                     }
                     else
                     {
                         var channel = ServiceFactory.CreateMasterClient();
-                        // The out argument targets the same RoleButton field that
-                        // GetReferenceMasterAsync writes. Whichever call finishes last decides
-                        // what both completions read.
-                        mResult = channel.GetCmsBank(out vCount, out client.RoleButton, vRecordnumber, AllRecords, tcOptionName);
+                        // The out argument writes into this call's own copy, which is then stored
+                        // in the RoleButton field.
+                        mResult = channel.GetCmsBank(out vCount, out roleButton, vRecordnumber, AllRecords, tcOptionName);
                     }
+                    client.RoleButton = roleButton;
                 }
                 catch (System.Exception ex) { _Exception = ex; }
                 // The results order is mResult, then vCount, then RoleButton. The event args class
                 // reads the array by position, so the order must not change.
-                System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Action)(() => { if (this.GetCmsBankCompleted != null) this.GetCmsBankCompleted(this, new GetCmsBankCompletedEventArgs(new object[] { mResult, vCount, client.RoleButton }, _Exception, false, userState)); }));
+                System.Windows.Application.Current.Dispatcher.BeginInvoke((System.Action)(() => { if (this.GetCmsBankCompleted != null) this.GetCmsBankCompleted(this, new GetCmsBankCompletedEventArgs(new object[] { mResult, vCount, roleButton }, _Exception, false, userState)); }));
             });
         }
 
