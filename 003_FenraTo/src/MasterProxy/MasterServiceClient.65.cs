@@ -73,9 +73,9 @@ namespace FenraTo.MasterProxy {
                     // When TwoTier is set, the business layer runs in this process under the
                     // current user. Otherwise the same operation goes to the remote service.
                     if (client.TwoTier) {
-                        // This path passes a null record number and true for all records, while
-                        // the remote path passes the caller's vRecordnumber and AllRecords.
-                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).SpanPickupExcel(default(System.Nullable<int>), true, ref result.vCount);
+                        // This path passes the caller's vRecordnumber and AllRecords, as the
+                        // remote path does.
+                        result.mResult = new BLL.bllSpanPickupMaster(client.CurrentUserObj).SpanPickupExcel(vRecordnumber, AllRecords, ref result.vCount);
                     }
                     else {
                         // A new service client is obtained for every request; no channel is kept
@@ -686,10 +686,10 @@ namespace FenraTo.MasterProxy {
                 result.mResult = null;
                 try {
                     if (client.TwoTier) {
-                        // This path fills RoleButtonArrey but then sets RoleButton to a new empty
-                        // list. On the local path the handler therefore receives no role buttons.
+                        // This path fills RoleButtonArrey and then builds RoleButton from it, so
+                        // the handler receives the role buttons from the local layer.
                         result.mResult = new BLL.bllBrokerageVariation(client.CurrentUserObj).getproductCode(tcOptionType, ref client.RoleButtonArrey);
-                        client.RoleButton = new System.Collections.Generic.List<string>();
+                        client.RoleButton = new System.Collections.Generic.List<string>(client.RoleButtonArrey);
                     }
                     else {
                         FenraTo.MasterProxy.MasterService ins = ServiceFactory.CreateMasterClient();
