@@ -364,7 +364,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (this.CurrCRUDState == "Updated")
             {
-                if (FatcaDetailsContext != null || e.EditValue != null)
+                if (FatcaDetailsContext != null)
                 {
                     if (e.EditValue != null)
                         FatcaDetailsContext.CorpServicesCode = ReturnCorpServiceCode(Convert.ToString(e.EditValue));
@@ -533,7 +533,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                     // the value is written to the second holder context.
                     if (FatcaDetailsIContext != null || e.EditValue != null)
                     {
-                        if (e.EditValue != null)
+                        if (e.EditValue != null && SHFatcaDetailsContext != null)
                             SHFatcaDetailsContext.TaxPayReasonSH1 = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
                         
                         // Only the exact upper case value "B" unlocks the box.
@@ -769,7 +769,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                 {
                     if (FatcaDetailsIContext != null || e.EditValue != null)
                     {
-                        if (e.EditValue != null)
+                        if (e.EditValue != null && THFatcaDetailsContext != null)
                             THFatcaDetailsContext.TaxPayReasonTH1 = !string.IsNullOrWhiteSpace(Convert.ToString(e.EditValue)) ? Convert.ToString(e.EditValue) : string.Empty;
                         
                         // Only "B" makes the first third holder reason text editable. Every other
