@@ -89,7 +89,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (CurrCRUDState != null && CurrCRUDState == "Updated")
             {
-                if (THFatcaDetailsContext != null || e.EditValue != null)
+                if (THFatcaDetailsContext != null)
                 {
                     if (e.EditValue != null)
                     {
