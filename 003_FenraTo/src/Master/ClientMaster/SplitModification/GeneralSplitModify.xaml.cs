@@ -897,7 +897,10 @@ namespace FenraTo.Master.ClientMaster.SplitModification
                 mClient.setTermAsync(terminaldetails, "Update", tcoptname, splitmodify, Messages);
             }
             else
+            {
                 MessageHelper.Show("You do not have rights to Access this Option", "Client Modification");
+                crud.CancelTransaction();
+            }
         }
         public void btnBasic_SearchClick(object sender, BasicButtonArgs e)
         {
