@@ -256,11 +256,13 @@ namespace FenraTo.Master.FirmIncorporation
         #region ToolBarnFunctionality
 
         /// <summary>
-        /// Each call adds the menu handlers and items again; Cancel removes only the menu items, so
-        /// repeated Add or Edit can leave the handlers attached more than once.
+        /// Each call adds the menu items again; Cancel removes only the menu items. The handlers
+        /// are detached first, so repeated Add or Edit attaches them only once.
         /// </summary>
         private void btnAdd_Click(object sender, BasicButtonArgs e)
         {
+            addRowItem.ItemClick -= addRowItem_ItemClick;
+            deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
             addRowItem.ItemClick += addRowItem_ItemClick;
             deleteRowItem.ItemClick += deleteRowItem_ItemClick;
             grVwOpWrBrok.RowCellMenuCustomizations.Add(addRowItem);
@@ -281,6 +283,8 @@ namespace FenraTo.Master.FirmIncorporation
                 ccboExchange.Focus();
                 return;
             }
+            addRowItem.ItemClick -= addRowItem_ItemClick;
+            deleteRowItem.ItemClick -= deleteRowItem_ItemClick;
             addRowItem.ItemClick += addRowItem_ItemClick;
             deleteRowItem.ItemClick += deleteRowItem_ItemClick;
             grVwOpWrBrok.RowCellMenuCustomizations.Add(addRowItem);
