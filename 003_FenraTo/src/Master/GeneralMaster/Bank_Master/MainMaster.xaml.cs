@@ -1001,6 +1001,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
                     if (redUds.IsChecked == true)
                     {
                         ctxtUdsSel.Focus();
+                        CurrCRUDState = "PrintSearch";
                         UDSSelect.Closed += new EventHandler(UDSSelect_Closed);
                         UDSSelect.Columns.Clear();
                         UdsSearchGridColumnGenerator();
@@ -1270,6 +1271,9 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             if (e.UserState.Equals("Window Preview"))
             {
                 PrintWindow.Close();
+
+                if (!DeCompressor.ErrorHandle(e.Error, "", null, ""))
+                    return;
 
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
 
