@@ -818,7 +818,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
         {
             mClient.getRTGSBankDosFileCompleted -= new EventHandler<getRTGSBankDosFileCompletedEventArgs>(mClient_getRTGSBankDosFileCompleted);
             RTGSMasterPrint.Hide();
-            if (e1.UserState.Equals("Window Preview"))
+            if (e1.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e1.Error, "", null, ""))
             {
                 // Window Preview unzips the XML returned by the service, then builds the
                 // XtraReport from it. IMXMLFile is the zip name with ".zip" removed, so "x.zip"
