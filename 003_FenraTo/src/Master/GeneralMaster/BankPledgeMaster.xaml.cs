@@ -332,7 +332,7 @@ namespace FenraTo.Master.GeneralMaster
 
 
                     GetBankPledgeMaster row = mSearchBox.GridControl.SelectedItem as GetBankPledgeMaster;
-                    ln_RecNo = rowIndex;
+                    ln_RecNo = Convert.ToInt32(mSearchBox.GridControl.GetCellValue(mSearchBox.TableView.FocusedRowHandle, "NRECORDNO"));
                     myPager.TxtTop.Text = Convert.ToString(ln_RecNo);
                     myPager._CurrRec = ln_RecNo.Value;
                     lcPledgeCode = row.CPLEDGEECODE.Trim();
