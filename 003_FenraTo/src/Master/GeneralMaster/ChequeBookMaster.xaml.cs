@@ -461,10 +461,6 @@ namespace FenraTo.Master.GeneralMaster
             }
             if (Validations())
             {
-                if (_listCHQ != null  )
-                    if (_listCHQ.Count > 0)
-                        _listCHQ[0] = new GetChequeBookMaster();
-
                 mclient = ServiceFactory.CreateMasterClient();
                 mclient.GetChqBookDetailsCompleted += new EventHandler<GetChqBookDetailsCompletedEventArgs>(mClient_GetChqBookDetailsCompleted);
                 mclient.GetChqBookDetailsAsync(Assign(), Convert.ToString(CurrCRUDState), null);
