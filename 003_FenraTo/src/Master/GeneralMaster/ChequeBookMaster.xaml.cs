@@ -782,6 +782,7 @@ namespace FenraTo.Master.GeneralMaster
             // between the in-app report and PrintFactory output.
             if (e1.UserState.Equals("Window Preview"))
             {
+                if (!DeCompressor.ErrorHandle(e1.Error)) return;
                 DeCompressor.UnZipFile(e1.Result, ".xml", false);
                 FenraTo.Web.Reports.ChequeBookReport objRep = new Web.Reports.ChequeBookReport();
                 objRep.Parameters["pTelnoFen"].Value = CurrentCompany.Telnofen;
