@@ -369,11 +369,15 @@ namespace FenraTo.Master.GeneralMaster
         private void btnBrws_Click(object sender, BasicButtonArgs e)
         {
             IsLoading = true;
-            // A new SearchBox is built for each browse, so the double-click handler is attached
-            // once per window.
-            lo_BrwsGrid = new SearchBox();
-            lo_BrwsGrid.GridDoubleClickHandler += new SearchBox.GridRowSelected(lo_BrwsGrid_GridDoubleClickHandler);
-            GenerateBrowseWindow();
+            // A new SearchBox is built only while no browse tab is open, so the double-click
+            // handler is attached once per window and a later browse refills the grid shown in
+            // that tab.
+            if (!ContainsTab(string.Format("{0}-{1}", TitleHint, "Browse Window")))
+            {
+                lo_BrwsGrid = new SearchBox();
+                lo_BrwsGrid.GridDoubleClickHandler += new SearchBox.GridRowSelected(lo_BrwsGrid_GridDoubleClickHandler);
+                GenerateBrowseWindow();
+            }
             lo_BrwsGrid.Open(true);
             lo_BrwsGrid.GridControl.ShowLoadingPanel = true;
             if(lcOptionType == "ScripAnalyst")
