@@ -1261,6 +1261,8 @@ namespace FenraTo.Master.GeneralMaster
             if (e1.UserState.Equals("Window Preview"))
             {
                 biPrintPropertiesView.IsBusy = false;
+                if (!DeCompressor.ErrorHandle(e1.Error, "", null, ""))
+                    return;
                 DeCompressor.UnZipFile(e1.Result, ".xml", false);
                 CTCLTerminalMasterReport rpt = new CTCLTerminalMasterReport();
                 rpt.Parameters["pTelnoFen"].Value = CurrentCompany.Telnofen;
