@@ -1057,10 +1057,10 @@ namespace FenraTo.Master.GeneralMaster {
         }
 
         /// <summary>
-        /// Print and File need a file name without an extension. A lone "." is rejected.
+        /// File needs a file name without an extension. A lone "." is rejected.
         /// </summary>
         private void BasicButtons_OkClick() {
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1)
+            if ((ccboOutputdevice.SelectedIndex == 1)
                && string.IsNullOrWhiteSpace(ctxtFilename.Text)) {
                 MessageHelper.Show("Insert file name", "Empty File Name", ctxtFilename);
                 return;
