@@ -110,7 +110,7 @@ namespace FenraTo.Master.GeneralMaster
         }
         private void BasicButtons_OkClick()
         {
-            if (((ccboOutputdevice.SelectedIndex == 0) || (ccboOutputdevice.SelectedIndex == 1)) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            if ((ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 AppControls.MessageHelper.Show("File Name cannot be left empty", "Empty File Name", ctxtFilename);
             }
