@@ -288,9 +288,9 @@ namespace FenraTo.Master.GeneralMaster
         }
         void BasicButtons_OkClick()
         {
-            // Indexes 0 and 1 (Print, File) require a file name. A name made only of "." is
+            // Index 1 (File) requires a file name. A name made only of "." is
             // rejected in the next branch.
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 AppControls.MessageHelper.Show("File Name cannot be left empty", "Empty File Name", (Control)ctxtFilename);
                 return;
