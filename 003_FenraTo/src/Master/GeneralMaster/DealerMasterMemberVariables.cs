@@ -1002,6 +1002,8 @@ namespace FenraTo.Master.GeneralMaster
             mDos.GetDosDealerMasterCompleted -= new EventHandler<GetDosDealerMasterCompletedEventArgs>(mDos_GetDosDealerMasterCompleted);
             if (e.UserState.Equals("Window Preview"))
             {
+                if (!DeCompressor.ErrorHandle(e.Error))
+                    return;
                 DeCompressor.UnZipFile(e.Result, ".xml", false);
                 Web.Reports.Master.DealerMasterReport rep = new Web.Reports.Master.DealerMasterReport();
                 rep.Parameters["pcTelnoFen"].Value = CurrentCompany.Telnofen;
