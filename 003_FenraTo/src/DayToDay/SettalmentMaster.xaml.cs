@@ -966,9 +966,9 @@ namespace FenraTo.DayToDay
         {
             try
             {
-                // Index 0 (Print) and index 1 (File) need a file name without an extension. Copies
-                // are used only for these two; the other outputs use 1.
-                if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+                // Index 1 (File) needs a file name; Print (0) and File take none with an extension.
+                // Copies are used only for these two; the other outputs use 1.
+                if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
                 {
                     MessageHelper.Show("File Name cannot be left empty", "Empty File Name", ctxtFilename);
                     return;
