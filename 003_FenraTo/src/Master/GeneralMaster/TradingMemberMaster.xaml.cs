@@ -404,6 +404,8 @@ namespace FenraTo.Master.GeneralMaster
                 mOptionHistory.OptionHistoryCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
                 mOptionHistory.OptionHistoryAsync("Masters", "General Master II - Trading Member Master - Excel Click", 1538);
 
+                MyBrowseWindow browseTabWindow = mSearchBox;
+                mSearchBox = new MyBrowseWindow();
                 GenerateBrowseWindow();
                 mSearchBox.GenerateGridColumns();
                 mSearchBox.ItemsSource = _TradingMember;
@@ -429,6 +431,7 @@ namespace FenraTo.Master.GeneralMaster
                 }
 
                 mSearchBox.Close();
+                mSearchBox = browseTabWindow;
             }
             else
             {
