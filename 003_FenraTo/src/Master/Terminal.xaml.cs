@@ -169,6 +169,7 @@ namespace FenraTo.Master
             string lcOutPutPath = string.Empty;
             if (objPrintOptions.SendOutputTo.ToUpperInvariant() == "WINDOW PREVIEW")
             {
+                if (!DeCompressor.ErrorHandle(e.Error)) return;
                 ErrorWindow.Result result = MessageHelper.Show("Do you want to open Window Preview?", "Confirmation", MsgBoxBtnType.YesNo);
                 if (result == ErrorWindow.Result.Ok)
                 {
@@ -444,6 +445,8 @@ namespace FenraTo.Master
                     LayoutRoot.DataContext = new TerminalEntity();
                     MessageHelper.Show("No Data Found");
                 }
+                else
+                    IsLoading = false;
             }
             else
             {
@@ -482,6 +485,7 @@ namespace FenraTo.Master
                     {
                         _listTerminalGeneral[0].DeliveryClientName = objdeab[0].ClientName;
                     }
+                    isValidClientCode = 0;
                     crud.ShowSearch = false;
                 }
                 else
@@ -951,7 +955,7 @@ namespace FenraTo.Master
         {
             List<TerminalEntity> ListTerminalEntity;
             objPrintOptions.Close();
-            if (objPrintOptions.Exchange.Trim() != string.Empty)
+            if (objPrintOptions.Exchange.Trim() != string.Empty && _listWholeTerminal.Count > 0)
             {
                 ListTerminalEntity = _listWholeTerminal.Where(p => p.Exchange.Equals(objPrintOptions.Exchange)).ToList();
                 if (ListTerminalEntity.Count == 0)
