@@ -1771,13 +1771,13 @@ namespace FenraTo.Master.CompanyMaster
 
 
             biPrintPropertiesView.IsBusy = false;
-            if (string.IsNullOrEmpty(cOutputFileName))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrEmpty(cOutputFileName))
             {
                 MessageHelper.Show("File Name cannot be left empty.");
                 return;
             }
 
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 MessageHelper.Show("File Name cannot be left empty", "Empty File Name", ccboOutputdevice);
                 return;

@@ -569,14 +569,14 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
 
         private void getBankMaster(string cOutputFileName, int tnNoOfCopies, string tcCompnayName, string tcAction, string vUserState)
         {
-            if (string.IsNullOrEmpty(cOutputFileName))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrEmpty(cOutputFileName))
             {
                 MessageHelper.Show("File Name cannot be left empty.");
                 biPrintPropertiesView.IsBusy = false;
                 return;
             }
 
-            if ((ccboOutputdevice.SelectedIndex == 0 || ccboOutputdevice.SelectedIndex == 1) && string.IsNullOrWhiteSpace(ctxtFilename.Text))
+            if (ccboOutputdevice.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
             {
                 MessageHelper.Show("File Name cannot be left empty", "Empty File Name");
                 ccboOutputdevice.Focus();
