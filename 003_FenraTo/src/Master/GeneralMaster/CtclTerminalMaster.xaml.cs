@@ -785,7 +785,7 @@ namespace FenraTo.Master.GeneralMaster
                 return true;
             };
             //Numeric Control Properties
-            spnNosCopy.spnNoCpy.Mask = "##";
+            spnNosCopy.spnNoCpy.Mask = @"\d{1,2}";
             spnNosCopy.spnNoCpy.MaskType = MaskType.RegEx;
             spnNosCopy.spnNoCpy.AllowRoundOutOfRangeValue = true;
             spnNosCopy.spnNoCpy.MinValue = spnNosCopy.spnNoCpy.Increment = 1;

@@ -533,7 +533,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
             crud.SetEnable(ButtonType.Search, false);
             // The two-digit mask with a minimum of 1 limits copies to 1 through 99. Values out of
             // range are rounded back into range.
-            spnNosCopy.spnNoCpy.Mask = "##";
+            spnNosCopy.spnNoCpy.Mask = @"\d{1,2}";
             spnNosCopy.spnNoCpy.MaskType = DevExpress.Xpf.Editors.MaskType.RegEx;
             spnNosCopy.spnNoCpy.AllowRoundOutOfRangeValue = true;
             spnNosCopy.spnNoCpy.MinValue = 1;
