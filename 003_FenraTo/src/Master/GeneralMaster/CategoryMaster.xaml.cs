@@ -735,7 +735,9 @@ namespace FenraTo.Master.GeneralMaster
         private void btnBasic_ExcelClick()
         {
             // Excel builds a hidden browse grid only to use its columns for the export, and the
-            // grid is closed at the end.
+            // grid is closed at the end. An open browse tab keeps its own window.
+            MyBrowseWindow browseTabWindow = mSearchBox;
+            mSearchBox = new MyBrowseWindow();
             GenerateBrowseWindow();
             mSearchBox.GenerateGridColumns();
             #region Temp Option Handler For Excel Purpose
@@ -814,6 +816,7 @@ namespace FenraTo.Master.GeneralMaster
                 MessageHelper.Show("No records found for Export to Excel");
             }
             mSearchBox.Close();
+            mSearchBox = browseTabWindow;
         }
 
         //Delete Ap
