@@ -545,8 +545,10 @@ namespace FenraTo.Master.GeneralMaster
         private void btnBasic_ExcelClick() {
             if ((_Narration != null && _Narration.Count > 0) || (_Chqbouncemaster != null && _Chqbouncemaster.Count > 0)) {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                // Export reuses the hidden browse grid as the data source without adding a tab, so
-                // its columns have to be generated before the rows are bound.
+                // Export uses a hidden browse grid of its own as the data source without adding a
+                // tab, so its columns have to be generated before the rows are bound.
+                MyBrowseWindow browseTabWindow = mSearchBox;
+                mSearchBox = new MyBrowseWindow();
                 GenerateBrowseWindow();
                 mSearchBox.GenerateGridColumns();
                 if (OptionName == "brGeneralMas58") {
@@ -578,11 +580,13 @@ namespace FenraTo.Master.GeneralMaster
                     this.Cursor = Cursors.Arrow;
                 } else {
                     AppControls.MessageHelper.Show("No records found for Export to Excel");
-                    // This early return skips the Close below, so the grid is left open when there
-                    // are no visible rows.
+                    // This early return skips the Close below, so the hidden grid is left open when
+                    // there are no visible rows.
+                    mSearchBox = browseTabWindow;
                     return;
                 }
                 mSearchBox.Close();
+                mSearchBox = browseTabWindow;
             } else {
                 AppControls.MessageHelper.Show("No records found for Export to Excel", "Excel");
             }
