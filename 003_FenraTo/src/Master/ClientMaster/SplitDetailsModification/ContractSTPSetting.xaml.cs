@@ -843,16 +843,8 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
                             return;
                         }
                     }
-                    var gridResult = DeCompressor.Execute<List<getContractSTPGrid>>(lstResult[1].ListItem, "");
                     // An empty grid result replaces the previously bound rows with an empty list.
-                    if (gridResult.Count > 0)
-                    {
-                        grConContractSTP.ItemsSource = DeCompressor.Execute<List<getContractSTPGrid>>(lstResult[1].ListItem, "");
-                    }
-                    else
-                    {
-                        grConContractSTP.ItemsSource = gridResult;
-                    }
+                    grConContractSTP.ItemsSource = DeCompressor.Execute<List<getContractSTPGrid>>(lstResult[1].ListItem, "");
                 }
             }
             catch (Exception ex)
