@@ -1410,6 +1410,12 @@ namespace FenraTo.Master.GeneralMaster
                 myPager.IsEnabled = true;
                 crud.SetEnable(ButtonType.Info, false);
             }
+            else if (e.Error == null)
+            {
+                // A non-null result is a rejection: the delete is cancelled and the reply shown.
+                crud.CancelTransaction();
+                MessageHelper.Show(e.Result);
+            }
         }
 
         void mclient_GetCTCLTerminalOprCompleted(object sender, GetCTCLTerminalOprCompletedEventArgs e)
