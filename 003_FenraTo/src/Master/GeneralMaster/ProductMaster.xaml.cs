@@ -323,18 +323,19 @@ namespace FenraTo.Master.GeneralMaster
             // USERACTION takes the first letter of the CRUD state, so "Inserted" sends "I" and
             // "Updated" sends "U". Any new state name must start with the letter the service
             // expects.
-            if (!Validate()) return;
             Int32 lnPrdctCode;
+            if (!Validate()) { this.crud.CancelTransaction(); return; }
             if (!Int32.TryParse(txtPrdctCode.Text, out lnPrdctCode))
             {
                 MessageHelper.Show("Product Code must be numeric.", "Product Code", MsgBoxBtnType.Ok);
+                this.crud.CancelTransaction();
                 return;
             }
             vProductParam = new GetProductMaster
                 {
                     CFIRMNUMBER = CurrentCompany.Firmnumber,
                     CFINANCIALYEAR = CurrentCompany.FinancialYear,
-                    NPRODUCTCODE = Convert.ToInt32(txtPrdctCode.Text),
+                    NPRODUCTCODE = lnPrdctCode,
                     CSEGMENT = cboPrdctApcbl.Text,
                     CPRODUCTDESCRIPTION = txtDesc.Text,
                     CPRODTYPE = cboPrdctType.Text,
