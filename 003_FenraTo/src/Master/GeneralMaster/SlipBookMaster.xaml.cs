@@ -524,9 +524,9 @@ namespace FenraTo.Master.GeneralMaster
             }
         }
         /// <summary>
-        /// File (1) requires a file name. A name that is exactly "." is refused
-        /// because the extension is not to be typed. Copies are used only for these two devices;
-        /// the others always send 1.
+        /// File (1) requires a file name. For Print (0) and File (1) a name that is exactly "." is
+        /// refused because the extension is not to be typed. Copies are used only for these two
+        /// devices; the others always send 1.
         /// </summary>
         private void BasicButtons_OkClick()
         {
