@@ -477,8 +477,7 @@ namespace FenraTo.Master.General_Master
 			IsLoading = false;
 			// The handler is removed on completion so a reused client does not raise it again for
 			// a later call.
-			MasterServiceClient lo_Client = sender as MasterServiceClient ?? mClient;
-			lo_Client.GetDetailCompleted -= new EventHandler<GetDetailCompletedEventArgs>(mClient_GetDetailCompleted);
+			((MasterServiceClient)sender).GetDetailCompleted -= new EventHandler<GetDetailCompletedEventArgs>(mClient_GetDetailCompleted);
 			try
 			{
 				mListContainer = null;
