@@ -710,8 +710,8 @@ namespace FenraTo.Master
         /// <summary>
         /// Runs after a save or delete. On success, an insert cancels the toolbar transaction and
         /// calls AddFunction so the form is cleared for the next new region. An update commits,
-        /// locks the fields again and reloads the list. A delete commits and reloads the list. On error the transaction
-        /// is cancelled and focus returns to the code field.
+        /// locks the fields again and reloads the list. A delete commits and reloads the list. On
+        /// error the transaction is cancelled and focus returns to the code field.
         /// </summary>
         void mProcMaster_ExProcRegionalMastCompleted(object sender, FenraTo.MasterProxy.ExProcRegionalMastCompletedEventArgs e)
         {
@@ -732,13 +732,11 @@ namespace FenraTo.Master
                         btnBasic.CommitTransaction();
                         // Both a delete and an update reload from the server, so the pager and
                         // Browse show the saved values.
-                        if (Convert.ToString(CurrCRUDState) != "Updated")
-                            FillDataView();
+                        FillDataView();
 
                         if (Convert.ToString(CurrCRUDState) == "Updated")
                         {
                             ctxtRegName.IsReadOnly = ccboZonalCode.IsReadOnly = ctxtAdd1.IsReadOnly = ctxtAdd2.IsReadOnly = ctxtAdd3.IsReadOnly = true;
-                            FillDataView();
                         }
                         CurrCRUDState = string.Empty;
                     }
