@@ -23,6 +23,7 @@ namespace FenraTo.ClientMasterInst
 
         private App app = Application.Current as App;
         private FenraTo.MasterProxy.MasterServiceClient _MasterProxy = null;
+        private FenraTo.MasterProxy.MasterServiceClient _fatcaProxy = null;
         public Model.FatcaDetailsISC FatcaDetailsIContext
         {
             get { return ((Model.FatcaDetailsISC)LayoutRoot.DataContext); }
@@ -168,6 +169,7 @@ namespace FenraTo.ClientMasterInst
             if(!_TabContainer.TabActive)
             this.IsLoading = true;
             _MasterProxy = ServiceFactory.CreateMasterClient();
+            _fatcaProxy = _MasterProxy;
             _MasterProxy.getFatcaDetailsAsync(RecordNo, Clientcode,"FatcaTab1", null);
             _MasterProxy.getFatcaDetailsCompleted += new EventHandler<FenraTo.MasterProxy.getFatcaDetailsCompletedEventArgs>(_MasterProxy_getFatcaDetailsCompleted);
         }
@@ -175,7 +177,7 @@ namespace FenraTo.ClientMasterInst
         void _MasterProxy_getFatcaDetailsCompleted(object sender, FenraTo.MasterProxy.getFatcaDetailsCompletedEventArgs e)
         {
             // Only the response to the latest getRecord request is applied.
-            if (!ReferenceEquals(sender, _MasterProxy)) return;
+            if (!ReferenceEquals(sender, _fatcaProxy)) return;
             List<Model.ListContainer> ActiveTab = null;
 
             this.IsLoading = false;
