@@ -362,10 +362,6 @@ namespace FenraTo
                             MessageHelper.Show("Series not available for the Series Month Selected", "Series Problem", leSeries);
                             return;
                         }
-                        else
-                        {
-                            lcErrorOccured = false;
-                        }
                     }
                     else if (fsSeriesType.Trim() == "Daily")
                     {
@@ -379,10 +375,6 @@ namespace FenraTo
                             lcErrorOccured = true;
                             MessageHelper.Show("Series not available for the Series Date Selected", "Series Problem",  leSeries);
                             return;
-                        }
-                        else
-                        {
-                            lcErrorOccured = false;
                         }
                     }
                 }
@@ -770,7 +762,6 @@ namespace FenraTo
                     loService = ServiceFactory.CreateAddonServiceClient();
                     if (!e.Value.Equals(""))
                     {
-                        lcErrorOccured = false;
                         // The header checks run again before any lookup, so a client cannot be
                         // fetched against a series whose month or date does not match the voucher
                         // date.
