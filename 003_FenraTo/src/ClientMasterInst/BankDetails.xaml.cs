@@ -94,7 +94,6 @@ namespace FenraTo.ClientMasterInst
         private void FillMaster()
         {
             _MasterProxy = ServiceFactory.CreateMasterClient();
-            _MasterProxy.getMasterDetailsCompleted -= new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
             _MasterProxy.getMasterDetailsCompleted += new EventHandler<FenraTo.MasterProxy.getMasterDetailsCompletedEventArgs>(_MasterProxy_getMasterDetailsCompleted);
             _MasterProxy.getMasterDetailsAsync(35, "");
         }
