@@ -260,7 +260,6 @@ namespace FenraTo.ClientMaster
         void cbcUccCategory_Validate(object sender, ValidationEventArgs e)
         {
             if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.LostFocus
-                && e.UpdateSource.ToString() == "LostFocus"
                 && !String.IsNullOrEmpty(txtPanCard.Text)
                )
                 UccValidation();
