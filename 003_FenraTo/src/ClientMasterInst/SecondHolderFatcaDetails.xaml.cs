@@ -135,8 +135,7 @@ namespace FenraTo.ClientMasterInst
                     // present.
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.SHIDtype1Code = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.SHIDtype1Code = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (leIDProof1 != null)
                         { var list = leIDProof1.ItemsSource as List<Model.getKraIDProofSC>;
@@ -214,8 +213,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.SHSourceofwealthCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.SHSourceofwealthCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (leSourceWealth != null)
                         { var list = leSourceWealth.ItemsSource as List<Model.getSourceWealthSC>;
@@ -233,8 +231,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.cSHTaxresidence1 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.cSHTaxresidence1 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi1 != null)
                         { var list = cbcTaxResi1.ItemsSource as List<Model.getKraCityStateLookupSC>;
@@ -252,8 +249,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.cSHTaxresidence2 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.cSHTaxresidence2 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi2 != null)
                         { var list = cbcTaxResi2.ItemsSource as List<Model.getKraCityStateLookupSC>;
@@ -271,8 +267,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.cSHTaxresidence3 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.cSHTaxresidence3 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi3 != null)
                         { var list = cbcTaxResi3.ItemsSource as List<Model.getKraCityStateLookupSC>;
@@ -290,8 +285,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.cSHTaxresidence4 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.cSHTaxresidence4 = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (cbcTaxResi4 != null)
                         { var list = cbcTaxResi4.ItemsSource as List<Model.getKraCityStateLookupSC>;
@@ -309,8 +303,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.cSHTaxexemptcode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.cSHTaxexemptcode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         if (leTaxExmptCode != null)
                         { var list = leTaxExmptCode.ItemsSource as List<Model.getTaxExemptionSC>;
@@ -330,8 +323,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.cSHListedExchCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.cSHListedExchCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         var cbcombo = _static.ExchangeName;
                         // The listed exchange description comes from the static ExchangeName list,
@@ -351,8 +343,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.SHAddressTypeCode = ReturnAddressTypeCode(e.EditValue.ToString());
+                        SHFatcaDetailsContext.SHAddressTypeCode = ReturnAddressTypeCode(e.EditValue.ToString());
 
                         var cbcombo = _static.AddressType;
                         var dt = cbcombo.Where(i => i.CValueMember == e.EditValue.ToString());
@@ -372,8 +363,8 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        // Unlike the other popup handlers, this one writes the country of birth
-                        // without a separate null check on the value.
+                        // The outer check already rules out a null value, so the country of birth
+                        // is written directly.
                         SHFatcaDetailsContext.SHCountryBirthCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
                     }
                 }
@@ -388,8 +379,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (SHFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.SHCorpServicesCode = ReturnCorpServiceCode(e.EditValue.ToString());
+                        SHFatcaDetailsContext.SHCorpServicesCode = ReturnCorpServiceCode(e.EditValue.ToString());
 
                         var cbcombo = _static.CorpServices;
                         var dt = cbcombo.Where(i => i.CValueMember == e.EditValue.ToString());
@@ -463,8 +453,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         // The nature of business code is stored first, and the displayed text is
                         // then taken from the static NatureBusiness list.
-                        if (e.EditValue != null)
-                            SHFatcaDetailsContext.SHNatureBusinessCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
+                        SHFatcaDetailsContext.SHNatureBusinessCode = (!string.IsNullOrWhiteSpace(e.EditValue.ToString())) ? e.EditValue.ToString() : string.Empty;
 
                         var cbcombo = _static.NatureBusiness;
                         var dt = cbcombo.Where(i => i.CValueMember == e.EditValue.ToString());

@@ -139,8 +139,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     if (THFatcaDetailsContext != null && e.EditValue != null)
                     {
-                        if (e.EditValue != null)
-                            THFatcaDetailsContext.THIDtype1Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
+                        THFatcaDetailsContext.THIDtype1Code = !string.IsNullOrWhiteSpace(e.EditValue.ToString()) ? e.EditValue.ToString() : string.Empty;
                         if(leIDProof1 !=null)
                         {
                             var items = leIDProof1.ItemsSource as List<getKraIDProofSC>;
