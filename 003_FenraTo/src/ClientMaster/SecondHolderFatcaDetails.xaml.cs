@@ -194,8 +194,8 @@ namespace FenraTo.ClientMaster
                                 var data = ((LookUpEditBase)leSourceWealth).ItemsSource as List<getSourceWealthSC>;
                                 // Source of wealth codes are matched on CCode and shown as
                                 // CSWealth.
-                                var _s = data.Where(j => j.CCode == e.EditValue.ToString());
-                                if (_s.FirstOrDefault() != null) ((TextEditBase)leSourceWealth).Text = _s.FirstOrDefault().CSWealth;
+                                var _s = data.FirstOrDefault(j => j.CCode == e.EditValue.ToString());
+                                if (_s != null) ((TextEditBase)leSourceWealth).Text = _s.CSWealth;
                             }
                         }
                     }
@@ -221,8 +221,8 @@ namespace FenraTo.ClientMaster
                                 var data = ((LookUpEditBase)cbcTaxResi1).ItemsSource as List<getKraCityStateLookupSC>;
                                 // Tax residence entries are keyed by Ccountry and shown by
                                 // Cdescription.
-                                var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi1).Text = _s.FirstOrDefault().Cdescription;
+                                var _s = data.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString());
+                                if (_s != null) ((TextEditBase)cbcTaxResi1).Text = _s.Cdescription;
                             }
                         }
                     }
@@ -246,8 +246,8 @@ namespace FenraTo.ClientMaster
                             if (cbcTaxResi2 != null)
                             {
                                 var data = ((LookUpEditBase)cbcTaxResi2).ItemsSource as List<getKraCityStateLookupSC>;
-                                var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi2).Text = _s.FirstOrDefault().Cdescription;
+                                var _s = data.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString());
+                                if (_s != null) ((TextEditBase)cbcTaxResi2).Text = _s.Cdescription;
                             }
                         }
                     }
@@ -271,8 +271,8 @@ namespace FenraTo.ClientMaster
                             if (cbcTaxResi3 != null)
                             {
                                 var data = ((LookUpEditBase)cbcTaxResi3).ItemsSource as List<getKraCityStateLookupSC>;
-                                var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi3).Text = _s.FirstOrDefault().Cdescription;
+                                var _s = data.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString());
+                                if (_s != null) ((TextEditBase)cbcTaxResi3).Text = _s.Cdescription;
                             }
                         }
                     }
@@ -296,8 +296,8 @@ namespace FenraTo.ClientMaster
                             if (cbcTaxResi4 != null)
                             {
                                 var data = ((LookUpEditBase)cbcTaxResi4).ItemsSource as List<getKraCityStateLookupSC>;
-                                var _s = data.Where(j => j.Ccountry == e.EditValue.ToString());
-                                if (_s.FirstOrDefault() != null) ((TextEditBase)cbcTaxResi4).Text = _s.FirstOrDefault().Cdescription;
+                                var _s = data.FirstOrDefault(j => j.Ccountry == e.EditValue.ToString());
+                                if (_s != null) ((TextEditBase)cbcTaxResi4).Text = _s.Cdescription;
                             }
                         }
                     }
@@ -323,8 +323,8 @@ namespace FenraTo.ClientMaster
                                 // Exemption codes are matched on CTaxCode; with no match the
                                 // text is left as it is.
                                 var data = ((LookUpEditBase)leTaxExmptCode).ItemsSource as List<getTaxExemptionSC>;
-                                var _s = data.Where(j => j.CTaxCode == e.EditValue.ToString());
-                                if (_s.FirstOrDefault() != null) ((TextEditBase)leTaxExmptCode).Text = _s.FirstOrDefault().CTaxDescription;
+                                var _s = data.FirstOrDefault(j => j.CTaxCode == e.EditValue.ToString());
+                                if (_s != null) ((TextEditBase)leTaxExmptCode).Text = _s.CTaxDescription;
                             }
                         }
                     }

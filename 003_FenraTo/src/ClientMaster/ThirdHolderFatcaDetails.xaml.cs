@@ -141,11 +141,11 @@ namespace FenraTo.ClientMaster
                                 // The code is matched against Cidproofcode in the list bound in
                                 // FillDetails, so the list must already be loaded before the popup
                                 // can map a code.
-                                var _iteminfo = _items.Where(j => j.Cidproofcode == e.EditValue.ToString());
+                                var _iteminfo = _items.FirstOrDefault(j => j.Cidproofcode == e.EditValue.ToString());
                                
 
-                                if(_iteminfo.FirstOrDefault()!=null)
-                                    leIDProof1.Text = _iteminfo.FirstOrDefault().Cidproofdesc;
+                                if(_iteminfo!=null)
+                                    leIDProof1.Text = _iteminfo.Cidproofdesc;
                             }
                         }
                     }
@@ -367,10 +367,10 @@ namespace FenraTo.ClientMaster
                             if (leTaxExmptCode != null)
                             {
                                 var _items = leTaxExmptCode.ItemsSource as List<getTaxExemptionSC>;
-                                var _iteminfo = _items.Where(j => j.CTaxCode == e.EditValue.ToString());
+                                var _iteminfo = _items.FirstOrDefault(j => j.CTaxCode == e.EditValue.ToString());
 
-                                if (_iteminfo.FirstOrDefault() != null)
-                                    leTaxExmptCode.Text = _iteminfo.FirstOrDefault().CTaxDescription;
+                                if (_iteminfo != null)
+                                    leTaxExmptCode.Text = _iteminfo.CTaxDescription;
                             }
                         }
                     }

@@ -145,9 +145,9 @@ namespace FenraTo.ClientMasterInst
                             var items = leIDProof1.ItemsSource as List<getKraIDProofSC>;
                             // The description lookup needs the chosen code to be present in the
                             // bound list; the check below skips the text when no item matches.
-                            var data = items.Where(j => j.Cidproofcode == e.EditValue.ToString());
-                            if (data.FirstOrDefault() != null)
-                                leIDProof1.Text = data.FirstOrDefault().Cidproofdesc;
+                            var data = items.FirstOrDefault(j => j.Cidproofcode == e.EditValue.ToString());
+                            if (data != null)
+                                leIDProof1.Text = data.Cidproofdesc;
                         }
                     }
                 }
