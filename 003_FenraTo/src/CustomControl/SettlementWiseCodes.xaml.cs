@@ -245,10 +245,6 @@ namespace FenraTo.CustomControl
         public SettlementWiseCodes()
         {
             InitializeComponent();
-            if (this.FormType == FormTypeName.FRMSETTLEMENTWISECODES)
-            {
-                ShowMarkets();
-            }
 
             navCrudOK.OkFunc = () => { OkClicked(); return true; };
             navCrud.EnableButton(AppControls.ButtonType.REFRESH, false);
