@@ -153,9 +153,7 @@ namespace FenraTo.CustomControl
         {
             IList list = new ArrayList(_ListSource ?? ListSource);
             list.Add(vNewItem);
-            _ListSource = list;
-            PagedCollectionView pgcView = new PagedCollectionView(list);
-            PagedCollectionView = pgcView;
+            ListSource = list;
             MoveToPage(vNewItem);
             SetText();
         }
@@ -168,9 +166,7 @@ namespace FenraTo.CustomControl
             IList list = new ArrayList(_ListSource ?? ListSource);
             int i = list.IndexOf(vOldItem);
             list.Remove(vOldItem);
-            _ListSource = list;
-            PagedCollectionView pgcView = new PagedCollectionView(list);
-            PagedCollectionView = pgcView;
+            ListSource = list;
             MoveToPage(i);
             SetText();
         }
