@@ -116,12 +116,14 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 // mismatch of -30 becomes 30, so that client is limited to 30 in
                                 // total across its rows, while other clients are not checked here.
                                 if (gridcomplistDelSharesDtls[0].ClientCode.Trim() == client_code.Trim())
-                                    clientqty = clientqty + (qty ?? 0);
-                                if (gridcomplistDelSharesDtls[0].ClientCode.Trim() == client_code.Trim() && clientqty > mismatch && qty != null && mismatch != null)
                                 {
-                                    viewAllocateDetails.FocusedRowHandle = i;
-                                    MessageHelper.Show(string.Format("Total shares Delivery exceeds the actual delivery for {0}", client_name), "Qty Exceeded", gridAllocateDetails, gridAllocateDetails.Columns["NQTY"]);
-                                    return;
+                                    clientqty = clientqty + (qty ?? 0);
+                                    if (clientqty > mismatch && qty != null && mismatch != null)
+                                    {
+                                        viewAllocateDetails.FocusedRowHandle = i;
+                                        MessageHelper.Show(string.Format("Total shares Delivery exceeds the actual delivery for {0}", client_name), "Qty Exceeded", gridAllocateDetails, gridAllocateDetails.Columns["NQTY"]);
+                                        return;
+                                    }
                                 }
                             }
                         }
