@@ -189,14 +189,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
             // The grid columns are rebuilt on every call. A search call puts client columns on
             // the popup grid, and the trade list is then set back as the trade grid's source.
-            if (lbSearch)
-            {
-                grdColumnGenerate.Generate(captToken, idToken, fixedToken, widthToken, displayFormatter, DummyCol, gcSearch.GridControl, "", false, "", "");
-            }
-            else
-            {
-                grdColumnGenerate.Generate(captToken, idToken, fixedToken, widthToken, displayFormatter, DummyCol, grConBrok, "", false, "", "");
-            }
+            grdColumnGenerate.Generate(captToken, idToken, fixedToken, widthToken, displayFormatter, DummyCol, lbSearch ? gcSearch.GridControl : grConBrok, "", false, "", "");
             grConBrok.ItemsSource = _listClient;
         }
         #endregion
