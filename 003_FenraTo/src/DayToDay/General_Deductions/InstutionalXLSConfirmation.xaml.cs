@@ -522,8 +522,6 @@ namespace FenraTo.DayToDay.General_Deductions
         void mClientSearch_RadioButtonChecked(object sender, EventArgs e)
         {
             mAddon = ServiceFactory.CreateAddonServiceClient();
-            mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
-            mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
             int tableID = 41;
             int tmpbutton;
             tmpbutton = 0;
