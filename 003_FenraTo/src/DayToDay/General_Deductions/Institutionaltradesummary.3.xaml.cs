@@ -85,16 +85,13 @@ namespace FenraTo.DayToDay.General_Deductions
                     return;
                 }
 
-                if (mlist != null && mlist.Count > 0)
-                {
-                    // Only selected rows with nPassonlotwise equal to 1 go on to the lot-wise
-                    // window.
-                    mlistlotwise = mlist.Where(p => p.nPassonlotwise.Equals(1)).ToList();
-                }
+                // Only selected rows with nPassonlotwise equal to 1 go on to the lot-wise
+                // window.
+                mlistlotwise = mlist.Where(p => p.nPassonlotwise.Equals(1)).ToList();
 
-                // The message is shown only when a filtered list exists and is empty. This means
-                // there were selected rows, but none of them is enabled for lot-wise brokerage.
-                if (mlistlotwise != null && mlistlotwise.Count == 0)
+                // The message is shown when the filtered list is empty. This means there were
+                // selected rows, but none of them is enabled for lot-wise brokerage.
+                if (mlistlotwise.Count == 0)
                 {
                     MessageHelper.Show("For selected records, Lot Wise Brokerage is not enabled in Client Master");
                     return;
