@@ -1101,14 +1101,9 @@ namespace FenraTo.DayToDay.InternalMarketShortage
                 if (this.cboExchangeBooktype.ItemsSource != null)
                 {
                     List<Model.getSettlementMaster> _list = (List<Model.getSettlementMaster>)this.cboExchangeBooktype.ItemsSource;
-                    if (_list.Count > 0)
-                    {
-                        int iCount = _list.Where((Model.getSettlementMaster p) => p.OP_DATE.Equals(dtTransactionDate.DateTime.Date)
-                            && (p.GROUPCODE == "NM" || p.GROUPCODE == "NN" || p.GROUPCODE == "RN")).Count();
-                        if (iCount == 0)
-                            CallSettlementDetails();
-                    }
-                    else
+                    int iCount = _list.Where((Model.getSettlementMaster p) => p.OP_DATE.Equals(dtTransactionDate.DateTime.Date)
+                        && (p.GROUPCODE == "NM" || p.GROUPCODE == "NN" || p.GROUPCODE == "RN")).Count();
+                    if (iCount == 0)
                         CallSettlementDetails();
                 }
                 else
