@@ -151,8 +151,8 @@ namespace FenraTo.DayToDay
                     txtclCode.IsEnabled = false;
                     FillStockCategory();
                     StartOpeningStock();
+                    TabHeader = "Opening Stock";
                 }
-                if (_OptionType == "brOpeningSto80") TabHeader = "Opening Stock";
                 else if (_OptionType == "brPersonalAd2707") { TabHeader = "Receipt Entries Movement"; }  
             }                         
         }              
