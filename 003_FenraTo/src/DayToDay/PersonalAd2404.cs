@@ -787,12 +787,7 @@ namespace FenraTo.DayToDay
 				this._AddonProxy.Abort();
 				this._AddonProxy = null;
 			}
-			if (this.mClient != null)
-			{
-				this.mClient.getQuasalixDetailsCompleted -= new EventHandler<getQuasalixDetailsCompletedEventArgs>(this.mClient_getQuasalixDetailsCompleted);
-				this.mClient.Abort();
-				this.mClient = null;
-			}
+			this.mClient = null;
 			foreach (DayToDayServiceClient client in this.mClients)
 			{
 				client.getQuasalixDetailsCompleted -= new EventHandler<getQuasalixDetailsCompletedEventArgs>(this.mClient_getQuasalixDetailsCompleted);
