@@ -352,7 +352,7 @@ namespace FenraTo.DayToDay.NBFC_Letters
                 // parsable "True"/"False" value.
                 _importAllowed = Convert.ToBoolean(e.Result[0]);
                 navCrud.EnableButton(ButtonType.Import, _importAllowed);
-                if (!Convert.ToBoolean(e.Result[0]))
+                if (!_importAllowed)
                 {
                     MessageHelper.Show("You do not have rights to access this option");
                 }
