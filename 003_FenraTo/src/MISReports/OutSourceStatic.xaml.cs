@@ -1072,17 +1072,8 @@ namespace FenraTo.MISReports
             try
             {
                 tcfirmnumber = ccboFirm.DisplayText;
-                DateTime fromdate;
-                // An 8-character date like 09/01/24 is expanded to a four-digit year by
-                // Helper.year4Dig, so both branches parse dd/MM/yyyy.
-                if (dtpfromDate.DisplayText.Length == 8)
-                {
-                    fromdate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                }
-                else
-                {
-                    fromdate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                }
+                // Helper.year4Dig widens an 8-character date like 09/01/24 to a four-digit year.
+                DateTime fromdate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                 mObjList = ServiceFactory.CreateMISReportsClient();
                 mObjList.GetTransactionlessdateCompleted += new EventHandler<GetTransactionlessdateCompletedEventArgs>(mObjList_GetTransactiondate);
                 mObjList.GetTransactionlessdateAsync(tcfirmnumber, fromdate);
