@@ -547,18 +547,8 @@ namespace FenraTo.MISReports
                 // combo shows then.
                 tcfirmnumber = ccboFirm.DisplayText;
 
-                DateTime ldtDate;
-                // An eight-character display text holds a two-digit year ("dd/MM/yy"), and any
-                // other length four digits. In both cases the text first goes through
-                // Helper.year4Dig, so it is parsed as dd/MM/yyyy.
-                if (dtpfromDate.DisplayText.Length == 8)
-                {
-                    ldtDate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), format: "dd/MM/yyyy", provider: new CultureInfo("en-GB"));
-                }
-                else
-                {
-                    ldtDate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), format: "dd/MM/yyyy", provider: new CultureInfo("en-GB"));
-                }
+                // Helper.year4Dig widens an eight-character "dd/MM/yy" text to a four-digit year.
+                DateTime ldtDate = DateTime.ParseExact(Helper.year4Dig(dtpfromDate.DisplayText), format: "dd/MM/yyyy", provider: new CultureInfo("en-GB"));
                 mObjList = ServiceFactory.CreateMISReportsClient();
                 mObjList.GetTransactionlessdateCompleted += new EventHandler<GetTransactionlessdateCompletedEventArgs>(mObjList_GetTransactiondate);
                 mObjList.GetTransactionlessdateAsync(tcfirmnumber, ldtDate);
