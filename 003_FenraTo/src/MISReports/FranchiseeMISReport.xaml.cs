@@ -1101,8 +1101,6 @@ namespace FenraTo.MISReports
                     lcSql = "Select Branch.Branchcode as STR1, Max(Branch.Branchname) as STR2 from Branch Where " + lcBranchFirmFilter + " Group by Branch.Branchcode Order by STR1";
                 }
 
-                loWebSrv.LD_DatatableCompleted -= new EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
-                loWebSrv.LD_DatatableCompleted += new EventHandler<LD_DatatableCompletedEventArgs>(loWebSrv_LD_DatatableCompleted);
                 loWebSrv.LD_DatatableAsync(Encoding.Unicode.GetBytes(lcSql), p_Error, "Branch");
             }
             catch (Exception lxErr)
