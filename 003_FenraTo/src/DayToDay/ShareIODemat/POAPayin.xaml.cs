@@ -265,8 +265,6 @@ namespace FenraTo.DayToDay.ShareIODemat
                         GridColumn column3 = grdAutoBen.Columns["CSMSMESSAGE"];
                         object value4 = value3;
                         grdAutoBen.SetCellValue(rowHandle3, column3, value4);
-                        // lcPrevValue is one field for the whole grid, not one per row.
-                        lcPrevValue = num2;
                     }
                 }
             }
@@ -2421,7 +2419,6 @@ namespace FenraTo.DayToDay.ShareIODemat
         private List<getSettlementMaster> lstStlemntMstr = null;
         private string _Exch = string.Empty;
         private int _Settlement = 0;
-        private double lcPrevValue = 0.0;
         private string OptionName;
         private LDSearchWindow mSearchBox = new LDSearchWindow();
         private string tcScripfilter = string.Empty;
