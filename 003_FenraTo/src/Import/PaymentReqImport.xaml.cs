@@ -187,7 +187,6 @@ namespace FenraTo.Import
                     this.navCrud.EnableButton(ButtonType.Import, false);
 
                     DateTime ldtDatetime = DateTime.Today;
-                    string lcUploadFile = lcVarFile;
                     // The service expects 1 when pending requests are to be marked redundant, 0
                     // otherwise.
                     int lnIgnorepay = 0;
