@@ -30,8 +30,8 @@ namespace FenraTo.MISReports
         private void checkForRelation(string filterCriteria)
         {
             listRelation = null;
-            // listRelation holds the same list instance as the lookup's ItemsSource; only the
-            // ticked copy is cleared below.
+            // listRelation holds the same list instance as the lookup's ItemsSource; the join
+            // below reads only the ticked copy.
             listRelation = this.lookUpRelation.ItemsSource as List<GetRelationshipMaster>;
             List<GetRelationshipMaster> listrelation = listRelation.Where(p => p.NSelect == true).ToList();
             if (listrelation.Count == 0)
@@ -74,7 +74,6 @@ namespace FenraTo.MISReports
                                       }).ToList();
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listrelation.Clear();
             }
         }
         /// <summary>
@@ -84,7 +83,7 @@ namespace FenraTo.MISReports
         private void checkForDealer(string filterCriteria)
         {
             listDealer = null;
-            // listDealer is the lookup's own list; only the ticked copy is cleared at the end.
+            // listDealer is the lookup's own list; the join below reads only the ticked copy.
             listDealer = this.lookUpDealer.ItemsSource as List<GetDealerMaster>;
             List<GetDealerMaster> listdealer = listDealer.Where(p => p.NSelect == true).ToList();
 
@@ -124,7 +123,6 @@ namespace FenraTo.MISReports
                                       }).ToList();
                 leCldetails.ItemsSource = null;
                 leCldetails.ItemsSource = listFilteredClient;
-                listdealer.Clear();
             }
         }
 
