@@ -43,11 +43,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                 BtnBasic.EnableButton(ButtonType.Refresh, true);
                 CrossMonthPrintFile.Hide();
 
-                if (e.Error != null)
-                {
-                    DeCompressor.ErrorHandle(e.Error, "Message Box", null, "");
-                    return;
-                }
+                if (!DeCompressor.ErrorHandle(e.Error, "Message Box", null, "")) return;
 
                 // These report numbers are rendered locally from the unzipped data. Every other
                 // number is previewed through the report server below.
