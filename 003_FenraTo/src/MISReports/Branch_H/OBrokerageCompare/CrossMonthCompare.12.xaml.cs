@@ -42,11 +42,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                 BtnBasic.EnableButton(ButtonType.View, true);
                 CrossMonthPrintFile.Hide();
 
-                if (e.Error != null)
-                {
-                    DeCompressor.ErrorHandle(e.Error, "Message Box", null, "");
-                    return;
-                }
+                if (!DeCompressor.ErrorHandle(e.Error, "Message Box", null, "")) return;
 
                 // Every number in this list uses the Clbrcomp layout and differs only in heading.
                 // Only 237 has no heading of its own below, so it falls to the closing else and
