@@ -632,7 +632,7 @@ namespace FenraTo.MISReportProxy {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // An out parameter is assigned by the service proxy before it returns. So
                         // RoleButton holds this call's value unless the call throws.
-                        var roleButton = Client.RoleButton;
+                        System.Collections.Generic.List<string> roleButton;
                         outcome.mResult = serviceClient.SpanIntCalFillDetails(tcOptionType, out roleButton);
                         outcome.RoleButton = roleButton;
                         Client.RoleButton = roleButton;
@@ -806,7 +806,7 @@ namespace FenraTo.MISReportProxy {
                         serviceClient = ServiceFactory.CreateMISReportsClient();
                         // The remote proxy returns the count and the role buttons as out
                         // parameters. The count comes first in the argument order.
-                        var roleButton = Client.RoleButton;
+                        System.Collections.Generic.List<string> roleButton;
                         outcome.mResult = serviceClient.GetClientRiskTemplate(out outcome.count, RecordNum, AllRecords, out roleButton);
                         outcome.RoleButton = roleButton;
                         Client.RoleButton = roleButton;
