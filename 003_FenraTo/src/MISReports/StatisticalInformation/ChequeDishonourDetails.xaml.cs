@@ -1110,17 +1110,14 @@ namespace FenraTo.MISReports.StatisticalInformation
                         {
                             _lstSpanPenalty = DeCompressor.Execute<List<ManualSpanPnenatyJV>>(mContainer[0].ListItem).OrderBy(x => x.Exchange).ToList();
                             List<ManualSpanPnenatyJV>[] sheetvalues = new List<ManualSpanPnenatyJV>[ListsheetNames.Count];
-                            for (int k = 0; k < mContainer.Count; k++)
+                            if (_lstSpanPenalty.Count > 0)
                             {
-                                if (k == 0 && _lstSpanPenalty.Count > 0)
+                                for (int j = 0; j < ListsheetNames.Count; j++)
                                 {
-                                    for (int j = 0; j < ListsheetNames.Count; j++)
+                                    if (sheetvalues[j] == null) sheetvalues[j] = new List<ManualSpanPnenatyJV>();
+                                    foreach (var item in _lstSpanPenalty.Where(x => x.Exchange == ListsheetNames[j]).ToList())
                                     {
-                                        if (sheetvalues[j] == null) sheetvalues[j] = new List<ManualSpanPnenatyJV>();
-                                        foreach (var item in _lstSpanPenalty.Where(x => x.Exchange == ListsheetNames[j]).ToList())
-                                        {
-                                            sheetvalues[j].Add(item);
-                                        }
+                                        sheetvalues[j].Add(item);
                                     }
                                 }
                             }
