@@ -213,13 +213,6 @@ namespace FenraTo.MISReports.StatisticalInformation
                     return;
                 }
 
-                if (cboselection.Text.Contains("Mark Clients Dormant"))
-                {
-                    tldormant = true;
-                }
-                else
-                    tldormant = false;
-                   
                 loUtility = ServiceFactory.CreateUtilityServiceClient();
                 loUtility.UpdateDormantAccCompleted += new EventHandler<UpdateDormantAccCompletedEventArgs>(loUtility_UpdateDormantAccCompleted);
 
