@@ -41,7 +41,7 @@ namespace FenraTo.MainReports
 
                 if (chkBranch.IsChecked == true && chkExchange.IsChecked == true) { lnEntireBranch = 1; lnEntireExchange = 1; }
                 else if (chkBranch.IsChecked == true && chkExchange.IsChecked == false) { lnEntireBranch = 1; }
-                else if (chkBranch.IsChecked == false) { if (chkExchange.IsChecked == false) { lnEntireExchange = 0; lnEntireBranch = 0; lcBranchFilter = leBranch.Text; } else { lnEntireBranch = 0; lcBranchFilter = leBranch.Text; } }
+                else if (chkBranch.IsChecked == false) { lnEntireBranch = 0; lcBranchFilter = leBranch.Text; }
 
                 if (chkExchange.IsChecked == false) { lnEntireExchange = 0; lcExchangeFilter = cbcExchange.Text; }
                 else { lnEntireExchange = 1; lcExchangeFilter = string.Empty; }
