@@ -296,12 +296,6 @@ namespace FenraTo.MainReport
                                             butNameTo.Text = t.CTERMCODE;
                                     }
                                 }
-
-                                // For options other than brInspection2760, this line runs after
-                                // the check above and writes CTERMCODE only when the check
-                                // accepted the picked code.
-                                if (tcoptionname != "brInspection2760" && butNameTo.Text != string.Empty)
-                                    butNameTo.Text = t.CTERMCODE;
                             }
                         }
                     }
