@@ -489,10 +489,11 @@ namespace FenraTo.MainReport
         {
             string lcFormatted = _OldString;
             string[] laNewValues = _NewString.Split(',');
+            string[] laOldValues = _OldString.Split(',').Select(s => s.Trim()).ToArray();
             foreach (string lcValue in laNewValues)
             {
                 if (lcValue.Trim() != string.Empty)
-                    if (!_OldString.Split(',').Select(s => s.Trim()).Contains(lcValue.Trim()))
+                    if (!laOldValues.Contains(lcValue.Trim()))
                         lcFormatted += string.Format(",{0}", lcValue);
             }
             if (lcFormatted.Length > 0)
