@@ -266,11 +266,10 @@ new REkycBankGridDetails()
                             }
                         }
                     }
-                    // The grid is bound to a new copy of the list being filled, so each pass
-                    // rebinds it with every row added so far.
-                    BankDetailContext = _ListBankGridDEtails.ToList();
-
                 }
+                // The grid is bound once, to a new copy of the filled list. With no requested
+                // rows the grid source is left as it was.
+                if (_listnewBankDetails.Count > 0) BankDetailContext = _ListBankGridDEtails.ToList();
             }
             else
             {
