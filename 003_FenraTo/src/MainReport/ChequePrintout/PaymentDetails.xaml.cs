@@ -187,7 +187,7 @@ namespace FenraTo.MainReport.ChequePrintout
                     _BatchReInitNumber = Convert.ToInt32(txtBatchNum.Text);
                     mClient = ServiceFactory.CreateMainReportsClient();
                     mClient.PaymentBatchReInitilizaionCompleted += new EventHandler<PaymentBatchReInitilizaionCompletedEventArgs>(mClient_PaymentBatchReInitilizaionCompleted);
-                    mClient.PaymentBatchReInitilizaionAsync(Convert.ToInt32(txtBatchNum.Text));
+                    mClient.PaymentBatchReInitilizaionAsync(_BatchReInitNumber);
                 }
                 else
                 {
