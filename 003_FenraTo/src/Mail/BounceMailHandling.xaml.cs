@@ -63,7 +63,6 @@ namespace FenraTo.Mail
 
         private void RefreshClick()
         {
-            FenraTo.ServiceProxy.ServiceAddonClient mailConfigServiceProxy = null;
             try
             {
                 // This replaces the client created by CheckRole. Dispose then aborts only this
@@ -73,12 +72,11 @@ namespace FenraTo.Mail
                 // Usage history is recorded before the fetch starts, so a click counts even when
                 // the fetch fails or finds nothing.
                 _AddonProxy.OptionHistoryAsync("Personal Addon I", "Parameter Settngs - Bounce Mail Handling - Refresh Click", 2056, null);
-                mailConfigServiceProxy = ServiceFactory.CreateAddonClient();
-                _MailConfigProxy = mailConfigServiceProxy;
+                _MailConfigProxy = ServiceFactory.CreateAddonClient();
                 gcBounceData.ShowLoadingPanel = true;
                 // A new handler is attached on every click, and each click also gets a new client.
                 // Every path through the handler clears the loading panel the click turned on.
-                mailConfigServiceProxy.getBounceMailDataCompleted += (src, res) =>
+                _MailConfigProxy.getBounceMailDataCompleted += (src, res) =>
                 {
                     if (gcBounceData == null)
                         return;
@@ -118,7 +116,7 @@ namespace FenraTo.Mail
                         gcBounceData.ShowLoadingPanel = false;
                     }
                 };
-                mailConfigServiceProxy.getBounceMailDataAsync(txtUserName.Text, txtPassword.Text);  
+                _MailConfigProxy.getBounceMailDataAsync(txtUserName.Text, txtPassword.Text);  
             }
             catch (Exception ex)
             {
