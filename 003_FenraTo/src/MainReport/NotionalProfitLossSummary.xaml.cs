@@ -571,24 +571,12 @@ namespace FenraTo.MainReport
         {
             try
             {
-                List<getSettlementMaster> _list;
-                if (cboExchangeBooktype.ItemsSource != null)
-                {
-                    _list = (List<getSettlementMaster>)cboExchangeBooktype.ItemsSource;
-                    if (_list.Count > 0)
-                    {
-                        // Settlements are fetched again only when the loaded list has no NM, NN or
-                        // RN rows on the chosen date, so changing the date forces a reload while
-                        // leaving the field without a date change keeps the current selection.
-                        var _dCount = _list.Where(p => p.OP_DATE.Equals(dtTransaction.DateTime.Date) &&
-                            (p.GROUPCODE == "NM" || p.GROUPCODE == "NN" || p.GROUPCODE == "RN")).Count();
-                        if (_dCount == 0)
-                            CallSettlementDetails();
-                    }
-                    else
-                        CallSettlementDetails();
-                }
-                else
+                List<getSettlementMaster> _list = (List<getSettlementMaster>)cboExchangeBooktype.ItemsSource;
+                // Settlements are fetched again only when the loaded list has no NM, NN or
+                // RN rows on the chosen date, so changing the date forces a reload while
+                // leaving the field without a date change keeps the current selection.
+                if (_list == null || _list.Count == 0 || _list.Where(p => p.OP_DATE.Equals(dtTransaction.DateTime.Date) &&
+                    (p.GROUPCODE == "NM" || p.GROUPCODE == "NN" || p.GROUPCODE == "RN")).Count() == 0)
                     CallSettlementDetails();
             }
             catch (Exception ex)
