@@ -527,6 +527,11 @@ namespace FenraTo.Master.GeneralMaster
                 }
             }
 
+            SaveAfterDpCheck();
+        }
+
+        void SaveAfterDpCheck()
+        {
             if (!string.IsNullOrEmpty(ctxtMainClientCode.Text))
             {
                 if (this._MainClientDeatails.Count > 0)
@@ -969,35 +974,7 @@ namespace FenraTo.Master.GeneralMaster
                             ctxtDPname.Text = _DpmasterDetails.FirstOrDefault().DepositoryName;
                             if (Convert.ToString(e.UserState) == "SaveLost")
                             {
-                                if (!string.IsNullOrEmpty(ctxtMainClientCode.Text))
-                                {
-                                    if (this._MainClientDeatails.Count > 0)
-                                    {
-                                        string ClientName = this._MainClientDeatails.Where(x => x.OOWNCODE.Trim() == ctxtMainClientCode.Text.Trim()).Select(x => x.FIBSACCT).FirstOrDefault();
-                                        if (string.IsNullOrEmpty(ClientName))
-                                        {
-                                            btnBasic.CancelTransaction();
-                                            ctxtMainClientCode.Text = string.Empty;
-                                            MessageHelper.Show("Main Client Code does not exist in the Client Master", "Main Client Code Problem", ctxtMainClientCode);
-                                            return;
-                                        }
-                                    }
-                                    else
-                                    {
-                                        mClient = ServiceFactory.CreateMasterClient();
-                                        mClient.GetMainClientCompleted += new EventHandler<MasterProxy.GetMainClientCompletedEventArgs>(mClient_GetMainClientCompleted);
-                                        mClient.GetMainClientAsync(" and oowncode='" + ctxtMainClientCode.Text.Trim().Replace("'", "''") + "' ", "SaveLost");
-                                        IsLoading = true;
-                                        return;
-                                    }
-                                }
-                                if (!string.IsNullOrEmpty(ctxtClientCode.Text) && !string.IsNullOrEmpty(ctxtClientName.Text))
-                                {
-                                    mClient = ServiceFactory.CreateMasterClient();
-                                    mClient.ExProcDirectClientMastCompleted += new EventHandler<MasterProxy.ExProcDirectClientMastCompletedEventArgs>(mExcecuteProc_ExProcDirectClientMastCompleted);
-                                    mClient.ExProcDirectClientMastAsync(Assign(), Convert.ToString(CurrCRUDState));
-                                    IsLoading = true;
-                                }
+                                SaveAfterDpCheck();
                             }
                         }
                         else
