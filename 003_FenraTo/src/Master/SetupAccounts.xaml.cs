@@ -452,12 +452,9 @@ namespace FenraTo.Master
                     if (cCalledFor == "Browse" && loSetupHeader.Count > 1)
                     {
                         IsLoading = false;
-                        if (cCalledFor == "Browse")
-                        {
-                            mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                            mOptionHistory.OptionHistoryCompleted += mOptionHistory_OptionHistoryCompleted;
-                            mOptionHistory.OptionHistoryAsync("Master", "Setup Accounts - Browse Click", 10);
-                        }
+                        mOptionHistory = ServiceFactory.CreateAddonServiceClient();
+                        mOptionHistory.OptionHistoryCompleted += mOptionHistory_OptionHistoryCompleted;
+                        mOptionHistory.OptionHistoryAsync("Master", "Setup Accounts - Browse Click", 10);
                         return;
                     }
                     mBrowseBox.GridControl.ShowLoadingPanel = true;
@@ -1262,25 +1259,22 @@ namespace FenraTo.Master
                             GrConSetupAccounts.ItemsSource = loSetupDetail.OrderByDescending(x => x.TRANSACTIONNO);
                             var loData = new ObservableCollection<GetSetupAccountsDetails>(loSetupDetail);
                             loBrowse22 = loData;
-                            if (loSetupDetail != null)
+                            if (loSetupDetail.Count() != 0)
                             {
-                                if (loSetupDetail.Count() != 0)
-                                {
 
-                                    lkpSourceBank.Text = loSetupHeader.First().CIMPORTFORMAT.ToString();
-                                    lkpBankName.Text = loSetupDetail.First().BankName.ToString();
-                                    ctxtBankAccountNumber.Text = loSetupDetail.First().BANKACCOUNTNUMBER.ToString();
-                                    cbBankAccountType.Text = loSetupDetail.First().BANKACCOUNTTYPE.ToString();
-                                    ctxtBankBranchCode.Text = loSetupDetail.First().BANKBRANCHCODE.ToString();
-                                    ctxtIFSCCode.Text = loSetupDetail.First().IFSCCODE.ToString();
-                                    cbCMSBank.Text = loSetupDetail.First().CMSBANK.ToString();
-                                    ctxtMICR.Text = loSetupDetail.First().MICRBANKCODE.ToString();
-                                    cbPOA.Text = loSetupDetail.First().POWEROFATTORNEY.ToString();
+                                lkpSourceBank.Text = loSetupHeader.First().CIMPORTFORMAT.ToString();
+                                lkpBankName.Text = loSetupDetail.First().BankName.ToString();
+                                ctxtBankAccountNumber.Text = loSetupDetail.First().BANKACCOUNTNUMBER.ToString();
+                                cbBankAccountType.Text = loSetupDetail.First().BANKACCOUNTTYPE.ToString();
+                                ctxtBankBranchCode.Text = loSetupDetail.First().BANKBRANCHCODE.ToString();
+                                ctxtIFSCCode.Text = loSetupDetail.First().IFSCCODE.ToString();
+                                cbCMSBank.Text = loSetupDetail.First().CMSBANK.ToString();
+                                ctxtMICR.Text = loSetupDetail.First().MICRBANKCODE.ToString();
+                                cbPOA.Text = loSetupDetail.First().POWEROFATTORNEY.ToString();
 
 
 
 
-                                }
                             }
 
                         }
