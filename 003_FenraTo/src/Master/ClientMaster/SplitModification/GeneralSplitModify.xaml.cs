@@ -286,8 +286,6 @@ namespace FenraTo.Master.ClientMaster.SplitModification
         void CreateRow()
         {
             List<getReferenceMasterSC> ilist = new List<getReferenceMasterSC>();
-            if (ilist1 == null)
-                ilist1 = new List<getReferenceMasterSC>();
             List<getReferenceMasterSC> ilis = (List<getReferenceMasterSC>)this.grdRefMaster.ItemsSource;
             ilist1 = ilis ?? new List<getReferenceMasterSC>();
             if (ilis == null || ilis.Count == 0)
