@@ -265,14 +265,14 @@ namespace FenraTo.Master.GeneralMaster
             // Switches the terminal ID mask by exchange: NSE accepts 1 to 15 characters and every
             // other exchange accepts 1 to 16. The same rule runs on focus loss, because the
             // selected index may not change when the text is typed.
-            ctxtCtclTerminalID.Mask = ccboExchange.Text != "NSE" ? ctxtCtclTerminalID.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,16}" : "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,15}";
+            ctxtCtclTerminalID.Mask = ccboExchange.Text != "NSE" ? "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,16}" : "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,15}";
 
         }
         private void ccboExchange_LostKeyboardFocus(object sender, KeyboardFocusChangedEventArgs e)
         {
             // Repeats the mask choice when focus leaves the exchange box, so typed exchange text
             // also gets the right length limit.
-            ctxtCtclTerminalID.Mask = ccboExchange.Text != "NSE" ? ctxtCtclTerminalID.Mask = "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,16}" : "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,15}";
+            ctxtCtclTerminalID.Mask = ccboExchange.Text != "NSE" ? "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,16}" : "[A-Z 0-9'~!@#$%^*()_\\-+={}:;./?]{1,15}";
 
         }
         private void wndPrintOption_Opened(object sender, EventArgs e)
