@@ -1020,7 +1020,8 @@ namespace FenraTo.Master.GeneralMaster
             // The browse grid is filled with the currently loaded list of this mode before export.
             lo_BrwsGrid.GridControl.ItemsSource = lcOptionType == "ScripAnalyst" ? (object)lo_ScripAnalystList : lo_AnalystEntLst;
             sRepHdr = (lcOptionType == "ScripAnalyst" ? "Scrip Analyst Master" : "Analyst Master") + " For Financial Year : " + CurrentCompany.FinancialYear;
-            lcStr = TalteTra.ExportToExcel.ExportDataGrid(this.lo_BrwsGrid.GridControl, lcOptionType == "ScripAnalyst" ? "ScripAnalystMaster" : "AnalystMaster", lcOptionType == "ScripAnalyst" ? "ScripAnalystMaster" : "AnalystMaster", sRepHdr, CurrentCompany.Telnofen, "CNAME", "Cyan", AppResources.XLVersion, 0);
+            string lcSheet = lcOptionType == "ScripAnalyst" ? "ScripAnalystMaster" : "AnalystMaster";
+            lcStr = TalteTra.ExportToExcel.ExportDataGrid(this.lo_BrwsGrid.GridControl, lcSheet, lcSheet, sRepHdr, CurrentCompany.Telnofen, "CNAME", "Cyan", AppResources.XLVersion, 0);
             this.lo_BrwsGrid.GridControl.FilterString = string.Empty;
             if (!string.IsNullOrWhiteSpace(lcStr)) MessageHelper.Show(lcStr, "Export Done", "");
         }
