@@ -208,11 +208,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                         {
                             mExcelBox.GridControl.ShowLoadingPanel = false;
                             mExcelBox.GridControl.ItemsSource = loPostingAccount;
-                            sRepHdr = "Scrip Charges Exception for Financial Year : " + CurrentCompany.FinancialYear;
-                            lcFieldname = "SCODE" + "|" + "SNAME" + "|";
-                            lcColorStyle = "Cyan" + "|" + "Yellow" + "|";
-                            lcStr = TalteTra.ExportToExcel.ExportDataGrid(mExcelBox.GridControl, "ScripChgException", "ScripChgException", sRepHdr, CurrentCompany.Telnofen, lcFieldname, lcColorStyle, AppResources.XLVersion, 0, null);
-                            if (!string.IsNullOrWhiteSpace(lcStr)) MessageHelper.Show(lcStr, "Export Done", "");
+                            ExportPostingAccounts();
                         }
                         return;
                     }
@@ -260,11 +256,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 }
                 else if (loPostingAccount != null && loPostingAccount.Count > 1)
                 {
-                    sRepHdr = "Scrip Charges Exception for Financial Year : " + CurrentCompany.FinancialYear;
-                    lcFieldname = "SCODE" + "|" + "SNAME" + "|";
-                    lcColorStyle = "Cyan" + "|" + "Yellow" + "|";
-                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(mExcelBox.GridControl, "ScripChgException", "ScripChgException", sRepHdr, CurrentCompany.Telnofen, lcFieldname, lcColorStyle, AppResources.XLVersion, 0, null);
-                    if (!string.IsNullOrWhiteSpace(lcStr)) MessageHelper.Show(lcStr, "Export Done", "");
+                    ExportPostingAccounts();
                 }
                 else MessageHelper.Show("No record found for Export to Excel.");
             }
@@ -272,6 +264,15 @@ namespace FenraTo.Master.ExtraChargesMaster
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(aex.Message, aex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
+        }
+
+        void ExportPostingAccounts()
+        {
+            sRepHdr = "Scrip Charges Exception for Financial Year : " + CurrentCompany.FinancialYear;
+            lcFieldname = "SCODE" + "|" + "SNAME" + "|";
+            lcColorStyle = "Cyan" + "|" + "Yellow" + "|";
+            lcStr = TalteTra.ExportToExcel.ExportDataGrid(mExcelBox.GridControl, "ScripChgException", "ScripChgException", sRepHdr, CurrentCompany.Telnofen, lcFieldname, lcColorStyle, AppResources.XLVersion, 0, null);
+            if (!string.IsNullOrWhiteSpace(lcStr)) MessageHelper.Show(lcStr, "Export Done", "");
         }
 
         public void CreateBrowseGrid()
@@ -524,11 +525,7 @@ namespace FenraTo.Master.ExtraChargesMaster
                 else if (e.UserState.Equals("Excel"))
                 {
                     mExcelBox.GridControl.ItemsSource = loPostingAccount;
-                    sRepHdr = "Scrip Charges Exception for Financial Year : " + CurrentCompany.FinancialYear;
-                    lcFieldname = "SCODE" + "|" + "SNAME" + "|";
-                    lcColorStyle = "Cyan" + "|" + "Yellow" + "|";
-                    lcStr = TalteTra.ExportToExcel.ExportDataGrid(mExcelBox.GridControl, "ScripChgException", "ScripChgException", sRepHdr, CurrentCompany.Telnofen, lcFieldname, lcColorStyle, AppResources.XLVersion, 0, null);
-                    if (!string.IsNullOrWhiteSpace(lcStr)) MessageHelper.Show(lcStr, "Export Done", "");
+                    ExportPostingAccounts();
                 }
                 else
                 {
