@@ -68,6 +68,7 @@ namespace FenraTo.MasterProxy {
                 outcome.Call = this;
                 outcome._Exception = null;
                 outcome.mResult = null;
+                outcome.RoleButton = Client.RoleButton;
                 try {
                     if (Client.TwoTier) {
                         // The business layer fills RoleButtonArrey by ref, and RoleButton is
@@ -77,13 +78,16 @@ namespace FenraTo.MasterProxy {
                         // This copy runs only if getTerm returns normally. After an exception
                         // RoleButton keeps the value from an earlier call, and Raise still passes
                         // that stale list to the handler.
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                        outcome.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                        Client.RoleButton = outcome.RoleButton;
                     } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
-                        // The remote path writes the out value straight into Client.RoleButton.
-                        // Calls on other threads that write the same field can overwrite each
-                        // other before Raise reads it.
-                        outcome.mResult = proxy.getTerm(tcterminalcode, lnRecNo, tcCalledFor, out Client.RoleButton, tcoptname);
+                        // The remote path receives the out value in a local list, keeps it in
+                        // this call's Outcome, and then copies it into Client.RoleButton.
+                        System.Collections.Generic.List<string> roleButton;
+                        outcome.mResult = proxy.getTerm(tcterminalcode, lnRecNo, tcCalledFor, out roleButton, tcoptname);
+                        outcome.RoleButton = roleButton;
+                        Client.RoleButton = roleButton;
                     }
                 } catch (System.Exception ex) {
                     outcome._Exception = ex;
@@ -95,11 +99,12 @@ namespace FenraTo.MasterProxy {
                 public GetTermCall Call;
                 public System.Exception _Exception;
                 public Model.clsZipFile mResult;
+                public System.Collections.Generic.List<string> RoleButton;
                 
                 public void Raise() {
-                    // RoleButton is read when the dispatcher runs this, not when the call ended,
-                    // so a later call that finished in between can change what this handler sees.
-                    if (Call.Client.getTermCompleted != null) Call.Client.getTermCompleted(Call.Client, new getTermCompletedEventArgs(new object[]{mResult, Call.Client.RoleButton}, _Exception, false, Call.userState));
+                    // RoleButton is the list this call captured, so later calls that finish in
+                    // between do not change what this handler sees.
+                    if (Call.Client.getTermCompleted != null) Call.Client.getTermCompleted(Call.Client, new getTermCompletedEventArgs(new object[]{mResult, RoleButton}, _Exception, false, Call.userState));
                 }
             }
         }
