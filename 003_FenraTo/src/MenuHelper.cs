@@ -211,7 +211,7 @@ namespace FenraTo
                     // here and is reported by the catch below.
                     string vID = Convert.ToString((objItem.Content as AppControls.BaseControl).UID);
 
-                    if (vID.Equals(vUID))
+                    if (String.Equals(vID, vUID))
                     {
                         vBaseLayout = objItem;
                         break;
@@ -236,7 +236,7 @@ namespace FenraTo
         /// <param name="DockLayoutManager">The dock layout manager.</param>
         public void DisposeContainer(DevExpress.Xpf.Docking.DockLayoutManager DockLayoutManager)
         {
-            _Container.GrdData.Children.Add(DockLayoutManager);
+            _Container.GrdData.Children.Remove(DockLayoutManager);
         }
         /// <summary>
         /// Closes the dock lay.
@@ -256,7 +256,7 @@ namespace FenraTo
                 {
                     if (paraFlag)
                     {
-                        AppControls.BaseControl vBaseControl = _ClosingDocumentPanel.Content as AppControls.BaseControl;
+                        AppControls.BaseControl vBaseControl = objDocPanel.Content as AppControls.BaseControl;
                         // The closing handler is detached while Closed is set, so closing the
                         // panel programmatically does not raise another confirmation.
                         sender.DockItemClosing -= dockLayoutManager_DockItemClosing;
@@ -264,10 +264,10 @@ namespace FenraTo
                         {
                             _FormCollection.Remove(vBaseControl.UID);
                         }
-                        _ClosingDocumentPanel.Closed = true;
+                        objDocPanel.Closed = true;
                         // The content is cleared and the UID removed, so the same form can be
                         // opened again in a fresh tab.
-                        _ClosingDocumentPanel.Content = null;
+                        objDocPanel.Content = null;
                         _ClosingDocumentPanel = null;
                         sender.DockItemClosing += dockLayoutManager_DockItemClosing;
                     }
@@ -309,14 +309,14 @@ namespace FenraTo
                 {
                     if (paraFlag)
                     {
-                        AppControls.BaseControl vBaseControl = _ClosingDocumentPanel.Content as AppControls.BaseControl;
+                        AppControls.BaseControl vBaseControl = objDocPanel.Content as AppControls.BaseControl;
                         objDockLayOutManager.DockItemClosing -= dockLayoutManager_DockItemClosing;
                         if (vBaseControl != null)
                         {
                             _FormCollection.Remove(vBaseControl.UID);
                         }
-                        _ClosingDocumentPanel.Closed = true;
-                        _ClosingDocumentPanel.Content = null;
+                        objDocPanel.Closed = true;
+                        objDocPanel.Content = null;
                         _ClosingDocumentPanel = null;
                         objDockLayOutManager.DockItemClosing += dockLayoutManager_DockItemClosing;
                     }
