@@ -230,19 +230,22 @@ namespace FenraTo
         #region Private Methods
 
         /// <summary>
-        /// The logout request is sent and the service client aborted before the user is asked to
-        /// confirm. The application menu is also closed at that point.
+        /// The application menu is closed before the user is asked to confirm. The logout request
+        /// is sent only after the user confirms.
         /// </summary>
         private void Logout()
         {
-            var client = ServiceFactory.CreateAddonServiceClient();
-            client.LogoutAsync(((App)App.Current).gcUserid);
-            client.Abort();
-            client = null;
             CurrentApplicationMenu.Close();
             ErrorWindow.Result result = MessageHelper.Show("All forms will be closed.Do you want to log out?", "Log Out", MsgBoxBtnType.YesNo);
             if (result == ErrorWindow.Result.Yes)
             {
+                var client = ServiceFactory.CreateAddonServiceClient();
+                // Shutdown waits for the logout to complete, so the request is not lost when the
+                // application ends.
+                client.LogoutCompleted += (s, e) => Application.Current.Shutdown();
+                client.LogoutAsync(((App)App.Current).gcUserid);
+                client.Abort();
+                client = null;
                 var vDocumentPanel = GetAllForms();
                 CloseAllForms(vDocumentPanel);
                 CurrActiveForms.Clear();
@@ -250,8 +253,6 @@ namespace FenraTo
              
                 if (loWebSrv != null)
                     loWebSrv.Abort();
-                // Shutdown ends the whole application, so nothing after a confirmed logout runs.
-                Application.Current.Shutdown();
 
             }
         }
@@ -656,10 +657,16 @@ namespace FenraTo
                     tabMySettings.ControlPane = null;
                 }if (mySettingPage != null)
                 {
-                    MySettings.Dispose();
-                    MySettings.BeforeContainerType -= MySettings_BeforeContainerType;
-                    MySettings = null;
-                    tabMySettings.ControlPane = null;
+                    if (_DoubleAnimationSettingPage != null)
+                        _DoubleAnimationSettingPage.Completed -= _DoubleAnimationSettingPage_Completed;
+                    _DoubleAnimationSettingPage = null;
+                    stkPnlSettingPage.Visibility = Visibility.Hidden;
+                    IsSettingPanelOpen = false;
+                    mySettingPage.ApplySetting_Click -= mySettingPage_ApplySetting_Click;
+                    mySettingPage.CancelSetting_Click -= mySettingPage_CancelSetting_Click;
+                    mySettingPage.Dispose();
+                    mySettingPage = null;
+                    stkPnlSettingPage.Children.Clear();
                 }
                 if (_myreport != null)
                 {
