@@ -221,7 +221,8 @@ namespace FenraTo
                         eventHandler = delegate
                         {
                             MyMessageHelper.Closed -= eventHandler;
-                            Form_Closed(mBaseControl);
+                            if (MyMessageHelper.DialogResult == true)
+                                Form_Closed(mBaseControl);
                         };
                         MyMessageHelper.Closed += eventHandler;  
                         mGlobal = MyMessageHelper.ShowConfirmation("Do you want to close " + mDocumentPanel.Caption + "?");
@@ -302,6 +303,8 @@ namespace FenraTo
                 eventHandler = delegate
                 {
                     AppControls.MyMessageHelper.Closed -= eventHandler;
+                    if (AppControls.MyMessageHelper.DialogResult != true)
+                        return;
                         // Each form is flagged as closing before Theme_ItemClick, so the closing
                         // handler attached just below treats the close as an Escape close. Whether
                         // it asks for confirmation then depends on ConfEscapeClose.
