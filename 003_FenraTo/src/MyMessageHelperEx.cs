@@ -34,14 +34,21 @@ namespace FenraTo
             if (objEXWCT != null)
                 return;
             // Only the inner exception is checked for a transport failure. A cancelled request
-            // returns silently, and any other web failure shows its stack trace and message but
-            // skips the transaction cancel below.
+            // returns silently, and any other web failure shows its stack trace and message and
+            // then cancels the transaction and clears loading.
             WebException objWebException = vException.InnerException as WebException;
             if (objWebException != null)
             {
                 if (objWebException.Status == WebExceptionStatus.RequestCanceled)
                     return;
                 AppControls.MessageHelper.Show(objWebException.StackTrace, objWebException.Message);
+                if (vBaseControl != null)
+                {
+                    if (vBaseControl.CurrCRUDControl != null)
+                        vBaseControl.CurrCRUDControl.CancelTransaction();
+                    if (vBaseControl.IsLoading)
+                        vBaseControl.IsLoading = false;
+                }
             }
             else
             {
