@@ -27,12 +27,12 @@ namespace FenraTo
         private int selectedID;
         /// <summary>
         /// This is the action code sent with the next update call: "U" applies and "D" deletes. The
-        /// completion handler reads it again, so it must stay unchanged while a call is pending.
+        /// completion handler reads the code sent with its own request.
         /// </summary>
         private string Uact = string.Empty;
         /// <summary>
         /// This is the template picked by the last click or right-click. The completion handler
-        /// uses it to move selectedID or to drop the item.
+        /// uses the ID sent with its own request to move selectedID or to drop the item.
         /// </summary>
         private int ImageID;
 
@@ -128,7 +128,7 @@ namespace FenraTo
         private void ApplyTemplate(int ID, bool isDelete)
         {
             oProxy.UpdateSelectedTemplateCompleted += oProxy_UpdateSelectedTemplateCompleted;
-            oProxy.UpdateSelectedTemplateAsync(ID, Uact, null);
+            oProxy.UpdateSelectedTemplateAsync(ID, Uact, new Tuple<int, string>(ID, Uact));
         }
 
         void oProxy_UpdateSelectedTemplateCompleted(object sender, System.ComponentModel.AsyncCompletedEventArgs e)
@@ -143,14 +143,15 @@ namespace FenraTo
             {
                 // On apply, the chosen template becomes the protected one. On delete, the item is
                 // removed locally and rebound without asking the service again.
-                if (Uact == "U")
+                var request = (Tuple<int, string>)e.UserState;
+                if (request.Item2 == "U")
                 {
-                    selectedID = ImageID;
+                    selectedID = request.Item1;
                     AppControls.MyMessageHelper.ShowMessage("Applied Successfully");
                 }
-                else if (Uact == "D")
+                else if (request.Item2 == "D")
                 {
-                    lstImageSourceSC = lstImageSourceSC.Where(s => s.Id != ImageID).ToList();
+                    lstImageSourceSC = lstImageSourceSC.Where(s => s.Id != request.Item1).ToList();
                     mEmployeesViewModel = new ReportViewModel(lstImageSourceSC);
                 }
             }
