@@ -322,6 +322,9 @@ namespace FenraTo
                             if (lcFileName.Substring(0, 3) == "01~")
                             {
                                 MessageHelper.Show(lcFileName);
+                                IsLoading = false;
+                                EnableDisable(true);
+                                BtnEnableDisable(true, false, false, false, true);
                                 return;
                             }
                             List<Model.tblonoffbrk> loBrkg = new List<Model.tblonoffbrk>();
@@ -358,6 +361,12 @@ namespace FenraTo
                                 BtnEnableDisable(true, false, false, false, true);
                             }
                         }
+                        else
+                        {
+                            MessageHelper.Show("No Details Exist for Criteria Selected by You");
+                            EnableDisable(true);
+                            BtnEnableDisable(true, false, false, false, true);
+                        }
                     }
                     else if (e.UserState.Equals("Excel"))
                     {
@@ -366,6 +375,9 @@ namespace FenraTo
                         if (lcFileName.Substring(0, 3) == "01~")
                         {
                             MessageHelper.Show(lcFileName);
+                            IsLoading = false;
+                            EnableDisable(true);
+                            BtnEnableDisable(false, true, true, true, true);
                             return;
                         }
 
@@ -672,7 +684,7 @@ namespace FenraTo
             {
                 BtnEnableDisable(true, false, false, true, false);
                 lcErrMsg = RefreshClick("Save");
-                if (lcErrMsg != string.Empty)
+                if (!string.IsNullOrWhiteSpace(lcErrMsg))
                 {
 
                     BtnEnableDisable(true, true, false, true, true);
@@ -916,7 +928,7 @@ namespace FenraTo
                         lcProdFilter = string.Empty;
                         break;
                     }
-                    lcProdFilter = lcProdFilter + (cboProduct.SelectedItems[lnCounter] as tblbrk).Str2.ToString().Trim() + ",";
+                    lcProdFilter = lcProdFilter + (cboProduct.SelectedItems[lnCounter] as Model.ProductMaster).NPRODUCTCODE.ToString().Trim() + ",";
                 }
                 if (lcProdFilter.Length > 2)
                 {
