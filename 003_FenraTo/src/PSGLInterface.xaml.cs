@@ -1058,10 +1058,9 @@ namespace FenraTo
                                 }
                                 else
                                 {
-                                    // The value is formatted to two decimals through a float
-                                    // conversion. Large amounts can lose precision, because float
-                                    // holds only about 7 significant digits.
-                                    lstFields.Add(NumberFormatField(string.Format("{0:0.00}", Convert.ToSingle(lcItems)), lcformat, "NumberItemStyle"));
+                                    // The value is formatted to two decimals through a double
+                                    // conversion, which keeps about 15 significant digits.
+                                    lstFields.Add(NumberFormatField(string.Format("{0:0.00}", Convert.ToDouble(lcItems)), lcformat, "NumberItemStyle"));
                                 }
                             }
                             else
@@ -1072,7 +1071,7 @@ namespace FenraTo
                                 }
                                 else
                                 {
-                                    lstFields.Add(NumberFormatField(string.Format("{0:0.00}", Convert.ToSingle(lcItems)), lcformat, "Number2ItemStyle"));
+                                    lstFields.Add(NumberFormatField(string.Format("{0:0.00}", Convert.ToDouble(lcItems)), lcformat, "Number2ItemStyle"));
                                 }
                             }
                         }
@@ -1112,7 +1111,7 @@ namespace FenraTo
 
                     sw.WriteLine("<?xml version=\"1.0\" encoding=\"utf-8\"?>");
                     sw.WriteLine("<?mso-application progid=\"Excel.Sheet\"?>");
-                    sw.WriteLine("<Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\">");
+                    sw.WriteLine("<Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\" xmlns:ss=\"urn:schemas-microsoft-com:office:spreadsheet\">");
                     sw.WriteLine("<DocumentProperties xmlns=\"urn:schemas-microsoft-com:office:office\">");
                     sw.WriteLine("<Author>" + app.gcTelnofen + "</Author>");
                     sw.WriteLine("<Created>" + System.DateTime.Now.ToLocalTime().ToLongDateString() + "</Created>");
@@ -1253,9 +1252,9 @@ namespace FenraTo
                     sw.WriteLine("<Protection />");
                     sw.WriteLine("</Style>");
                     sw.WriteLine("</Styles>");
-                    // The ss prefix is declared on the Worksheet and on each Style that uses it.
-                    // The Styles declared without it, such as s73, s65 and s79, rely on the parser
-                    // accepting the prefix.
+                    // The ss prefix is declared on the Workbook, and again on the Worksheet and some
+                    // Styles. The Styles declared without it, such as s73, s65 and s79, take it
+                    // from the Workbook element.
                     sw.WriteLine("<Worksheet ss:Name=\"PSGL\" xmlns:ss=\"urn:schemas-microsoft-com:office:spreadsheet\">");
                     sw.WriteLine("<Table>");
                 }
@@ -1319,9 +1318,8 @@ namespace FenraTo
             switch (lcFormat)
             {
                 case "XML":
-                    // Data is inserted as raw text with no XML escaping. A value containing &, <
-                    // or > makes the workbook unreadable.
-                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data);
+                    // Data has &, < and > escaped so the workbook stays well-formed.
+                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;"));
                 case "CSV":
                     // CSV quoting doubles any embedded quotes and strips line breaks, so each
                     // record stays on one line.
