@@ -88,6 +88,10 @@ namespace FenraTo
         private void ImportData()
         {
             loWebSrvPayReq = ServiceFactory.CreateAddonServiceClient(); loWebSrvPayReq.OptionHistoryAsync("Personal Addon I", "Payment Request - Multiple Payment Request - Import Click", 2376, null);
+            if (pics == null)
+            {
+                MessageHelper.Show("Please Refresh the Data before Import"); return;
+            }
             int RecNumber = 0; string fname = string.Empty; string lcStr = string.Empty;
             OpenFileDialog dlg = new OpenFileDialog();
             dlg.Multiselect = false;
@@ -147,7 +151,7 @@ namespace FenraTo
 
             string[] lcData = app.Current_LoginDtl.Split(new string[] { "|" }, StringSplitOptions.None);
             lcLoginFirmDetails = lcData[0].ToString();
-            if (lcLoginFirmDetails.Substring(0, 4).Equals("WELTEZA-"))
+            if (lcLoginFirmDetails.StartsWith("WELTEZA-"))
             {
                 grPay.Columns["ClientBank"].AllowEditing = DevExpress.Utils.DefaultBoolean.False;
             }
@@ -363,7 +367,7 @@ namespace FenraTo
                     };
                     FloatingContainer.ShowDialogContent(listBoxEdit, grPay.View.ActiveEditor, new Size(200, 200), new FloatingContainerParameters { AllowSizing = false, ClosedDelegate = handler, Title = "Select Payment Mode" });
                 }
-                else if (grPay.CurrentColumn.FieldName == "ClientBank" & lcLoginFirmDetails.Substring(0, 4) != "WELTEZA-")
+                else if (grPay.CurrentColumn.FieldName == "ClientBank" & !lcLoginFirmDetails.StartsWith("WELTEZA-"))
                 {
                     string SQLStatement = null;
                     string lcInput = string.Empty;
@@ -791,7 +795,7 @@ namespace FenraTo
                                         string strFilter = grPay.FilterString;
                                         grPay.FilterString = null;
                                         grPay.SelectedItem = r;
-                                        grPay.SetCellValue(r, grPay.Columns["PayReq"], minval); pics[r].PayReq = minval;
+                                        grPay.SetCellValue(grPay.GetRowHandleByListIndex(r), grPay.Columns["PayReq"], minval); pics[r].PayReq = minval;
                                         grPay.View.CommitEditing();
                                         grPay.FilterString = strFilter;
                                     }
