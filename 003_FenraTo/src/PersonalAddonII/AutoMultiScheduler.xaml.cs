@@ -72,7 +72,7 @@ namespace FenraTo.PersonalAddonII
 
         public void CrudNavigation()
         {
-            // The OK action always returns true, even when SetJob only logs an error or shows the
+            // The OK action always returns true, even when SetJob reports an error or shows the
             // localhost message.
             this.crud.OkFunc = new Func<bool>(okclick);
             this.crud.InfoFunc = new Func<bool>(InfoClick);
@@ -156,11 +156,13 @@ namespace FenraTo.PersonalAddonII
                     MessageHelper.Show("You have to login thru IP Address for Job setting");
                 else
                 {
+                    if (lstGridData != null)
+                        lstGridData.ForEach(p => p.JobName = null);
                     for (int i = 0; i <= dgAutoScheduler.VisibleRowCount; i++)
                     {
                         // Only rows whose Run Job value converts to 1 are scheduled. A null cell
                         // converts to 0 and is skipped. A value that cannot be converted throws,
-                        // and the catch below then ends the whole save with only a log entry.
+                        // and the catch below then ends the whole save with a log entry and a message.
                         if (Convert.ToInt16(dgAutoScheduler.GetCellValue(i, dgAutoScheduler.Columns["IsRunJob"])) == 1)
                         {
                             lcOptName = dgAutoScheduler.GetCellValue(i, dgAutoScheduler.Columns["OptionName"]).ToString();
@@ -187,20 +189,19 @@ namespace FenraTo.PersonalAddonII
                             url = lcOptName + "|" + FenraTo.CurrentCompany.FinancialYear + "|" + FenraTo.CurrentCompany.Firmnumber
                             + "|" + _lcjobStartdate.ToString("dd/MM/yyyy") + "|" + lcJobStartTime + "|" + _lcjobEndDate.ToString("dd/MM/yyyy") + "|"
                             + lcjobEndTime + "|" + lcjobinterval + "|" + lcFileLocation;
-                            url = lcJobUrl + url;
+                            url = lcJobUrl + Uri.EscapeDataString(url);
                             // The schedule start date is sent as yyyy-MM-dd, separate from the
                             // dd/MM/yyyy form used inside the payload. Whatever reads each value
                             // depends on its own format.
                             lcStartDate = _lcjobStartdate.ToString("yyyy-MM-dd");
                             // The hour and minute sent to the scheduler are taken from the
-                            // JobStartDate cell, not from the JobStartTime cell. If the date cell
-                            // carries no time part, they come out as "00" and "00".
-                            lcHour = _lcjobStartdate.ToString("HH");
+                            // JobStartTime cell, not from the JobStartDate cell.
+                            lcHour = lcJobStartTime.Substring(0, 2);
                             // This removes every "0" character, not just leading zeros. For
                             // example firm number "0102" becomes "12" and "1000" becomes "1", so
                             // different firm numbers can end up with the same job name suffix.
                             lcFirmNumber = CurrentCompany.Firmnumber.Replace("0", "");
-                            lcMinuts = _lcjobStartdate.ToString("mm");
+                            lcMinuts = lcJobStartTime.Substring(3, 2);
                             #region === Trade Upload ===
                             // The job name is "LD_AD_1_" plus a code for the option and segment
                             // plus the firm suffix. For example "Trade Upload NSE Cash" with firm
@@ -263,7 +264,7 @@ namespace FenraTo.PersonalAddonII
                                     lcJobName = lcJobName + "FinTrdUpd_NseF_" + lcFirmNumber;
                                     break;
                                 case "Final Trade Upload BSE F&O":
-                                    lcJobName = lcJobName + "TrdUpd_BseF_" + lcFirmNumber;
+                                    lcJobName = lcJobName + "FinTrdUpd_BseF_" + lcFirmNumber;
                                     break;
                                 case "Final Trade Upload MSEI F&O":
                                     lcJobName = lcJobName + "FinTrdUpd_MseiF_" + lcFirmNumber;
@@ -278,7 +279,7 @@ namespace FenraTo.PersonalAddonII
                                     lcJobName = lcJobName + "FinTrdUpd_CaltatraCu_" + lcFirmNumber;
                                     break;
                                 case "Final Trade Upload NSE MF":
-                                    lcJobName = lcJobName + "TrdUpd_NseMF_" + lcFirmNumber;
+                                    lcJobName = lcJobName + "FinTrdUpd_NseMF_" + lcFirmNumber;
                                     break;
                                 case "Final Trade Upload BSE StarMF":
                                     lcJobName = lcJobName + "FinTrdUpd_BseStMF_" + lcFirmNumber;
@@ -455,7 +456,7 @@ namespace FenraTo.PersonalAddonII
                                     lcJobName = lcJobName + "BillDataGen_CaltatraCo_" + lcFirmNumber;
                                     break;
                                 case "Bill Data Generation Ncdex Com":    
-                                    lcJobName = lcJobName + "TrdUpd_NcdexCo_" + lcFirmNumber;
+                                    lcJobName = lcJobName + "BillDataGen_NcdexCo_" + lcFirmNumber;
                                     break;
                                 #endregion
                                 #region === Provisional Obligation T day ===
@@ -965,11 +966,10 @@ namespace FenraTo.PersonalAddonII
                             // Every job registered from this screen has a fixed frequency of
                             // "DAILY". The interval column only travels inside the URL payload.
                             _lcJobFreq.Add("DAILY");
-                            // The generated name is written back into the data-source item at
-                            // index i. This relies on grid row i matching list item i, so sorting
-                            // or filtering the grid would attach names to the wrong items. Rows
+                            // The generated name is written back into the data-source item behind
+                            // grid row i, found through its list index. Rows
                             // that get no name here are later left out of the details insert.
-                            lstGridData[i].JobName = lcJobName;
+                            lstGridData[dgAutoScheduler.GetListIndexByRowHandle(i)].JobName = lcJobName;
                             url = null;
                         }
                     }
@@ -984,47 +984,49 @@ namespace FenraTo.PersonalAddonII
             }
             catch (Exception e)
             {
-                // Any failure while building the lists is only logged. Nothing is sent and the
-                // user sees no message.
+                // Any failure while building the lists is logged and shown to the user. Nothing
+                // is sent.
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(e.Message, e.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                MessageHelper.Show(e.Message);
             }
         }
 
         /// <summary>
         /// This returns the operation code and also leaves it, along with cExchcode, in the fields
-        /// that the window constructors read. Only the first branch looks at the option name and
-        /// sets cExchcode; every other branch compares whatever cExchcode already holds.
+        /// that the window constructors read. Every branch looks at the option name; only the
+        /// first one sets cExchcode, the others leave it empty rather than stale.
         /// </summary>
         string setOperation(string lcOptionName)
         {
+            cExchcode = string.Empty;
             if (lcOptionName.Contains("BSE Cash"))
             {
                 cOperation = "B";
                 cExchcode = "BSE";
             }
-            else if (cExchcode == "NSE Cash")
+            else if (lcOptionName.Contains("NSE Cash"))
                 cOperation = "N";
-            else if (cExchcode == "MCXSX Cash")
+            else if (lcOptionName.Contains("MCXSX Cash"))
                 cOperation = "B";
-            else if (cExchcode == "NSE F&O")
+            else if (lcOptionName.Contains("NSE F&O"))
                 cOperation = "U";
-            else if (cExchcode == "BSE F&O")
+            else if (lcOptionName.Contains("BSE F&O"))
                 cOperation = "B";
-            else if (cExchcode == "MSEI F&O")
+            else if (lcOptionName.Contains("MSEI F&O"))
                 cOperation = "";
-            else if (cExchcode == "NSE Currency")
+            else if (lcOptionName.Contains("NSE Currency"))
                 cOperation = "X";
-            else if (cExchcode == "BSE Currency")
+            else if (lcOptionName.Contains("BSE Currency"))
                 cOperation = "B";
-            else if (cExchcode == "CALTATRA Currency")
+            else if (lcOptionName.Contains("CALTATRA Currency"))
                 cOperation = "M";
-            else if (cExchcode == "NSE MF")
+            else if (lcOptionName.Contains("NSE MF"))
                 cOperation = "M";
-            else if (cExchcode == "BSE StarMF")
+            else if (lcOptionName.Contains("BSE StarMF"))
                 cOperation = "M";
-            else if (cExchcode == "CALTATRA Commodity")
+            else if (lcOptionName.Contains("CALTATRA Com"))
                 cOperation = "M";
-            else if (cExchcode == "Ncdex Commodity")
+            else if (lcOptionName.Contains("Ncdex Com"))
                 cOperation = "";
             return cOperation;
         }
