@@ -183,12 +183,14 @@ namespace FenraTo.PersonalAddonII
 
 
         /// <summary>
-        /// Every field is converted with Convert, so a blank or non-numeric text throws here and no
+        /// Every field is converted with Convert, so a blank or non-numeric text is reported here and no
         /// save is sent. nAllowpoaQty and nStockforDelSell must fit in Int16 (-32768 to 32767); a
         /// larger value throws OverflowException.
         /// </summary>
         private bool SaveData()
         {
+            try
+            {
             Efrontendtempsetting = new Model.ModFEPreferenceDetails()
             {
                 ownOrdersAllowed = Convert.ToDouble(txtownOrder.Text),
@@ -210,6 +212,12 @@ namespace FenraTo.PersonalAddonII
                 cTemplateName = string.IsNullOrWhiteSpace(txtTemplateName.Text)?" ":(txtTemplateName.Text),
 
             };
+            }
+            catch (FormatException)
+            {
+                MessageHelper.Show("Please enter valid numeric values in all fields");
+                return false;
+            }
 
             IsLoading = true;
 
