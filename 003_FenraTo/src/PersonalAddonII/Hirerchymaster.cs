@@ -357,6 +357,8 @@ namespace FenraTo.PersonalAddonII
 
         private bool btnExcel_Click()
         {
+            llFindClick = false;
+            llBrowseClick = false;
             if (lyNationalmain.DataContext == null)
             {
                 MessageHelper.Show("No Detail Found", "No Data", MsgBoxBtnType.OK);
@@ -532,7 +534,8 @@ namespace FenraTo.PersonalAddonII
             if (CurrCRUDState == "Updated")
                 txtNationalheadcode.IsReadOnly = !flag;
             ccboFirmNumber.IsReadOnly = flag;
-            txtNationalheadcode.IsReadOnly = txtNationalheadName.IsReadOnly = flag;
+            txtNationalheadcode.IsReadOnly = flag || CurrCRUDState == "Updated";
+            txtNationalheadName.IsReadOnly = flag;
             txtAdd1.IsReadOnly = txtAdd2.IsReadOnly = txtAdd3.IsReadOnly = flag;
             ccboCountry.IsReadOnly = ccboCity.IsReadOnly = ccboState.IsReadOnly = flag;
             ccboFirmNumber.IsEnabled = ccboCountry.IsEnabled = ccboCity.IsEnabled = ccboState.IsEnabled = !flag;
