@@ -133,7 +133,7 @@ namespace FenraTo.PersonalAddonII
             try
             {
                 // Detach first so this handler runs once for this client even if the rest throws.
-                mobj.GetIvrMasterDetailsCompleted -= mobj_GetIvrMasterDetailsCompleted;
+                ((MainReportsServiceClient)sender).GetIvrMasterDetailsCompleted -= mobj_GetIvrMasterDetailsCompleted;
                 IsLoading = false;
                 // Reset so a failed or empty reply leaves no rows from an earlier request in the
                 // list.
@@ -167,11 +167,6 @@ namespace FenraTo.PersonalAddonII
                                 // Backslashes are removed so the server-side zip name becomes a
                                 // bare file name.
                                 objSFD.DefaultFileName = e.vFileDetail.ZipName.Replace("\\", "");
-                                // The check runs against the bare default name, so it resolves
-                                // against the process's current directory rather than the folder
-                                // the user later picks.
-                                if (File.Exists(objSFD.DefaultFileName))
-                                    File.Delete(objSFD.DefaultFileName);
                                 if (objSFD.ShowDialog().GetValueOrDefault())
                                 {
                                     // Overwrite is true, so picking an existing file replaces it
