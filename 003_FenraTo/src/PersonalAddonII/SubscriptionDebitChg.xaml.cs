@@ -489,8 +489,8 @@ namespace FenraTo.PersonalAddonII
             loWebSrv.getlookupCompleted -= new EventHandler<DayToDayProxy.getlookupCompletedEventArgs>(loWebSrv_getlookupCompleted);
             try
             {
-                // The charge lookup reply also unlocks the combo filling in
-                // loWebSrv_FillSubscriptionChargesCompleted, which tests lo.
+                // The charge lookup reply fills only the charge grid; the combos are filled in
+                // loWebSrv_FillSubscriptionChargesCompleted.
                 if (DeCompressor.ErrorHandle(e.Error, string.Empty) && DeCompressor.Execute<List<ModSubScrpLookup>>(e.Result, out lo))
                 {
                     grdlookup.ItemsSource = lo;
@@ -538,10 +538,9 @@ namespace FenraTo.PersonalAddonII
                 lstContainer = null;
                 if (DeCompressor.ErrorHandle(e.Error, string.Empty) && DeCompressor.Execute<List<ListContainer>>(e.Result, out lstContainer))
                 {
-                    // The combos are filled only if the charge lookup reply (lo) has already
-                    // arrived. Both requests go out together from FillData and can complete in
-                    // either order.
-                    if (lo != null)
+                    // The combos are filled from this reply alone. Both requests go out together
+                    // from FillData and can complete in either order.
+                    if (lstContainer != null)
                     {
                         // Container slots are read by position: 0 narrations, 1 series, 2 Yes/No,
                         // 5 exchanges, 6 beneficiary settlement charges. Slots 3 and 4 are not
