@@ -26,6 +26,8 @@ namespace FenraTo
             set
             {
                 _ShowProgress = value;
+                if (mLoading == null)
+                    return;
                 mLoading.IsOpen = value;
                 ShowOverlay(value);
             }
@@ -56,7 +58,8 @@ namespace FenraTo
             set
             {
                 _LoadingText = value;
-                mLoading.LoadingText = value;
+                if (mLoading != null)
+                    mLoading.LoadingText = value;
             }
         }
         public ProgressBar()
@@ -118,6 +121,7 @@ namespace FenraTo
             return new MyLoadingPanel
             {
                 IsOpen = false,
+                LoadingText = _LoadingText,
                 VerticalAlignment = System.Windows.VerticalAlignment.Center,
                 HorizontalAlignment = System.Windows.HorizontalAlignment.Center,
             };
