@@ -485,6 +485,11 @@ namespace FenraTo.QuanevoData.BillSummary
                 int vallanrio = -1;
 
                 var getSettlementMaster = leExchBookType.ItemsSource as List<getSettlementMaster>;
+                if (getSettlementMaster == null)
+                {
+                    MessageHelper.Show("Exchange & Settlement Details not Selected");
+                    return false;
+                }
                 getSettlementMaster = getSettlementMaster.Where(item => item.NSelect == true).ToList();
                 if (getSettlementMaster != null && getSettlementMaster.Count > 0)
                 {
