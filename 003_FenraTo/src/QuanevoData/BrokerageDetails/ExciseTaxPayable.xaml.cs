@@ -289,6 +289,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
 			else if (string.IsNullOrEmpty(lcClientDtlXML) && string.IsNullOrEmpty(lcJvIncomeXML) && string.IsNullOrEmpty(lcB2cXml))
 			{
 				MessageHelper.Show("Client or JV Income or B2C details acn not be empty");
+				base.IsLoading = false;
 				return false;
 			}
 			mReport.getGSTTaxExportCompleted += mReport_getGSTTaxExportCompleted;
@@ -1568,7 +1569,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
 			this.mReport.getExciseFileCompleted -= mReport_getExciseFileCompleted;
 			// The output choice is read from the combo when the reply arrives, not taken from the
 			// value that was sent.
-			if (cboSlctOtput.SelectedItem.ToString().Equals("Window Preview"))
+			if (cboSlctOtput.SelectedItem.ToString().Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error))
 			{
 				this.IsLoading = false;
 				DeCompressor.UnZipFile(e.Result, ".txt", false);
