@@ -24,7 +24,7 @@ namespace FenraTo.QuanevoData
         DateTime ldStartsysdate = DateTime.ParseExact(CurrentCompany.FinStartdate, "dd/MM/yyyy", new CultureInfo("en-GB"));
         DateTime ldEndsysdate = DateTime.ParseExact(CurrentCompany.FinEnddate, "dd/MM/yyyy", new CultureInfo("en-GB"));
         QuanevoDataServiceClient objQuanevo = null;
-        List<getClientlisttable> _CBCode;
+        List<getClientlisttable> _CBCode = new List<getClientlisttable>();
         List<getClientlisttable> _BankList;        
         List<CashBankStatementSC> _BankStatm;
        
@@ -45,8 +45,7 @@ namespace FenraTo.QuanevoData
         {
             List<getClientlisttable> ObjPL = new List<getClientlisttable>();
             string Plcode = string.Empty;
-            // The popup's checked rows are read from _CBCode, so this throws if _CBCode was never
-            // assigned.
+            // The popup's checked rows are read from _CBCode.
             ObjPL = _CBCode.Where(p => p.NSelect.Equals(true)).ToList();
             if (ObjPL != null && ObjPL.Count > 0)
             {
