@@ -591,6 +591,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
 
                 if (string.IsNullOrEmpty(e.p_OutputType))
                 {
+                    Sendmail = false;
                     MessageHelper.Show("No Data Found", "No Data");
                     return;
                 }
@@ -656,6 +657,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
                     new ReportModel(_report, this, "IniMarginRpt", true);
                 }
             }
+            else
+                Sendmail = false;
         }
 
         void _loReportProgressServiceClient_getWinInitialmarginCompleted(object sender, getWinInitialmarginCompletedEventArgs e)
@@ -669,9 +672,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
                     if (Sendmail == true)
                     {
                         EmailParameter mailParameter = new EmailParameter();
-                        mailParameter.ToAddress = listClients.First().TOMailAddress;
-                        mailParameter.CcAddress = listClients.First().CCMailAddress;
-                        mailParameter.BccAddress = listClients.First().BCCMailAddress;
+                        var mailClient = listClients.FirstOrDefault(p => p.OOWNCODE.Trim() == txtAccCode.Text.Trim()) ?? listClients.First();
+                        mailParameter.ToAddress = mailClient.TOMailAddress;
+                        mailParameter.CcAddress = mailClient.CCMailAddress;
+                        mailParameter.BccAddress = mailClient.BCCMailAddress;
                         mailParameter.AttachmentPath = e.Emailfilepath;
                         mailParameter.Subject = string.Format("Client Initial Margin Statement");
 
@@ -686,7 +690,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
                         };
 
                         mailParameter.Category = "INITMAR";
-                        mailParameter.ClientCode = listClients.First().OOWNCODE;
+                        mailParameter.ClientCode = mailClient.OOWNCODE;
                         mailParameter.ReportCode = "RPT-000014";
                         mailParameter.TransactionDate = dtTrnDate.DateTime;
                         SendEmailOptions sendEmailOptions = new SendEmailOptions(mailParameter, dx);
@@ -1275,6 +1279,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
 
         void cboExchangeBooktype_PopupOpened(object sender, RoutedEventArgs e)
         {
+            ((LookUpEdit)cboExchangeBooktype).GetGridControl().StartSorting -= new RoutedEventHandler(PART_GridControl_StartSorting);
             ((LookUpEdit)cboExchangeBooktype).GetGridControl().StartSorting += new RoutedEventHandler(PART_GridControl_StartSorting);
         }
 
