@@ -264,8 +264,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 if (_DeletedListCustodian == null)
                     _DeletedListCustodian = new List<modCstdlTrdPOAReq>();
 
-                if (_ListCustodian[dgvClientSpanMargin.FocusedRowHandle].IsExitingRecord)
-                    _DeletedListCustodian.Add(_ListCustodian[dgvClientSpanMargin.FocusedRowHandle]);
+                modCstdlTrdPOAReq objFocusedRow = gridClientSpanMargin.GetRow(dgvClientSpanMargin.FocusedRowHandle) as modCstdlTrdPOAReq;
+                if (objFocusedRow != null && objFocusedRow.IsExitingRecord)
+                    _DeletedListCustodian.Add(objFocusedRow);
 
                 dgvClientSpanMargin.DeleteRow(dgvClientSpanMargin.FocusedRowHandle);
                 gridClientSpanMargin.Focus();
@@ -554,7 +555,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             }
             else if (OptionTyp == "brPowerofAtt2751" && IsRefreshed)
             {
-                string cEntityCode = (leAccCode.SelectedItem as getClientlisttable).OOWNCODE;
+                string cEntityCode = leAccCode.SelectedItem != null ? (leAccCode.SelectedItem as getClientlisttable).OOWNCODE : null;
                 if (!string.IsNullOrWhiteSpace(cEntityCode))
                     GetCustodialTradesNonPOARequest(cEntityCode);
                 else
@@ -1004,7 +1005,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             if (OptionTyp == "brDematStock2752")
             {
                 double nTotStkPickup = _list.Select(x => x.nStkpickup).Sum();
-                double nTotStkValue = (nTotStkPickup * nRate * lcStkValue / 100);
+                double nBlockPct = leAccCode.SelectedItem != null ? (leAccCode.SelectedItem as getClientlisttable).nBlockPercentage : 0.0;
+                double nTotStkValue = (nTotStkPickup * nRate * nBlockPct / 100);
                 
                 if (nTotStkValue > Math.Abs(_LedgerBalance))
                 {
@@ -1926,8 +1928,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 else
                 {
                     con = gridClientSpanMargin;
-                    iRow = System.Convert.ToInt32(e.UserState);
-                    _ListCustodian[iRow].cClientcode = string.Empty;
+                    if (int.TryParse(Convert.ToString(e.UserState), out iRow))
+                        _ListCustodian[iRow].cClientcode = string.Empty;
                 }
                 MessageHelper.Show("No record found for selected criteria.", "No Record", con);
             }
@@ -1990,10 +1992,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                         objEmailParamInfo.Subject = string.Format("SPAN MARGIN BREAKUP FOR SCRIP : {0} ", objClientSpanMarginCriteria.OOWNCODE);
                     }
 
-                    var objclient = listClients.Where(p => p.OOWNCODE.Equals(objClientSpanMarginCriteria.OOWNCODE)).First();
-                    objEmailParamInfo.ToAddress = objclient.TOMailAddress != string.Empty ? objclient.TOMailAddress : null;
-                    objEmailParamInfo.CcAddress = objclient.CCMailAddress != string.Empty ? objclient.CCMailAddress : null;
-                    objEmailParamInfo.BccAddress = objclient.BCCMailAddress != string.Empty ? objclient.BCCMailAddress : null;
+                    var objclient = listClients != null ? listClients.Where(p => p.OOWNCODE.Equals(objClientSpanMarginCriteria.OOWNCODE)).FirstOrDefault() : null;
+                    if (objclient != null)
+                    {
+                        objEmailParamInfo.ToAddress = objclient.TOMailAddress != string.Empty ? objclient.TOMailAddress : null;
+                        objEmailParamInfo.CcAddress = objclient.CCMailAddress != string.Empty ? objclient.CCMailAddress : null;
+                        objEmailParamInfo.BccAddress = objclient.BCCMailAddress != string.Empty ? objclient.BCCMailAddress : null;
+                    }
 
                     BaseDXWindow Form = new BaseDXWindow() { KeepPosition = false, VerticalAlignment = System.Windows.VerticalAlignment.Center, HorizontalAlignment = System.Windows.HorizontalAlignment.Center, Title = "Send Email" };
 
@@ -2170,8 +2175,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
                         if (sf.ShowDialog() == true)
                         {
-                            StreamWriter _fil = new StreamWriter(sf.OpenFile());
-                            _fil.Write(_asortFile.ReadToEnd());
+                            Stream _fil = sf.OpenFile();
+                            ms.WriteTo(_fil);
                             _fil.Close();
 
                             AppControls.ErrorWindow.Result export1 = MessageHelper.Show("File Downloaded Successfully", "Message", (AppControls.MsgBoxBtnType)MsgBoxBtnType.Ok);
