@@ -132,9 +132,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
                pcFirmFilter, pnNodeType, pnNodeCode, pdStartDate, pdEndDate, pnSourceMode, 1013, 0,
                CurrentCompany.BackEnd, "", "", 1, 0, 1, lcFirmFilter, 1, "", 1, "", 1, "", "", "", pcCostFile, "", "", 1, 1, 0, 0, pcClient, "Brok2"
            );
+            if (loSys != null)
+                loSys.getInternetTradingvolumeCompleted -= new EventHandler<getInternetTradingvolumeCompletedEventArgs>(loSys_getInternetTradingvolumeCompleted);
             loSys = ServiceFactory.CreateSystemSupportClient();
-            // This handler is added fresh on every call and is detached only inside the completion
-            // handler, so that detach is what keeps the count at one.
+            // This handler is added fresh on every call and is detached inside the completion
+            // handler, or from the previous client when a reload starts first, so the count stays at one.
             loSys.getInternetTradingvolumeCompleted += new EventHandler<getInternetTradingvolumeCompletedEventArgs>(loSys_getInternetTradingvolumeCompleted);
             loSys.getInternetTradingvolumeAsync(0,pdStartDate,pdEndDate,"", 1, pcClient,null);
         }
