@@ -175,6 +175,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
 
         private void _QuanevoProxy_GetClientInformationCompleted(object sender, QueryDataProxy.GetClientInformationCompletedEventArgs e)
         {
+            // A reply from an older proxy is unhooked from that proxy and ignored.
+            if (!object.ReferenceEquals(sender, this._QuanevoProxy))
+            {
+                var lOldProxy = sender as QueryDataProxy.QuanevoDataServiceClient;
+                if (lOldProxy != null) lOldProxy.GetClientInformationCompleted -= new EventHandler<QueryDataProxy.GetClientInformationCompletedEventArgs>(_QuanevoProxy_GetClientInformationCompleted);
+                return;
+            }
             // LOADED is raised before the result is checked, so the tab indicator shows loaded
             // even when the call failed or found nothing.
             if (UpdateTabIndicator != null)
@@ -308,6 +315,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             grdSegment.ItemsSource = grdMisc.ItemsSource = grdDepository.ItemsSource = grdBrokerage.ItemsSource = grdBank.ItemsSource = null;
             DataContext = null;
             this.lyFatcaDet.DataContext = null;
+            this.lygCTCL.DataContext = null;
             // This dereferences _KRADetailsI, so it must not run before CreateTab or after
             // Dispose.
             _KRADetailsI.KRADetails1Context = new Model.KraClientDetailsSC();
