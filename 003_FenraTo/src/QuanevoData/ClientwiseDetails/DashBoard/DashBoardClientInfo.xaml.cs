@@ -234,6 +234,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             if (_QuanevoProxy != null)
             {
                 // Abort ends the channel at once, including any request still pending.
+                _QuanevoProxy.DPClientInformationCompleted -= _QuanevoProxy_DPClientInformationCompleted;
                 _QuanevoProxy.Abort();
                 _QuanevoProxy = null;
             }
