@@ -205,7 +205,12 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
                 // Created on first use and reused for every later request, until Dispose aborts
                 // it.
                 if (_QuanevoProxy == null)
+                {
                     _QuanevoProxy = ServiceFactory.CreateQuanevoDataClient();
+                    // Attached once per proxy and detached in Dispose, so each completion runs the
+                    // handler exactly once.
+                    _QuanevoProxy.GetClientImagesCompleted += new EventHandler<GetClientImagesCompletedEventArgs>(_QuanevoProxy_GetClientImagesCompleted);
+                }
                 
                 // Tells the host tab that a load is in progress. It is set to Loaded when the call
                 // completes, whether or not the call succeeded.
@@ -216,9 +221,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
                 // result is not shown while the new one loads. If the call fails, the list stays
                 // empty.
                 ClearControl(vSoftwareType);
-                // This handler is detached again in _QuanevoProxy_GetClientImagesCompleted, so each
-                // request has its own subscription for the duration of the call.
-                _QuanevoProxy.GetClientImagesCompleted += new EventHandler<GetClientImagesCompletedEventArgs>(_QuanevoProxy_GetClientImagesCompleted);
                 // The software type is passed as UserState so the completion handler can route the
                 // result to the list that asked for it. Only NSDL sends NSDLBoid. Every other
                 // type, including LD, KYC, CCM and PERSONAL, sends CDSLBoid.
@@ -317,7 +319,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             // The loading state is reset before the result is checked, so an error never leaves
             // the panel stuck loading.
             IsLoading = false;
-            _QuanevoProxy.GetClientImagesCompleted -= new EventHandler<GetClientImagesCompletedEventArgs>(_QuanevoProxy_GetClientImagesCompleted);
 
             if (UpdateTabIndicator != null)
                 UpdateTabIndicator.Invoke(DashBoardForms.IMG, PageStatus.Loaded);
