@@ -92,7 +92,15 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             // is left unchanged.
             if (!String.IsNullOrWhiteSpace(ClientCode))
             {
-                // The proxy is created once and reused for later requests until Dispose.
+                // A proxy with a request still pending is detached and aborted, so only the newest
+                // reply reaches the handler. Otherwise the proxy is reused until Dispose.
+                if (_QuanevoProxy != null && IsLoading)
+                {
+                    _QuanevoProxy.GetClientNotesCompleted -= new EventHandler<QueryDataProxy.GetClientNotesCompletedEventArgs>(_QuanevoProxy_GetClientNotesCompleted);
+                    _QuanevoProxy.Abort();
+                    _QuanevoProxy = null;
+                }
+
                 if (_QuanevoProxy == null)
                     _QuanevoProxy = ServiceFactory.CreateQuanevoDataClient();
 
