@@ -411,7 +411,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
         private void SetGridSource(Exception vError, clsZipFile vResult, object vUserState)
         {
             if (UpdateTabIndicator != null) UpdateTabIndicator(this._CurrentOptionType, PageStatus.Idel);
-            if ((vError == null) && ((Convert.ToString(vUserState) == "NSDL_Transaction") || (Convert.ToString(vUserState) == "CDSL_Transaction")))
+            if ((vError == null) && ((Convert.ToString(vUserState) == DashBoardForms.DashBoard_NSDL_Transaction.ToString()) || (Convert.ToString(vUserState) == DashBoardForms.DashBoard_CDSL_Transaction.ToString())))
             {
                 //Will get two set of lists in the same result.
                 //First entity should be of type List<modGridDataSource> and will be bound to the lower grid control.
