@@ -138,19 +138,17 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
                     loFileByts = e.Result.ZipStream;
                     String lcZipName = Path.GetFileName(e.Result.ZipName);
                     System.IO.File.WriteAllBytes(bllBase.getDownloadPath() + lcZipName, e.Result.ZipStream);
-                    // File and lcURL differ only when the name carries ".pdf" before ".zip":
-                    // "A.pdf.zip" gives File "A.pdf.pdf" and lcURL "A.pdf"; "A.zip" gives "A.pdf"
-                    // for both.
-                    String File = bllBase.getDownloadPath() + lcZipName.Replace(".zip", ".pdf");
-                    lcURL = bllBase.getDownloadPath() + lcZipName.Replace(".pdf.pdf", ".pdf").Replace(".zip", ".pdf");
+                    // File is the path just written; lcURL is the same name ending in ".pdf":
+                    // "A.pdf.zip" and "A.zip" both give "A.pdf".
+                    String File = bllBase.getDownloadPath() + lcZipName;
+                    lcURL = bllBase.getDownloadPath() + lcZipName.Replace(".zip", ".pdf").Replace(".pdf.pdf", ".pdf");
                     // Deleted first because File.Move throws when the target already exists, as it
                     // does after a previous download of the same contract.
-                    if (System.IO.File.Exists(lcURL))
+                    if (File != lcURL && System.IO.File.Exists(lcURL))
                         System.IO.File.Delete(lcURL);
-                    // The file written above keeps the ".zip" name, so File named with ".pdf.pdf"
-                    // exists only if something else produced it; without it Move throws
-                    // FileNotFoundException.
-                    if (File.Contains(".pdf.pdf"))
+                    // The file written above keeps the ".zip" name, so it is renamed to lcURL for
+                    // the viewer.
+                    if (File != lcURL)
                         System.IO.File.Move(File, lcURL);
                     DisplayPDF(lcURL, "KYC PDF Form");
                 }
