@@ -255,7 +255,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
 
             // Removing with a newly built delegate still works because delegate equality compares
             // the target and the method, not the instance.
-            this.loSvc1.getDebtCredtAnalysisCompleted -= new EventHandler<getDebtCredtAnalysisCompletedEventArgs>(loSvc1_getDebtCredtAnalysisCompleted);
+            ((Service1Client)sender).getDebtCredtAnalysisCompleted -= new EventHandler<getDebtCredtAnalysisCompletedEventArgs>(loSvc1_getDebtCredtAnalysisCompleted);
 
             try
             {
