@@ -80,7 +80,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             if (UpdateTabIndicator != null) UpdateTabIndicator(DashBoardForms.NBFCFund, PageStatus.Free);
             // Detach here because CommandRefresh creates a new proxy and handler on every call;
             // the handler runs once per request.
-            _QuanevoProxy.NbfcctrlCompleted -= new EventHandler<NbfcctrlCompletedEventArgs>(_QuanevoProxy_NbfcctrlCompleted);
+            QuanevoDataServiceClient loSender = sender as QuanevoDataServiceClient;
+            if (loSender != null) loSender.NbfcctrlCompleted -= new EventHandler<NbfcctrlCompletedEventArgs>(_QuanevoProxy_NbfcctrlCompleted);
+            if (loSender != _QuanevoProxy) return;
             // A missing NBFC firm is an expected condition, not a failure: return quietly so no
             // error is raised and the tab keeps the empty summary and grid set by CommandRefresh.
             if (e.Error != null && e.Error.Message.ToLower().Contains("nbfc firm has not been created")) return;
