@@ -89,8 +89,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             // nulls it for all of them.
             if (UpdateTabIndicator != null)
                 UpdateTabIndicator(DashBoardForms.SEBIMtfReport, PageStatus.Fetching);
-            // A new client is created on every refresh and the older one is not aborted, so its
-            // callback can still arrive later.
+            // A new client is created on every refresh; the older one is detached and aborted
+            // first, so its callback cannot arrive later.
+            if (mClient != null)
+            {
+                mClient.SebimtfclientreportCompleted -= new EventHandler<FenraTo.QueryDataProxy.SebimtfclientreportCompletedEventArgs>(mClient_SebimtfclientreportCompleted);
+                mClient.Abort();
+            }
             mClient = ServiceFactory.CreateQuanevoDataClient();
             mClient.SebimtfclientreportCompleted += new EventHandler<FenraTo.QueryDataProxy.SebimtfclientreportCompletedEventArgs>(mClient_SebimtfclientreportCompleted);
             mClient.SebimtfclientreportAsync(_SebiParam);
