@@ -446,7 +446,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 				}
 				else
 				{
-					_MarRiskMonitordashboard.tnOssalesper=0;
+					_MarRiskMonitordashboard.tnOssalespercentage = _MarRiskMonitordashboard.tnOssalesper = 0;
 				}
 
                 if (cboSelectionCriteria.Text.Contains("Clear Stocks"))
