@@ -162,7 +162,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
                 _NSDLCommonParam.cBoid = _NSDLClientInfoParam.cBoid = _NSDLHoldingParam.cBoid = _NSDLInstructionParam.cBoid = _NSDLLedgerParam.cBoid = _NSDLTransactionParam.cBoid = string.Empty;
             }
-            if (_DashBoardImages != null)
+            if (_DashBoardImages != null && _NSDLCommonParam != null)
                 _DashBoardImages.NSDLBoid = _NSDLCommonParam.cBoid;
 
             if (_CDSLCommonParam != null)
@@ -173,7 +173,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
                 _CDSLCommonParam.cBoid = _CDSLClientInfoParam.cBoid = _CDSLHoldingParam.cBoid = _CDSLInstructionParam.cBoid = _CDSLLedgerParam.cBoid = _CDSLTransactionParam.cBoid = string.Empty;
             }
-            if (_DashBoardImages != null)
+            if (_DashBoardImages != null && _CDSLCommonParam != null)
                 _DashBoardImages.CDSLBoid = _CDSLCommonParam.cBoid;
         }
 
@@ -332,7 +332,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             bool _checkNoresult = true;
             if (!vStartDate.Equals(DateTime.MinValue) && !vEndDate.Equals(DateTime.MinValue))
             {
-                if (vEndDate > vStartDate)
+                if (vStartDate > vEndDate)
                 {
                     _checkNoresult = false;
                     ShowInformation("Start Date must be less then End Date.");                    
