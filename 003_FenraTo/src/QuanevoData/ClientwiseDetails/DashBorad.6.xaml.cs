@@ -118,12 +118,12 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                     {
                         _CDSLHoldingParam.cBoidMultiple = "";
                         // Box text is split on commas only; every piece is trimmed, its single
-                        // quotes doubled, and a trailing comma appended. For "A, B" the result is
-                        // "A,B,".
+                        // quotes doubled, and a trailing semicolon appended. For "A, B" the result is
+                        // "A;B;".
                         string[] aSplit = cboCDSLpDp.Text.Split(new string[] { "," }, StringSplitOptions.None);
                         for (int ii = 0; ii < aSplit.Length; ii++)
                         {
-                            _CDSLHoldingParam.cBoidMultiple += aSplit[ii].Trim().Replace("'", "''") + ",";
+                            _CDSLHoldingParam.cBoidMultiple += aSplit[ii].Trim().Replace("'", "''") + ";";
                             // cBoid is overwritten on each pass, so only the last box text piece
                             // survives here, and it stays only while no combo item is selected
                             // further down.
@@ -131,12 +131,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                         }
                         // This uses only the first DP detail entry, however many BOIDs were typed.
                         _CDSLHoldingParam.cDPNumber = lstDPDetails[0].cClientcode;
-                        // This strips the trailing comma appended in the loop. The box text always
+                        // This strips the trailing semicolon appended in the loop. The box text always
                         // yields at least one piece, so the string is never empty here.
                         _CDSLHoldingParam.cBoidMultiple =_CDSLHoldingParam.cBoidMultiple.Substring(0, _CDSLHoldingParam.cBoidMultiple.Length - 1);
-                        // Only semicolons become "','". The commas kept from the loop stay inside
-                        // one quoted item: "A,B" becomes "('A,B')", while "A;B" becomes
-                        // "('A','B')".
+                        // Semicolons become "','", so each piece is its own quoted item: "A;B"
+                        // becomes "('A','B')".
                         _CDSLHoldingParam.cBoidMultiple ="('"+ _CDSLHoldingParam.cBoidMultiple.Replace(";", "','")+"')";
 
                     }
