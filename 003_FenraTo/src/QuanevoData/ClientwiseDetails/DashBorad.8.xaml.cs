@@ -292,7 +292,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
         private void chkpickup_Checked(object sender, RoutedEventArgs e)
         {
-            if (OptionType != "Cglobal229" || OptionType != "GlobalRepo184" || OptionType != "Scgcade276" || OptionType != "SubBrokerW431")
+            if (OptionType != "Cglobal229" && OptionType != "GlobalRepo184" && OptionType != "Scgcade276" && OptionType != "SubBrokerW431")
             {
                 if (chkPkpLtp.IsChecked == false || chkPortfoliopickup.IsChecked == false)
                 {
