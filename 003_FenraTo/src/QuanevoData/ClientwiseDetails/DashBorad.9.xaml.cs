@@ -136,7 +136,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 // The selection combo's text is empty when no report is ticked, and then no PDF is
                 // generated.
                 if (string.IsNullOrWhiteSpace(usrBillPrintOption.cboSelectionCriteria.Text))
+                {
+                    IsLoading = false;
                     MessageHelper.Show("No Report Selected");
+                }
                 
                 
                 else
@@ -149,6 +152,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                         objTodayTrd.tcReportPDF = usrBillPrintOption.cboSelectionCriteria.Text;
                         generatePdf(objTodayTrd.tcReportPDF);
                     }
+                    else
+                        IsLoading = false;
                 }
             }
         }
