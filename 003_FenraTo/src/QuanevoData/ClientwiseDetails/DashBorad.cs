@@ -105,7 +105,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                                 dtpNSDLHldgDate.DateTime = NSDLHoldingDate = lstHoldingDate[0].DDATE_0;
                                 // The closing-holding date is the day before the holding date,
                                 // e.g. a holding date of 15/06/2023 gives 14/06/2023.
-                                dtpNSDLHldgClsDate.DateTime = dtpNSDLHldgDate.DateTime.AddDays(-1);
+                                if (dtpNSDLHldgDate.DateTime.ToString("dd/MM/yyyy") != "01/01/0001")
+                                    dtpNSDLHldgClsDate.DateTime = dtpNSDLHldgDate.DateTime.AddDays(-1);
 
                                 // The financial-year text is assumed to hold the start year in
                                 // characters 0-3 and the end year in 5-8, e.g. "2023-2024" gives
