@@ -1056,8 +1056,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat
                             }
                             else
                             { 
-                                if (srtBooktype[1].Trim().ToUpperInvariant() != "FU" || srtBooktype[1].Trim().ToUpperInvariant() != "YF" ||
-                                  srtBooktype[1].Trim().ToUpperInvariant() != "YE" || srtBooktype[1].Trim().ToUpperInvariant() != "FB")
+                                if (srtBooktype[1].Trim().ToUpperInvariant() != "FU" && srtBooktype[1].Trim().ToUpperInvariant() != "YF" &&
+                                  srtBooktype[1].Trim().ToUpperInvariant() != "YE" && srtBooktype[1].Trim().ToUpperInvariant() != "FB")
                                 {
                                     strInnerQuery += SettlementCondition(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or",
                                     _Alias, srtBooktype);
