@@ -136,7 +136,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             {
                 gcDematTransaction.ItemsSource = DeCompressor.Execute<List<modDeliveryPosition>>(lstLst[0].ListItem);
                 gcDeliveryPosition.ItemsSource = DeCompressor.Execute<List<modDeliveryPosition>>(lstLst[1].ListItem);
-                var DatalistClient = (from p in listClients where p.OOWNCODE.Trim().Equals(ClientFilter.Trim()) select p).ToList();
+                var DatalistClient = listClients == null ? null : (from p in listClients where p.OOWNCODE.Trim().Equals(ClientFilter.Trim()) select p).ToList();
                 if (DatalistClient != null)
                 {
                     if (!(DatalistClient.Count > 0))
@@ -349,7 +349,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             if (ctxtAccCode.Text != string.Empty)
             {
                 GetData(ctxtAccCode.Text);
-                DatalistClient = (from p in listClients where p.OOWNCODE.Trim().Equals(ctxtAccCode.Text.Trim()) select p).ToList();
+                DatalistClient = listClients == null ? null : (from p in listClients where p.OOWNCODE.Trim().Equals(ctxtAccCode.Text.Trim()) select p).ToList();
                 if (DatalistClient != null)
                     if (DatalistClient.Count > 0)
                         txtAccName.Text = DatalistClient[0].FIBSACCT;
