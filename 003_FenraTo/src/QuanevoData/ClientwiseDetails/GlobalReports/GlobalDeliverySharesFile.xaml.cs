@@ -231,6 +231,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                                         txtToClientCode.Text = SelectedRow.OOWNCODE;
                                     }
                                 }
+                                else
+                                {
+                                    butNameTo.Text = SelectedRow.FIBSACCT;
+                                    txtToClientCode.Text = SelectedRow.OOWNCODE;
+                                }
                             }
                         }
                     }
@@ -290,7 +295,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
             {
                 if (lcNewClientCode.Trim() != string.Empty)
                 {
-                    if (!_OldString.Contains(lcNewClientCode))
+                    if (!_OldString.Split(',').Contains(lcNewClientCode))
                         lcOldString += string.Format(",{0}", lcNewClientCode);
                 }
             }
@@ -324,7 +329,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
             {
                 if (lcNewClient.Trim() != string.Empty)
                 {
-                    if (!_OldString.Contains(lcNewClient))
+                    if (!_OldString.Split(',').Contains(lcNewClient))
                         lcOldString += string.Format(",{0}", lcNewClient);
                 }
             }
@@ -423,7 +428,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                     // The client-list angle depends on the form type. A GroupClient form keeps
                     // whatever value the criteria already held.
                     _objUltimateStatusDeliveryCriteria.ClientAngleSelection = 17;
-                    lcClientFilter = string.Empty;
+                    lcClientFilter = _ClientFilter;
                     lcScripFilter = string.Empty;
                 }
                 else if (_FormTypeName == FormTypeName.Dealer)
@@ -558,9 +563,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                             }
                         }
 
-                        // Single-client requests use the "code,branch;" form that the service
-                        // expects.
-                        strClientCodes = _objUltimateStatusDeliveryCriteria.OOWNCODE + "," + _objUltimateStatusDeliveryCriteria.BrCode+";";
+                        // OkClick has already put OOWNCODE in the "code,branch;" form that the
+                        // service expects.
+                        strClientCodes = _objUltimateStatusDeliveryCriteria.OOWNCODE;
                     }
 
                     // The angle value depends only on whether the parent's output is "Product
@@ -1035,10 +1040,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                             // CompareTo, so both end names are included.
                             ListToPrint = _listClients.Where(x => x.FIBSACCT.CompareTo(strStartClientName) >= 0 && x.FIBSACCT.CompareTo(strEndClientName) <= 0).ToList();
                         }
-                        // In UDS mode this keeps clients whose trimmed code starts with the whole
-                        // typed text, not with each comma-separated entry.
+                        // In UDS mode this keeps clients whose trimmed code starts with any of the
+                        // comma-separated entries in the typed text.
                         if (chkUDS.IsChecked == true)
-                            ListToPrint = _listClients.Where(x => x.OOWNCODE.Trim().StartsWith(butNameFrom.Text)).ToList();
+                            ListToPrint = _listClients.Where(x => butNameFrom.Text.Split(',').Any(c => c.Trim() != string.Empty && x.OOWNCODE.Trim().StartsWith(c.Trim()))).ToList();
                     }
                     else
                     {
@@ -1224,6 +1229,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
             // ErrorHandle gates the call: e.Result is read only when it reports success.
             if (DeCompressor.ErrorHandle(e.Error,"",null,""))
                 this.CreateFile(e.Result.ZipName, e.Result.ZipStream, "Global Delivery Status");
+            else
+            {
+                biNotioanlPrint.IsBusy = false;
+                navCrud.EnableButton(ButtonType.OK, true);
+            }
         }
 
         void objReport_GetGlobalDelSharesReportNameCompleted(object sender, GetGlobalDelSharesReportNameCompletedEventArgs e)
