@@ -149,6 +149,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         void oUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(oUploader_UploadError);
+            IsLoading = false;
             MessageHelper.Show(e.Message, "Error");
         }
 
@@ -194,7 +195,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                 {
                     for (int i = 0; i < grConCashSegCul.VisibleRowCount; i++)
                     {
-                        CashSegmentCumulativeSC row = grConCashSegCul.GetRow(i) as CashSegmentCumulativeSC;
+                        int lnRowHandle = grConCashSegCul.GetRowHandleByVisibleIndex(i);
+                        if (grConCashSegCul.IsGroupRowHandle(lnRowHandle))
+                            continue;
+                        CashSegmentCumulativeSC row = grConCashSegCul.GetRow(lnRowHandle) as CashSegmentCumulativeSC;
                         selectedRows.Add(row);
                     }
                     lParameter = selectedRows;
