@@ -561,7 +561,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                             // "Exercised Qty." binds CQUANTITY and "Actual +/-" binds
                             // NSpecSaleValue.
                             lcFieldName = "OOWNCODE|CCLIENTNAME|COMPCODE|CSCRIPNAME|STRIKEPRICE|OPTIONTYPE|EXPIRYDATE|CQUANTITY|CVALUE|DQUANTITY|DVALUE|NDNetQty|NDNetValue|SPQTY|SPVALUE|SSQTY|SSVALUE|NSpecSaleValue|CTERMCODE|CFAMILY|CSUBCODE|CBRANCHCODE|CSUBFAMILY|CDEALERCODE|CTEAMLEADER|CINTRODUCERCODE|CRELATIONSHIPCODE";
-                            lcDataType = "C|C|C|C|N2|C|D|N|N2|N|N2|N|N2|N2|N|N2|N|N2|C|C|C|C|C|C|C|C|C";
+                            lcDataType = "C|C|C|C|N2|C|D|N|N2|N|N2|N|N2|N|N2|N|N2|N2|C|C|C|C|C|C|C|C|C";
                             lcColumnWidth = "95|180|95|180|90|30|90|90|90|90|90|90|90|90|90|90|90|80|80|80|80|80|80|80|80|80|80";
                             lcColumnSummary = "N|N|N|N|N|N|N|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N";
                             lcColumnVisible = "N|N|Y|Y|Y|Y|Y|Y|Y|Y|Y|N|N|Y|Y|Y|Y|Y|N|N|N|N|N|N|N|N|N"; 
