@@ -299,6 +299,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         {
             objquery.getGlobalNetPostionDosReportCompleted -= new EventHandler<getGlobalNetPostionDosReportCompletedEventArgs>(objservice_getGlobalNetPostionDosReportCompleted);
             EnableControls(true);
+            if (DeCompressor.ErrorHandle(e.Error, ""))
             if (e.Result != null)
             {
                 if (OptionType == "SubBrokerW431")
@@ -343,6 +344,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         {
             objquery.getPortfolioDosFileCompleted -= new EventHandler<FenraTo.QueryDataProxy.getPortfolioDosFileCompletedEventArgs>(objquery_getPortfolioDosFileCompleted);
             EnableControls(true);
+            if (DeCompressor.ErrorHandle(e.Error, ""))
             if (e.Result != null) CreateFile(e.Result.ZipName, e.Result.ZipStream, "Portfolio Position");
             else
             {
@@ -442,8 +444,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                             if (itnew.NSelect == true)
                             {
                                 // Codes already present in the From text are skipped to avoid
-                                // duplicates. The check matches substrings, not whole codes.
-                                bool CheckFlagClients = this.butNameFrom.Text.Contains(itnew.OOWNCODE);
+                                // duplicates. The check matches whole comma-separated codes.
+                                bool CheckFlagClients = this.butNameFrom.Text.Split(',').Contains(itnew.OOWNCODE);
                                 if (CheckFlagClients == false)
                                 {
                                     ClientCodeList = ClientCodeList + itnew.OOWNCODE + ",";
