@@ -177,7 +177,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                                 {
                                     if (j == 0)
                                     {
-                                        filter = filter + " and (Ldfibs.Oowncode in (" + tmpClientArr[j] + ") ";
+                                        filter = " and (Ldfibs.Oowncode in (" + tmpClientArr[j] + ") ";
                                     }
                                     else if (!string.IsNullOrWhiteSpace(tmpClientArr[j]))
                                     {
@@ -326,6 +326,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                             {
                                 objservice.GetCashSegmentReportCompleted += new EventHandler<GetCashSegmentReportCompletedEventArgs>(objQuery_GetCashSegmentReportCompleted);
                                 objservice.GetCashSegmentReportAsync(_objCashSegmentFilterCriteria, _listParam, tnReportOutput);
+                            }
+                            else
+                            {
+                                biNotioanlPrint.IsBusy = false;
+                                MessageHelper.Show("Account Not Selected", "Error");
                             }
                         }
                         else
