@@ -138,7 +138,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                     _listParam.tnAngleselection = _listParam.tnAngleselection * 10;
                 }
 
-                int liCopies = (spNoOfCopies.Value == 0 || spNoOfCopies.Value == 1) ? Convert.ToInt32(spNoOfCopies.Value) : 1;
+                int liCopies = (spNoOfCopies.Value == 0 || spNoOfCopies.Value == 1) ? 1 : Convert.ToInt32(spNoOfCopies.Value);
                 objquery.getPortfolioDosFileCompleted += new EventHandler<getPortfolioDosFileCompletedEventArgs>(objquery_getPortfolioDosFileCompleted);
 
                 objquery.getPortfolioDosFileAsync(_listParam.tdStartdate, _listParam.tdEnddate, _listParam.tnIgnorefirmnumber, _listParam.tnAngleselection, CurrentCompany.BackEnd, _listParam.tcMainstring, _listParam.tcSubstring, _listParam.tcClientfilter, _listParam.tnMarkethistory, _listParam.tdMarketDate, _listParam.tcFirmFilter, cboSendOutputto.SelectedIndex, liCopies, txtFileName.Text, OptionType, cboOrderData.Text, null);
@@ -148,7 +148,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             {
                 GetobjSpecParam();
 
-                int liCopies = (spNoOfCopies.Value == 0 || spNoOfCopies.Value == 1) ? Convert.ToInt32(spNoOfCopies.Value) : 1;
+                int liCopies = (spNoOfCopies.Value == 0 || spNoOfCopies.Value == 1) ? 1 : Convert.ToInt32(spNoOfCopies.Value);
                 objquery.getDosActualprofitlossCompleted += new EventHandler<getDosActualprofitlossCompletedEventArgs>(objquery_getDosActualprofitlossCompleted);
                 objquery.getDosActualprofitlossAsync(_objSpecParam, txtFileName.Text, liCopies, cboSendOutputto.SelectedIndex, OptionType, null);
             }
