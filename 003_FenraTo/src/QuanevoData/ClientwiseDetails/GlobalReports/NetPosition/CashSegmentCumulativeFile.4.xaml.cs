@@ -61,8 +61,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                     else
                     {
                         MessageHelper.Show("Data does not Exist for Criteria Specified", "No Data");
-                        // Returns before the busy flag is cleared and before Close, so the window
-                        // stays open with the indicator still running.
+                        // Clears the busy flag and closes the window before returning.
+                        biNotioanlPrint.IsBusy = false;
+                        this.Close();
                         return;
                     }
                 }
