@@ -207,13 +207,15 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                         senLine = null;
                     }
                     else
+                    {
                         MessageHelper.Show("File is in an incorrect format", "", navCrudOK);
+                        return true;
+                    }
                     lcUDShugeStr = string.Empty;
                 }
                 else
                 {
-                    MessageHelper.Show("File is in an incorrect format", "", navCrudOK);
-                    lcUDShugeStr = string.Empty;
+                    return true;
                 }
 
                 chkEntireAccounts.IsChecked = false;
@@ -237,6 +239,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                     butNameFrom.Focus();
                 }
                 #endregion
+                if (objFile != null) objFile.Close();
+                if (fileStream != null) fileStream.Close();
                 objFile = null;
                 fileStream = null;
                 dialog = null;
@@ -244,6 +248,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             catch (Exception excp1)
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(excp1.Message, excp1.StackTrace, System.Reflection.MethodInfo.GetCurrentMethod().Name);
+            }
+            finally
+            {
+                if (objFile != null) objFile.Close();
+                if (fileStream != null) fileStream.Close();
             }
             return true;
 
