@@ -45,8 +45,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
         private string PrepareListForPrinting()
         {
             // Builds the client filter string for the report. It returns empty when Entire
-            // Accounts is checked or when an exception is logged, and returns "01~Data does not
-            // exist for criteria specified" when no client matches.
+            // Accounts is checked, "01~" followed by the error message when an exception is
+            // logged, and returns "01~Data does not exist for criteria specified" when no client
+            // matches.
             List<getClientlisttable> lcSelectedList = new List<getClientlisttable>();
             string strSelectedNames = string.Empty;
             string strBrCodes = string.Empty;
@@ -121,7 +122,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                         {
                             strStartClientName = strStartClientName.Replace("%", "");
                             // This throws if any OOWNNAME1 is null. The catch below then logs the
-                            // error and the method returns an empty string.
+                            // error and the method returns the "01~" marker.
                             lcSelectedList = _listClients.Where(s =>
                                          s.OOWNNAME1.Contains(strStartClientName)).ToList();
                         }
@@ -160,9 +161,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
             }
             catch (Exception ex)
             {
-                // Errors are only logged here. The caller receives whatever strBrCodes held when
-                // the exception occurred, usually empty.
+                // Errors are logged here. The caller receives the "01~" marker with the error
+                // message, so no unfiltered report is produced.
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                strBrCodes = "01~" + ex.Message;
             }
             return strBrCodes;
         }
@@ -290,11 +292,16 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                     }
                     else if (chkUDS.IsChecked == true)
                     {
-                        // UDS validation checks only butNameFrom, even for the option types whose
-                        // list is read from butNameFrom2 or lcUDShugeStr.
-                        if (butNameFrom.Text != null)
+                        // UDS validation checks the same source the list is read from:
+                        // lcUDShugeStr, butNameFrom2 or butNameFrom.
+                        string lcUdsText = butNameFrom.Text;
+                        if (!string.IsNullOrWhiteSpace(lcUDShugeStr) && (OptionType == "glnocade235" || OptionType == "glnocade1575" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "Famgobnet385" || OptionType == "glnocade1453"))
+                            lcUdsText = lcUDShugeStr;
+                        else if (OptionType == "glnocade235" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "glnocade1575" || OptionType == "glnocade1453")
+                            lcUdsText = butNameFrom2.Text;
+                        if (lcUdsText != null)
                         {
-                            if (butNameFrom.Text.Trim() == string.Empty)
+                            if (lcUdsText.Trim() == string.Empty)
                             {
                                 strMsg = string.Format("Enter UDS {0} code", lcAcc);
                                 return strMsg;
