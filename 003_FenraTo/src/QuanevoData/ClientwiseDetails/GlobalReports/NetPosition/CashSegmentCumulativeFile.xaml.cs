@@ -471,6 +471,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                 // Detaches this handler before handling the result, so the next request on a new
                 // client does not run it a second time.
                 loMain.getSubFinClientlisttableCompleted -= new EventHandler<FenraTo.MainReportProxy.getSubFinClientlisttableCompletedEventArgs>(loMain_getSubFinClientlisttableCompleted);
+                _SubFinStatement.IsLoading = false;
                 mListContainer = null;
 
                 // A service error is reported only as "No Data Found", and nothing is previewed or
@@ -602,7 +603,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
 
             // An empty client list is loaded from the calling screen's filter before the preview
             // runs. Otherwise the preview runs directly.
-            if (_listClients.Count == 0)
+            if (_listClients == null || _listClients.Count == 0)
             {
                 LoadClientList(_TransactionsScreen._ClientFilter);
             }
