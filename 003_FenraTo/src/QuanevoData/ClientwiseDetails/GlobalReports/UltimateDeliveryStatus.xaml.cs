@@ -336,6 +336,14 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                 objqwery.getNetFinalClientListCompleted += new EventHandler<getNetFinalClientListCompletedEventArgs>(objqwery_getNetFinalClientListCompleted);
                 objqwery.getNetFinalClientListAsync(objUltimateStatusDeliveryCriteria.ClientAngleSelection, "FIBSACCT", string.Empty, objUltimateStatusDeliveryCriteria.POADate, llEmailClicked ? "EmailClients" : "PrintClients");
             }
+            else if (llEmailClicked && FormType == FormTypeName.DashBoard)
+            {
+                llEmailClicked = false;
+                this.IsLoading = true;
+                objReport = ServiceFactory.CreateMyReportsClient();
+                objReport.ExportUltimateRptCompleted += new EventHandler<ExportUltimateRptCompletedEventArgs>(objReport_ExportUltimateRptCompleted);
+                objReport.ExportUltimateRptAsync(objUltimateStatusDeliveryCriteria);
+            }
             else
             {
                 objNotionalProfitLossClientFile = new NotionalProfitLoss.NotionalProfitLossClientFile(this);
@@ -918,7 +926,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
             int RowId = 0, CurrentPos = 0;
             
             // Code for Previously Selected Row Expansion and Collapse
-            UltimateStatusDeliveryEntity LastSelected = listNetFinalDel.Where(x => x.GridExpand).Select(y => y).SingleOrDefault();
+            if (listNetFinalDel == null || gridUltimateStatusDel.SelectedItem == null)
+                return;
+            UltimateStatusDeliveryEntity LastSelected = listNetFinalDel.Where(x => x.GridExpand).Select(y => y).FirstOrDefault();
             // Setting all the Current expansion value into default
             listNetFinalDel.ForEach(y => y.GridExpand = false);
 
