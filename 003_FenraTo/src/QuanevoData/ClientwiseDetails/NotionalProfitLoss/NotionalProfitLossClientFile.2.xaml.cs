@@ -565,10 +565,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 
                             if (_objUltimateStatusDeliveryCriteria.FormType == Model.FormTypeName.UltimateStatus_Clientwise || _objUltimateStatusDeliveryCriteria.FormType == Model.FormTypeName.DeliveryStatus)
                             {
-                                // The client filter is sent as "code,branch". OOWNCODE is
-                                // overwritten as well, so every OK click in this mode appends
-                                // another ",branch".
-                                _objUltimateStatusDeliveryCriteria.ClientFilter = _objUltimateStatusDeliveryCriteria.OOWNCODE = _objUltimateStatusDeliveryCriteria.OOWNCODE + "," + _objUltimateStatusDeliveryCriteria.BrCode;
+                                // The client filter and OOWNCODE are sent as "code,branch",
+                                // built from the parent's plain code, so repeated OK clicks
+                                // build the same value.
+                                _objUltimateStatusDeliveryCriteria.ClientFilter = _objUltimateStatusDeliveryCriteria.OOWNCODE = _UltimateDeliveryStatus.objUltimateStatusDeliveryCriteria.OOWNCODE + "," + _objUltimateStatusDeliveryCriteria.BrCode;
                             }
 
                             else if (_objUltimateStatusDeliveryCriteria.FormType == Model.FormTypeName.UltimateStatus_Scripwise)
@@ -617,6 +617,19 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                             _objDelSharesDematCriteria.PageSkipPerClient = 1;
                         else if (FormName == FormNameDefined.RunningBalance)
                             _objRunningBalanceCriteria.PageSkipPerClient = 1;
+                    }
+                    else
+                    {
+                        if (FormName == FormNameDefined.UltimateStatus)
+                            _objUltimateStatusDeliveryCriteria.PageSkipPerClient = 0;
+                        else if (FormName == FormNameDefined.Notional || FormName == FormNameDefined.Transaction)
+                            _objNotionalPrfLossFilterCriteria.PageSkipPerClient = 0;
+                        else if (FormName == FormNameDefined.SpanMargin)
+                            _objClientSpanMarginCriteria.PageSkipPerClient = 0;
+                        else if (FormName == FormNameDefined.DelSharesDemat)
+                            _objDelSharesDematCriteria.PageSkipPerClient = 0;
+                        else if (FormName == FormNameDefined.RunningBalance)
+                            _objRunningBalanceCriteria.PageSkipPerClient = 0;
                     }
                     // Any previous preview for the active form is closed and its loading indicator
                     // shown before the new request.
