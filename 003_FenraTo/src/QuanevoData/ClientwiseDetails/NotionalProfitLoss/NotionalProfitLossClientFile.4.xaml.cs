@@ -106,8 +106,10 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                             {
                                 // Both ends are wildcards, so the selection is a slice of the list
                                 // sorted by code. It runs from the first code matching From to the
-                                // last code matching To, inclusive. The "%" signs are not stripped
+                                // last code matching To, inclusive. The "%" signs are stripped
                                 // in this branch before matching.
+                                strStartClientName = strStartClientName.Replace("%", "");
+                                strEndClientName = strEndClientName.Replace("%", "");
                                 List<getClientlisttable> _listClients2 = _listClients.OrderBy(x => x.OOWNCODE).ToList();
                                 int _iStart = _listClients2.IndexOf(_listClients2.Where(x => x.OOWNCODE.ToUpper().Contains(strStartClientName.ToUpper())).FirstOrDefault());
                                 int _iEnd = _listClients2.IndexOf(_listClients2.Where(x => x.OOWNCODE.ToUpper().Contains(strEndClientName.ToUpper())).LastOrDefault());
