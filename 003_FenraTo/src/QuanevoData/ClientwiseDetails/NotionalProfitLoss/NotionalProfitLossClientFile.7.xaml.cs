@@ -225,8 +225,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                     }
                     else
                     {
-                        // IsLoading stays set on this path because it is cleared only when clients
-                        // were found.
+                        // IsLoading is cleared on this path too, since no clients were found.
+                        IsLoading = false;
                         MessageHelper.Show("No record found for selected criteria.", "No Record", MsgBoxBtnType.Ok);
                     }
                 }
