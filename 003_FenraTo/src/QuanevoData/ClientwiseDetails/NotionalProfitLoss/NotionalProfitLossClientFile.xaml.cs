@@ -466,7 +466,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
             foreach (var item in _NewString.Split(','))
             {
                 if (item.Trim() != string.Empty)
-                    if (!_OldString.Contains(item)) finalString = finalString + string.Format(",{0}", item);
+                    if (!_OldString.Split(',').Contains(item)) finalString = finalString + string.Format(",{0}", item);
             }
             if (finalString.Length > 0)
                 if (finalString.Substring(0, 1).Contains(","))
