@@ -669,14 +669,16 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
 				_ListFilled = (List<getSettlementMaster>)cboExchangeBooktype.ItemsSource;
 				if (_ListFilled.Count > 0)
 				{
-					// IsLoading is set to true before this check, and it is not cleared here when
-					// no reload is needed.
+					// IsLoading is set to true before this check, and it is cleared here when no
+					// reload is needed.
 					int Count = _ListFilled.Where(p => p.OP_DATE.Equals(dtTransaction.DateTime.Date) && 
                                            (p.GROUPCODE == "NM" 
                                         || p.GROUPCODE == "NN" 
                                         || p.GROUPCODE == "RN" )).Count();
 					if (Count == 0)
 						CallSettlementDetailsLoad();
+					else
+						this.IsLoading = false;
 				}
 			}
 			else
