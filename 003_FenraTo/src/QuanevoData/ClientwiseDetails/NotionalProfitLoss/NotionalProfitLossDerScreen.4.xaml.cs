@@ -132,14 +132,17 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
             {
                 if (listClients.Count > 1)
                 {
-                    // The selected item is cast directly and then dereferenced. This assumes the
-                    // code box holds a selected getClientlisttable whenever its text is non-empty.
+                    // The selected item is cast directly and used only when the code box holds a
+                    // selected getClientlisttable; typed text matching no item is ignored here.
                     getClientlisttable lItem = (getClientlisttable)txtAccCode.SelectedItem;
-                    SetClientcode(lItem);
-                    // The navigator index is written only when it differs from the record number,
-                    // which avoids repeating a navigation to the record that is already active.
-                    if (lItem.RECORDNUMBER != navCrud.ActiveIndex)
-                        navCrud.ActiveIndex = lItem.RECORDNUMBER;
+                    if (lItem != null)
+                    {
+                        SetClientcode(lItem);
+                        // The navigator index is written only when it differs from the record number,
+                        // which avoids repeating a navigation to the record that is already active.
+                        if (lItem.RECORDNUMBER != navCrud.ActiveIndex)
+                            navCrud.ActiveIndex = lItem.RECORDNUMBER;
+                    }
                 }
             }
         }
