@@ -817,7 +817,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
                 // account.
                 if (IsBrowseClick)
                 {
-                    if (FormType == FormTypeName.BrClientWise)
+                    if (FormType == FormTypeName.BrClientWise || FormType == FormTypeName.BrExchWise)
                     {
                         _ClientFilter = string.Empty;
                         mSearchBox.GridControl.ShowLoadingPanel = true;
@@ -848,6 +848,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
                     else
                     {
                         MessageHelper.Show("No Client selected.");
+                        IsLoading = false;
+                        cntrlSettlementWiseCodes.EnableControls(true);
                         return;
                     }
                 }
@@ -1831,8 +1833,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
 
         private void dgvTransactions_RowDoubleClick(object sender, RowDoubleClickEventArgs e)
         {
-            // Transaction detail is not offered in client-bill mode or for ageing.
-            if (OptionType != "ClientBill" && FormType != FormTypeName.BrAgeing)
+            // Transaction detail is not offered in client-bill mode, for ageing or for the interest forms.
+            if (OptionType != "ClientBill" && FormType != FormTypeName.BrAgeing && FormType != FormTypeName.BrIntFamily && FormType != FormTypeName.BrIntBranch)
             {
                 if (gridTransactions.IsValidRowHandle(dgvTransactions.FocusedRowHandle))
                 {
