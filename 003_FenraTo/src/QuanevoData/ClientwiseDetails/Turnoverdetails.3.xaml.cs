@@ -297,7 +297,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         {
             base.IsLoading = false;
             mBROWGenrater.GridControl.ShowLoadingPanel = false;
-            mClient.getClientTurnplusbrokCompleted -= new EventHandler<getClientTurnplusbrokCompletedEventArgs>(mClient_getClientTurnplusbrokCompleted);
+            mClient.SebimtfclientreportCompleted -= new EventHandler<SebimtfclientreportCompletedEventArgs>(mClient_SebimtfclientreportCompleted);
             List<ListContainer> mList = null;
             if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out mList))
             {
