@@ -44,6 +44,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 if (_listClients.Count > 1)
                 {
                     getClientlisttable mSel = (getClientlisttable)cboAccount.SelectedItem;
+                    if (mSel == null)
+                        return;
                     SetClientcode(mSel);
                     if (mSel.RECORDNUMBER != myActionCtrl.ActiveIndex)
                         myActionCtrl.ActiveIndex = mSel.RECORDNUMBER;
@@ -177,6 +179,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 lslstGrpList = _ClientUDS.Where(s => s.OOWNCODE == cboAccountDup).ToList();
                 if (_Turnover.tnAngleselection == 1 || OptionName.Equals("brCglobal1469") || (OptionName.Equals("brVyajBadlaS2680") && _Turnover.tnAngleselection == 2))
                 {
+                    if (lslstGrpList.Count == 0)
+                    {
+                        MessageHelper.Show("Account Code not found");
+                        return;
+                    }
                     _Turnover.tcClientFilter = lslstGrpList.First().OOWNCODE + "," + lslstGrpList.FirstOrDefault().BRCODE + ";";
                     _Turnover.tcClientCode = lslstGrpList.First().OOWNCODE;
                 }
