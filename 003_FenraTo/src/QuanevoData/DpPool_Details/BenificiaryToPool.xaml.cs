@@ -598,7 +598,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
         private bool CommandSaveSetting()
         {
             ErrorWindow.Result _Result = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.YesNoCancel, "");
-            if (_Result == ErrorWindow.Result.OK)
+            if (_Result == ErrorWindow.Result.Yes)
             {
                 if (!string.IsNullOrWhiteSpace(cboSlctOtput.Text)) _BenToPool.cSendOutputto = cboSlctOtput.Text;
                 if (!string.IsNullOrWhiteSpace(leDpDetails.Text)) _BenToPool.lnDpCode = leDpDetails.Text;
