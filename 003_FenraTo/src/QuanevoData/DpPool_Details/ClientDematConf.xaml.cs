@@ -605,17 +605,17 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 }
                 if (chkBranchSelection.IsChecked == false)
                 {
-                    tcMainstring = tcMainstring + " and Ldfibs.Brcode= '" + lcBrancCode.Text.Replace("'", "''") + "' ";
+                    tcMainstring = tcMainstring + " and Ldfibs.Brcode in (" + QuoteCodeList(lcBrancCode.Text) + ") ";
                 }
 
                 if (chkFamilySelection.IsChecked == false)
                 {
-                    tcMainstring = tcMainstring + " and Ldfibs.Family = '" + lookupFamily.Text.Replace("'", "''") + "' ";
+                    tcMainstring = tcMainstring + " and Ldfibs.Family in (" + QuoteCodeList(lookupFamily.Text) + ") ";
                 }
 
                 if (chkSubGroupSelection.IsChecked == false)
                 {
-                    tcMainstring = tcMainstring + " and Ldfibs.subfamily ='" + lookupSubFamily.Text.Replace("'", "''") + "' ";
+                    tcMainstring = tcMainstring + " and Ldfibs.subfamily in (" + QuoteCodeList(lookupSubFamily.Text) + ") ";
                 }
             }
 
@@ -624,6 +624,11 @@ namespace FenraTo.QuanevoData.DpPool_Details
             _proxyQueryData.getDematClientListCompleted += new EventHandler<getDematClientListCompletedEventArgs>(_proxyQueryData_getDematClientListCompleted);
             _proxyQueryData.getDematClientListAsync(tcMainstring, string.Empty, UserCont);
             ccboCbcode.ItemsSource = null;
+        }
+
+        private static string QuoteCodeList(string codes)
+        {
+            return string.Join(",", codes.Split(',').Select(x => "'" + x.Trim().Replace("'", "''") + "'").ToArray());
         }
 
         void clientNameFunc()
@@ -782,9 +787,10 @@ namespace FenraTo.QuanevoData.DpPool_Details
             listContainer = new List<ListContainer> { };
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<ListContainer>>(e.Result, out listContainer, true))
             {
-                _clientList = DeCompressor.Execute<List<getClientlisttable>>(listContainer[0].ListItem, ""); 
+                List<getClientlisttable> loResult = DeCompressor.Execute<List<getClientlisttable>>(listContainer[0].ListItem, "");
                 if (Convert.ToString(e.UserState) == "Ok")
                 {
+                    _clientList = loResult;
                     if (_clientList != null && _clientList.Count > 0)
                     {
                         ccboCbcode.ItemsSource = _clientList;
@@ -800,9 +806,9 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 }
                 else if (Convert.ToString(e.UserState) == "Search")
                 {
-                    if (_clientList != null && _clientList.Count > 0)
+                    if (loResult != null && loResult.Count > 0)
                     {
-                        mSearchBox.ItemsSource = _clientList;
+                        mSearchBox.ItemsSource = loResult;
                     }
                     else
                     {
@@ -814,11 +820,14 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 }
                 else if (Convert.ToString(e.UserState) == "Lost")
                 {
-                    if (_clientList != null && _clientList.Count > 0)
+                    if (loResult != null && loResult.Count > 0)
                     {
-                        txtAccName.Text = _clientList[0].FIBSACCT;
+                        if (!IsOKClick)
+                            _clientList = loResult;
+                        txtAccName.Text = loResult[0].FIBSACCT;
                         AccountCode = ctxtAccCode.Text.Trim();
-                        SetControlAccCounter(_clientList[0].RECORDNUMBER);
+                        SetClientcode(loResult[0]);
+                        GetRefreshDetails();
                         myActionCtrl.EnableButton(ButtonType.Navigate, true);
                         myActionCtrl.EnableButton(ButtonType.Submit, true);
                         ccboCbcode.Text = AccountCode;
@@ -894,6 +903,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
             else
             {
                 _PrintOptionsSC = (PrintOptionsSC)sender;
+                SendEmail = false;
                 dxWindow.Content = null;
                 dxWindow.Close();
                 IsLoading = true;
@@ -940,8 +950,10 @@ namespace FenraTo.QuanevoData.DpPool_Details
             IsLoading = false;
             _ReportProxy.getExportdematCompleted -= new EventHandler<getExportdematCompletedEventArgs>(_ReportProxy_getExportdematCompleted);
             _mListContainer = null;
-            if (_PrintOptionsSC.OutputIndex == 2)
+            if (_PrintOptionsSC.OutputIndex == 2 && !SendEmail)
             {
+                if (!DeCompressor.ErrorHandle(e.Error, "", null, ""))
+                    return;
                 if (string.IsNullOrEmpty(e.p_OutputType[0]))
                 {
                     MessageHelper.Show("No Data Found", "No Data");
@@ -1051,9 +1063,10 @@ namespace FenraTo.QuanevoData.DpPool_Details
                     if (SendEmail)
                     {
                         _emailParam = new Model.EmailParameter();
-                        _emailParam.ToAddress = _clientList.First().TOMailAddress;
-                        _emailParam.CcAddress = _clientList.First().CCMailAddress;
-                        _emailParam.BccAddress = _clientList.First().BCCMailAddress;
+                        var loClient = _clientList.FirstOrDefault(x => x.OOWNCODE.Trim() == ccboCbcode.Text.Trim()) ?? _clientList.First();
+                        _emailParam.ToAddress = loClient.TOMailAddress;
+                        _emailParam.CcAddress = loClient.CCMailAddress;
+                        _emailParam.BccAddress = loClient.BCCMailAddress;
                         _emailParam.AttachmentPath = e.Emailfilepath;
                         _emailParam.Subject = string.Format("Collateral Demat Confirmation Form: " + dtxtFrom.DateTime.ToString("dd/MM/yyyy") + " To " + dtxtTo.DateTime.ToString("dd/MM/yyyy"));
                         _window = new BaseDXWindow
