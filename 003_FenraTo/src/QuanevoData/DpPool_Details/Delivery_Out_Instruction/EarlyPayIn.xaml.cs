@@ -64,6 +64,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Delivery_Out_Instruction
             if (!Convert.ToBoolean(e.Result[0]))
             {
                 MessageHelper.Show("You do not have rights to access this option");
+                this.IsEnabled = false;
                 return;
             }
         }
@@ -137,12 +138,19 @@ namespace FenraTo.QuanevoData.DpPool_Details.Delivery_Out_Instruction
                 // in the grid are the ones sent; rows whose actual quantity is zero are dropped,
                 // and an empty result stops the run.
                 lstmainEarlypayin = grEarlyPayin.ItemsSource as List<EarlyPayinSC>;
-                lstmainEarlypayin = lstmainEarlypayin.Where(p => p.NACTUALQTY != 0).ToList();
+                if (lstmainEarlypayin != null)
+                    lstmainEarlypayin = lstmainEarlypayin.Where(p => p.NACTUALQTY != 0).ToList();
                 if (lstmainEarlypayin == null || lstmainEarlypayin.Count == 0)
                 {
                     MessageHelper.Show("Actual quantity is not available");
                     return;
                 }
+            }
+
+            if (lstmainEarlypayin.Count == 0)
+            {
+                MessageHelper.Show("Details does not exist");
+                return;
             }
 
             // The text file name travels on the first row only, so the service is expected to read
@@ -502,7 +510,9 @@ namespace FenraTo.QuanevoData.DpPool_Details.Delivery_Out_Instruction
 
                                     // UnZipFile leaves the file under the .zip form of the
                                     // returned name; it is renamed to lcFileName so the report can
-                                    // find it. The move throws if the target already exists.
+                                    // find it. A copy left by an earlier preview is replaced.
+                                    if (System.IO.File.Exists(bllBase.getDownloadPath() + lcFileName))
+                                        System.IO.File.Delete(bllBase.getDownloadPath() + lcFileName);
                                     System.IO.File.Move(bllBase.getDownloadPath() + _result.ZipName.Replace(".txt", ".zip"), bllBase.getDownloadPath() + lcFileName);
                                 }
                             }
@@ -528,14 +538,14 @@ namespace FenraTo.QuanevoData.DpPool_Details.Delivery_Out_Instruction
                             ReportModel rptModel = new ReportModel(_xRetainability, this, "Report Details", true);
                             
                             EarlyPayInLetterRPT _Rpeport = new EarlyPayInLetterRPT();
-                            // The second address line has to hold at least one comma, otherwise
-                            // address[1] throws and the annexure is not built.
+                            // The second address line is split on commas; without a comma the
+                            // second part is left blank.
                             string[] address=CurrentCompany.address2.Split(',');
                             _Rpeport.Parameters["lcFinancialYear"].Value = CurrentCompany.FinancialYear;
                             _Rpeport.Parameters["lcFirmName"].Value = CurrentCompany.Telnofen;
                             _Rpeport.Parameters["Address"].Value = CurrentCompany.address1;
                             _Rpeport.Parameters["Address1"].Value = address[0];
-                            _Rpeport.Parameters["Address2"].Value = address[1];
+                            _Rpeport.Parameters["Address2"].Value = address.Length > 1 ? address[1] : string.Empty;
                             _Rpeport.Parameters["ListFileName"].Value = lcFileName;
                             _Rpeport.Parameters["BlankLine"].Value = Convert.ToBoolean((cboSelectionCriteria.Text.Contains("Extra Blank Line")) ? 1 : 0);
                             ReportModel rptModelTwo = new ReportModel(_Rpeport, this, "Annexure", true);
