@@ -125,12 +125,12 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                                     else if (dtres != null && dtres.Columns.Contains("hdrCode") && dtres.Rows.Count > 0)
                                         responseString = ((string[])dtres.Rows[0]["hdrCode"])[0];
                                     string actualResponse = string.Empty;
-                                    if (loOwner.tcExchangecode == "BSE")
-                                        actualResponse = response.Substring(response.IndexOf("holdingData") + 13, response.IndexOf("hdrStatus") - response.IndexOf("holdingData") - 33);
-                                    else
-                                        actualResponse = response.Substring(response.IndexOf("holdingData") + 13, response.IndexOf("lastWeekDay") - response.IndexOf("holdingData") - 15);
+                                    int holdIdx = response.IndexOf("holdingData");
+                                    int cutLen = loOwner.tcExchangecode == "BSE" ? response.IndexOf("hdrStatus") - holdIdx - 33 : response.IndexOf("lastWeekDay") - holdIdx - 15;
+                                    if (holdIdx >= 0 && cutLen >= 0)
+                                        actualResponse = response.Substring(holdIdx + 13, cutLen);
 
-                                    dtres = new bllBeneficiaryHolding(loOwner.currUserobj).NewtonsoftConvert(actualResponse);
+                                    dtres = string.IsNullOrEmpty(actualResponse) ? null : new bllBeneficiaryHolding(loOwner.currUserobj).NewtonsoftConvert(actualResponse);
                                     if (dtres != null && dtres.Rows.Count > 0)
                                         newcopyTotal.Merge(dtres);
 
