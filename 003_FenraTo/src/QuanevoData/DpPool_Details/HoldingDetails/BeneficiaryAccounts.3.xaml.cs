@@ -240,8 +240,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                     #region Calling the same service for filling branchwise or subbranchwise list
 
                     // The else below pairs with this outer if, not with the inner option check. It
-                    // runs when selectionCriteria is "Exchange" or when branches are already
-                    // loaded, even if the box unticked was zone or region.
+                    // runs only when selectionCriteria is "Exchange".
                     if (string.IsNullOrEmpty(selectionCriteria) && (_Branch == null || _Branch.Count == 0))
                         if (OptionName == "brMISReports1367" || OptionName == "brHoldingDet334" || OptionName == "brHoldingDet1625" || OptionName == "brHoldingDet2909")
                         {
@@ -256,7 +255,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                     #endregion
 
                     #region Calling the Exchange service
-                    else
+                    else if (selectionCriteria == "Exchange")
                     {
                         // Exchanges are fetched only once. When already loaded, the first exchange
                         // becomes the default selection.
