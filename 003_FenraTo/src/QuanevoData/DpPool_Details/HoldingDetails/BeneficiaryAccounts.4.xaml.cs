@@ -137,7 +137,8 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                         }
                         else if (!string.IsNullOrWhiteSpace(usrBillPrintOption.ctxtClientFrom.Text) && !string.IsNullOrWhiteSpace(usrBillPrintOption.ctxtClientTo.Text))
                         {
-
+                            tcBeneficiaryfilter += " and (Demat.Clientocode >= '" + EscapeSqlLiteral(strAccountFrom) + "' ";
+                            tcBeneficiaryfilter += " and Demat.Clientocode <= '" + EscapeSqlLiteral(strAccountTo) + "') ";
                         }
                     }
 
