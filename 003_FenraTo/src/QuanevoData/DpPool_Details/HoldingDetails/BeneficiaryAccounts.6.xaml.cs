@@ -269,6 +269,11 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails {
             this.tcFilepath = bllBase.getDownloadPath();
             // DECLARING EVENT HANDLERS
             this.oUpload.FileUploadCompleted -= new System.EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(this.oUpload_FileUploadCompleted);
+            if ((rowMast == null)) {
+                base.IsLoading = false;
+                AppControls.MessageHelper.Show("Invalid Exchange Selection");
+                return;
+            }
             this.loData = ServiceFactory.CreateQuanevoDataClient();
             this.loData.getbenfilexportCompleted += new System.EventHandler<FenraTo.QueryDataProxy.getbenfilexportCompletedEventArgs>(this.loData_getbenfilexportCompleted);
             this.loData.getbenfilexportAsync(this.tcFilepath, this.tcxmlfilename, this.tdEnddate.DateTime, rowMast.OPERATION, rowMast.CODE, lnOldFormat, this.lcFileName, (this.tdStartdate.DateTime.ToString("dd/MM/yyyy") + ("~" + lnGrdToDefault)));
