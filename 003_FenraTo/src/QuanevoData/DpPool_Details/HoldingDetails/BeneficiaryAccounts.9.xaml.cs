@@ -89,6 +89,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 						using (System.IO.StreamReader sr = new System.IO.StreamReader(currUserobj.FPath + "\\Src\\" + mFilePath, Encoding.Default))
 						{
 							lcFileContent = sr.ReadToEnd();
+							sr.Close();
 							// A file containing neither "200 Ok" nor "No Records Found" is handled
 							// like an empty result. The else branch replaces it with the
 							// placeholder.
@@ -110,6 +111,8 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 											ds = new DataSet("DocumentElement");
 											DataTable table = new DataTable();
 											table.TableName = "DocumentElement";
+											for (int i = 0; i < 79; i++)
+												table.Columns.Add();
 											ds.Tables.Add(table);
 											var dr = ds.Tables["DocumentElement"].NewRow();
 											dr[0] = "No Records Found.";
@@ -204,6 +207,8 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 								ds = new DataSet("DocumentElement");
 								DataTable table = new DataTable();
 								table.TableName = "DocumentElement";
+								for (int i = 0; i < 79; i++)
+									table.Columns.Add();
 								ds.Tables.Add(table);
 								var dr = ds.Tables["DocumentElement"].NewRow();
 								dr[0] = "No Records Found.";
