@@ -359,7 +359,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
                     _lstPrint.Parameters["FileName"].Value = strFileName;
                     _lstPrint.Parameters["lcFinancialYear"].Value = CurrentCompany.FinancialYear;
                     _lstPrint.Parameters["Depository"].Value = Depository;
-                    _lstPrint.Parameters["SerialNo"].Value = _lstPoolToPrincipal[0].Serial.ToString();
+                    _lstPrint.Parameters["SerialNo"].Value = (_lstPoolToPrincipal != null && _lstPoolToPrincipal.Count > 0) ? _lstPoolToPrincipal[0].Serial.ToString() : string.Empty;
                     _lstPrint.Parameters["ExtraBlankLine"].Value = Convert.ToString(chkExtraBlankLine.IsChecked);
                     _lstPrint.Parameters["OptionType"].Value = OptionName;
                     _lstPrint.Parameters["Exchange"].Value = ccboExchange.Text;
@@ -440,7 +440,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
                     _lstPrint.Parameters["FileName"].Value = strFileName;
                     _lstPrint.Parameters["lcFinancialYear"].Value = CurrentCompany.FinancialYear;
                     _lstPrint.Parameters["Depository"].Value = Depository;
-                    _lstPrint.Parameters["SerialNo"].Value = lstGetInterSettlementTransfer[0].Serial.ToString();
+                    _lstPrint.Parameters["SerialNo"].Value = (lstGetInterSettlementTransfer != null && lstGetInterSettlementTransfer.Count > 0) ? lstGetInterSettlementTransfer[0].Serial.ToString() : string.Empty;
                     _lstPrint.Parameters["ExtraBlankLine"].Value = Convert.ToString(chkExtraBlankLine.IsChecked);
                     _lstPrint.Parameters["OptionType"].Value = OptionName;
                     new ReportModel(_lstPrint, this, "Inter Depository Instruction",true);
@@ -471,7 +471,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
             IsLoading = false;
             if (DeCompressor.ErrorHandle(e2.Error, "", null, "") == true)
             {
-                if (cboSlctOtput.Text.Equals("File") || cboSlctOtput.Text.Equals("Printer"))
+                if (cboSlctOtput.Text.Equals("Dos Preview") || cboSlctOtput.Text.Equals("File") || cboSlctOtput.Text.Equals("Printer"))
                 {
                     int pOption = cboSlctOtput.Text.Equals("File") ? 2 : cboSlctOtput.Text.Equals("Printer") ? 1 : 4;
                     foreach (Model.clsZipFile m in e2.Result)
