@@ -145,6 +145,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 var arr = lestring.Split('~');
                 this.ccboExchange.Text = arr[0];
                 Operation = arr[1];
+                leDpDetails_LostFocus(null, null);
                 lestring = null;
                 arr = null;
             }
@@ -248,6 +249,8 @@ namespace FenraTo.QuanevoData.DpPool_Details
         {
             // The handler is detached first so that it only runs once for this request.
             _AddonProxy.GetRolesDetailsCompleted -= _AddonProxy_GetRolesDetailsCompleted;
+            if (!DeCompressor.ErrorHandle(e.Error))
+                return;
             // The first element of the result is read as a boolean right. False disables Ok and
             // also shows the message.
             navCrud.EnableButton(AppControls.ButtonType.Ok, Convert.ToBoolean(e.Result[0]));
@@ -423,7 +426,8 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 _listSerachDepository = null;
 
                 // The slip books are loaded last. The last-slip number is only worked out when the
-                // DP lookup loses focus, so this screen never computes it on load.
+                // DP lookup loses focus or the exchange changes, so this screen never computes it
+                // on load.
                 _listSlip = DeCompressor.Execute<List<getSlipBookMaster>>(_listExchanges[2].ListItem);
 
                 Dispatcher.BeginInvoke(() =>
