@@ -229,6 +229,8 @@ namespace FenraTo.QuanevoData.DpPool_Details
             
             // The file name is stamped on the first detail row, so at least one detail row is
             // needed from a prior refresh.
+            if (lstDetails.Count == 0)
+            { base.IsLoading = false; MessageHelper.Show("No Details exist for the Criteria Selected by You."); return; }
             lstDetails[0].CFILENAME = ctxtFileName.Text;
 
             objService = ServiceFactory.CreateMyReportsClient();
@@ -338,7 +340,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
         private void BasicButtons_ExcelClick(object sender, AppControls.BasicButtonArgs e)
         #region Excel Click
         {
-            if (gcPOANBFCError.ItemsSource != null) GenerateExcelFile(); else MessageHelper.Show("No Details exist for the Criteria Selected by You.");
+            if (gcBenToPool.ItemsSource != null) GenerateExcelFile(); else MessageHelper.Show("No Details exist for the Criteria Selected by You.");
         }
         #endregion Excel Click
         
@@ -719,6 +721,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 {
                     //Details
                     lstDetails = DeCompressor.Execute<List<getPOAtoNBFCBeneficiary>>(mListContainer[0].ListItem);
+                    gcBenToPool.ItemsSource = lstDetails;
                     //Master
                     lstMaster = DeCompressor.Execute<List<getPOASlipBook>>(mListContainer[1].ListItem);
                     //Error
@@ -883,12 +886,11 @@ namespace FenraTo.QuanevoData.DpPool_Details
                             if (lcOutput == string.Empty)
                                 break;
                             lnFileCount++;
-                            // Picks the XML name from the '~'-separated output: the third file
-                            // uses the third name and the first and second both use the first
-                            // name. For example, "A~B~C" gives "A.xml", "A.xml", "C.xml". The loop
-                            // stops at the first empty part, so a trailing '~' does not add a
-                            // report.
-                            string lcXmlFile = lcOutputFiles[lnFileCount == 3 ? 2 : 0] + ".xml";
+                            // Picks the XML name from the '~'-separated output: each file uses
+                            // its own name. For example, "A~B~C" gives "A.xml", "B.xml", "C.xml".
+                            // The loop stops at the first empty part, so a trailing '~' does not
+                            // add a report.
+                            string lcXmlFile = lcOutput + ".xml";
                             if (!string.IsNullOrWhiteSpace(lcXmlFile))
                             {
                                 clsZipFile loZip = objService.DownloadFile(lcXmlFile);
