@@ -161,6 +161,8 @@ namespace FenraTo.QuanevoData.DpPool_Details
         private void leDpDetails_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
             GetInterSettlementTransfer lePosition = leDpDetails.SelectedItem as GetInterSettlementTransfer;
+            if (lePosition == null)
+                return;
             leDpDetails.Text = lePosition.CDPCODE;
             ctxtDPName.Text = lePosition.DepositoryName;
             Depository = lePosition.CDepository;
@@ -430,7 +432,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
                     report.Parameters["DPID"].Value = leDpDetails.Text;
                     // The settlement shown on the report is taken from the first row only, so it
                     // relies on every returned row sharing one settlement.
-                    report.Parameters["settlementvallan"].Value = _listInterSettle[0].Vallan.ToString();
+                    report.Parameters["settlementvallan"].Value = _listInterSettle.Count > 0 ? _listInterSettle[0].Vallan.ToString() : string.Empty;
                     report.Parameters["lcFinancialYear"].Value = CurrentCompany.FinancialYear;
                     report.Parameters["lcFirmName"].Value = CurrentCompany.Telnofen;
                     // The two check states are joined with "|" into one parameter, for example
