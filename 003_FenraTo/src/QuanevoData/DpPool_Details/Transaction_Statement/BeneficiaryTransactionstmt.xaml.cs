@@ -303,8 +303,8 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                         param.Enddate = lcEndDate;
                         param.cScripfilter = leScrip.Text;
                         param.cClientfilter = ctxtAccountcode.Text;
-                        param.cRegionfilter = leZone.Text;
-                        param.cZonefilter = leRegion.Text;
+                        param.cRegionfilter = leRegion.Text;
+                        param.cZonefilter = leZone.Text;
 
                         param.cDepository = cmbDepo.Text;
                         param.FileName = _PrintOptionsSC.cFileName;
@@ -353,7 +353,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                                                                 chkEntireClient.IsChecked == true ? "" : ctxtAccountcode.Text,
                                                                 chkBranchSelection.IsChecked == true ? 1 : 0, leBranch.Text,
                                                                 chkEntireRegion.IsChecked == true ? 1 : 0, leRegion.Text, chkEntireZone.IsChecked == true ? 1 : 0, leZone.Text,
-                                                                TransStatement = TransStatement == "BenDetailsPOA" ? "BenDetailsPOAp" : TransStatement, tdMarketdate.DateTime, nInclNOtional, null);
+                                                                TransStatement == "BenDetailsPOA" ? "BenDetailsPOAp" : TransStatement, tdMarketdate.DateTime, nInclNOtional, null);
                         }
                         else if (TransStatement == "PoolDetails")
                         {
@@ -1162,8 +1162,8 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
                             param.Enddate = lcEndDate;
                             param.cScripfilter = leScrip.Text;
                             param.cClientfilter = ctxtAccountcode.Text;
-                            param.cRegionfilter = leZone.Text;
-                            param.cZonefilter = leRegion.Text;
+                            param.cRegionfilter = leRegion.Text;
+                            param.cZonefilter = leZone.Text;
 
                             param.cDepository = cmbDepo.Text;
                             if (chkEntireScrip.IsChecked == true)
@@ -1687,7 +1687,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.Transaction_Statement
 
                     var rptBeneficaryPoolDtl = new BeneficiaryDetails();
 
-                    rptBeneficaryPoolDtl.Parameters["pcCalledFrom"].Value= TransStatement;
+                    rptBeneficaryPoolDtl.Parameters["pcCalledFrom"].Value= TransStatement == "BenDetailsPOA" ? "BenDetailsPOAp" : TransStatement;
 
                     lcAddress = CurrentCompany.address1 + " " + CurrentCompany.address2;
 
