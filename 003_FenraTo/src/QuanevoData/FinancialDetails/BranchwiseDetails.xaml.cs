@@ -322,6 +322,9 @@ namespace FenraTo.QuanevoData.FinancialDetails
             };
             // The busy indicator declared in XAML is moved into a new window on every print
             // request rather than showing BranchwiseFile itself.
+            ContentControl loOldParent = LogicalTreeHelper.GetParent(this.biBranch) as ContentControl;
+            if (loOldParent != null)
+                loOldParent.Content = null;
             this.wndPrintFile.Content = this.biBranch;
             this.wndPrintFile._CurrActionControl = navCrudOK;
             // BeginInvoke is queued before the modal ShowDialog blocks. The dialog's message loop
@@ -765,7 +768,7 @@ namespace FenraTo.QuanevoData.FinancialDetails
                             // account name and column 3 (dbl2) the second. Columns 0 and 1 are
                             // branch code and name and keep their headers. Only indexes up to 102
                             // are relabelled here.
-                            for (int i = 2; i <= this.loHeader.Count; i++)
+                            for (int i = 2; i <= this.loHeader.Count + 1; i++)
                             { 
                                 if (i <= 102)
                                 {
