@@ -437,7 +437,7 @@ namespace FenraTo.QuanevoData
                 double lnLDAmtDr = 0.0;
 
                 if (txtViolationAmt.Text == string.Empty)
-                    lnLDAmtDr = 0.0;
+                    tnViolationamount = lnLDAmtDr = 0.0;
                 else
                 {
                     lnLDAmtDr = Convert.ToDouble(txtViolationAmt.Text);
@@ -465,9 +465,8 @@ namespace FenraTo.QuanevoData
         private void PART_GridControl_StartSorting(object sender, DevExpress.Xpf.Core.WPFCompatibility.SLRoutedEventArgs e)
         {
             GridControl vGrid = (GridControl)sender;
-            // This assumes at least one sort entry exists; SortInfo[0] throws when the grid has
-            // none.
-            if (vGrid.Columns[vGrid.SortInfo[0].FieldName].FieldName == "NSelect")
+            // The toggle applies only when at least one sort entry exists.
+            if (vGrid.SortInfo.Count > 0 && vGrid.Columns[vGrid.SortInfo[0].FieldName].FieldName == "NSelect")
             {
 
                 List<getSettlementMaster> list = (List<getSettlementMaster>)leExchBookType.ItemsSource;
@@ -679,11 +678,11 @@ namespace FenraTo.QuanevoData
 
             int viclient = 8;
 
-            // The single & evaluates both sides. The check stops only a null display text, not an
-            // empty one, and ParseExact throws on empty or malformed text.
-            if (!(dtTxnDt.DisplayText == null) & gcClose == false)
+            // The single & evaluates both sides. Empty or malformed text does not parse and is
+            // skipped.
+            DateTime txnDate;
+            if (!(dtTxnDt.DisplayText == null) & gcClose == false && DateTime.TryParseExact(Helper.year4Dig(dtTxnDt.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"), DateTimeStyles.None, out txnDate))
             {
-                DateTime txnDate = DateTime.ParseExact(Helper.year4Dig(dtTxnDt.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
 
                 // The date is checked against the company's opening and closing dates before the
                 // settlement master is fetched. Out-of-range dates return early and leave
@@ -1183,10 +1182,8 @@ namespace FenraTo.QuanevoData
                 objReportDoc.Parameters["pcCompanyAdd"].Value = CurrentCompany.address1;
                 objReportDoc.Parameters["pcCompanyAdd1"].Value = CurrentCompany.address2;
                 objReportDoc.Parameters["pcFinancialYear"].Value = CurrentCompany.FinancialYear;
-                // This drops the last two characters, while Exch ends with a single "/". With one
-                // exchange "NSE/" this gives "NS". When nothing is selected, Exch is empty and
-                // Substring throws.
-                objReportDoc.Parameters["pcExchange"].Value = Exch.Substring(0, Exch.Length - 2);
+                // This drops the single trailing "/" from Exch; an empty Exch is used as it is.
+                objReportDoc.Parameters["pcExchange"].Value = (Exch.Length > 0 ? Exch.Remove(Exch.Length - 1) : Exch);
                 objReportDoc.Parameters["pcTxnDate"].Value = dtTxnDt.DateTime.ToString("dd/MM/yyyy");
                 objReportDoc.Parameters["pcLedUptoDate"].Value = dtFinDt.DateTime.ToString("dd/MM/yyyy");
                 objReportDoc.Parameters["cRptZipFileName"].Value = FName;
