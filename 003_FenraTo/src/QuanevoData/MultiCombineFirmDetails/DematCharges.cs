@@ -98,6 +98,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
         private void chkSelectAll_Unchecked(object sender, RoutedEventArgs e)
         {
             // Rebinds ItemsSource after changing NSelect so the grid redraws the new check states.
+            if (_ExchBooktyp == null) return;
             _ExchBooktyp.ForEach(x => x.NSelect = false);
             this.leExchBookType.ItemsSource = null;
             this.leExchBookType.ItemsSource = _ExchBooktyp;
@@ -105,6 +106,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
 
         private void chkSelectAll_checked(object sender, RoutedEventArgs e)
         {
+            if (_ExchBooktyp == null) return;
             _ExchBooktyp.ForEach(x => x.NSelect = true);
             this.leExchBookType.ItemsSource = null;
             this.leExchBookType.ItemsSource = _ExchBooktyp;
@@ -169,13 +171,13 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             msg = msg + this.txtInterSettle.Text + "|";
             msg = msg + this.txtOffmarket.Text + "|";
             // Valuation is flagged 1 only for the "V" code; any other code gives 0. A null
-            // SelectedItem throws here, before the lookup check.
-            msg = msg + Convert.ToString(((tblld)cboValutaion.SelectedItem).Str1 == "V" ? 1 : 0) + "|";
+            // SelectedItem gives 0.
+            msg = msg + Convert.ToString(cboValutaion.SelectedItem != null && ((tblld)cboValutaion.SelectedItem).Str1 == "V" ? 1 : 0) + "|";
             // These three combos share one list, so "Y" maps to 1 and every other code to 0 for
             // all of them.
-            msg = msg + Convert.ToString(((tblld)cboBothSide.SelectedItem).Str1 == "Y" ? 1 : 0) + "|";
-            msg = msg + Convert.ToString(((tblld)cbopScripOnce.SelectedItem).Str1 == "Y" ? 1 : 0) + "|";
-            msg = msg + Convert.ToString(((tblld)cbopExcludePOA.SelectedItem).Str1 == "Y" ? 1 : 0) + "|";
+            msg = msg + Convert.ToString(cboBothSide.SelectedItem != null && ((tblld)cboBothSide.SelectedItem).Str1 == "Y" ? 1 : 0) + "|";
+            msg = msg + Convert.ToString(cbopScripOnce.SelectedItem != null && ((tblld)cbopScripOnce.SelectedItem).Str1 == "Y" ? 1 : 0) + "|";
+            msg = msg + Convert.ToString(cbopExcludePOA.SelectedItem != null && ((tblld)cbopExcludePOA.SelectedItem).Str1 == "Y" ? 1 : 0) + "|";
             // tcTempSettlement is null until getExchBookType has run at least once; null
             // concatenates as an empty last field.
             msg = msg + tcTempSettlement;
