@@ -564,7 +564,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
 
             // Only tabs found in layout1's visual tree are visited here. Any tab not realized
             // there is removed by Items.Clear below.
-            foreach (var item in GetChildren<DXTabItem>(layout1))
+            foreach (var item in new List<DXTabItem>(GetChildren<DXTabItem>(layout1)))
             {
                 if (item != null && item.Content != null)
                 {
