@@ -234,9 +234,9 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                 // depend on those exact captions.
                 if (cboSelectionCriteria.Text.Contains("Product Group"))
                 {
-                    // Product Group increments the existing field instead of setting it, so
-                    // repeated double-clicks keep raising Angleselection; without Product Group it
-                    // is reset to 1.
+                    // Product Group adds one to the base value of 1 used without it, so repeated
+                    // double-clicks send the same Angleselection.
+                    tnAngleselection = 1;
                     tnAngleselection = 1 + tnAngleselection;
                     tnProductgroup = 1;
                 }
@@ -357,11 +357,14 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                 // stops it, so any exception between here and the async call leaves it running.
                 myFlipper.StartTimer();
 
-                // This flag is only ever set to 1 here and is never cleared, so once Ignore CUSA
-                // Account has been chosen it stays on for later requests.
+                // This flag is set to 1 when Ignore CUSA Account is chosen and cleared otherwise.
                 if (cboSelectionCriteria.Text.Contains("Ignore CUSA Account"))
                 {
                     tnIgnorecusaaccount = 1;
+                }
+                else
+                {
+                    tnIgnorecusaaccount = 0;
                 }
 
                 int includeMrg = 0;
