@@ -284,7 +284,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             }
             else
             {
-                tnClearStocks = 0;
+                tnDpCharges = 0;
             }
 
             if (nchkAccruedInterest.IsChecked == true)
