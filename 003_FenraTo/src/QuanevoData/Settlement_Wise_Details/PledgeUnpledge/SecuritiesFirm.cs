@@ -471,6 +471,8 @@ namespace FenraTo.QuanevoData.Settlement_Wise_Details.PledgeUnpledge
                         DeCompressor.UnZipFile(lobjZip, ".txt");
                         // The download arrives under a .zip name and is renamed to the server's
                         // file name, which the report reads through its FileName parameter.
+                        if (File.Exists(bllBase.getDownloadPath() + FileName1))
+                            File.Delete(bllBase.getDownloadPath() + FileName1);
                         File.Move(bllBase.getDownloadPath() + lobjZip.ZipName.Replace(".txt", ".zip"), bllBase.getDownloadPath() + FileName1);
                     }
                     
