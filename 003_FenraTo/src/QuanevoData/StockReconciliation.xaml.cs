@@ -457,10 +457,11 @@ namespace FenraTo.QuanevoData
             catch (Exception ex)
             {
                 // If a date fails to parse, no request is sent. The date inputs are re-enabled
-                // here, but the toolbar buttons stay as they were set earlier in this method.
+                // here, together with the Refresh and Excel buttons.
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodInfo.GetCurrentMethod().Name);
                 IsLoading = false;
                 EnableDisable(true);
+                BtnEnableDisable(true, true);
             }
         }
 
@@ -542,7 +543,7 @@ namespace FenraTo.QuanevoData
                     DateTime leEnddate = DateTime.ParseExact(CurrentCompany.Enddate, "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
 
                     // A row with no client code, such as when no data row is focused, is ignored,
-                    // and the screen stays in the loading state set above.
+                    // and the loading state set above is cleared.
                     if (grdStockReco.GetCellValue(grdStockReco.View.FocusedRowHandle, grdStockReco.Columns["CCLIENTCODE"]) != null)
                     {
                         tcClientcode = grdStockReco.GetCellValue(grdStockReco.View.FocusedRowHandle, grdStockReco.Columns["CCLIENTCODE"]).ToString();
@@ -564,6 +565,12 @@ namespace FenraTo.QuanevoData
                         loWeb = ServiceFactory.CreateQuanevoDataClient();
                         loWeb.StockrecoBreakupCompleted += new EventHandler<StockrecoBreakupCompletedEventArgs>(loWeb_StockrecoBreakupCompleted);
                         loWeb.StockrecoBreakupAsync(FldtPayinDate, lcBenOrDpOpt, tcClientcode, tcBranchcode, tcScripcode, FldtAuctionPayinDate, FldtCloseOutPayinDate, null);
+                    }
+                    else
+                    {
+                        IsLoading = false;
+                        BtnEnableDisable(true, true);
+                        EnableDisable(true);
                     }
                 }
             }
@@ -663,6 +670,12 @@ namespace FenraTo.QuanevoData
                             loWeb = ServiceFactory.CreateQuanevoDataClient();
                             loWeb.StockrecoBreakupCompleted += new EventHandler<StockrecoBreakupCompletedEventArgs>(loWeb_StockrecoBreakupCompleted);
                             loWeb.StockrecoBreakupAsync(FldtPayinDate, lcBenOrDpOpt, tcClientcode, tcBranchcode, tcScripcode, FldtAuctionPayinDate, FldtCloseOutPayinDate, null);
+                        }
+                        else
+                        {
+                            IsLoading = false;
+                            BtnEnableDisable(true, true);
+                            EnableDisable(true);
                         }
                     }
                 }
