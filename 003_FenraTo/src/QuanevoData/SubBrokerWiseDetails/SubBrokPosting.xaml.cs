@@ -709,10 +709,10 @@ namespace FenraTo.QuanevoData.SubBrokerWiseDetails
                                 else if (result == Result.No)
                                 {
                                     lSubBrok = true;
-                                    _Exch[grdSelectionCriteria.View.FocusedRowHandle].AccountCode = lcClientCode;
-                                    _Exch[grdSelectionCriteria.View.FocusedRowHandle].CSUBBROKCODE2 = lcClientCode;
-                                    _Exch[grdSelectionCriteria.View.FocusedRowHandle].CSUBBROKCODE3 = lcClientCode;
-                                    _Exch[grdSelectionCriteria.View.FocusedRowHandle].CSUBBROKCODE4 = lcClientCode;
+                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].AccountCode = lcClientCode;
+                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].CSUBBROKCODE2 = lcClientCode;
+                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].CSUBBROKCODE3 = lcClientCode;
+                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].CSUBBROKCODE4 = lcClientCode;
 
                                     lSubBrok = false;
                                 }
@@ -1274,7 +1274,9 @@ namespace FenraTo.QuanevoData.SubBrokerWiseDetails
                 _ReportProgressDuplexProxy.getSubBrokerageCompleted += new EventHandler<ReportProgressDuplexProxy.getSubBrokerageCompletedEventArgs>(_ReportProgressDuplexProxy_getSubBrokerageCompleted);
                 _ReportProgressDuplexProxy.getSubBrokerageAsync(e.ItemInfo.Name, tnEntirebranch, tcBranchcode, lfBrokCode);
                 // The progress subscription is added after the call starts and removed once no row
-                // is "Pending". A refresh that never clears every row leaves it attached.
+                // is "Pending". It is detached first, so a new refresh does not add it twice,
+                // and Dispose detaches it too.
+                ServiceFactory.PdfGeneratedCountReceived -= _ReportProgressDuplexProxy_PdfGeneratedCountReceived;
                 ServiceFactory.PdfGeneratedCountReceived += _ReportProgressDuplexProxy_PdfGeneratedCountReceived;
 
             }
@@ -1544,6 +1546,7 @@ namespace FenraTo.QuanevoData.SubBrokerWiseDetails
                 _ReportProgressDuplexProxy.getSubBrokerageCompleted -= new EventHandler<ReportProgressDuplexProxy.getSubBrokerageCompletedEventArgs>(_ReportProgressDuplexProxy_getSubBrokerageCompleted);
                 _ReportProgressDuplexProxy = null;
             }
+            ServiceFactory.PdfGeneratedCountReceived -= _ReportProgressDuplexProxy_PdfGeneratedCountReceived;
 
             if (mOptionHistory != null)
             {
