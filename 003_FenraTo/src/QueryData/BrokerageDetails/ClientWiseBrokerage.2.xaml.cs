@@ -164,9 +164,9 @@ namespace FenraTo.QueryData.BrokerageDetails
                 {
                     var lukupEdit = (LookUpEditBase)control;
                     if (lukupEdit.IsPopupOpen)
-                        lukupEdit.ShowPopup();
-                    else
                         lukupEdit.ClosePopup();
+                    else
+                        lukupEdit.ShowPopup();
                 }
             }
         }
@@ -389,6 +389,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                     {
                         if (cbcExchange.IsEnabled)
                         {
+                            lnEntireBranch = 0;
                             tnEntireExchange = 0;
                             lcExchangeFilter = cbcExchange.Text;
                             lcBranchFilter = leBranch.Text;
