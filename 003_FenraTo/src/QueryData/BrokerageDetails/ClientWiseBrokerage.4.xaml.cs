@@ -489,10 +489,9 @@ namespace FenraTo.QueryData.BrokerageDetails
             {
                 foreach (CheckEdit cc in GetChildren<CheckEdit>(lyoutCtrl))
                 {
-                    // An unnamed control ends the whole method, not just this loop. Controls later
-                    // in the walk, and all later control types, keep their current enabled state.
+                    // An unnamed control is skipped, and the walk goes on with the next control.
                     if (string.IsNullOrWhiteSpace(cc.Name))
-                        return;
+                        continue;
 
                     // A name shorter than the prefix length makes Substring throw. The catch then
                     // logs the error and stops the remaining loops.
@@ -505,7 +504,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                 foreach (LookUpEdit ld in GetChildren<LookUpEdit>(lyoutCtrl))
                 {
                     if (string.IsNullOrWhiteSpace(ld.Name))
-                        return;
+                        continue;
 
                     if (ld.Name.Substring(0, 2) == "le")
                     {
@@ -515,7 +514,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                 foreach (ComboBoxEdit cb in GetChildren<ComboBoxEdit>(lyoutCtrl))
                 {
                     if (string.IsNullOrWhiteSpace(cb.Name))
-                        return;
+                        continue;
 
                     // cbcReportLevel is left alone so that its enabled state, as set by
                     // ChangeOption, is kept.
@@ -530,7 +529,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                 foreach (DateEdit dd in GetChildren<DateEdit>(lyoutCtrl))
                 {
                     if (string.IsNullOrWhiteSpace(dd.Name))
-                        return;
+                        continue;
 
                     if (dd.Name.Substring(0, 3) == "ddp")
                     {
@@ -541,7 +540,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                 foreach (SpinEdit sp in GetChildren<SpinEdit>(lyoutCtrl))
                 {
                     if (string.IsNullOrWhiteSpace(sp.Name))
-                        return;
+                        continue;
 
                     if (sp.Name.Substring(0, 3) == "spn")
                     {
@@ -566,10 +565,10 @@ namespace FenraTo.QueryData.BrokerageDetails
             {
                 foreach (CheckEdit cc in GetChildren<CheckEdit>(lyoutCtrl))
                 {
-                    // As in TextDisable, the first unnamed check box stops the re-enabling of all
-                    // the check boxes after it.
+                    // An unnamed check box is skipped, as in TextDisable, so every check box
+                    // that TextDisable turned off is turned on again.
                     if (string.IsNullOrWhiteSpace(cc.Name))
-                        return;
+                        continue;
 
                     if (cc.Name.Substring(0, 3) == "chk")
                     {
