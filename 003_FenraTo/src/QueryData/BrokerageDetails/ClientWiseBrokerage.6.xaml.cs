@@ -216,6 +216,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                     {
                         MessageHelper.Show("Start or End code cannot be Left Empty", "Message", ntxtFrom);
                         biClientBrok.IsBusy = false;
+                        BtnBasic.IsEnabled = true;
                         return;
                     }
                 }
@@ -285,6 +286,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                             {
                                 MessageHelper.Show("Start or End Account Names cannot be Left Empty", "Message", ctxtRange);
                                 biClientBrok.IsBusy = false;
+                                BtnBasic.IsEnabled = true;
                                 return;
                             }
                         }
@@ -294,6 +296,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                             {
                                 MessageHelper.Show("Start or End Account Code cannot be Left Empty in Uds", "Message", ctxtUdsSelection);
                                 biClientBrok.IsBusy = false;
+                                BtnBasic.IsEnabled = true;
                                 return;
                             }
                         }
