@@ -293,6 +293,7 @@ namespace FenraTo.QueryData.BrokerageDetails
             try
             {
                 gcUds.RadioButtonChecked += new EventHandler(gc_RadioButtonChecked);
+                gcUds.SearchDone -= new AppControls.LDSearchWindow.WorkDoneEventHandler(gcUds_SearchDone);
                 gcUds.SearchDone += new AppControls.LDSearchWindow.WorkDoneEventHandler(gcUds_SearchDone);
                 if (radRange.IsChecked == true && radRange.IsEnabled)
                 {
@@ -326,6 +327,7 @@ namespace FenraTo.QueryData.BrokerageDetails
             try
             {
                 gcUds.RadioButtonChecked += new EventHandler(gc_RadioButtonChecked);
+                gcUds.SearchDone -= new AppControls.LDSearchWindow.WorkDoneEventHandler(gcUds_SearchDone);
                 gcUds.SearchDone += new AppControls.LDSearchWindow.WorkDoneEventHandler(gcUds_SearchDone);
                 if (chkAccount.IsChecked == false)
                 {
