@@ -166,11 +166,13 @@ namespace FenraTo.QueryData.BrokerageDetails
 
                             _Branchcode = DeCompressor.Execute<List<Model.GetBranchMaster>>(loResult[4].ListItem);
                             leBranch.ItemsSource = _Branchcode;
-                            leBranch.Text = _Branchcode.FirstOrDefault().BRANCHCODE;
+                            if (_Branchcode.Any())
+                                leBranch.Text = _Branchcode.FirstOrDefault().BRANCHCODE;
 
                             _Regioncode = DeCompressor.Execute<List<Model.GetRegionMaster>>(loResult[5].ListItem);
                             leRegion.ItemsSource = _Regioncode;
-                            leRegion.Text = _Regioncode.FirstOrDefault().CROCODE;
+                            if (_Regioncode.Any())
+                                leRegion.Text = _Regioncode.FirstOrDefault().CROCODE;
 
                             _ZonalMaster = DeCompressor.Execute<List<Model.GetZonalMaster>>(loResult[6].ListItem);
                             cbcZone.ItemsSource = _ZonalMaster;
