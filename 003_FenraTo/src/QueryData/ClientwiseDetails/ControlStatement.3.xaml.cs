@@ -357,7 +357,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
             try
             {
                 FillDetails();
-                WndAdvSelection.Hide();
+                WndAdvSelection1.Hide();
             }
             catch (Exception exception)
             {
