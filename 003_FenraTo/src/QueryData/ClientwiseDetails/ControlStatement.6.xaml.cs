@@ -189,17 +189,19 @@ namespace FenraTo.QueryData.ClientwiseDetails
                         _Shift = true;
                     }
 
-                    switch (e.Key)
+                    switch (e.Key == Key.System ? e.SystemKey : e.Key)
                     {
                         case Key.F2:
                             FinancialScreenClick(AccountCode, AccountName, _ColumnName); break;
                         case Key.F8:
                             BasicButtons_RefreshClick(); break;
-                        // Key.W and Key.U are matched without checking Alt, so the plain letter
-                        // starts the same action as the Alt shortcut listed in ShortCutBind.
+                        // Key.W and Key.U act only with Alt held, matching the Alt shortcuts
+                        // listed in ShortCutBind.
                         case Key.W:
+                            if (!Keyboard.Modifiers.HasFlag(ModifierKeys.Alt)) break;
                             FinancialScreenClick(AccountCode, AccountName, "SpanReq"); break;
                         case Key.U:
+                            if (!Keyboard.Modifiers.HasFlag(ModifierKeys.Alt)) break;
                             DateTime Date = ddpPOADate.DateTime;
                             string POAcBr = string.Empty;
                             if (grConClientControl.SelectedItem != null)
