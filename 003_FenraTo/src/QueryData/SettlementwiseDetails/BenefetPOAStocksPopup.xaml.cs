@@ -354,7 +354,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
         private void chkEntireCompanies_Checked(object sender, RoutedEventArgs e)
         {
             if (cboCompanies != null) cboCompanies.IsEnabled = false;
-            if (_listAllCompanies.Count > 0)
+            if (_listAllCompanies != null && _listAllCompanies.Count > 0)
             {
                 List<AllCompanies> _listCompany = _listAllCompanies.Where(p => p.Firmnumber.Equals(CurrentCompany.Firmnumber)).ToList();
                 if (_listCompany.Count > 0) cboCompanies.SelectedItem = _listCompany[0];
