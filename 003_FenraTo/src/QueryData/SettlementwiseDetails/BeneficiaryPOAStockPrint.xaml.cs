@@ -91,7 +91,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             foreach (string item in ArrayNewString)
             {
                 if (item.Trim() != string.Empty)
-                    if (!_OldString.Contains(item))
+                    if (!_OldString.Split(',').Any(p => p.Trim() == item.Trim()))
                         _FinalString += string.Format(",{0}", item);
             }
 
@@ -355,6 +355,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     navCrud.EnableButton(ButtonType.OK, false);
 
                     var poastckpa = (BeneficiaryPOAStockEntity)LayoutRoot.DataContext;
+                    string lcPerPOA = poastckpa.PerPOAString, lcPOA = poastckpa.POAString, lcDemat = poastckpa.DematString;
                     poastckpa.tnEntirescrips = _BenefetPOAStocksPopup.objBeneficiaryPOAStock.tnEntirescrips;
                     poastckpa.tcStartscripcode = _BenefetPOAStocksPopup.objBeneficiaryPOAStock.tcStartscripcode;
                     poastckpa.tcEndscripcode = _BenefetPOAStocksPopup.objBeneficiaryPOAStock.tcEndscripcode;
@@ -527,6 +528,8 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     if (tnEntireproduct == 0 && string.IsNullOrWhiteSpace(tcProductcode))
                     {
                         MessageHelper.Show("Product has not been selected");
+                        poastckpa.PerPOAString = lcPerPOA; poastckpa.POAString = lcPOA; poastckpa.DematString = lcDemat;
+                        navCrud.EnableButton(ButtonType.OK, true);
                         return;
                     }
                     if (!string.IsNullOrWhiteSpace(tcProductcode) && tcProductcode.Length > 0)
@@ -541,6 +544,11 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                             txtFileName.Text = txtFileName.Text + "|" + "WINDOW PREVIEW";
                             objQuanevo.getBeneficiaryPOADosFileCompleted += new EventHandler<getBeneficiaryPOADosFileCompletedEventArgs>(objQuanevo_getBeneficiaryPOADosFileCompleted);
                             objQuanevo.getBeneficiaryPOADosFileAsync(txtFileName.Text, poastckpa.SendOptionTo, System.Convert.ToInt32(spNoOfCopies.EditValue), CurrentCompany.Telnofen, poastckpa.ExchangeName, poastckpa.DPCode, poastckpa.DPID, poastckpa.StartDate, poastckpa.EndDate, poastckpa.POADate, poastckpa.MarketRateDate, poastckpa.StartCode, poastckpa.EndCode, " ", 1, 0, " ", poastckpa.POAString, poastckpa.DematString, poastckpa.EntireExchange, poastckpa.EntireDP, poastckpa.EntireDate, poastckpa.EntireClients, poastckpa.LASClients, poastckpa.LASValuations, poastckpa.IlliquidCriteria, poastckpa.IlliquidDate, poastckpa.PerPOAString, poastckpa, poastckpa.tnEntirescrips, poastckpa.tcStartscripcode, poastckpa.tcEndscripcode, tnEntireproduct, tcProductcode, poastckpa.tnSebimtfclients, null);
+                        }
+                        else
+                        {
+                            poastckpa.PerPOAString = lcPerPOA; poastckpa.POAString = lcPOA; poastckpa.DematString = lcDemat;
+                            navCrud.EnableButton(ButtonType.OK, true);
                         }
                     }
                     else
@@ -892,7 +900,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             _BenefetPOAStocksPopup.IsLoading = false;
             navCrud.EnableButton(ButtonType.OK, true);
 
-            if (cboSendOutputto.Text.ToUpperInvariant() == "WINDOW PREVIEW")
+            if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && cboSendOutputto.Text.ToUpperInvariant() == "WINDOW PREVIEW")
             {
                 var poastocks = (BeneficiaryPOAStockEntity)LayoutRoot.DataContext;
                 DeCompressor.UnZipFile(e.Result, ".xml");
