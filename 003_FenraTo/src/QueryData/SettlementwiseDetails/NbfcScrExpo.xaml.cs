@@ -231,6 +231,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     }
 
                 }
+                lcUdsSelection = string.Empty;
                 if (ctxtUdsSelection.Text != "")
                 {
                     lcUdsSelection = "And Ldfibs.Oowncode in('" + ctxtUdsSelection.Text.Replace("'", "''").Replace(",", "','") + "')";
@@ -489,12 +490,14 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 if (lcMsg != "")
                 {
                     AppControls.MessageHelper.Show("Please Select " + lcMsg);
+                    ResetPrintBusy();
                     return;
                 }
                 if (ddpFrom.DisplayText == "" || ddpEndto.DisplayText == "" || ddpMkt.DisplayText == "")
                 {
                     AppControls.MessageHelper.Show("Start or End or Market Date cannot be left empty");
                     grConnbfcscripData.ItemsSource = null;
+                    ResetPrintBusy();
                     return;
                 }
                 DateTime asondate = DateTime.ParseExact(Helper.year4Dig(ddpFrom.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
@@ -503,6 +506,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 {
                     AppControls.MessageHelper.Show("From Date can not be greater than To Date");
                     grConnbfcscripData.ItemsSource = null;
+                    ResetPrintBusy();
                     return;
                 }
                 if (!(Helper.DateCheck(ddpFrom, ddpFrom, CurrentCompany.Startdate, CurrentCompany.Enddate))) return;
@@ -576,6 +580,14 @@ namespace FenraTo.QueryData.SettlementwiseDetails
             }
         }
         #endregion 
+
+        private void ResetPrintBusy()
+        {
+            biNbfcSingle.IsBusy = false;
+            cboOutPut.IsEnabled = true;
+            spnCopies.IsEnabled = true;
+            ctxtFilename.IsEnabled = true;
+        }
 
         #region GridColumnGenerator
         /// <summary>
