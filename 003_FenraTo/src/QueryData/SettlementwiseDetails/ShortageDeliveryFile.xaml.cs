@@ -418,7 +418,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 
             // The user state is the combo text passed at call time, so these literals must match
             // the combo's wording, including case.
-            if (e.UserState.Equals("Window Preview"))
+            if (e.UserState.Equals("Window Preview") && DeCompressor.ErrorHandle(e.Error, string.Empty))
             {
                 string FileName = e.Result.ZipName;
                 if (!string.IsNullOrWhiteSpace(FileName))
@@ -588,6 +588,9 @@ namespace FenraTo.QueryData.SettlementwiseDetails
         {
             objQuanevo.getBrokTallyDosFileCompleted -= new EventHandler<getBrokTallyDosFileCompletedEventArgs>(objQuanevo_getBrokTallyDosFileCompleted);
             biPrintPropertiesView.IsBusy = false;
+
+            if (!DeCompressor.ErrorHandle(e.Error, string.Empty))
+                return;
 
             // A result name that is only ".XML" means the server found no rows, so no file is
             // created or printed.
