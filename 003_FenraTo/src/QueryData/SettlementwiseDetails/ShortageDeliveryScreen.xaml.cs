@@ -1179,14 +1179,15 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 				this.gridprobablebreakup2.ShowLoadingPanel = false;
 				this.navCrud.EnableButton(ButtonType.Excel, true);
 				this.navCrud.EnableButton(ButtonType.Print, true);
-				if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<ProbableShortageDeliveryGrid>>(e.Result, out this.listprobable, false, "", string.Empty))
+				List<ProbableShortageDeliveryGrid> listBreakup2;
+				if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<ProbableShortageDeliveryGrid>>(e.Result, out listBreakup2, false, "", string.Empty))
 				{
 					this._objShortageDeliveryEntity.ZipFileName_2 = e.Result.ZipName;
-					this.listprobable.ForEach(delegate(ProbableShortageDeliveryGrid x)
+					listBreakup2.ForEach(delegate(ProbableShortageDeliveryGrid x)
 					{
 						x.GridExpand = false;
 					});
-					this.gridprobablebreakup2.ItemsSource = this.listprobable;
+					this.gridprobablebreakup2.ItemsSource = listBreakup2;
 					this.gridprobablebreakup2.SelectedItem = null;
 				}
 				else
@@ -1210,14 +1211,15 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 				this.gridprobablebreakup.ShowLoadingPanel = false;
 				this.navCrud.EnableButton(ButtonType.Excel, true);
 				this.navCrud.EnableButton(ButtonType.Print, true);
-				if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<ProbableShortageDeliveryGrid>>(e.Result, out this.listprobable, false, "", string.Empty))
+				List<ProbableShortageDeliveryGrid> listBreakup;
+				if (DeCompressor.ErrorHandle(e.Error, "", null, "") && DeCompressor.Execute<List<ProbableShortageDeliveryGrid>>(e.Result, out listBreakup, false, "", string.Empty))
 				{
 					this._objShortageDeliveryEntity.ZipFileName_1 = e.Result.ZipName;
-					this.listprobable.ForEach(delegate(ProbableShortageDeliveryGrid x)
+					listBreakup.ForEach(delegate(ProbableShortageDeliveryGrid x)
 					{
 						x.GridExpand = false;
 					});
-					this.gridprobablebreakup.ItemsSource = this.listprobable;
+					this.gridprobablebreakup.ItemsSource = listBreakup;
 					this.gridprobablebreakup.SelectedItem = null;
 				}
 				else
