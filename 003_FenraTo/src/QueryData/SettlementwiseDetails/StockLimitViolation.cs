@@ -282,7 +282,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 lcDataType = "C|C|N4|N|N|N4|N|N4|N|N4|N|N4|N4|N|N4|N|N4|N|N4";
 
                 lcFieldName = "ScripCode|Scripname|Marginbenefit|Paidupcapital|ScripQty|PercofholdPUCC|SharesinBen|PercofSharesinBen|SharesinNBFCBen|" +
-                             "PercofSharesinNBFCBen|POAStock|nFreePoabvalue |PercPOAStock|SharesinCollateral|PercofCollat|NBFCCollatqty|PerofNBFCCollatqty|" +
+                             "PercofSharesinNBFCBen|POAStock|nFreePoabvalue|PercPOAStock|SharesinCollateral|PercofCollat|NBFCCollatqty|PerofNBFCCollatqty|" +
                              "TotalStock|PercofTotalStock";
 
                 lcColumnVisible = "Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y";
@@ -396,7 +396,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     {
                         loReport = ServiceFactory.CreateMyReportsClient();
                         loReport.getStockLimitViolationCompleted += new EventHandler<ReportDataProxy.getStockLimitViolationCompletedEventArgs>(loReport_getStockLimitViolationCompleted);
-                        loReport.getStockLimitViolationAsync(ccboFirm.DisplayText, tdPOAdate, tnIgnorefirm, lcNBFCfirm, tnChkAscendingorder, lcOrderby);
+                        loReport.getStockLimitViolationAsync(ccboFirm.DisplayText.Replace(";", ","), tdPOAdate, tnIgnorefirm, lcNBFCfirm, tnChkAscendingorder, lcOrderby);
                     }
                     else
                     {
@@ -404,7 +404,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                         mObjList.getStockLimitVioDosFileCompleted += new EventHandler<getStockLimitVioDosFileCompletedEventArgs>(mObjList_getStockLimitVioDosFileCompleted);
                         // The last argument is the first 10 characters of the date editor's value
                         // as a string, the same text the preview report gets as pdPoaDate.
-                        mObjList.getStockLimitVioDosFileAsync(ccboFirm.DisplayText, tdPOAdate, tnIgnorefirm, lcNBFCfirm, lcFilename, tnCopies, Convert.ToString(CurrentCompany.Telnofen), tnChkAscendingorder, lcOrderby, tnTurnoverperc, lcPrintOption.ToUpperInvariant(), ddpPoaDate.EditValue.ToString().Substring(0, 10));
+                        mObjList.getStockLimitVioDosFileAsync(ccboFirm.DisplayText.Replace(";", ","), tdPOAdate, tnIgnorefirm, lcNBFCfirm, lcFilename, tnCopies, Convert.ToString(CurrentCompany.Telnofen), tnChkAscendingorder, lcOrderby, tnTurnoverperc, lcPrintOption.ToUpperInvariant(), ddpPoaDate.EditValue.ToString().Substring(0, 10));
 
                     }
                 }
