@@ -120,11 +120,11 @@ namespace FenraTo.QueryData.SettlementwiseDetails
 
                     return;
                     }
-                // Index 0 is Print. Every other output needs a file name and at least one copy
-                // before the report starts.
+                // Index 0 is Print. Every other output needs at least one copy before the report
+                // starts, and File (index 1) also needs a file name.
                 if (cboOutPut.SelectedIndex != 0)
                     {
-                    if (string.IsNullOrWhiteSpace(ctxtFilename.Text))
+                    if (cboOutPut.SelectedIndex == 1 && string.IsNullOrWhiteSpace(ctxtFilename.Text))
                         {
                         MessageHelper.Show("Enter Output File name");
 
