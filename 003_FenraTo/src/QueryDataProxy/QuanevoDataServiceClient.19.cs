@@ -40,7 +40,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
         }
 
