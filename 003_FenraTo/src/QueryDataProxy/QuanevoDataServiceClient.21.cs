@@ -246,6 +246,7 @@ namespace FenraTo.QueryDataProxy {
                     {
                         BLL.bllstocklimitviolation objLimitstocklimitviolation = new BLL.bllstocklimitviolation(this.CurrentUserObj);
                         objClientInfoResult = objLimitstocklimitviolation.GetFirm(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
                     }
                     else
                     {
@@ -339,6 +340,7 @@ namespace FenraTo.QueryDataProxy {
                     {
                         BLL.bllBillDataGeneration objBillDataGeneration = new BLL.bllBillDataGeneration(this.CurrentUserObj);
                         objClientInfoResult = objBillDataGeneration.getSelectionDetails(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
                     }
                     else
                     {
