@@ -321,7 +321,7 @@ namespace FenraTo.Rakshak
         {
             if (e.NewValue != null)
             {
-                if (timer == null)
+                if (timer == null && (bool)e.NewValue == false)
                     return;
 
                 if ((bool)e.NewValue == false)
@@ -332,7 +332,7 @@ namespace FenraTo.Rakshak
                 else
                 {
                     timer = new System.Windows.Forms.Timer();
-                    timer.Interval = new TimeSpan(0, 0, Convert.ToInt16(spinSeconds.Text)).Seconds;
+                    timer.Interval = (int)new TimeSpan(0, 0, Convert.ToInt16(spinSeconds.Text)).TotalMilliseconds;
                     timer.Tick += new EventHandler(timer_Tick);
                     timer.Start();
                 }
@@ -375,6 +375,8 @@ namespace FenraTo.Rakshak
                     getClientlisttable myItemss = UdsSearch.GridControl.SelectedItem as getClientlisttable;
                     txtClientName.Text = myItemss.FIBSACCT;
                     cboClientCode.Text = myItemss.OOWNCODE;
+                    tcClientCode = myItemss.OOWNCODE;
+                    tcBranch = myItemss.BRCODE;
                 }
                 this.Dispatcher.BeginInvoke(() => { dtpTransactionDate.Focus(); });
             }
@@ -489,6 +491,7 @@ namespace FenraTo.Rakshak
 
                 if (timer != null)
                 {
+                    timer.Tick -= timer_Tick;
                     timer.Tick += new EventHandler(timer_Tick);
                     timer.Start();
                 }
