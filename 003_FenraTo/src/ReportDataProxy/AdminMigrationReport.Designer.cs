@@ -501,7 +501,7 @@ namespace FenraTo.ReportDataProxy {
         }
         public string tcDormantAccfile {
             get {
-                return ((string)(this.results[0]));
+                return ((string)(this.results[1]));
             }
         }
         public getDormantaccountdetailsCompletedEventArgs(object[] results, System.Exception error, bool cancelled, object userState) : base(error, cancelled, userState) {
