@@ -215,11 +215,15 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                                         else if (dtres != null && dtres.Columns.Contains("hdrCode") && dtres.Rows.Count > 0)
                                             responseString = ((string[])dtres.Rows[0]["hdrCode"])[0];
                                         // Both exchanges are cut at "lastWeekDay" here, unlike the
-                                        // holdings loop where BSE is cut at "hdrStatus". Moving
-                                        // keys in the reply breaks this slice.
-                                        string actualResponse = response.Substring(response.IndexOf("holdingData") + 13, response.IndexOf("lastWeekDay") - response.IndexOf("holdingData") - 15);
+                                        // holdings loop where BSE is cut at "hdrStatus". A reply
+                                        // without these keys gives no rows.
+                                        string actualResponse = string.Empty;
+                                        int holdIdx = response.IndexOf("holdingData");
+                                        int cutLen = response.IndexOf("lastWeekDay") - holdIdx - 15;
+                                        if (holdIdx >= 0 && cutLen >= 0)
+                                            actualResponse = response.Substring(holdIdx + 13, cutLen);
 
-                                        dtres = new bllBeneficiaryHolding(loOwner.currUserobj).NewtonsoftConvert(actualResponse);
+                                        dtres = string.IsNullOrEmpty(actualResponse) ? null : new bllBeneficiaryHolding(loOwner.currUserobj).NewtonsoftConvert(actualResponse);
                                         // Nil-upload replies are merged but never added to
                                         // mContainer.
                                         if (dtres != null && dtres.Rows.Count > 0)
