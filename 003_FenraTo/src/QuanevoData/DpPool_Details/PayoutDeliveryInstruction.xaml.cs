@@ -198,8 +198,9 @@ namespace FenraTo.QuanevoData.DpPool_Details
 
                 }
 
-                // Called on focus loss rather than on selection, so Depository and the exchange
-                // text must already hold the current choice for the filter to match.
+                // Called on focus loss and after an exchange change rather than on DP selection,
+                // so Depository and the exchange text must already hold the current choice for
+                // the filter to match.
                 ctxtLastSlip.Text = Convert.ToString(lan);
             }
         }
@@ -230,6 +231,7 @@ namespace FenraTo.QuanevoData.DpPool_Details
                 string[] lestrings = lestring.Split('~');
                 ccboExchange.Text = lestrings[0];
                 Operation = lestrings[1];
+                leDpDetails_LostFocus(null, null);
             }
         }
 
