@@ -186,6 +186,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
                 string[] arr = _str.Split('~');
                 ccboExchange.Text = arr[0];
                 Operation = arr[1];
+                leDpDetails_LostFocus(null, null);
                 _str = null;
                 arr = null;
             }
@@ -253,6 +254,8 @@ namespace FenraTo.QuanevoData.DpPool_Details.InterDepositoryInstruction
         private void leDpDetails_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
             GetInterSettlementTransfer _depository = leDpDetails.SelectedItem as GetInterSettlementTransfer;
+            if (_depository == null)
+                return;
             leDpDetails.Text = _depository.CDPCODE;
             ctxtDPName.Text = _depository.DepositoryName;
             Depository = _depository.CDepository;
