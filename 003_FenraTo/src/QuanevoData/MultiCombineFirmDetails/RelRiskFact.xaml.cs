@@ -209,9 +209,9 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             // option's display name must stay exactly as written here.
             if (cboSelectionCriteria.Text.Contains("Product Group"))
             {
-                // Adds to the existing value rather than setting it, so repeated refreshes with
-                // "Product Group" selected keep increasing tnAngleselection; any other selection
-                // resets it to 1.
+                // Product Group adds one to the base value of 1 used without it, so repeated
+                // refreshes send the same Angleselection.
+                tnAngleselection = 1;
                 tnAngleselection = 1 + tnAngleselection;
                 tnProductgroup = 1;
             }
