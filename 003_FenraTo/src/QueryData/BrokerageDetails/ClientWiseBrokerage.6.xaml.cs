@@ -385,6 +385,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                         DosEnableDisable(true);
                         ControlEnable();
                         biClientBrok.IsBusy = false;
+                        BtnBasic.IsEnabled = true;
                         ctxtFilename.IsReadOnly = false;
                         cboOutPut.IsReadOnly = false;
                         MyExtendedMethods.BeginInvoke(Dispatcher, abc ?? (abc = delegate
