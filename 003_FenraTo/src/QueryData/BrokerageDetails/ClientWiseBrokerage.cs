@@ -273,6 +273,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                         gcUds.molSelectedItems = new Dictionary<string, object>();
                     GridUDSRangeColumnGenerator();
                     gcUds.RadioButtonChecked += new EventHandler(gc_RadioButtonChecked);
+                    gcUds.SearchDone -= new AppControls.LDSearchWindow.WorkDoneEventHandler(gcUds_SearchDone);
                     gcUds.SearchDone += new AppControls.LDSearchWindow.WorkDoneEventHandler(gcUds_SearchDone);
                     gcUds.Closed += new EventHandler(SrchData_Closed);
                     gcUds.ShowDialog();
