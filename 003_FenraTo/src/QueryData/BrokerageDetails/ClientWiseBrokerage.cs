@@ -579,10 +579,9 @@ namespace FenraTo.QueryData.BrokerageDetails
                         {
                             if (lvSelectedData.NSelect)
                             {
-                                // Substring test on the joined text. A code that is a prefix or
-                                // part of one already listed, such as "A1" inside "A10", is
-                                // treated as present and skipped.
-                                bool checking = ctxtUdsSelection.Text.Contains(lvSelectedData.OOWNCODE);
+                                // Whole-code test on the listed codes, so "A1" is still added
+                                // when "A10" is already listed.
+                                bool checking = ctxtUdsSelection.Text.Split(',').Contains(lvSelectedData.OOWNCODE);
                                 if (!checking)
                                 {
                                     lsCodechk = lsCodechk + lvSelectedData.OOWNCODE + ",";
