@@ -205,7 +205,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     if (ntxtFrom.Text == string.Empty || ntxtTo.Text == string.Empty)
                     {
                         AppControls.MessageHelper.Show("Start or End code cannot be Left Empty");
-                        biNbfcSingle.IsBusy = false;
+                        ResetPrintBusy();
                         return;
                     }
                 }
@@ -216,7 +216,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                         if (ctxtRange.Text == string.Empty || ctxtRangeTo.Text == string.Empty)
                         {
                             AppControls.MessageHelper.Show("Start or End Account Names cannot be Left Empty");
-                            biNbfcSingle.IsBusy = false;
+                            ResetPrintBusy();
                             return;
                         }
                     }
@@ -225,7 +225,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                         if (ctxtUdsSelection.Text == string.Empty)
                         {
                             AppControls.MessageHelper.Show("Start or End Account Code cannot be Left Empty in Uds");
-                            biNbfcSingle.IsBusy = false;
+                            ResetPrintBusy();
                             return;
                         }
                     }
@@ -263,7 +263,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     {
                         AppControls.MessageHelper.Show("File Name cannot be left empty");
                         ControlEnable();
-                        biNbfcSingle.IsBusy = false;
+                        ResetPrintBusy();
                         ctxtFilename.IsReadOnly = false;
                         cboOutPut.IsReadOnly = false;
                         Dispatcher.BeginInvoke(() => ctxtFilename.Focus());
