@@ -892,11 +892,11 @@ namespace FenraTo.QueryData.ScripwiseDetails {
         {
             try
             {
-                dtTransaction.IsEnabled = false;
                 List<Model.BillDataGenerationEntity> _GenerateBillEntity = _listBillDataGenerationEntity.Where(p => p.SelectExchange.Equals(true)).
                                                                     OrderBy(x => x.OrderFlag).ToList();
                 if (_GenerateBillEntity.Count > 0)
                 {
+                    dtTransaction.IsEnabled = false;
                     myFlipper.StartTimer();
                     ButCrud.EnableButton(ButtonType.Refresh, false);
                     if (_GenerateBillEntity[0].GenComContNo && !chkProceeGlobalBillData.IsChecked.Value)
@@ -908,8 +908,8 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                             {
                                 item._gcLicval = Convert.ToString(((App)System.Windows.Application.Current).lcLicVal);
                                 item.myCondition = Helper.MyCondition();
+                                listBillDataGenerationComContEntity.Add(item);
                             }
-                            listBillDataGenerationComContEntity.Add(item);
                         }
                         if (listBillDataGenerationComContEntity.Count > 0)
                         {
@@ -976,8 +976,11 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                 {
                     IsLoading = false;
                     myFlipper.StopTimer();
-                    DeCompressor.Execute<List<Model.BillDataGenerationEntity>>(e1.Result, out _listSavedEntity, true);
-                    MessageHelper.Show("Settings Saved Successfully.");
+                    if (DeCompressor.ErrorHandle(e1.Error))
+                    {
+                        DeCompressor.Execute<List<Model.BillDataGenerationEntity>>(e1.Result, out _listSavedEntity, true);
+                        MessageHelper.Show("Settings Saved Successfully.");
+                    }
                 };
                 objService.CreateXMLfileAsync(BillDataSerialize, false);
             }
@@ -1478,7 +1481,8 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             bolValidate = false;
             int CurPos = 0;
             int LastPos = _objBillDataGenerationEntity.Count();
-            bolValidate = ValidateFormControls(_objBillDataGenerationEntity[CurPos]);
+            CurPos = NextValidPos(_objBillDataGenerationEntity, CurPos);
+            bolValidate = CurPos < LastPos;
             if (bolValidate)
             {
                 
@@ -1497,8 +1501,8 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                             _objBillDataGenerationEntity[CurPos].RowStatus = _Error.Result;
                             gridSettlement.RefreshData();
                         }
+                        CurPos = NextValidPos(_objBillDataGenerationEntity, CurPos + 1);
                         ProcessComp();
-                        CurPos++;
                         if (CurPos < LastPos)
                         {
                             UserState = string.Format("{0}-{1}-{2}", _objBillDataGenerationEntity[CurPos].ExchangeName, _objBillDataGenerationEntity[CurPos].GroupCode, _objBillDataGenerationEntity[CurPos].Settlement);
@@ -1507,9 +1511,10 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                     }
                     else
                     {
-                        _objBillDataGenerationEntity[CurPos].RowStatus = Convert.ToString(_Error.Error.Message);
+                        _objBillDataGenerationEntity.Where(x => x.RowStatus == "Processing......").ToList().ForEach(x => { x.RowStatus = Convert.ToString(_Error.Error.Message); EnableControls(true, x); });
+                        IsLoading = false;
+                        myFlipper.StopTimer();
                         dtTransaction.IsEnabled = true;
-                        EnableControls(true, _objBillDataGenerationEntity[CurPos]);
                         ButCrud.EnableButton(ButtonType.Refresh, true);
                         gridSettlement.IsEnabled = true;
                         gridSettlement.RefreshData();
@@ -1523,11 +1528,27 @@ namespace FenraTo.QueryData.ScripwiseDetails {
             }
             else
             {
-                EnableControls(true, _objBillDataGenerationEntity[CurPos]);
+                IsLoading = false;
+                myFlipper.StopTimer();
+                dtTransaction.IsEnabled = true;
                 ButCrud.EnableButton(ButtonType.Refresh, true);
                 gridSettlement.IsEnabled = true;
             }
             return bolValidate;
+        }
+
+        /// <summary>
+        /// Returns the first row from pos on that passes form validation, or the list count when
+        /// none does. Rows that fail are re-enabled and keep the status the validation gave them.
+        /// </summary>
+        private int NextValidPos(List<Model.BillDataGenerationEntity> list, int pos)
+        {
+            while (pos < list.Count && !ValidateFormControls(list[pos]))
+            {
+                EnableControls(true, list[pos]);
+                pos++;
+            }
+            return pos;
         }
 
         /// <summary>
@@ -1863,7 +1884,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                 IsLoading = false;
                 myFlipper.StopTimer();
                 dtTransaction.IsEnabled = true;
-                EnableControls(true, this._objBillDataGenerationEntity);
+                _listBillDataGenerationEntity.Where(p => p.SelectExchange).ToList().ForEach(x => EnableControls(true, x));
                 ButCrud.EnableButton(ButtonType.Refresh, true);
                 gridSettlement.IsEnabled = true;
                 CreateTabs();
@@ -1989,7 +2010,8 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                         PostingEnable1 = false
                     };
                     LayoutRoot.DataContext = _objBillDataGenerationEntity;
-                    gridSettlement.ItemsSource = _objBillDataGenerationEntity;
+                    _listBillDataGenerationEntity = new List<Model.BillDataGenerationEntity>();
+                    gridSettlement.ItemsSource = _listBillDataGenerationEntity;
                     dtTransaction.Focus();
                 }
                 chkRunTurnBrok.IsEnabled = false;
@@ -2016,6 +2038,14 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                 myFlipper.StopTimer();
                 CreateTabs();
             }
+            else
+            {
+                _listBillDataGenerationEntity.Where(x => x.RowStatus == "Processing......").ToList().ForEach(x => x.RowStatus = DeCompressor.ErrorHandleMessage(e.Error));
+                gridSettlement.RefreshData();
+                gridSettlement.IsEnabled = true;
+                myFlipper.StopTimer();
+            }
+            dtTransaction.IsEnabled = true;
         }
 
         #endregion Web Services
