@@ -752,9 +752,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                                     _objUltimateStatusDeliveryCriteria.ScripFilter = SetZoomClientCode;
                                 }
 		                    }
-                            // Appends ",BrCode;" to the current code so the service receives the
-                            // same code,branch; form as a prepared list.
-                            _objUltimateStatusDeliveryCriteria.ClientFilter = _objUltimateStatusDeliveryCriteria.OOWNCODE = _objUltimateStatusDeliveryCriteria.OOWNCODE + "," + _objUltimateStatusDeliveryCriteria.BrCode + ";";
+                            // Appends ",BrCode;" to the parent's plain code so the service receives the
+                            // same code,branch; form as a prepared list, on every OK click.
+                            _objUltimateStatusDeliveryCriteria.ClientFilter = _objUltimateStatusDeliveryCriteria.OOWNCODE = _UltimateDeliveryStatus.objUltimateStatusDeliveryCriteria.OOWNCODE + "," + _objUltimateStatusDeliveryCriteria.BrCode + ";";
 	                    }
 	                    else if (_objUltimateStatusDeliveryCriteria.FormType == FormTypeName.Dealer)
 	                    {
