@@ -116,11 +116,11 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             grdBrok3.ItemsSource = grdBrok1.ItemsSource = grdBrok2.ItemsSource = null;
             if (UpdateTabIndicator != null)
                 UpdateTabIndicator(DashBoardForms.BrokerageDashBoard, PageStatus.Loading);
+            // Removing the handler from the previous client keeps its late replies from binding
+            // stale rows when this method runs again before they arrive.
+            if (loWebSrv != null)
+                loWebSrv.GetTurnoverCompleted -= new EventHandler<GetTurnoverCompletedEventArgs>(loWebSrv_GetTurnoverCompleted);
             loWebSrv = ServiceFactory.CreateMISReportsClient();
-            // Removing the handler before adding it keeps a single subscription when this method
-            // runs again. Without the removal, every reload would fire the handler once more per
-            // completed call.
-            loWebSrv.GetTurnoverCompleted -= new EventHandler<GetTurnoverCompletedEventArgs>(loWebSrv_GetTurnoverCompleted);
             loWebSrv.GetTurnoverCompleted += new EventHandler<GetTurnoverCompletedEventArgs>(loWebSrv_GetTurnoverCompleted);
             // 1012 and 1013 select the two report layouts. The last argument, "Brok1" or "Brok2",
             // comes back as e.UserState and decides which grid the result goes to.
