@@ -457,7 +457,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
                 else if (DeCompressor.ErrorHandle(vError) && DeCompressor.Execute(vResult, out dataSource, false))
                 {
                     grdDashBoard.ItemsSource = dataSource;
-                    if (Convert.ToString(vUserState) == "NSDL_Holding" && (dataSource != null && dataSource.Count > 0))
+                    if (Convert.ToString(vUserState) == DashBoardForms.DashBoard_NSDL.ToString() && (dataSource != null && dataSource.Count > 0))
                     {
                         // Holdings rows are grouped by CSTRING_28, which the NSDL holdings layout
                         // captions as "Holding Description".
