@@ -327,12 +327,16 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             ClearControls();
             if (!string.IsNullOrWhiteSpace(ClientCode))
             {
-                if (_QuanevoProxy == null) _QuanevoProxy = ServiceFactory.CreateQuanevoDataClient();
+                if (_QuanevoProxy == null)
+                {
+                    _QuanevoProxy = ServiceFactory.CreateQuanevoDataClient();
+                    // The misc and IVR handlers are attached once per proxy and detached in Dispose, so a
+                    // second load before the first reply cannot run them twice and drop the newer reply.
+                    _QuanevoProxy.getMiscDetailsCompleted += new EventHandler<getMiscDetailsCompletedEventArgs>(_QuanevoProxy_getMiscDetailsCompleted);
+                    _QuanevoProxy.IVRLogDetailsCompleted += new EventHandler<IVRLogDetailsCompletedEventArgs>(_QuanevoProxy_IVRLogDetailsCompleted);
+                }
 
                 base.IsLoading = true;
-                // Subscribed before the async call so the completion cannot be missed. The handler
-                // removes itself, so the subscription lasts for one call only.
-                _QuanevoProxy.getMiscDetailsCompleted += new EventHandler<getMiscDetailsCompletedEventArgs>(_QuanevoProxy_getMiscDetailsCompleted);
                 _QuanevoProxy.getMiscDetailsAsync(ClientCode, MISCDataContext, null);
 
                 // These dates use the same dd/MM/yyyy format rule as the double-click handler, and
@@ -343,14 +347,12 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
                 // CDSLCode and NSDLCode are public fields the host sets before this call. They are
                 // sent exactly as they are, including when they are empty.
                 _QuanevoProxy.IVRLogDetailsAsync(lcStDate, lcEdDate, ClientCode, CDSLCode, NSDLCode, null);
-                _QuanevoProxy.IVRLogDetailsCompleted += new EventHandler<IVRLogDetailsCompletedEventArgs>(_QuanevoProxy_IVRLogDetailsCompleted);
             }
         }
 
         void _QuanevoProxy_IVRLogDetailsCompleted(object sender, IVRLogDetailsCompletedEventArgs e)
         {
             
-            _QuanevoProxy.IVRLogDetailsCompleted -= new EventHandler<IVRLogDetailsCompletedEventArgs>(_QuanevoProxy_IVRLogDetailsCompleted);
             List<ListContainer> contractResult = new List<ListContainer>();
             // ErrorHandle must succeed first. Only then is the payload unpacked into
             // contractResult.
@@ -565,7 +567,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             // The loading flag is reset before the try block, so it clears even when unpacking the
             // result throws.
             base.IsLoading = false;
-            _QuanevoProxy.getMiscDetailsCompleted -= new EventHandler<getMiscDetailsCompletedEventArgs>(_QuanevoProxy_getMiscDetailsCompleted);
 
             try
             {
