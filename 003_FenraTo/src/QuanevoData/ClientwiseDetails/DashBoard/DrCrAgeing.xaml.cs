@@ -320,7 +320,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DashBoard
             this.lbPayReq = true;
             this.CompleteChk(this.lbAgeing, this.lbChqBon, this.lbPayReq);
 
-            _Proxy.LDGridDataCompleted -= new EventHandler<LDGridDataCompletedEventArgs>(_Proxy_LDGridDataCompleted);
+            ((DayToDayServiceClient)sender).LDGridDataCompleted -= new EventHandler<LDGridDataCompletedEventArgs>(_Proxy_LDGridDataCompleted);
             List<PayReqCliBank> mlresult = new List<PayReqCliBank>();
 
             // There is no try/catch here, unlike the other two handlers, so an exception from the
