@@ -636,6 +636,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
 
                     }
                 }
+                else
+                    Sendmail = false;
 
                 if (_PrintOptionsSC.OutputIndex == 2)
                 {
@@ -724,6 +726,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.BrokingStatement
                     MessageHelper.Show(ex.Message, "Error");
                 }
             }
+            else
+                Sendmail = false;
         }
 
         void dwnldEng_DownloadFileCompleted(string DownloadFile)
