@@ -285,17 +285,22 @@ namespace FenraTo.MasterProxy {
                 outcome.Call = this;
                 outcome._Exception = null;
                 outcome.mResult = null;
+                outcome.RoleButton = Client.RoleButton;
                 try {
                     if (Client.TwoTier) {
                         // RoleButtonArrey is passed by ref and then copied into RoleButton; an
                         // exception skips the copy, leaving the old list in place.
                         outcome.mResult = new BLL.bllTerminal(Client.CurrentUserObj).insertfilefetch(lnRecNo, tcCalledfor, ref Client.RoleButtonArrey, CurrCRUDState);
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                        outcome.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                        Client.RoleButton = outcome.RoleButton;
                     } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
-                        // The remote out parameter writes Client.RoleButton directly, the same
-                        // shared field used by the terminal and state-account lookups.
-                        outcome.mResult = proxy.insertfilefetch(lnRecNo, tcCalledfor, out Client.RoleButton, CurrCRUDState);
+                        // The remote out parameter goes to a local list kept in this call's
+                        // Outcome, and is then copied into the shared Client.RoleButton.
+                        System.Collections.Generic.List<string> roleButton;
+                        outcome.mResult = proxy.insertfilefetch(lnRecNo, tcCalledfor, out roleButton, CurrCRUDState);
+                        outcome.RoleButton = roleButton;
+                        Client.RoleButton = roleButton;
                     }
                 } catch (System.Exception ex) {
                     outcome._Exception = ex;
@@ -307,9 +312,10 @@ namespace FenraTo.MasterProxy {
                 public InsertfilefetchCall Call;
                 public System.Exception _Exception;
                 public Model.clsZipFile mResult;
+                public System.Collections.Generic.List<string> RoleButton;
                 
                 public void Raise() {
-                    if (Call.Client.insertfilefetchCompleted != null) Call.Client.insertfilefetchCompleted(Call.Client, new insertfilefetchCompletedEventArgs(new object[]{mResult, Call.Client.RoleButton}, _Exception, false, Call.userState));
+                    if (Call.Client.insertfilefetchCompleted != null) Call.Client.insertfilefetchCompleted(Call.Client, new insertfilefetchCompletedEventArgs(new object[]{mResult, RoleButton}, _Exception, false, Call.userState));
                 }
             }
         }
@@ -447,17 +453,22 @@ namespace FenraTo.MasterProxy {
                 // vCount starts at 0, so a failed call reports a count of zero along with the
                 // exception.
                 outcome.vCount = 0;
+                outcome.RoleButton = Client.RoleButton;
                 try {
                     if (Client.TwoTier) {
                         // The local path takes vCount and the role array by ref, and the copy into
                         // RoleButton follows only on success.
                         outcome.mResult = new BLL.bllHirerchymaster(Client.CurrentUserObj).GetStateAccDetails(RecordNum, AllRecords, tcOptionType, tcOptionName, ref outcome.vCount, ref Client.RoleButtonArrey);
-                        Client.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                        outcome.RoleButton = new System.Collections.Generic.List<string>(Client.RoleButtonArrey);
+                        Client.RoleButton = outcome.RoleButton;
                     } else {
                         MasterServiceClient proxy = ServiceFactory.CreateMasterClient();
                         // The remote signature puts the two out parameters first, unlike the local
                         // one, so argument order differs between the two paths.
-                        outcome.mResult = proxy.GetStateAccDetails(out outcome.vCount, out Client.RoleButton, RecordNum, AllRecords, tcOptionType, tcOptionName);
+                        System.Collections.Generic.List<string> roleButton;
+                        outcome.mResult = proxy.GetStateAccDetails(out outcome.vCount, out roleButton, RecordNum, AllRecords, tcOptionType, tcOptionName);
+                        outcome.RoleButton = roleButton;
+                        Client.RoleButton = roleButton;
                     }
                 } catch (System.Exception ex) {
                     outcome._Exception = ex;
@@ -470,11 +481,12 @@ namespace FenraTo.MasterProxy {
                 public System.Exception _Exception;
                 public Model.clsZipFile mResult;
                 public int vCount;
+                public System.Collections.Generic.List<string> RoleButton;
                 
                 public void Raise() {
                     // The result array order is data, count, then role buttons; the event args
                     // depend on that position.
-                    if (Call.Client.GetStateAccDetailsCompleted != null) Call.Client.GetStateAccDetailsCompleted(Call.Client, new GetStateAccDetailsCompletedEventArgs(new object[]{mResult, vCount, Call.Client.RoleButton}, _Exception, false, Call.userState));
+                    if (Call.Client.GetStateAccDetailsCompleted != null) Call.Client.GetStateAccDetailsCompleted(Call.Client, new GetStateAccDetailsCompletedEventArgs(new object[]{mResult, vCount, RoleButton}, _Exception, false, Call.userState));
                 }
             }
         }
