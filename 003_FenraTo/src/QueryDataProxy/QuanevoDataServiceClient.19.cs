@@ -79,7 +79,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
         }
 
@@ -117,7 +117,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -157,7 +157,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -197,7 +197,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -237,7 +237,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -277,7 +277,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -317,7 +317,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -357,7 +357,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -397,7 +397,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -437,7 +437,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -477,7 +477,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
             return;
         }
 
@@ -516,7 +516,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -557,7 +557,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
@@ -598,7 +598,7 @@ namespace FenraTo.QueryDataProxy
 
                 System.Windows.Application.Current.Dispatcher.BeginInvoke(mCompletionAction);
             };
-            System.Windows.Application.Current.Dispatcher.BeginInvoke(__WorkAction);
+            System.Threading.Tasks.Task.Factory.StartNew(__WorkAction);
 
             return;
         }
