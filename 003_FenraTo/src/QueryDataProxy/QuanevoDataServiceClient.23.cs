@@ -231,6 +231,7 @@ namespace FenraTo.QueryDataProxy
                     if (TwoTier)
                     {
                         mResult = new BLL.bllBrokTally(CurrentUserObj).getBranchDetails(tnOptionType, out RoleButtonArrey);
+                        RoleButton = new List<string>(RoleButtonArrey);
                     }
                     else
                     {
