@@ -531,8 +531,6 @@ namespace FenraTo.PersonalAddonII
 
         private void EnableControl(bool flag)
         {
-            if (CurrCRUDState == "Updated")
-                txtNationalheadcode.IsReadOnly = !flag;
             ccboFirmNumber.IsReadOnly = flag;
             txtNationalheadcode.IsReadOnly = flag || CurrCRUDState == "Updated";
             txtNationalheadName.IsReadOnly = flag;
