@@ -2161,7 +2161,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 if (e.Result != null && !string.IsNullOrWhiteSpace(e.Result.ZipName))
                 {
                     MemoryStream ms = new MemoryStream(DeCompressor.UnZip(e.Result, true, e.Result.ZipName.Substring(e.Result.ZipName.Length - 3, 3)));
-                    System.IO.StreamReader _asortFile = new System.IO.StreamReader(ms);
                     AppControls.ErrorWindow.Result export = MessageHelper.Show("Do you want to download Offer for Sale file?", "Message", (AppControls.MsgBoxBtnType)MsgBoxBtnType.YesNo);
 
                     if (export == AppControls.ErrorWindow.Result.Yes)
