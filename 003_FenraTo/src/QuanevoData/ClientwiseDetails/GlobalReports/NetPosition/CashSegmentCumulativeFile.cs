@@ -37,6 +37,20 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
     public partial class CashSegmentCumulativeFile : BaseDXWindow
     {
         #region PRIVATE_MEMBERS
+        /// <summary>
+        /// The text the UDS client list is read from. For these option types a stored lcUDShugeStr
+        /// takes priority over the text boxes. Without it, the list is read from butNameFrom2
+        /// instead of butNameFrom.
+        /// </summary>
+        private string UdsSourceText()
+        {
+            if (!string.IsNullOrWhiteSpace(lcUDShugeStr) && (OptionType == "glnocade235" || OptionType == "glnocade1575" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "Famgobnet385" || OptionType == "glnocade1453"))
+                return lcUDShugeStr;
+            if (OptionType == "glnocade235" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "glnocade1575" || OptionType == "glnocade1453")
+                return butNameFrom2.Text;
+            return butNameFrom.Text;
+        }
+
         //CIS-4638 Transaction Files
         //CIS-4532 Net Postion File
         /// <summary>
@@ -82,15 +96,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                         {
                             string[] lcUdsClients;
 
-                            // For these option types a stored lcUDShugeStr takes priority over the
-                            // text boxes. Without it, the list is read from butNameFrom2 instead
-                            // of butNameFrom.
-                            if (!string.IsNullOrWhiteSpace(lcUDShugeStr) && (OptionType == "glnocade235" || OptionType == "glnocade1575" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "Famgobnet385" || OptionType == "glnocade1453"))
-                                strSelectedNames = lcUDShugeStr;
-                            else if (OptionType == "glnocade235" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "glnocade1575" || OptionType == "glnocade1453")
-                                strSelectedNames = butNameFrom2.Text;
-                            else
-                                strSelectedNames = butNameFrom.Text;
+                            strSelectedNames = UdsSourceText();
 
                             // Entries are split on commas with no trimming, so "A, B" looks up "
                             // B" with a leading space, and that entry matches nothing.
@@ -294,11 +300,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                     {
                         // UDS validation checks the same source the list is read from:
                         // lcUDShugeStr, butNameFrom2 or butNameFrom.
-                        string lcUdsText = butNameFrom.Text;
-                        if (!string.IsNullOrWhiteSpace(lcUDShugeStr) && (OptionType == "glnocade235" || OptionType == "glnocade1575" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "Famgobnet385" || OptionType == "glnocade1453"))
-                            lcUdsText = lcUDShugeStr;
-                        else if (OptionType == "glnocade235" || OptionType == "glnocade239" || OptionType == "glnocade2936" || OptionType == "glnocade1575" || OptionType == "glnocade1453")
-                            lcUdsText = butNameFrom2.Text;
+                        string lcUdsText = UdsSourceText();
                         if (lcUdsText != null)
                         {
                             if (lcUdsText.Trim() == string.Empty)
