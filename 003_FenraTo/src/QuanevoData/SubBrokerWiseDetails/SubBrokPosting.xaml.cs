@@ -709,10 +709,11 @@ namespace FenraTo.QuanevoData.SubBrokerWiseDetails
                                 else if (result == Result.No)
                                 {
                                     lSubBrok = true;
-                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].AccountCode = lcClientCode;
-                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].CSUBBROKCODE2 = lcClientCode;
-                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].CSUBBROKCODE3 = lcClientCode;
-                                    _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)].CSUBBROKCODE4 = lcClientCode;
+                                    tblExchBookDtl loFocused = _Exch[grdSelectionCriteria.GetListIndexByRowHandle(grdSelectionCriteria.View.FocusedRowHandle)];
+                                    loFocused.AccountCode = lcClientCode;
+                                    loFocused.CSUBBROKCODE2 = lcClientCode;
+                                    loFocused.CSUBBROKCODE3 = lcClientCode;
+                                    loFocused.CSUBBROKCODE4 = lcClientCode;
 
                                     lSubBrok = false;
                                 }
