@@ -987,7 +987,7 @@ namespace FenraTo.ReportDataProxy {
         /// <remarks/>
         public string p_Error {
             get {
-                return ((string)(this.results[0]));
+                return ((string)(this.results[1]));
             }
         }
         
