@@ -36,10 +36,7 @@ namespace FenraTo
             {
                 objTableView = objlayout;
                 InitializeComponent();
-                // The notification is registered only when ComboBoxEdit has no CLR property named
-                // ItemsSource; when the property exists, ItemSourceChanged is not hooked here.
-                if (cboLayoutName.GetType().GetProperty("ItemsSource") == null)
-                    ControlFinder.RegisterForNotification("ItemsSource", cboLayoutName, typeof(DevExpress.Xpf.Editors.ComboBoxEdit), ItemSourceChanged);
+                ControlFinder.RegisterForNotification("ItemsSource", cboLayoutName, typeof(DevExpress.Xpf.Editors.ComboBoxEdit), ItemSourceChanged);
                 ctxtReportCode.Text = objlayout.ReportCode;
                 // The layout list loads asynchronously, so the combo box is still empty when the
                 // constructor returns; the list is filled later in loSvc1_GetLayoutGridCompleted.
@@ -79,7 +76,7 @@ namespace FenraTo
         protected void ItemSourceChanged(object o, DependencyPropertyChangedEventArgs e)
         {
             var comboEdit = o as ComboBoxEdit;
-            if (comboEdit == null) return;
+            if (comboEdit == null || objTableView == null) return;
             if (comboEdit.ItemsSource != null)
             {
                 List<LayoutSC> gridListSource = (List<LayoutSC>)comboEdit.ItemsSource;
@@ -91,11 +88,11 @@ namespace FenraTo
                 else
                 {
                     // When no layout is loaded or it is "Default", the first entry is preselected;
-                    // otherwise the entry named LoadedLayout must be in the list, or ElementAt(0)
-                    // throws on the empty filtered list.
+                    // otherwise the entry named LoadedLayout, or the first entry when that name is
+                    // not in the list (getDefaultStream sets "DefaultLayout").
                     var upDet = objTableView.LoadedLayout == null || objTableView.LoadedLayout == "Default"
                         ? gridListSource[0]
-                        : gridListSource.Where(c => c.LayoutName == objTableView.LoadedLayout).ToList().ElementAt(0);
+                        : gridListSource.FirstOrDefault(c => c.LayoutName == objTableView.LoadedLayout) ?? gridListSource[0];
                     // Setting SelectedIndex also fires cboLayoutName_SelectedIndexChanged, which
                     // sets the Default checkboxes as well; the setDefaultValue call after it
                     // repeats that step directly.
