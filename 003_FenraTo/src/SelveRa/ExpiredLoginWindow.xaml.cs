@@ -48,9 +48,11 @@ namespace FenraTo.SelveRa
         string StrongPass = string.Empty;
         void mClient_GetStronPassCompleted(object sender, GetStronPassCompletedEventArgs e)
         {
-            if (e.Result != null)
+            if (e.Error == null && !e.Cancelled && e.Result != null)
                 StrongPass = e.Result;
             IsLoading = false;
+            if (ctxtOlpassw == null)
+                return;
             ctxtOlpassw.Text = ctxtNewPass.Text = ctxtConfPass.Text = string.Empty;
             ctxtOlpassw.Focus();
         }
