@@ -524,7 +524,7 @@ namespace FenraTo
                     lnVallan = oExchangeMaster.VALLAN;
                     // The four book type combos share one list, filtered to the selected exchange
                     // and sorted by BookType. Each combo therefore offers the same choices.
-                    oNewBookType = _Booktype.Where(obj => obj.Code == oExchangeMaster.EXCHCODE).OrderBy(y => y.BookType).ToList();
+                    oNewBookType = _Booktype.Where(obj => obj.Code.Trim() == oExchangeMaster.EXCHCODE.Trim()).OrderBy(y => y.BookType).ToList();
                     cboProBooktype.ItemsSource = oNewBookType;
                     cboReversal.ItemsSource = oNewBookType;
                     cboAuction.ItemsSource = oNewBookType;
@@ -662,8 +662,9 @@ namespace FenraTo
                 if (e.Key == Key.F2)
                 {
                     gridSettelement.ShowLoadingPanel = true;
+                    frmWindow = new BaseDXWindow { MaxHeight = 450, MinHeight = 400, MaxWidth = 950, Title = "Settlement Details", KeepPosition = false };
                     objSettlementDetails = new SettlementDetails(frmWindow,this);
-                    frmWindow = new BaseDXWindow { Content = objSettlementDetails, MaxHeight = 450, MinHeight = 400, MaxWidth = 950, Title = "Settlement Details", KeepPosition = false };
+                    frmWindow.Content = objSettlementDetails;
                     frmWindow.Closed += new EventHandler(frmWindow_Closed);
                     gridSettelement.ShowLoadingPanel = false;
                     frmWindow.ShowDialog();
