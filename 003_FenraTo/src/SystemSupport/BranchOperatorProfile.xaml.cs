@@ -296,15 +296,18 @@ namespace FenraTo.SystemSupport
                         cboDematpayoutstatusquo.Text = databranch[0].CDEMATPAYOUTSTATUSQUO;
                         chkExchange.IsChecked = databranch[0].NUSEFIRSTBENACCOUNT == 1 ? true : false;
                         cboExchange.Text = databranch[0].CBENFIRSTEXCHANGE;
-                        // Only the display text is set here; lcFirstDpId and lcFirstDpCode keep
-                        // their old values. A save without reopening the lookup sends whatever was
-                        // last picked, or empty strings.
+                        // The display text and lcFirstDpId and lcFirstDpCode are filled from the
+                        // loaded row, so a save without reopening the lookup keeps the saved account.
                         leDpdetails.Text = "Dp ID : " + databranch[0].CBENDPID + "   Dp Code : " + databranch[0].CBENDPCODE;
+                        lcFirstDpId = Convert.ToString(databranch[0].CBENDPID);
+                        lcFirstDpCode = Convert.ToString(databranch[0].CBENDPCODE);
                         chkExchange2.IsChecked = databranch[0].NUSESECBENACCOUNT == 1 ? true : false;
                         cboExchange2.Text = databranch[0].CBENSECEXCHANGE;
-                        // As with the first account, lcSecondDpId and lcSecondDpCode are not
+                        // As with the first account, lcSecondDpId and lcSecondDpCode are
                         // filled from the loaded row.
                         leDpdetails2.Text = "Dp ID : " + databranch[0].CSECBENDPID + "   Dp Code : " + databranch[0].CSECBENDPCODE;
+                        lcSecondDpId = Convert.ToString(databranch[0].CSECBENDPID);
+                        lcSecondDpCode = Convert.ToString(databranch[0].CSECBENDPCODE);
                         // The Save button follows the role check from CheckRole. Until that call
                         // returns, lOptionEnable is false and Save stays disabled even after a
                         // load.
@@ -652,6 +655,7 @@ namespace FenraTo.SystemSupport
             cboExchange2.Text = string.Empty;
             leDpdetails2.IsEnabled = false;
             leDpdetails2.Text = string.Empty;
+            lcFirstDpId = lcFirstDpCode = lcSecondDpId = lcSecondDpCode = string.Empty;
             txtDisallowthirdpartycheque.Text = "N";
             txtCashbankreceiptcheckermaker.Text = "N";
             txtCashbankpaymentcheckermaker.Text = "N";
