@@ -437,6 +437,8 @@ namespace FenraTo.SystemSupport
                 sysProxy.Abort();
                 sysProxy = null;
             }
+            ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
+            ServiceFactorySEBI.SendMailMergeStatusReceived -= new ServiceFactorySEBI.SendMailMergeStatusRecd(proxy_SendMailMergeStatusReceived);
             if (_SettingOptions != null)
             {
                 _SettingOptions.Clear();
