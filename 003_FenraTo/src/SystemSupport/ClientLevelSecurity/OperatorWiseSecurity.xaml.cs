@@ -487,18 +487,18 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         private void chkAddSelectAll_Unchecked(object sender, RoutedEventArgs e)
         {
             string checkVal = "N";
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 // The column header checkbox writes straight into the bound objects, so hidden and
                 // filtered rows change too. RefreshData is then needed for the grid to show values
-                // set outside its own editing. The ItemsSource cast assumes data has been loaded.
+                // set outside its own editing. Before any data is loaded the box does nothing.
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
                     objRes.restrictadd = checkVal;
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
@@ -511,7 +511,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         private void chkAddSelectAll_Checked(object sender, RoutedEventArgs e)
         {
             string checkVal = "Y";
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
@@ -519,7 +519,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
@@ -532,7 +532,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         private void chkEditSelectAll_Unchecked(object sender, RoutedEventArgs e)
         {
             string checkVal = "N";
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
@@ -540,7 +540,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
@@ -553,7 +553,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         private void chkEditSelectAll_Checked(object sender, RoutedEventArgs e)
         {
             string checkVal = "Y";
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
@@ -561,7 +561,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
@@ -574,7 +574,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         private void chkDeleteSelectAll_Unchecked(object sender, RoutedEventArgs e)
         {
             string checkVal = "N";
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
@@ -582,7 +582,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
@@ -595,7 +595,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         private void chkDeleteSelectAll_Checked(object sender, RoutedEventArgs e)
         {
             string checkVal = "Y";
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
@@ -603,7 +603,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
@@ -616,7 +616,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         private void chkViewSelectAll_Unchecked(object sender, RoutedEventArgs e)
         {
             string checkVal = "N";
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
@@ -624,7 +624,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
@@ -638,7 +638,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         {
             string checkVal = "Y";
 
-            if (Optiontype == "ClientLeve676")
+            if (Optiontype == "ClientLeve676" && grConOpeartorDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConOpeartorDetail.ItemsSource)
                 {
@@ -646,7 +646,7 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
                 }
                 grConOpeartorDetail.RefreshData();
             }
-            else
+            else if (grConAccountDetail.ItemsSource != null)
             {
                 foreach (getOperatorWiseSecurity objRes in (List<getOperatorWiseSecurity>)grConAccountDetail.ItemsSource)
                 {
