@@ -247,7 +247,10 @@ namespace FenraTo.SystemSupport.ClosingMarketRateImport
                 if (lcCalledState == "PersonalAd2399")
                     EndDate.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 if (lcCalledState == "MarketRate")
+                {
                     this.AddHavala.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    this.AddOblig.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                }
             }
             else if (RMSModel.NSelect)
             {
@@ -260,7 +263,11 @@ namespace FenraTo.SystemSupport.ClosingMarketRateImport
                 if (lcCalledState == "PersonalAd2399")
                     EndDate.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                 if (lcCalledState == "MarketRate")
+                {
+                    if (RMSModel.COPERATION == "N" || RMSModel.COPERATION == "XC" || RMSModel.COPERATION == "FX")
+                        this.AddOblig.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                     this.AddHavala.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                }
             }
         }
 
@@ -346,7 +353,10 @@ namespace FenraTo.SystemSupport.ClosingMarketRateImport
                         if (lcCalledState == "PersonalAd2399")
                             EndDate.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                         if (lcCalledState == "MarketRate")
+                        {
                             this.AddHavala.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                            this.AddOblig.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        }
                         // Deselecting clears the same three cells, so no half-filled row remains.
                         grdClMktRateImp.SetCellValue(grdClMktRateImp.View.FocusedRowHandle, this.grdClMktRateImp.Columns["CFILETYPE"], " ");
                         grdClMktRateImp.SetCellValue(grdClMktRateImp.View.FocusedRowHandle, this.grdClMktRateImp.Columns["CFILENAME"], " ");
@@ -1121,6 +1131,7 @@ namespace FenraTo.SystemSupport.ClosingMarketRateImport
                         _ClMktRate = objClRateDetails;
                         if (lcCalledState == "MarketRate")
                         {
+                            grdClMktRateImp.ItemsSource = _ClMktRate;
                             foreach (var item in _ClMktRate)
                             {
                                 item.DTRANDATE = DateTime.ParseExact(CurrentCompany.sysDate, "dd/MM/yyyy", CultureInfo.CreateSpecificCulture("en-GB"));
