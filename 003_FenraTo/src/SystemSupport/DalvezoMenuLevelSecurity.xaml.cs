@@ -174,17 +174,16 @@ namespace FenraTo.SystemSupport
                 // Slot 2 holds the role list. It feeds both the operator picker and the "Menu As
                 // User" picker, and both use RoleID as value and display text.
                 List<MenuMaster> lstdata = DeCompressor.Execute<List<MenuMaster>>(_listcontainer[2].ListItem, "");
-                // Only the first reply fills and selects the pickers. Later reloads keep the
-                // current list and selection, so a role added since then does not appear in the
-                // picker from this step.
-                if (cboOperator.ItemsSource == null)
+                // Every reply refills the pickers, so a role added since then appears. Only the
+                // first reply sets the selection.
+                bool firstLoad = cboOperator.ItemsSource == null;
                 {
                     cboOperator.ItemsSource = cboMenuasuser.ItemsSource = lstdata; 
                     cboOperator.ValueMember = cboOperator.DisplayMember = cboMenuasuser.ValueMember = cboMenuasuser.DisplayMember = ("RoleID");
                     // Setting the index can raise SelectedIndexChanged and so call GetList before
                     // the GetList call below, which means the grids may be built twice on first
                     // load.
-                    cboOperator.SelectedIndex = 0;
+                    if (firstLoad) cboOperator.SelectedIndex = 0;
                 }
                 // Rebuilds the grids for whichever operator is selected. After a save this shows
                 // the server's new state.
@@ -520,9 +519,9 @@ namespace FenraTo.SystemSupport
                 {
                     mSupp = ServiceFactory.CreateSystemSupportClient();
                     mSupp.UpdateDalvezoMenuSecurityCompleted += new EventHandler<UpdateDalvezoMenuSecurityCompletedEventArgs>(mSupp_UpdateDalvezoMenuSecurityCompleted);
-                    // The role text box value is sent even on an edit, where the box is hidden.
+                    // A new role sends the text box value; an edit sends the picker text.
                     // The role to copy comes from the "Menu As User" picker text.
-                    mSupp.UpdateDalvezoMenuSecurityAsync(lcXmlFileName.Replace(".txt", ".xml"), ctxtOperator.Text, cboMenuasuser.Text, null);
+                    mSupp.UpdateDalvezoMenuSecurityAsync(lcXmlFileName.Replace(".txt", ".xml"), CurrState == "Inserted" ? ctxtOperator.Text : cboOperator.Text, cboMenuasuser.Text, null);
                 }
             }
             catch (Exception exc)
@@ -553,6 +552,7 @@ namespace FenraTo.SystemSupport
                         EnabledDisable(false);
                         ctxtOperator.Visibility = Visibility.Collapsed;
                         cboOperator.Visibility = Visibility.Visible;
+                        cboOperator.IsEnabled = true;
                         getMenuDetails();
                     }
                     else
