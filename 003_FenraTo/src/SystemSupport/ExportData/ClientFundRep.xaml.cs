@@ -371,7 +371,7 @@ namespace FenraTo.SystemSupport.ExportData
             {
                 // The source is set to null and reassigned so the popup grid shows the changed
                 // Nselect values.
-                lstExch.ForEach(x => x.Nselect = true); cboExchange.ItemsSource = null;
+                lstExch.ForEach(x => x.Nselect = selAllExch); cboExchange.ItemsSource = null;
                 cboExchange.ItemsSource = lstExch;
                 selAllExch = !selAllExch;
 
