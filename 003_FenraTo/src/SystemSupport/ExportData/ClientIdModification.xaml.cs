@@ -529,6 +529,7 @@ namespace FenraTo.SystemSupport.ExportData
         void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
         #endregion
