@@ -627,6 +627,7 @@ namespace FenraTo.SystemSupport.ExportData
                     {
                         MessageHelper.Show("Allocated Quantity exceeds Quantity to be Delivered", "Allocation Problem", this.gridpayoutalloc, this.gridpayoutalloc.Columns["NPICKUP"]);
                         listpayout[_rowhandle].NPICKUP = currntbelistpayout - (currnt_listpayout + currntintrtnn + currntgvn);
+                        currntpcikupg = listpayout[_rowhandle].NPICKUP ?? 0;
                     }
                     if (currntpcikup > currntpcikupg)
                         listpayout[_rowhandle].NBENTRANSFER = currntpcikupg;
@@ -642,6 +643,7 @@ namespace FenraTo.SystemSupport.ExportData
                     {
                         MessageHelper.Show("Allocated Quantity exceeds Quantity to be Delivered", "Allocation Problem", this.gridpayoutalloc, this.gridpayoutalloc.Columns["NPICKUP"]);
                         listpayout[_rowhandle].NPICKUP = currntbelistpayout - (currnt_listpayout + currntgvn);
+                        currntpcikupg = listpayout[_rowhandle].NPICKUP ?? 0;
                     }
                     if (currntpcikup > currntpcikupg)
                         listpayout[_rowhandle].NBENTRANSFER = currntpcikupg;
