@@ -146,6 +146,7 @@ namespace FenraTo.SystemSupport.ExportData
         {
             btnBasic.OkFunc = delegate
             {
+                lbApilink = false;
                 btnBasic_Okclick();
                 return true;
             };
@@ -380,6 +381,7 @@ namespace FenraTo.SystemSupport.ExportData
                                 if (isfileselect == true)
                                 {
                                     lcUploadPath = this.UploadFile(new FileInfo(openPSPICSVDialog.FileName), openPSPICSVDialog.FileName, UploadIncome, "btnPath1");
+                                    mUccdet.UpdateUccresponceCompleted -= new EventHandler<UpdateUccresponceCompletedEventArgs>(mUccdet_UpdateUccresponceCompleted);
                                     mUccdet.UpdateUccresponceCompleted += new EventHandler<UpdateUccresponceCompletedEventArgs>(mUccdet_UpdateUccresponceCompleted);
                                     mUccdet.UpdateUccresponceAsync(lcexch.FIRM_CODE,lcexch.OPERATION,lcUploadPath,isKRAUCC);
                                     openPSPICSVDialog = null;
@@ -421,6 +423,7 @@ namespace FenraTo.SystemSupport.ExportData
                                 {
                                     lcUploadPath = this.UploadFile(new FileInfo(openPSPICSVDialog.FileName), openPSPICSVDialog.FileName, UploadIncome, "btnPath1");
                                 }
+                                mUccdet.UpdateUccresponceCompleted -= new EventHandler<UpdateUccresponceCompletedEventArgs>(mUccdet_UpdateUccresponceCompleted);
                                 mUccdet.UpdateUccresponceCompleted += new EventHandler<UpdateUccresponceCompletedEventArgs>(mUccdet_UpdateUccresponceCompleted);
                                 mUccdet.UpdateUccresponceAsync(firm.CUSERFIRMCODE,"", lcUploadPath, isKRAUCC);
                                 openPSPICSVDialog = null;
@@ -452,6 +455,7 @@ namespace FenraTo.SystemSupport.ExportData
                 }
                 if (Validatecontrol())
                 {
+                    lbimporthrucc = false;
                     EnableDisableButtons(false, false, false,false);
                     EnableDisableControls(false);
                     GetOtherSelectionCriteria();
@@ -906,6 +910,7 @@ namespace FenraTo.SystemSupport.ExportData
                     dtpEnddate.Clear();
                     return false;
                 }
+            }
                 if (tnBseCustodian == 1)
                 {
                     string[] exch = (leExchange.Text).Split(',');
@@ -919,6 +924,7 @@ namespace FenraTo.SystemSupport.ExportData
                     if (!lbBSE)
                     {
                         MessageHelper.Show("Select only BSE or Custodian file.", "", leExchange);
+                        return false;
                     }
                 }
 
@@ -974,7 +980,6 @@ namespace FenraTo.SystemSupport.ExportData
                     }
                 }
                     
-            }
             return true;
         }
 
@@ -1214,7 +1219,8 @@ namespace FenraTo.SystemSupport.ExportData
                 }
                 // The Account Closure file shows the Status column, which exists only in the UCC
                 // grid layout built by gridColumngenerator.
-                grConUccClient.Columns["Status"].Visible = true;
+                if (grConUccClient.Columns["Status"] != null)
+                    grConUccClient.Columns["Status"].Visible = true;
             }
 
             if (tnBseCustodian == 1)
