@@ -325,7 +325,8 @@ namespace FenraTo.SystemSupport.ExportData
         {
             mClient.SaveIntCalcCompleted -= mClient_SaveIntCalcCompleted;
             IsLoading = false;
-            MessageHelper.Show(e.Result);
+            if (DeCompressor.ErrorHandle(e.Error))
+                MessageHelper.Show(e.Result);
         }
         private bool Info_Click()
         {
@@ -447,6 +448,7 @@ namespace FenraTo.SystemSupport.ExportData
             string tcnametrange = txtToName.Text;
             string stClient = cboStateLookup.SelectedItem != null ? (cboStateLookup.SelectedItem as StateSC).cstate : "";
             int tnreceiptstoal = cboSelectionCriteria.Text.Contains("Payment Stop to be Used") ? 1 : 0;
+            cboSelectionCriteria_PopupClosed(null, null);
             IsLoading = true;
 
             mClient = ServiceFactory.CreateSystemSupportClient();
