@@ -103,9 +103,10 @@ namespace FenraTo.SystemSupport.ExportData
         void loSrvAddon_GetRolesDetailsCompleted(object sender, AddonProxy.GetRolesDetailsCompletedEventArgs e)
         {
             loSrvAddon.GetRolesDetailsCompleted -= loSrvAddon_GetRolesDetailsCompleted;
-            if (!Convert.ToBoolean(e.Result[0]))
+            if (DeCompressor.ErrorHandle(e.Error, "") && !Convert.ToBoolean(e.Result[0]))
             {
                 MessageHelper.Show("You do not have rights to access this option");
+                btnBasic.IsEnabled = false;
             }
         }
 
@@ -1095,7 +1096,10 @@ namespace FenraTo.SystemSupport.ExportData
                 MessageHelper.Show("");
             }
             if (!Helper.DateCheck(dtpTranDt, dtpTranDt, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true))
+            {
+                btnBasic.EnableButton(ButtonType.Refresh, true);
                 return;
+            }
 
             loSrv = ServiceFactory.CreateSystemSupportClient();
             loSrv.MarginCompleted += loSrv_MarginCompleted;
@@ -1236,6 +1240,12 @@ namespace FenraTo.SystemSupport.ExportData
                 grMarStat.ItemsSource = lcDetails;
 
                 List<Mtmreport> lcAutoExp = new List<Mtmreport>();
+                for (Int32 lcIdx = tabControlMain.Items.Count - 1; lcIdx >= 2; lcIdx--)
+                {
+                    DXTabItem lcOldTab = tabControlMain.Items[lcIdx] as DXTabItem;
+                    if (lcOldTab != null && lcOldTab.Content is GridControl)
+                        tabControlMain.Items.RemoveAt(lcIdx);
+                }
                 for (Int32 lcLoop = 2; lcLoop < lResult.Count; lcLoop++)
                 {
                     DeCompressor.Execute<List<Mtmreport>>(lResult[lcLoop], out lcAutoExp, true);
