@@ -241,7 +241,13 @@ namespace FenraTo.SystemSupport.ExportData
             lstexch = new List<ExchSpanMarginSC>();
             // Takes the loaded exchange rows whose code matches the combo text. The first match
             // supplies the operation sent to the service.
-            lstexch = _ExchSpanMar.Where(p => p.EXCHCODE == Convert.ToString(ccboexchange.Text)).ToList();
+            lstexch = _ExchSpanMar == null ? new List<ExchSpanMarginSC>() : _ExchSpanMar.Where(p => p.EXCHCODE == Convert.ToString(ccboexchange.Text)).ToList();
+            if (lstexch.Count == 0)
+            {
+                IsLoading = false;
+                MessageHelper.Show("Select a valid Exchange", "Exchange");
+                return;
+            }
             loSysProxy.CtclExportCompleted += new EventHandler<CtclExportCompletedEventArgs>(loSysProxy_CtclExportCompleted);
             // The check box value is sent as an integer flag.
             loSysProxy.CtclExportAsync(ccboexchange.Text, lstexch[0].OPERATION, Convert.ToInt32(chkFlag.EditValue));
@@ -349,6 +355,11 @@ namespace FenraTo.SystemSupport.ExportData
         void Export()
         {
             loSysProxy = ServiceFactory.CreateSystemSupportClient();
+            if (_listselected == null || _listselected.Count == 0)
+            {
+                MessageHelper.Show("Select at least one Settlement to Export", "Export");
+                return;
+            }
             param.SelectedBseEXchItem = _listselected[0];
             param.tcPhysicalfilter = PrepareExchangeOption("Shrinout");
             param.tcDematfilter = PrepareExchangeOption("Demat");
