@@ -359,7 +359,7 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
         {
             try
             {
-                // Any other upload state leaves the loading indicator on and sends no update.
+                // Any other upload state sends no update and cancels the save.
                 if (e.ItemInfo.State.ToString() == "Uploaded")
                 {
                     mClient = ServiceFactory.CreateSystemSupportClient();
@@ -368,6 +368,12 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
 
                     // The uploaded item name tells the server which file holds the rows.
                     mClient.updateMasterlabelAsync(e.ItemInfo.Name, null);
+                }
+                else
+                {
+                    IsLoading = false;
+                    BtnBasic.CancelTransaction();
+                    MessageHelper.Show("Label Identifier Details could not be uploaded", "Upload Problem");
                 }
             }
             catch (Exception ex)
@@ -454,7 +460,7 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
                             (grdFirmLvlSecu.Columns[2]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;                            
                             (grdFirmLvlSecu.Columns[2]).EditSettings = cbDel;
                             // The pattern allows at most nine digits.
-                            txtnstrfrom.Mask = "#########;";
+                            txtnstrfrom.Mask = @"\d{0,9}";
                             // Columns 3 to 6 start read only; the row handlers unlock them by data
                             // type.
                             txtnstrfrom.MaskType = DevExpress.Xpf.Editors.MaskType.RegEx;
@@ -544,10 +550,10 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
                 {
                     if (DeCompressor.Execute(e.Result, out lcListCont, true, "", ""))
                     {
-                        // _FirmGrd is replaced by every call, so after Browse it holds all
-                        // operators, not the edited one.
-                        _FirmGrd = DeCompressor.Execute<List<Model.getFirmSecuritySC>>(lcListCont[0].ListItem);
-                        if (_FirmGrd != null && _FirmGrd.Count > 0)
+                        // Only a refresh replaces _FirmGrd, so Browse leaves the edited
+                        // operator's rows in place.
+                        var lrRights = DeCompressor.Execute<List<Model.getFirmSecuritySC>>(lcListCont[0].ListItem);
+                        if (lrRights != null && lrRights.Count > 0)
                         {
                             if (Convert.ToString(e.UserState) == "FillGrid")
                             {
@@ -569,6 +575,7 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
                                     // The operator is locked while its rows are shown, so the rows
                                     // saved always belong to the named operator; saving unlocks
                                     // it.
+                                    _FirmGrd = lrRights;
                                     grdFirmLvlSecu.ItemsSource = _FirmGrd.ToList();
                                     leOperator.IsEnabled = false;
                                 }
@@ -582,7 +589,7 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
                                 mGridGenrater.GridDoubleClickHandler += new SearchBox.GridRowSelected(mGridGenrater_GridDoubleClickHandler);
                                 base.AddTabItem(mGridGenrater.GridControl, string.Format("{0}-Browse Window", TitleHint));
                                 mGridGenrater.Open(true);
-                                var lst = FillFirm(_OPLookupList, _FirmGrd);
+                                var lst = FillFirm(_OPLookupList, lrRights);
                                 mGridGenrater.GridControl.ItemsSource = lst;
                                 mGridGenrater.GridControl.ShowLoadingPanel = false;
                             }
@@ -645,13 +652,18 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
         }
 
         /// <summary>
-        /// Selecting a browse row only fills the operator name and returns to the first tab; its
-        /// rights load on the next Refresh.
+        /// Selecting a browse row fills the operator name, clears the shown rows and returns to
+        /// the first tab; its rights load on the next Refresh.
         /// </summary>
         private void mGridGenrater_GridDoubleClickHandler(int SelectedRecordNo)
         {
             TabControl.SelectedIndex = 0;
             Model.getFirmSecuritySC lsupr = mGridGenrater.GridControl.SelectedItem as Model.getFirmSecuritySC;
+            if (lsupr != null)
+            {
+                grdFirmLvlSecu.ItemsSource = null;
+                leOperator.IsEnabled = true;
+            }
             if (lsupr == null) return;            
             leOperator.Text = lsupr.cOperator;           
         }
