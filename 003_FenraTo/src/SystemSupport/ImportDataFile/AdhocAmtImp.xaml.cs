@@ -313,10 +313,12 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
             catch (Exception ex)
             {
-                // Failures while picking or uploading the file are written to the error log only,
-                // with no message shown to the user.
+                // Failures while picking or uploading the file are written to the error log and
+                // shown to the user.
+                IsLoading = false;
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace,
                 System.Reflection.MethodBase.GetCurrentMethod().Name);
+                MessageHelper.Show(ex.Message);
             }
         }
 
