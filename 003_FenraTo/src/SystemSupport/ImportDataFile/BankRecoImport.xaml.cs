@@ -522,9 +522,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
                             ErrGrid.Clear();
                             // ShowDialog blocks until the error window closes, so the result grids
                             // below are filled only after the user dismisses the error list.
+                            dxWin.Closed += new EventHandler(dxWin_Closed);
                             dxWin.ShowDialog();
 
-                            dxWin.Closed += new EventHandler(dxWin_Closed);
                         }
                         else
                         {
@@ -633,7 +633,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             // This runs for any column whose new value is true, including the CMS flags, not only
             // NSelect. It copies the bank code into the account number and resets the file type to
             // the bank's first format.
-            if (e.Value.Equals(true) && !string.IsNullOrWhiteSpace(row.CBANKNAME))
+            if (object.Equals(e.Value, true) && !string.IsNullOrWhiteSpace(row.CBANKNAME))
             {
                 grdBankRecoImp.SetCellValue(e.RowHandle, grdBankRecoImp.Columns["CACCOUNTNO"], row.OOWNCODE);
                 fillFileType(row.CBANKNAME, e.RowHandle);
