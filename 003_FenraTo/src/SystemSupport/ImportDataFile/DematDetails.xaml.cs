@@ -115,7 +115,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 layRecGrid.Visibility = System.Windows.Visibility.Visible;
             }
 
-            if (!string.IsNullOrWhiteSpace(lcPayinFile) || !string.IsNullOrWhiteSpace(lcPayoutFile))
+            if (DefaultFileExists)
                 CommandImport();
         }
 
@@ -423,6 +423,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         private void mSearchBox_RadioButtonChecked(object sender, EventArgs e)
         {
             string lcCondition = string.Empty;
+            mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             mSearchBox.RadioButtonChecked += new EventHandler(mSearchBox_RadioButtonChecked);
             mSearchBox.Title = "Account Search";
             SearchColumnGenerator();
@@ -505,6 +506,8 @@ namespace FenraTo.SystemSupport.ImportDataFile
         private void getClientMasterDetail(bool ZoomData = false)
         {
             ModSettleExchMast objSett = ((List<ModSettleExchMast>)cboExchBooktype.ItemsSource).Where(x => x.NSelect == true).FirstOrDefault();
+            if (objSett == null)
+                return;
             ModDematDetails obj = (ZoomData) ?
                 loGrid.CurrentItem as ModDematDetails :
                 (cboDwnTyp.Text == "Receipt") ? grExch.CurrentItem as ModDematDetails : grTranDet.CurrentItem as ModDematDetails;
@@ -1161,7 +1164,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             {
                 GridColumnGenerator();
 
-                grExch.ItemsSource = new ObservableCollection<ModDematDetails>(lst);
+                grExch.ItemsSource = ObseDematDet = new ObservableCollection<ModDematDetails>(lst);
                 Crud.EnableButton(ButtonType.SaveButton | ButtonType.OkButton, true);
 
                 txtTotalRecord.Content = (lst).Count();
@@ -1214,6 +1217,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 if (lst == null || lst.Count == 0)
                     MessageHelper.Show("Details does not exist");
 
+                if (lst == null)
+                    lst = new List<ModDematDetails>();
+
                 ObseDematDet = new ObservableCollection<ModDematDetails>(lst);
 
                 TextEditSettings editClient = new TextEditSettings();
@@ -1259,6 +1265,14 @@ namespace FenraTo.SystemSupport.ImportDataFile
         }
 
         /// <summary>
+        /// A default file exists for the selected download type
+        /// </summary>
+        private bool DefaultFileExists
+        {
+            get { return (cboDwnTyp.Text == "Receipt" && !string.IsNullOrWhiteSpace(lcPayinFile) && File.Exists(lcPayinFile)) || (cboDwnTyp.Text == "Payout" && !string.IsNullOrWhiteSpace(lcPayoutFile) && File.Exists(lcPayoutFile)); }
+        }
+
+        /// <summary>
         /// Called when Import
         /// </summary>
         /// <returns></returns>
@@ -1278,9 +1292,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 openFileDialog.Filter = "(*.*)|*.*";
                 openFileDialog.Multiselect = false;
 
-                // File dialog only when no default file is available
+                // File dialog only when no default file is available for the download type
                 bool FileSelected = true;
-                if ((string.IsNullOrWhiteSpace(lcPayinFile) || !File.Exists(lcPayinFile)) && (string.IsNullOrWhiteSpace(lcPayoutFile) || !File.Exists(lcPayoutFile)))
+                if (!DefaultFileExists)
                     FileSelected = openFileDialog.ShowDialog() == true;
 
                 if (FileSelected)
@@ -1415,7 +1429,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     if (!string.IsNullOrWhiteSpace(lcPayoutFile) && !File.Exists(lcPayoutFile))
                         lcPayoutFile = "";
 
-                    if(!string.IsNullOrWhiteSpace(lcPayinFile) || !string.IsNullOrWhiteSpace(lcPayoutFile))
+                    if (DefaultFileExists)
                         CommandImport();
                 }
             }
