@@ -418,11 +418,11 @@ namespace FenraTo.SystemSupport.ImportDataFile
             {
                 List<ListContainer> loZipStream;
                 loZipStream = DeCompressor.Execute<List<ListContainer>>(loRsltMsg[0].ListItem);
-                // Each container overwrites _ModOddlot, so only the last container's rows remain
-                // after the loop.
+                // Rows from every container are appended to _ModOddlot.
                 for (int i = 0; i <= loZipStream.Count - 1; i++)
                 {
-                    _ModOddlot = DeCompressor.Execute<List<ModODDLotConv>>(loZipStream[i].ListItem);
+                    var loOddRows = DeCompressor.Execute<List<ModODDLotConv>>(loZipStream[i].ListItem);
+                    if (loOddRows != null) _ModOddlot.AddRange(loOddRows);
                 }
                 if (_ModOddlot.Count != 0 && _ModOddlot != null)
                 {
@@ -775,7 +775,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         /// </summary>
         private void FormatComboString()
         {
-            List<getSettlementMaster> loSelectedbook =
+            List<getSettlementMaster> loSelectedbook = _listSettlementEntity == null ? new List<getSettlementMaster>() :
                       _listSettlementEntity.Where(x => x.NSelect.Equals(true)).ToList();
 
             List<getSettlementMaster> loFilterbook = new List<getSettlementMaster>();
@@ -1558,9 +1558,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
             {
                 if (e.UserState.Equals("btnAutoTrd")) _listAutoTrSettlEntity = DeCompressor.Execute<List<getSettlementMaster>>(loRsltMsg[0].ListItem);
                 else _listSettlementEntity = DeCompressor.Execute<List<getSettlementMaster>>(loRsltMsg[0].ListItem);
-                // The branch tests _listSettlementEntity even for the auto trade reply, so an auto
-                // trade reply that comes before any main retrieval reports no data.
-                if (_listSettlementEntity != null && _listSettlementEntity.Count > 0)
+                // The branch tests the list that this reply filled.
+                var loReplyList = e.UserState.Equals("btnAutoTrd") ? _listAutoTrSettlEntity : _listSettlementEntity;
+                if (loReplyList != null && loReplyList.Count > 0)
                 {
 
                     if (e.UserState.Equals("btnAutoTrd")) cboExchBooktype.ItemsSource = _listAutoTrSettlEntity;
