@@ -77,6 +77,10 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     {
                         gcMutualfundHc.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                     }
+                    else
+                    {
+                        gcMutualfundHc.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    }
 
                     gcMargineFile.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                 }
@@ -93,8 +97,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
             else
             {
-                if (OptionName == "brImpindfile2331" || OptionName == "brImpindfile2332" ||
-                    OptionName == "brexpindfl2361" || OptionName == "braddonpart21637" || OptionName == "Importexchangestamp" || OptionName == "brImpindfile2858")
+                if (OptionName == "brImpindfile2331" || OptionName == "brImpindfile2332" || OptionName == "brImpindfile2338" ||
+                    OptionName == "brexpindfl2361" || OptionName == "braddonpart21637" || OptionName == "brImpindfile2442" || OptionName == "brAddonUtili1428"
+                    || OptionName == "Importexchangestamp" || OptionName == "brImpindfile2858")
                 {
                     gcMargineFile.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                     if (OptionName == "brImpindfile2331")
@@ -466,13 +471,13 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     {
                         ErrorMsg = ErrorMsg + "File is not in correct format.File Length has to be 23";
                     }
-                    if (string.IsNullOrEmpty(srecord[9].Trim()))
+                    else if (string.IsNullOrEmpty(srecord[9].Trim()))
                     {
                         ErrorMsg = ErrorMsg + "Date Cannot be left empty";
                     }
                     // Both dates are formatted as dd/MM/yyyy before comparing, so only the
                     // calendar day counts and any time part is ignored.
-                    if (Convert.ToDateTime(srecord[9].Trim()).ToString("dd/MM/yyyy") != dtTransaction.DateTime.ToString("dd/MM/yyyy"))
+                    else if (Convert.ToDateTime(srecord[9].Trim()).ToString("dd/MM/yyyy") != dtTransaction.DateTime.ToString("dd/MM/yyyy"))
                     {
                         ErrorMsg = ErrorMsg + "file Date not match with Transaction date";
                     }
@@ -495,7 +500,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         /// <param name="e"></param>
         private void DateSearchClick_Click(object sender, System.Windows.Input.MouseButtonEventArgs e)
         {
-            if (dtTransaction.DisplayText != null)
+            if (!string.IsNullOrWhiteSpace(dtTransaction.DisplayText))
             {
                 // The date is parsed from the displayed text. The check against the company's
                 // start and end dates includes both ends of the range.
