@@ -196,6 +196,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             // endpoint for the upload handler. For example, ".../service1.svc" becomes
             // ".../UploadHandler.ashx". Only that exact lowercase segment is replaced.
             UploadProgressBar.WebHandlerUri = new System.Uri(((App)Application.Current).Current_Url.Replace("/service1.svc", "/UploadHandler.ashx"));
+            UploadProgressBar.UploadError -= UploadProgressBar_UploadError;
             UploadProgressBar.UploadError += UploadProgressBar_UploadError;
             // The cell gets the bare file name rather than the full path, and it goes into the row
             // focused at the time of the call.
@@ -205,6 +206,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
             UploadProgressBar.StartUpload();
             // The busy indicator stays on until FileUploadCompleted clears it.
             this.IsLoading = true;
+            UploadProgressBar.FileUploadCompleted -= UploadProgressBar_FileUploadCompleted;
             UploadProgressBar.FileUploadCompleted += UploadProgressBar_FileUploadCompleted;
             return Path.GetFileName(vFileInfo.Name);
         }
@@ -341,9 +343,9 @@ namespace FenraTo.SystemSupport.ImportDataFile
         {
             // The upload state is compared as text, so only the "Uploaded" state continues to the
             // layout save.
+            IsLoading = false;
             if (Convert.ToString(e.ItemInfo.State) == "Uploaded")
             {
-                IsLoading = false;
                 objUploader.FileUploadCompleted -= objUploader_FileUploadCompleted;
 
                 _MISReportProxy = ServiceFactory.CreateMISReportsClient();
@@ -580,7 +582,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     }
                     else if (OptionName == "brexpindfl2884")
                     {
-                        if (!Convert.ToBoolean(e.Result[0]))
+                        if (!Convert.ToBoolean(e.Result))
                         {
                             MessageHelper.Show("You do not have rights to access this option");
                         }
@@ -630,7 +632,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                         // file column.
                         if (OptionName == "brImpindfile2331" && vlstFile.Length >= 1 && !string.IsNullOrWhiteSpace(vlstFile[1]))
                         {
-                            _ExchSpanMar[0].TCEXCHMARGINFILE = vlstFile[1];
+                            _ExchSpanMar[0].TCEXCHMARGINFILE_1 = vlstFile[1];
                             ctxtFileName_DefaultButtonClick_1(null, null);
                         }
 
@@ -659,6 +661,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
         void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
             objUploader.UploadError -= objUploader_UploadError;
+            IsLoading = false;
             MessageHelper.Show(e.Message);
         }
 
