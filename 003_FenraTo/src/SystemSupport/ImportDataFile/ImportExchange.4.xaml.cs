@@ -531,12 +531,11 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 foreach (var item in orows)
                 {
                     // Every settlement row is matched against four fixed combinations:
-                    // FU/20/OPTIDX, SU/10/OPTSTK, FU/20/OPTSTK and OT/20/OPTSTK. The filter does
-                    // not look at the current result item at all, so each pass overwrites the same
-                    // rows. After the loop, the matched rows hold the DELTAADD, SHORT, LONG and
-                    // DELTASUB values of the last returned row. If the result list is empty, no
-                    // row is touched.
-                    itemsource.Where(p => p.GROUPCODE == "FU" && p.EXCHCODE == "20" && p.SERIES == "OPTIDX" || p.GROUPCODE == "SU" && p.EXCHCODE == "10" && p.SERIES == "OPTSTK" || p.GROUPCODE == "FU" && p.EXCHCODE == "20" && p.SERIES == "OPTSTK" || p.GROUPCODE == "OT" && p.EXCHCODE == "20" && p.SERIES == "OPTSTK").ToList().ForEach(p =>
+                    // FU/20/OPTIDX, SU/10/OPTSTK, FU/20/OPTSTK and OT/20/OPTSTK. Only rows with
+                    // the same group, exchange and series as the current result item are updated,
+                    // so each matched row takes the DELTAADD, SHORT, LONG and DELTASUB values of
+                    // its own returned row. If the result list is empty, no row is touched.
+                    itemsource.Where(p => p.GROUPCODE == item.GROUPCODE && p.EXCHCODE == item.EXCHCODE && p.SERIES == item.SERIES && (p.GROUPCODE == "FU" && p.EXCHCODE == "20" && p.SERIES == "OPTIDX" || p.GROUPCODE == "SU" && p.EXCHCODE == "10" && p.SERIES == "OPTSTK" || p.GROUPCODE == "FU" && p.EXCHCODE == "20" && p.SERIES == "OPTSTK" || p.GROUPCODE == "OT" && p.EXCHCODE == "20" && p.SERIES == "OPTSTK")).ToList().ForEach(p =>
                     {
                         p.DELTAADD = item.DELTAADD;
                         p.SHORT = item.SHORT;
