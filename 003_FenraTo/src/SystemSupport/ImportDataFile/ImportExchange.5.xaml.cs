@@ -209,16 +209,18 @@ namespace FenraTo.SystemSupport.ImportDataFile
 
         private void GenAutoTab(List<ModCusaCDSL> loModCusa,string Heading)
         {
-            // This reassigns the shared dxTab, grid1 and dgv1 fields, so later code that uses them
-            // acts on the last generated tab.
-            dxTab = new DXTabItem() { Header = Heading };
-            grid1 = new GridControl() { HorizontalAlignment = HorizontalAlignment.Stretch, VerticalAlignment = VerticalAlignment.Stretch };
-            dgv1 = new EvraNex() { ShowTotalSummary = true, ShowGroupPanel = false };
-            grid1.View = dgv1;
-            DematGridColumnGenerator(grid1, Heading);
-            grid1.ItemsSource = loModCusa;
-            dxTab.Content = grid1;
-            tabDemat.Items.Add(dxTab);
+            // The generated tab uses its own tab, grid and view, so the shared dxTab, grid1 and
+            // dgv1 fields keep pointing at the demat tab. A tab with the same heading is replaced.
+            foreach (var loOldTab in tabDemat.Items.OfType<DXTabItem>().Where(x => Equals(x.Header, Heading)).ToList())
+                tabDemat.Items.Remove(loOldTab);
+            DXTabItem loTab = new DXTabItem() { Header = Heading };
+            GridControl loGrid = new GridControl() { HorizontalAlignment = HorizontalAlignment.Stretch, VerticalAlignment = VerticalAlignment.Stretch };
+            EvraNex loView = new EvraNex() { ShowTotalSummary = true, ShowGroupPanel = false };
+            loGrid.View = loView;
+            DematGridColumnGenerator(loGrid, Heading);
+            loGrid.ItemsSource = loModCusa;
+            loTab.Content = loGrid;
+            tabDemat.Items.Add(loTab);
         }
         /// <summary>
         /// Web Service Completed Event
