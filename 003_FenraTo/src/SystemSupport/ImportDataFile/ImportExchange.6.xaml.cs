@@ -182,15 +182,13 @@ namespace FenraTo.SystemSupport.ImportDataFile
 
                             }
                         }
-                        // On the success path IsLoading is reset only here. The catch block resets
-                        // it when an exception occurs.
-                        IsLoading = false;
                     }
 
                 }
 
                 // The timer is stopped on both the normal and the exception path, so it never
                 // keeps running after a reply arrives.
+                IsLoading = false;
                 myTimer.StopTimer();
 
             }
