@@ -480,7 +480,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 _ReportProgressDuplexProxy = ServiceFactory.CreateReportProgressServiceClient();
 
                 // The subscription goes on a static event on ServiceFactory, so it stays attached
-                // after this control is closed unless the completion branches below remove it.
+                // until the completion branches below or Dispose remove it.
                 ServiceFactory.PdfGeneratedCountReceived += new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
 
                 _ReportProgressDuplexProxy.PoaBenimpoCompleted += new EventHandler<AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_PoaBenimpoCompleted);
@@ -493,6 +493,13 @@ namespace FenraTo.SystemSupport.ImportDataFile
         private void _ReportProgressDuplexProxy_PoaBenimpoCompleted(object sender, AsyncCompletedEventArgs e)
         {
             if (DeCompressor.ErrorHandle(e.Error)) { }
+            else
+            {
+                myFlipper.StopTimer();
+                base.IsLoading = false;
+                Curdbtn.EnableButton(ButtonType.ImportButton, true);
+                ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
+            }
         }
 
         private void ServiceFactory_PdfGeneratedCountReceived(object sender, ServiceFactory.PdfGeneratedCountReceivedEventArgs e)
@@ -669,20 +676,22 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     OpenDiaglog.FileName = tcMailFileName;
                 tcMailFileName = OpenDiaglog.FileName;
 
-                string npFileName = string.Empty;
                 // The server copy is named with a fresh GUID, not the user's file name, so uploads
                 // from different sessions cannot collide. The same GUID is later sent to the
                 // import call.
-                if (((ButtonEdit)sender).Name == "ctxtFile")
-                    npFileName = tcFileName = Convert.ToString(Guid.NewGuid());
-                else if (((ButtonEdit)sender).Name == "ctxtMarginFile")
-                    npFileName = tcMarginFileName = Convert.ToString(Guid.NewGuid());
+                string npFileName = Convert.ToString(Guid.NewGuid());
                 base.IsLoading = true;
                 lcSpanInterestOnFile = UploadFile(new FileInfo(OpenDiaglog.FileName), npFileName, ctlUploadFile, "btnPath1", (ButtonEdit)sender);
+                if (((ButtonEdit)sender).Name == "ctxtFile")
+                    tcFileName = npFileName;
+                else if (((ButtonEdit)sender).Name == "ctxtMarginFile")
+                    tcMarginFileName = npFileName;
 
             }
             catch (Exception ex)
             {
+                base.IsLoading = false;
+                MessageHelper.Show(ex.Message);
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
@@ -854,6 +863,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                     {
                         ccboDpid.Text = ccboDepository.Text = dtTransaction.Text = String.Empty;
                         MessageHelper.Show("No Data Found", "No Data");
+                        base.IsLoading = false;
                         return;
                     }
                 }
@@ -1017,7 +1027,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
 
         /// <summary>
         /// The proxies are aborted before their handlers are removed, so a reply arriving during
-        /// disposal finds no subscriber. The ServiceFactory static event is not removed here.
+        /// disposal finds no subscriber. The ServiceFactory static event is also removed here.
         /// </summary>
         public void Dispose()
         {
@@ -1053,6 +1063,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                 _ReportProgressDuplexProxy.PoaBenimpoCompleted -= new EventHandler<AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_PoaBenimpoCompleted);
                 _ReportProgressDuplexProxy = null;
             }
+            ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
             if (mAddonProxy != null)
             {
                 mAddonProxy.Abort();
