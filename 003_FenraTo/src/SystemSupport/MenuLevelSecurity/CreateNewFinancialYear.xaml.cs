@@ -252,7 +252,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
                 // Only the first element of the reply is used. It is kept in lOptionEnable so
                 // later reloads can re-enable Save through the list setter.
                 lOptionEnable = Convert.ToBoolean(e.Result[0]);
-                CRUD.SetEnable(ButtonType.SAVE, Convert.ToBoolean(e.Result[0]));
+                CRUD.SetEnable(ButtonType.SAVE, lOptionEnable && _ListNewFinancialYear != null && _ListNewFinancialYear.Count > 0);
             }
         }
         void _Proxy_GetCreateNewFinancialYearCompleted(object sender, FenraTo.SystemSupportProxy.GetCreateNewFinancialYearCompletedEventArgs e)
