@@ -272,13 +272,12 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             btnGroup.EditFunc = () => { CurrCRUDState = "Updated"; btnGroup_EditClick(); return true; };
             btnGroup.DeleteFunc = () => { CurrCRUDState = "Deleted"; btnGroup_DeleteClick(); return true; };
             btnGroup.ExcelFunc = () => { btnGroup_ExcelClick(); return true; };
-            btnGroup.ValidateFunc = () => Groupvalidate();
             btnGroup.SaveFunc = () => { btnGroup_SaveClick(); return true; };
             btnGroup.BrowseFunc = () => { btnGroup_BrowsClick(); return true; };
             // Cancel clears the state and reloads, which throws away any unsaved ticks.
             btnGroup.CancelFunc = () => { CurrCRUDState = ""; FillViewData(); return true; };
             btnGroup.InfoFunc = () => { InfoClick(); return true; };
-            btnGroup.ValidateFunc = Validate;
+            btnGroup.ValidateFunc = () => Validate() && Groupvalidate();
         }
         #region Validation
         bool Validate()
@@ -572,6 +571,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             var resultarry = DeCompressor.GetCompressedByteArray(lcCompressor);
             objUploader = new Uploader(lcXmlFileName, resultarry);
             objUploader.FileUploadCompleted += new EventHandler<UploadItemEventArgs>(objUploader_FileUploadCompleted);
+            objUploader.UploadError += new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
             objUploader.StartUpload();
         }
         /// <summary>
@@ -597,7 +597,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
                     // fields are cleared.
                     if (_GroupList != null && _GroupList.Count > 0 && _DbaProfile != null && _DbaProfile.Count > 0)
                     {
-                        if (lcgroupid != null)
+                        if (lcgroupid != null && _GroupList.Any(x => x.CGROUPID == lcgroupid))
                         {
                             ctxtGroupID.Text = lcgroupid;
                             // The group name, profile and software type are taken from the first
@@ -754,6 +754,17 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
+        }
+        void objUploader_UploadError(object sender, UploadErrorEventArgs e)
+        {
+            IsLoading = false;
+            _GroupnewMRlist.Clear();
+            loString.Clear();
+            lcMRflag.Clear();
+            lcRestictflag.Clear();
+            lnMenuRoleUniqNo.Clear();
+            MessageHelper.Show(e.Message, "Upload");
+            btnGroup.CancelTransaction();
         }
 
         /// <summary>
