@@ -220,6 +220,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             {
                 filedirectory lineEle = mGridGenrater.GridControl.SelectedItem as filedirectory;
                 LayoutRoot.DataContext = lineEle;
+                _filedirect = lineEle;
                 cbcFirm1.Text = lineEle.cFirmnumber;
                 if (lineEle.callowclient == 1) { chkAllowlogin.IsChecked = true; }
                 else { chkAllowlogin.IsChecked = false; }
@@ -449,6 +450,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
                     btnMenu.CurrCRUDStyle = CRUDStyle.Reset;
                     return;
                 }
+                loString.Clear();
                 loString.Add(new StringArr { strArr = lcOperator });
                 lcXmlFileName = "MobileLogin" + Guid.NewGuid().ToString() + ".txt";
                 var serializedmeneuString = ServerSerialization.Client.Serialize(loString);
@@ -555,7 +557,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
                 if (LayoutRoot.DataContext != null)
                 {
                     _filedirect.cFirmnumber = cbcFirm1.Text.ToString();
-                    string lcopoertor = (grdUsr.ItemsSource as List<MenuLvlSC>).Where(p => p.NSelect == true).ToList().Select(q => q.username).ToString();
+                    string lcopoertor = string.Join(",", (grdUsr.ItemsSource as List<MenuLvlSC>).Where(p => p.NSelect == true).ToList().Select(q => q.username).ToArray());
                     _filedirect.tcoperator = lcopoertor;
                     mClient1 = ServiceFactory.CreateMasterClient();
                     mClient1.insertfiledirectCompleted += new EventHandler<MasterProxy.insertfiledirectCompletedEventArgs>(mClient1_insertfiledirectCompleted);
