@@ -174,7 +174,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
                                 "Old Password Reuse Time|New Password Reuse Time|Old Password Reuse Max|" +
                                 "New Password Reuse Max|Old Password Lock Time|New Password Lock Time|Old Password Grace Time|" +
                                 "New Password Grace Time|Old Min Password Length|New Min Password Length|" +
-                                "Old Concurrent Session|New Concurrent Session|Mod Date|Machine IP|User Name|OldAprroved|NewApproved";
+                                "Old Concurrent Session|New Concurrent Session|Mod Date|User Name|Machine IP|OldAprroved|NewApproved";
 
                 lcFieldName = "CPROFILEID|OLDCFAILLOGATTEMPT|NEWCFAILLOGATTEMPT|OLDCPWDLIFETIME|NEWCPWDLIFETIME|" +
                              "OLDCPWDREUSETIME|NEWCPWDREUSETIME|OLDCPWDREUSEMAX|NEWCPWDREUSEMAX|OLDCPWDLOCKTIME|NEWCPWDLOCKTIME|" +
@@ -602,9 +602,9 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
 
             if (tcOptionName == "brusreport2156")
             {
-                // Equal From and To dates are rejected as well as a reversed range. The check runs
-                // even when Entire Date is ticked, and only options 2156, 2160 and 2162 apply it.
-                if (dtFrom.DateTime >= dtTo.DateTime)
+                // A reversed range is rejected unless Entire Date is ticked, and only options
+                // 2156, 2160 and 2162 apply this check.
+                if (!chkDt.IsChecked.GetValueOrDefault() && dtFrom.DateTime > dtTo.DateTime)
                 {
                     MessageHelper.Show("From date should not be less than To date");
                     return;
@@ -637,7 +637,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             }
             else if (tcOptionName == "brusreport2160")
             {
-                if (dtFrom.DateTime >= dtTo.DateTime)
+                if (!chkDt.IsChecked.GetValueOrDefault() && dtFrom.DateTime > dtTo.DateTime)
                 {
                     MessageHelper.Show("From date should not be less than To date");
                     return;
@@ -649,7 +649,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             }
             else if (tcOptionName == "brusreport2162")
             {
-                if (dtFrom.DateTime >= dtTo.DateTime)
+                if (!chkDt.IsChecked.GetValueOrDefault() && dtFrom.DateTime > dtTo.DateTime)
                 {
                     MessageHelper.Show("From date should not be less than To date");
                     return;
