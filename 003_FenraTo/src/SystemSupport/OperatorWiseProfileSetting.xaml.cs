@@ -267,8 +267,7 @@ namespace FenraTo.SystemSupport
 
                  if (rdVal == "Refresh")
                  {
-                     if (rdVal == "All")
-                         strWhere = " and Substr(Ldfibs.Code,1,2)='In' ";
+                     strWhere = " and Substr(Ldfibs.Code,1,2)='In' ";
                      sobj = ServiceFactory.CreateSystemSupportClient();
                      sobj.getProCliDtlsCompleted += sobj_getProCliDtlsCompleted;
                      sobj.getProCliDtlsAsync(strWhere, "SearchWindow");
@@ -400,6 +399,8 @@ namespace FenraTo.SystemSupport
 
          private void BasicSave_Click()
          {
+             if (_OperList == null || _OperList.Count == 0)
+                 return;
 
              if (_OperList[0].Exchange == "")
              {
