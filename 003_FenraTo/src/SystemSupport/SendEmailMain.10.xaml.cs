@@ -339,7 +339,7 @@ namespace FenraTo.SystemSupport
         {
             if (e.Key == Key.Space)
             {
-                MyLookUp lookupedit = new MyLookUp();
+                MyLookUp lookupedit = (MyLookUp)sender;
 
                 if (lookupedit.IsPopupOpen)
                     lookupedit.ClosePopup();
