@@ -192,7 +192,7 @@ namespace FenraTo.SystemSupport
             objFinStFilterCriteria.ProductName = "";
 
             objFinancialStGridFilter.strSub = strQueryForWindow.Replace("CCLIENTCODE", "Ldfibs.Oowncode");
-            objFinancialStGridFilter.strMain = strQuery.Replace("Ldfibs", "Ledger");
+            objFinancialStGridFilter.strMain = strQuery.Replace("Ldfibs", "Ledger") + objFinancialStGridFilter.strMain;
             objFinancialStGridFilter.OptionName = "PDF";
             IsLoading = true;
             objReport = ServiceFactory.CreateMyReportsClient();
@@ -321,6 +321,10 @@ namespace FenraTo.SystemSupport
                 tnentirecontract = 0;
                 tnIgnoreeconfirm = 0;
                 tnignoreinstitution = 0;
+                tnMutualFund = 0;
+                tnGSTContract = 0;
+                CommMergedCont = 0;
+                AlternateColor = "N";
                 if (cmbContractctn.Text.Contains("Alternate Colour"))
                     AlternateColor = "Y";
 
