@@ -282,7 +282,7 @@ namespace FenraTo.SystemSupport
                         STRMAINSEGMENTCODE = "N",
                         STRSUBSEGMENTCODE = "CM",
                         FILEEXTENSION = "pdf",
-                        FILENAME = string.Format("{0}{1}_{2}.pdf", "CN", _OCntrList.cClientCode, DateTime.Now.GetDateTimeFormats('x')[0]),
+                        FILENAME = string.Format("{0}{1}_{2}.pdf", "CN", _OCntrList.cClientCode, DateTime.Now.ToString("ddMMyyyy")),
                         FILELOCATION = _OCntrList.cClientPdf,
                         FIRMNUMBER = "0101",
                         REPDATE = _OCntrList.cStartDate,
