@@ -87,15 +87,15 @@ namespace FenraTo.SystemSupport
                     }
                 }
 
-                // The client and report lists are flattened to comma-joined strings and split
-                // again, so the code and name arrays line up index by index only while no code or
-                // name contains a comma. With nothing marked, Split returns one empty string, so a
-                // single row with empty values is still queued per pair.
+                // The client codes and the report lists are flattened to comma-joined strings and
+                // split again, so the arrays line up index by index only while no code or report
+                // name contains a comma; client names are taken as they are. With nothing marked,
+                // Split returns one empty string, so a single row with empty values is still
+                // queued per pair.
                 string result = string.Join(",", listClients.Where(x => x.cStatus == "Y").Select(y => y.cClientCode));
                 string[] clients = result.Split(',');
 
-                result = string.Join(",", listClients.Where(x => x.cStatus == "Y").Select(y => y.cClientName));
-                string[] clnames = result.Split(',');
+                string[] clnames = listClients.Where(x => x.cStatus == "Y").Select(y => y.cClientName).DefaultIfEmpty(string.Empty).ToArray();
 
                 result = string.Join(",", listreports.Where(x => x.cStatus == "Y").Select(y => y.cReportCode));
                 string[] rptcode = result.Split(',');
