@@ -250,6 +250,7 @@ namespace FenraTo.SystemSupport
             if (grdSubBenUpload.View.FocusedRowHandle >= 0)
             {
                 gcUds.ItemsSource = null;
+                gcUds.RadioButtonChecked -= gcUds_RadioButtonChecked;
                 gcUds.RadioButtonChecked += gcUds_RadioButtonChecked;
                 gcUds.Title = "Client Search";
                 GridColumnGenerator("Search");
@@ -307,11 +308,15 @@ namespace FenraTo.SystemSupport
                                 lccscripcode = (this.grdSubBenUpload.GetFocusedRowCellValue("cScripcode")).ToString();
                                 // Both the focused value and the cached company list are matched
                                 // on exact, case-sensitive scrip code text.
-                                this.listcScripname = mScripList.Where(x => x.cScripcode.Equals(lccscripcode)).ToList();
+                                this.listcScripname = mScripList == null ? new List<Beneficiaryupload>() : mScripList.Where(x => x.cScripcode.Equals(lccscripcode)).ToList();
 
-                                if (lcScripCode != listcScripname[0].cScripcode)
+                                if (listcScripname.Count == 0 || lcScripCode != listcScripname[0].cScripcode)
                                 {
                                     MessageHelper.Show("Scrip Code does not exist", "Error Message");
+                                    if (listcScripname.Count == 0)
+                                    {
+                                        return;
+                                    }
                                 }
 
                                 mlist = (List<Beneficiaryupload>)grdSubBenUpload.ItemsSource;
