@@ -76,7 +76,7 @@ namespace FenraTo.SystemSupport
                 // The choice must hold 1 to 24 checked items, counted across the whole loaded tree
                 // and not per tab. For example, 10 items in Master plus 15 in Queries makes 25,
                 // which is rejected.
-                if (_Menutree.Where(x => x.ctilesset == true).Count() <= 0)
+                if (_Menutree == null || _Menutree.Where(x => x.ctilesset == true).Count() <= 0)
                 {
                     MessageHelper.Show("Please select records", "Message", btnAction);
                     return;
@@ -189,8 +189,8 @@ namespace FenraTo.SystemSupport
             // the client is replaced.
             mClient.getMenuDetailaCompleted -= new EventHandler<getMenuDetailaCompletedEventArgs>(mClient_getMenuDetailaCompleted);
             // The list is cleared first, so that after a failed load SaveClick counts nothing and
-            // asks the user to select records. If Execute leaves it null, SaveClick throws
-            // instead.
+            // asks the user to select records. If Execute leaves it null, SaveClick treats it as
+            // empty.
             _Menutree = null;
             if (DeCompressor.ErrorHandle(e.Error, "", null, "") &&
         DeCompressor.Execute<List<MenuTreeSC>>(e.Result, out _Menutree))
