@@ -874,6 +874,8 @@ namespace FenraTo.SystemSupport.TransactionUpload
             }
             catch (Exception ex)
             {
+                this.IsLoading = false;
+                MessageHelper.Show(ex.Message);
                 LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
         }
@@ -883,6 +885,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
             if (Obj1 == null) return;
             Obj1.IsFileExists = false;
             SampleFiles sampleObj = null;
+            if (loSampleFiles == null) return;
             if (tcMnuOptionName == "Omnesys Trade File")
                 sampleObj = loSampleFiles.Where(x => x.cFileType == "OmnysesTrade-" + Obj1.CEXCHANGE && x.cInternalFileFormat == "Comma Delimited").FirstOrDefault();
             else
@@ -957,9 +960,9 @@ namespace FenraTo.SystemSupport.TransactionUpload
                                 if (!string.IsNullOrWhiteSpace(lcNewCode) && !string.IsNullOrWhiteSpace(lcScripCode))
                                     newModSmlist = obj.Where(x => x.CSCRIPCODE == lcScripCode && x.CCLIENTCODE == lcOldCode).ToList();
                                 else if (!string.IsNullOrWhiteSpace(lcNewCode) && string.IsNullOrWhiteSpace(lcScripCode) && string.IsNullOrWhiteSpace(lcTerminalCode))
-                                    newModSmlist = obj.Where(x => x.CCLIENTCODE == lcOldCode && _AutoTranSelectedRow.CTRADESTATUS == "Failure").ToList();
+                                    newModSmlist = obj.Where(x => x.CCLIENTCODE == lcOldCode && x.CTRADESTATUS == "Failure").ToList();
                                 else if (!string.IsNullOrWhiteSpace(lcNewCode) && string.IsNullOrWhiteSpace(lcScripCode) && !string.IsNullOrWhiteSpace(lcTerminalCode))
-                                    newModSmlist = obj.Where(x => x.CCLIENTCODE == lcOldCode && x.CTERMINAL.Trim() == lcTerminalCode.Trim() && _AutoTranSelectedRow.CTRADESTATUS == "Failure").ToList();
+                                    newModSmlist = obj.Where(x => x.CCLIENTCODE == lcOldCode && x.CTERMINAL.Trim() == lcTerminalCode.Trim() && x.CTRADESTATUS == "Failure").ToList();
                                 if (!string.IsNullOrWhiteSpace(lcNewCode))
                                 {
                                     UpdateClientNameWithNetRate(newModSmlist, lcNewCode, ItemName);
@@ -1123,10 +1126,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                     var Dr = MessageHelper.Show("Entered Quantity cannot be greater than Actual Quantity");
                     if (Dr == ErrorWindow.Result.OK)
                     {
-                        this.Dispatcher.BeginInvoke(() =>
-                        {
-                            e.Cancel = true;
-                        });
+                        e.Cancel = true;
                     }
                 }
             });
@@ -2086,6 +2086,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                                     {
                                         int Count = tbAutoUploadResponse.Items.Count;
                                         tbAutoUploadResponse.Items.Clear();
+                                        ExchBokSet.Clear();
                                     }
                                 }
                                 else
