@@ -249,7 +249,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                 #endregion
 
                 #region PASS MAPPING FIELD NAMES TOGETHER USING PIPE SIGN (|) USED THIS FOR BINDING DATA
-                string strSBufField = "AccountCode|AccountName|BranchCode|TerminalCode|Family|SubFamily|DealerCode|SubCode";
+                string strSBufField = "AccountCode|AccountName|BranchCode|TerminalCode|SubFamily|Family|DealerCode|SubCode";
                 #endregion
 
                 #region VISIBILITY PROPERTY OF FIELD LOCATION IN GRID
