@@ -154,12 +154,12 @@ namespace FenraTo.SystemSupport.YearEndFiles
 
 		private bool Ok_Click()
 		{
-			// Loading is cleared only in the demat completion handler, so in margin mode OK sets
-			// it and nothing here resets it.
-			this.IsLoading = true;
+			// Loading is cleared only in the demat completion handler, so it is set only in
+			// demat mode.
 			mClient = ServiceFactory.CreateSystemSupportClient();
 			if (OptionType == "bryearend646")
 			{
+				this.IsLoading = true;
 				Int16 lnUseInternalCode = 0;
 				if (chkUseIntCode.IsChecked == true) lnUseInternalCode = 1;
 				mClient.getDematBalCompleted += new EventHandler<getDematBalCompletedEventArgs>(mClient_getDematBalCompleted);
