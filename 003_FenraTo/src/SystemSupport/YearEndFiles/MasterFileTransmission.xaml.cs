@@ -113,8 +113,10 @@ namespace FenraTo.SystemSupport.YearEndFiles
             _masterfiletransmissionpara.icfinancialyear = lcFinYear;
             _masterfiletransmissionpara.icchecktransmission = p_CheckTransmission;
             _ReportProgressDuplexProxy = ServiceFactory.CreateReportProgressServiceClient();
-            // A handler is added to the static event on every save. It is removed only when a
-            // reply carrying a file name or an error description arrives.
+            // Any earlier handler is removed before one is added to the static event, so only one
+            // listens. It is removed when a reply carrying a file name or an error description
+            // arrives, when the call fails, or on dispose.
+            ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
             ServiceFactory.PdfGeneratedCountReceived += new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
             _ReportProgressDuplexProxy.GetMasterFileTransmissionUpdateCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_GetMasterFileTransmissionUpdateCompleted);
             _ReportProgressDuplexProxy.GetMasterFileTransmissionUpdateAsync(_masterfiletransmissionpara);
@@ -128,6 +130,12 @@ namespace FenraTo.SystemSupport.YearEndFiles
         {
             if (DeCompressor.ErrorHandle(e.Error))
             {
+            }
+            if (e.Error != null)
+            {
+                myFlipper.StopTimer();
+                IsLoading = false;
+                ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
             }
         }
 
@@ -368,6 +376,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
         /// </summary>
         public void Dispose()
         {
+            ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
             if (sobject != null)
             {
                 sobject.Abort();
