@@ -383,8 +383,9 @@ namespace FenraTo.SystemSupport.YearEndFiles
             }
             catch (Exception ex)
             {
-                // Errors are only written to the log, and the user sees no message.
+                // Errors are written to the log and shown to the user.
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
+                MessageHelper.Show(ex.Message);
             }
         }
 
@@ -420,11 +421,12 @@ namespace FenraTo.SystemSupport.YearEndFiles
                             foreach (var itm in lstSett)
                             {
                                 // Each row starts with the first product and the first script
-                                // code. This requires both lookup lists, filled asynchronously
-                                // from the constructor, to hold at least one item by the time a
-                                // search returns.
-                                itm.Nproductcode = lstProdDesc[0].Nproductcode;
-                                itm.CSCRIPCODE = lstScript[0].CSCRIPCODE;
+                                // code. A default is set only when its lookup list, filled
+                                // asynchronously from the constructor, already holds an item.
+                                if (lstProdDesc != null && lstProdDesc.Count > 0)
+                                    itm.Nproductcode = lstProdDesc[0].Nproductcode;
+                                if (lstScript != null && lstScript.Count > 0)
+                                    itm.CSCRIPCODE = lstScript[0].CSCRIPCODE;
                             }
 
                         }
@@ -447,7 +449,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
             // UserState carries the key passed as the last argument of SEBIMTFPosAsync, e.g.
             // "NSESQ123". It is null if that call is ever made without a key.
             string fileName = e.UserState.ToString();
-            if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty))
+            if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty) && Source != null)
             {
 
                 foreach (var item in Source)
