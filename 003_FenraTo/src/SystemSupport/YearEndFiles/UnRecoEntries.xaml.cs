@@ -79,7 +79,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
         void mClient_UnRecoEntriesCompleted(object sender, UnRecoEntriesCompletedEventArgs e)
         {
             base.IsLoading = false;
-            mClient.UnRecoEntriesCompleted -= new EventHandler<UnRecoEntriesCompletedEventArgs>(mClient_UnRecoEntriesCompleted);
+            ((SystemSupportServiceClient)sender).UnRecoEntriesCompleted -= new EventHandler<UnRecoEntriesCompletedEventArgs>(mClient_UnRecoEntriesCompleted);
             
             // Only a result of "99" shows the success notice; any other result closes the loading
             // state without a message.
