@@ -251,10 +251,16 @@ namespace FenraTo
             }
             else
             {
-                // Int32.Parse throws on empty or non-numeric text. There is no try block here, so
-                // an invalid spin value escapes OkClick.
-                int lnSetlOk = Int32.Parse(spnSettlement.Text);
-                int lnSetlAk = Int32.Parse(spnSettleTo.Text);
+                // Empty or non-numeric spin text is reported, and the controls are enabled again.
+                int lnSetlOk, lnSetlAk;
+                if (!Int32.TryParse(spnSettlement.Text, out lnSetlOk) || !Int32.TryParse(spnSettleTo.Text, out lnSetlAk))
+                {
+                    MessageHelper.Show("Settlement No. is not valid", "Message", spnSettlement);
+                    grConCashSegCul.ShowLoadingPanel = false;
+                    grConCashSegCul.ItemsSource = null;
+                    EnableControls(true);
+                    return;
+                }
                 // Example: From 12 and To 10 is rejected, while 10 to 10 is accepted.
                 if (lnSetlOk > lnSetlAk)//Settlement Check
                 {
