@@ -428,7 +428,6 @@ namespace FenraTo
                 Content = documentPreview,
                 Title = "Report Viewer"
             };
-            window.ShowDialog();
 
             //New Added for Progress Bar
             MainPage _ProgressBar = new MainPage();
@@ -450,7 +449,8 @@ namespace FenraTo
                         mTnkrWnd.Hide();
                     }
                 };
-            mTnkrWnd.ShowDialog();
+            mTnkrWnd.Show();
+            window.ShowDialog();
         }
 
         public static void PreviewModel(ReportModel model, DevExpress.Xpf.Docking.DockLayoutManager dockManager, DevExpress.Xpf.Docking.DocumentGroup mdiContainer)
