@@ -116,8 +116,8 @@ namespace FenraTo
                     }
                     modUserConfig.Configuration[vKey] = vVal;
                     // Each change creates a new client in the shared static field, so changes
-                    // close together overwrite it and the completion handler acts on the latest
-                    // one.
+                    // close together overwrite it; the completion handler acts on the client
+                    // that raised it.
                     mAddon = ServiceFactory.CreateAddonServiceClient();
                     mAddon.UserConfigCompleted += new EventHandler<AsyncCompletedEventArgs>(proxy_UserConfigCompleted);
                     mAddon.UserConfigAsync(new Model.Login.modUserConfig { Key = vKey, Value = vVal ?? "" }, null);
@@ -160,13 +160,14 @@ namespace FenraTo
 
         static void proxy_UserConfigCompleted(object sender, AsyncCompletedEventArgs e)
         {
-            mAddon.UserConfigCompleted -= new EventHandler<AsyncCompletedEventArgs>(proxy_UserConfigCompleted);
+            AddonServiceClient mClient = sender as AddonServiceClient ?? mAddon;
+            mClient.UserConfigCompleted -= new EventHandler<AsyncCompletedEventArgs>(proxy_UserConfigCompleted);
             if (e.Error != null)
             {
                 MessageBox.Show(e.Error.Message);
             }
-            if (mAddon != null)
-                mAddon.Abort();
+            if (mClient != null)
+                mClient.Abort();
         }
 
        
