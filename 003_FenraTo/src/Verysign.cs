@@ -27,12 +27,14 @@ namespace FenraTo
                 string certName = new Verysign().GetCertificateName();
                 DateTime dtTime;
                 string fileNames = string.Empty;
+                bool allSigned = true;
                 foreach (string file in FileList)
                 {
                     fileNames = fileNames + file + ",";
                     bool s = new Verysign().DoDetachedSignature(file, certName, ref Number, out Issuer, out dtTime);
+                    allSigned = allSigned && s;
                 }
-                MessageHelper.Show("Files are Saved on Following path " + fileNames);
+                MessageHelper.Show(allSigned ? "Files are Saved on Following path " + fileNames : "Signature could not be created for one or more files " + fileNames);
             }
         }
 
