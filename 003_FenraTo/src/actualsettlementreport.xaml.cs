@@ -71,6 +71,7 @@ namespace FenraTo
         private Model.ActualSettlementReportSC mRow6 = null;
         private App app = (App)System.Windows.Application.Current;
         bool lOptionEnable = false;
+        private object mDateRequest = null;
         public ActualsettlementReport()
         {
             InitializeComponent();
@@ -238,8 +239,10 @@ namespace FenraTo
                 // fetched for the newly chosen date before the binding commits it.
                 if (e.Value != null && e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.ValueChanging)
                 {
+                    mDateRequest = new object();
+                    objClient.getDateforFundAndSecurityCompleted -= new EventHandler<FenraTo.QueryDataProxy.getDateforFundAndSecurityCompletedEventArgs>(objClient_getDateforFundAndSecurityCompleted);
                     objClient.getDateforFundAndSecurityCompleted += new EventHandler<FenraTo.QueryDataProxy.getDateforFundAndSecurityCompletedEventArgs>(objClient_getDateforFundAndSecurityCompleted);
-                    objClient.getDateforFundAndSecurityAsync(Convert.ToDateTime(e.Value));
+                    objClient.getDateforFundAndSecurityAsync(Convert.ToDateTime(e.Value), mDateRequest);
                 }
             }
 
@@ -335,6 +338,8 @@ namespace FenraTo
             }
             void objClient_getDateforFundAndSecurityCompleted(object sender, FenraTo.QueryDataProxy.getDateforFundAndSecurityCompletedEventArgs e)
             {
+                if (e.UserState != mDateRequest)
+                    return;
                 objClient.getDateforFundAndSecurityCompleted -= new EventHandler<FenraTo.QueryDataProxy.getDateforFundAndSecurityCompletedEventArgs>(objClient_getDateforFundAndSecurityCompleted);
 
                 Model.ActualSettlementReportParam _Data = null;
