@@ -143,7 +143,7 @@ namespace FenraTo.iTrade
         private void InitailizaedScrip()
         {
           
-            if (_lcInstrumentDet.Count > 0)
+            if (_lcInstrumentDet != null && _lcInstrumentDet.Count > 0)
             {
                 InstrumentLookup.AutoComplete = true;
                 InstrumentLookup.ItemsSource = _lcInstrumentDet;
@@ -198,7 +198,7 @@ namespace FenraTo.iTrade
                 grdClScriptAddMar.CurrentColumn = grdClScriptAddMar.Columns["ISINCODE"];
                 grdClScriptAddMar.Columns[0].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 grdClScriptAddMar.Columns[1].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                if (_lcInstrumentDet.Count > 0)
+                if (_lcInstrumentDet != null && _lcInstrumentDet.Count > 0)
                 {
                     InstrumentLookup.AutoComplete = true;
                     InstrumentLookup.ItemsSource = _lcInstrumentDet;
@@ -383,12 +383,18 @@ namespace FenraTo.iTrade
                 _mClient.getclScAddiMarginSaveAsync(e.ItemInfo.Name, cUserAction);
             }
             else
+            {
                 MessageHelper.Show("File not Uploaded");
+                IsLoading = false;
+                crud.CancelTransaction();
+            }
         }
         void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
             objUploader.UploadError -= new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
             MessageHelper.Show(e.Message);
+            IsLoading = false;
+            crud.CancelTransaction();
         }
 
         private void txtClientCode_LostFocus(object sender, RoutedEventArgs e)
@@ -560,8 +566,8 @@ namespace FenraTo.iTrade
                 {
 
                     _loInstrumentID = Convert.ToString(grdClScriptAddMar.GetCellValue(e.RowHandle, "ISINCODE"));
-                    getMarginDetails loData = _lcBlankGrid.ToList().SingleOrDefault(
-                 i => i.COMMONINSTRUMENTID == _loInstrumentID && !(_lcBlankGrid.IndexOf(i) == e.RowHandle));
+                    getMarginDetails loData = _lcBlankGrid.ToList().FirstOrDefault(
+                 i => _loInstrumentID != "" && i.ISINCODE == _loInstrumentID && !(_lcBlankGrid.IndexOf(i) == e.RowHandle));
 
                     if (loData != null)
                     {
@@ -605,10 +611,10 @@ namespace FenraTo.iTrade
                 {
 
                     _loInstrumentID = Convert.ToString(grdClScriptAddMar.GetCellValue(grvwClScriptAddMar.FocusedRowHandle, "ISINCODE"));
-                    getMarginDetails loData = _lcBlankGrid.ToList().SingleOrDefault(
+                    getMarginDetails loData = _lcBlankGrid.ToList().FirstOrDefault(
                  i => i.ISINCODE == _loInstrumentID && !(_lcBlankGrid.IndexOf(i) == grvwClScriptAddMar.FocusedRowHandle));
 
-                    if (loData != null && loData.CCLIENTCODE != "")
+                    if (loData != null && _loInstrumentID != "")
                     {
                         ErrorWindow.Result result = MessageHelper.Show("Instrument ID Already Selected", "Script Additional Margin Master");
                         if (result == ErrorWindow.Result.OK)
@@ -636,6 +642,7 @@ namespace FenraTo.iTrade
             _mSearchBox.Title = "Client Scrip Additional Margin Account Search";
             _mSearchBox.ShowDialog();
             _mSearchBox.Columns.Clear();
+            _mSearchBox.SearchDone -= new LDSearchWindow.WorkDoneEventHandler(_mSearchBox_SearchDone);
             _mSearchBox.SearchDone += new LDSearchWindow.WorkDoneEventHandler(_mSearchBox_SearchDone);
             _mSearchBox.RadioButtonChecked += new EventHandler(_mSearchBox_RadioButtonChecked);
         }
@@ -891,6 +898,12 @@ namespace FenraTo.iTrade
             {
                 lcpath1 = e.Result;
                 lcpath1 = lcpath1.Substring(0, 2);
+
+                if (lcpath1 != "99")
+                {
+                    MessageHelper.Show("Details not Updated", "Client Scrip Additional Margin");
+                    crud.CancelTransaction();
+                }
 
                 if (lcpath1 == "99")
                 {
