@@ -93,6 +93,8 @@ namespace FenraTo
                 // Next has an exclusive upper bound, so this gives 1 to 98. For example, 42 yields
                 // Name "colNm42" and FieldName "col42".
                 lo_ColCntr = lo_rndclmn.Next(1, 99);
+                while (ColumnExists(lo_ColCntr))
+                    lo_ColCntr++;
                 //==================== Add Grid Column
                 GridColumn lo_UnBndclmn = new GridColumn();
                 lo_UnBndclmn.Name = "colNm" + lo_ColCntr.ToString();
@@ -165,6 +167,16 @@ namespace FenraTo
         {
             if (MyHandler != null)
                 MyHandler(Color);
+        }
+
+        private Boolean ColumnExists(Int32 ai_Cntr)
+        {
+            foreach (GridColumn lo_Col in CurrGridControl.Columns)
+            {
+                if (lo_Col.FieldName == "col" + ai_Cntr.ToString() || lo_Col.Name == "colNm" + ai_Cntr.ToString())
+                    return true;
+            }
+            return false;
         }
 
         #endregion
