@@ -201,13 +201,13 @@ namespace TalteTra
                                         {
                                             if (strPadded.Trim() == " ")
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "   0"),
+                                                lstData.Add(NumberFormatField(string.Format("   0", strPadded),
                                                                               fileType, Delimiter)
                                                     );
                                             }
                                             else
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "{0:###,##0}"),
+                                                lstData.Add(NumberFormatField(string.Format("{0:###,##0}", strPadded),
                                                                               fileType, Delimiter)
                                                     );
                                             }
@@ -218,13 +218,13 @@ namespace TalteTra
                                         {
                                             if (strPadded.Trim() == " ")
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "  0.00"),
+                                                lstData.Add(NumberFormatField(string.Format("  0.00", strPadded),
                                                                               fileType, captionFontColor)
                                                     );
                                             }
                                             else
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "{0:###,##0.00}"),
+                                                lstData.Add(NumberFormatField(string.Format("{0:###,##0.00}", strPadded),
                                                                               fileType, captionFontColor)
                                                     );
                                             }
@@ -236,14 +236,14 @@ namespace TalteTra
                                             if (strPadded.Trim() == " ")
                                             {
                                                 lstData.Add(NumberFormatField(
-                                                                string.Format(strPadded, "    0.00 %"),
+                                                                string.Format("    0.00 %", strPadded),
                                                                 fileType, "WHITE")
                                                     );
                                             }
                                             else
                                             {
                                                 lstData.Add(NumberFormatField(
-                                                                string.Format(strPadded, "{0:##0.00 %}"),
+                                                                string.Format("{0:##0.00 %}", strPadded),
                                                                 fileType, "WHITE")
                                                     );
                                             }
@@ -254,13 +254,13 @@ namespace TalteTra
                                         {
                                             if (strPadded.Trim() == " ")
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "    $0.00"),
+                                                lstData.Add(NumberFormatField(string.Format("    $0.00", strPadded),
                                                                               fileType, "BLACK")
                                                     );
                                             }
                                             else
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "${0:##0.00}"),
+                                                lstData.Add(NumberFormatField(string.Format("{0:##0.00}", strPadded),
                                                                               fileType, "BLACK")
                                                     );
                                             }
@@ -272,14 +272,14 @@ namespace TalteTra
                                             if (strPadded.Trim() == " ")
                                             {
                                                 lstData.Add(NumberFormatField(
-                                                                string.Format(strPadded, "   0.00 %"),
+                                                                string.Format("   0.00 %", strPadded),
                                                                 fileType, "DARKMAGENTA")
                                                     );
                                             }
                                             else
                                             {
                                                 lstData.Add(NumberFormatField(
-                                                                string.Format(strPadded, "{0:##0.00 %}"),
+                                                                string.Format("{0:##0.00 %}", strPadded),
                                                                 fileType, "DARKMAGENTA")
                                                     );
                                             }
@@ -290,13 +290,13 @@ namespace TalteTra
                                         {
                                             if (strPadded.Trim() == " ")
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "    0"),
+                                                lstData.Add(NumberFormatField(string.Format("    0", strPadded),
                                                                               fileType, "DARKMAGENTA")
                                                     );
                                             }
                                             else
                                             {
-                                                lstData.Add(NumberFormatField(string.Format(strPadded, "{0:##0}"),
+                                                lstData.Add(NumberFormatField(string.Format("{0:##0}", strPadded),
                                                                               fileType, "DARKMAGENTA")
                                                     );
                                             }
@@ -306,7 +306,7 @@ namespace TalteTra
                                     {
                                         // Any other mask falls back to the two-decimal format in
                                         // black.
-                                        lstData.Add(NumberFormatField(string.Format(strPadded, "{0:###,##0.00}"),
+                                        lstData.Add(NumberFormatField(string.Format("{0:###,##0.00}", strPadded),
                                                                       fileType, "BLACK")
                                             );
                                     }
@@ -317,13 +317,13 @@ namespace TalteTra
                                     // two-decimal format with the caption font colour.
                                     if (strPadded.Trim() == " ")
                                     {
-                                        lstData.Add(NumberFormatField(string.Format(strPadded, "  0.00"),
+                                        lstData.Add(NumberFormatField(string.Format("  0.00", strPadded),
                                                                       fileType, captionFontColor)
                                             );
                                     }
                                     else
                                     {
-                                        lstData.Add(NumberFormatField(string.Format(strPadded, "{0:###,##0.00}"),
+                                        lstData.Add(NumberFormatField(string.Format("{0:###,##0.00}", strPadded),
                                                                       fileType, captionFontColor)
                                             );
                                     }
@@ -336,7 +336,7 @@ namespace TalteTra
                                 // Integer columns treat a blank cell the same way as text columns
                                 // and are written in black.
                                 strPadded = string.IsNullOrWhiteSpace(strPadded) ? " " : strPadded;
-                                lstData.Add(NumberFormatField(string.Format(strPadded, "{0:###,##0.00}"),
+                                lstData.Add(NumberFormatField(string.Format("{0:###,##0.00}", strPadded),
                                                               fileType, "BLACK")
                                     );
                             }
@@ -358,7 +358,7 @@ namespace TalteTra
                                     // time part; only the first ten characters are parsed as
                                     // dd/MM/yyyy. E.g. "05/03/2021 00:00:00" is written as
                                     // "05-Mar-2021".
-                                    if (strPadded.Length > 10 && strPadded.Substring(0, 19).Contains("000"))
+                                    if (strPadded.Length > 10 && strPadded.Substring(0, Math.Min(19, strPadded.Length)).Contains("000"))
                                     {
                                         photoBGColor = "d-MMMM-yyyy";
                                         var dt = DateTime.ParseExact(strPadded.Substring(0, 10),
@@ -405,11 +405,11 @@ namespace TalteTra
                                         var dtdt = "";
                                         var stringFormat = "dd/MM/yyyy";
                                         // The text length picks the pattern: 10 uses dd/MM/yyyy, 9
-                                        // uses d/MM/yyyy, 11 uses dd-MM-yy.
+                                        // uses d/MM/yyyy, 11 uses dd-MMM-yyyy.
                                         if (strPadded.Length == 10 || strPadded.Length == 9 || strPadded.Length == 11)
                                         {
                                             if (strPadded.Length == 9) stringFormat = "d/MM/yyyy";
-                                            else if (strPadded.Length == 11) stringFormat = "dd-MM-yy";
+                                            else if (strPadded.Length == 11) stringFormat = "dd-MMM-yyyy";
                                             var dt = DateTime.ParseExact(strPadded, stringFormat,
                                                                             CultureInfo.InvariantCulture);
                                             // Years before 1901 are moved up to 1901; e.g. 1899
