@@ -183,7 +183,7 @@ namespace AppControls
         }
 
         public static readonly DependencyProperty MyPropertyProperty =
-        DependencyProperty.Register("ButtonTypes", typeof(ButtonType), typeof(ActionControl), new PropertyMetadata(null));
+        DependencyProperty.Register("ButtonTypes", typeof(ButtonType), typeof(ActionControl), new PropertyMetadata(default(ButtonType)));
 
         public bool ShowOk
         {
