@@ -119,7 +119,7 @@ namespace AppControls
                 killAppProcess(vApplicationName.Trim() + ".exe");
                 string arguments = string.Format("{0} {1} {2} {3}", new object[] { vZipFileName.Replace(AppDomain.CurrentDomain.BaseDirectory, ""), vNoOfFilesInZip, vServiceUrl, vVersionFolderName });
                 ProcessStartInfo start = new ProcessStartInfo("SetupApp.exe");
-                start.Arguments = string.Format("{0} {1} {2} {3}", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "setup.zip"), arguments, vApplicationName.Trim() + ".exe", vVersionTitle.Replace(AppDomain.CurrentDomain.BaseDirectory, ""));
+                start.Arguments = string.Format("\"{0}\" {1} \"{2}\" \"{3}\"", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "setup.zip"), arguments, vApplicationName.Trim() + ".exe", vVersionTitle.Replace(AppDomain.CurrentDomain.BaseDirectory, ""));
                 start.CreateNoWindow = false;
                 start.WindowStyle = ProcessWindowStyle.Hidden;
                 Process.Start(start);
