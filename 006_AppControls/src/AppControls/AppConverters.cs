@@ -176,9 +176,9 @@ namespace AppControls
             try
             {
 
-                string val = System.Convert.ToString(value);
-                // The matching is case-sensitive: "False" or "N" fall through to false, and "True"
-                // or "Y" are also read as false.
+                string val = System.Convert.ToString(value).ToLower();
+                // The matching ignores case: "False" or "N" read as false, and "True" or "Y" read
+                // as true.
                 if (val == "false" || val == "n") return false;
                 // The literal text "bool" counts as checked.
                 if (val == "true" || val == "y" || val == "bool") return true;
@@ -299,9 +299,8 @@ namespace AppControls
         {
             Style style;
             Setter setter;
-            // A null value throws here before any colour is chosen. An empty-text value gets
-            // black.
-            if(string.IsNullOrEmpty(value.ToString()))
+            // A null or empty-text value gets black.
+            if(value == null || string.IsNullOrEmpty(value.ToString()))
             {
                 style = new Style();
                 // Each call builds a new Style targeting grid cell presenters, so the colours
