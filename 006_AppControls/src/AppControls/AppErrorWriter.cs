@@ -66,7 +66,7 @@ namespace AppControls
                 {
                     filename = getFilename();
 
-                    string errortext = string.Format("{0}{8} FirmNumber:{1} {8}FinancialYear: {2} {8}Data Sent To Server: {3} {8}Application Version: {4} {8}Date Time: {5} {6} Exception Location: {8} {7} {8} {8} Exception Description: {8} {9} {8} {8}", UserName, FirmNumber, FinancialYear, DataString, new AssemblyName(Assembly.GetExecutingAssembly().FullName).Version.ToString(), DateTime.Now.ToString(), Environment.NewLine, objException.StackTrace, Environment.NewLine, Environment.NewLine, objException.Message);
+                    string errortext = string.Format("{0}{8} FirmNumber:{1} {8}FinancialYear: {2} {8}Data Sent To Server: {3} {8}Application Version: {4} {8}Date Time: {5} {6} Exception Location: {8} {7} {8} {8} Exception Description: {8} {9} {8} {8}", UserName, FirmNumber, FinancialYear, DataString, Version, DateTime.Now.ToString(), Environment.NewLine, objException.StackTrace, Environment.NewLine, objException.Message);
 
                     if (!new DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory + "\\ErrorLog").Exists)
                      {
