@@ -26,6 +26,7 @@ namespace AppControls
                 using (var mem = new MemoryStream(data, 0, data.Length))
                 {
                     image.BeginInit();
+                    image.CacheOption = BitmapCacheOption.OnLoad;
                     image.StreamSource = mem;
                     image.EndInit();
                 }
