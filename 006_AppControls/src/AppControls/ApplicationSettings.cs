@@ -78,8 +78,8 @@ namespace AppControls
                     if (FontFamily == null)
                     {
                         var str = "pack://application:,,,/{0}/Fonts/#{1}";
-                        var fontName = FontFamilies.First().Value.Split(new[] { '/' }, StringSplitOptions.RemoveEmptyEntries)[0];
-                        var fontDir = FontFamilies.First().Value.Split(new[] { '/' }, StringSplitOptions.RemoveEmptyEntries)[1];
+                        var fontName = MySettings.fontDirectory;
+                        var fontDir = FontFamilies.First().Key;
                         font = string.Format(str, fontName, fontDir);
                         ff = new FontFamily(new Uri(font), "./Fonts/#" + FontFamilies.First().Key);
                     }
@@ -254,7 +254,8 @@ namespace AppControls
             {
                 // Reads the flag from Themes rather than returning the stored field, so the list
                 // is the source of truth.
-                _currentTheme = Themes.Where(o => o.CurrentTheme).SingleOrDefault().Theme; return _currentTheme;
+                var flagged = Themes.Where(o => o.CurrentTheme).SingleOrDefault();
+                _currentTheme = flagged != null ? flagged.Theme : null; return _currentTheme;
             }
             set
             {
