@@ -113,7 +113,7 @@ namespace AppControls
             {
                 ShowShortCuts = true;
             }
-            else if (ShowShortCuts)
+            else if (ShowShortCuts && CurrActionControl != null)
             {
                 if (e.Key == Key.O)
                 {
