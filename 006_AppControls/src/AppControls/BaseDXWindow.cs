@@ -137,12 +137,14 @@ namespace AppControls
                 ShowShortCuts = true;
                 if (e.SystemKey == Key.O)
                 {
-                    CurrActionControl.ExecuteActionOKCommand();
+                    if (CurrActionControl != null)
+                        CurrActionControl.ExecuteActionOKCommand();
                     ShowShortCuts = false;
                 }
                 else if (e.SystemKey == Key.C)
                 {
-                    CurrActionControl.ExecuteActionCANCELCommand();
+                    if (CurrActionControl != null)
+                        CurrActionControl.ExecuteActionCANCELCommand();
                     ShowShortCuts = false;
                 }
             }
