@@ -147,7 +147,7 @@ namespace AppControls
 				}
 				else
 				{
-					SelectedItem = cboBkType.Text;
+					SelectedItem = cboBkType.SelectedItem;
 					SelectedIndexChangedHandler(cboBkType.Text);
 				}
 			}
