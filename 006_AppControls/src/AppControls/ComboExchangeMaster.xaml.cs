@@ -118,8 +118,8 @@ namespace AppControls
 
         /// <summary>
         /// Handlers receive the selected item in single mode, and the editor's text in multiple
-        /// mode, which lists every checked entry. SelectedItem is assigned that same value first,
-        /// so it already matches when handlers read it.
+        /// mode, which lists every checked entry. SelectedItem keeps the editor's own selected
+        /// item, so in multiple mode it is not that text.
         /// </summary>
         private void cbcExchange_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
@@ -132,7 +132,7 @@ namespace AppControls
                  }
                  else
                  {
-                    SelectedItem = ((TextEditBase)cboExchange).Text;
+                    SelectedItem = cboExchange.SelectedItem;
                     SelectedIndexChangedHandler(((TextEditBase)cboExchange).Text);
                  }
             }
