@@ -125,7 +125,7 @@ namespace AppControls
                 {
                     // In checked mode subscribers receive the editor text rather than an item, so
                     // handlers must accept either a data item or a string.
-                    this.SelectedItem = this.cboZone.Text;
+                    this.SelectedItem = this.cboZone.SelectedItem;
                     this.SelectedIndexChanged(cboZone.Text);
                 }
             }
