@@ -8,6 +8,7 @@ namespace AppControls
     using System.Data;
     using System.IO;
     using System.Linq;
+    using System.Security;
     using System.Text;
     using System.Windows;
     using System.Windows.Controls;
@@ -227,7 +228,6 @@ namespace AppControls
                     // The binding walks up to this view to read CheckBoxEnable, so it only
                     // resolves inside the visual tree.
                     Binding myBinding = new Binding(nameof(CheckBoxEnable)) { Mode = BindingMode.TwoWay, RelativeSource = new RelativeSource(RelativeSourceMode.FindAncestor) { AncestorType = typeof(EvraNex) } };
-                    MyGridView.selectionBox.Binding = myBinding;
                     BindingExpressionBase myBindingExpression = myCheckEdit.SetBinding(UIElement.IsEnabledProperty, myBinding);
                 })));
 
@@ -921,10 +921,9 @@ namespace AppControls
                 int listIndex = vList.Add(vNewItem);
 
                 Grid.Focus();
-                // The new row is assumed to be last in the list and its list index is used as a
-                // row handle; with sorting or grouping active that handle may point at a different
-                // row.
-                int vActRow = vList.Count - 1;
+                // The new row's list index is converted to its row handle, which can differ from
+                // the index when sorting or grouping is active.
+                int vActRow = Grid.GetRowHandleByListIndex(listIndex);
                 this.FocusedRowHandle = vActRow;
                 // With the selection column shown it is fixed left at visible index 0, so editing
                 // starts in the first data column.
@@ -1184,9 +1183,10 @@ namespace AppControls
                         DocumentPreviewWindow vPreview = new DocumentPreviewWindow();
                         LinkPreviewModel vModel = new LinkPreviewModel(this._PrintableControlLink);
                         this._PrintableControlLink.PageFooterTemplate = Application.Current.Resources["PageFooterTemplate"] as DataTemplate;
-                        bool? rsltShowDialog = vPreview.ShowDialog();
-                        // The document is created only after the preview dialog closes.
+                        vPreview.Content = new DocumentPreview() { Model = vModel };
+                        // The document is created before the preview dialog opens.
                         this._PrintableControlLink.CreateDocument(true);
+                        bool? rsltShowDialog = vPreview.ShowDialog();
                         break;
 
                     case ExportState.Pdf:
@@ -1261,24 +1261,24 @@ namespace AppControls
                     this._PrintableControlLink.ExportToPdf(saveFileDialogReport.FileName);
                 if (activeBaseControl != null) activeBaseControl.IsLoading = false;
             }
-            else this._PrintableControlLink.ExportToPdf(saveFileDialogReport.FileName);
+            else if (activeBaseControl != null) activeBaseControl.IsLoading = false;
         }
         
         /// <summary>
         /// Builds the PDF page header at runtime: page number, today's date, company, each "|" part
-        /// of the heading on its own line, then a site line. Only "&lt;" is escaped, so a value
-        /// with "'" or "&amp;" breaks the XAML load.
+        /// of the heading on its own line, then a site line. Text values are XML-escaped before
+        /// the XAML is loaded.
         /// </summary>
         public static DataTemplate PageHeaderTemplate(string vReportHeading, string vTelnoFen)
         {
             string vReportHeader = string.Empty;
             string XAML = "<DataTemplate xmlns='http://schemas.microsoft.com/winfx/2006/xaml/presentation'>" + System.Environment.NewLine +
                     "    <StackPanel>" + System.Environment.NewLine +
-                    "    <TextBlock Text='{BindingPath=(Page.PageNumber), StringFormat=Page {0} of  '/>" + System.Environment.NewLine +
-                    "    <TextBlock Text='{BindingPath=(Page.TotalPageCount)}'/>" + System.Environment.NewLine;
+                    "    <TextBlock Text='{Binding Path=(Page.PageNumber), StringFormat=Page {0} of  }'/>" + System.Environment.NewLine +
+                    "    <TextBlock Text='{Binding Path=(Page.TotalPageCount)}'/>" + System.Environment.NewLine;
             XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='{DateTime.Now.ToString("dd/MMM/yyyy")}'/>");
             if (!string.IsNullOrWhiteSpace(vTelnoFen))
-                XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='{vTelnoFen.Replace("<", "&lt;")}'/>");
+                XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='{SecurityElement.Escape(vTelnoFen)}'/>");
             if (!string.IsNullOrWhiteSpace(vReportHeading))
             {
                 if (vReportHeading.Contains("|"))
@@ -1286,14 +1286,14 @@ namespace AppControls
                     // Example: "Sales|North" gives two lines, "Sales" and "North".
                     for (int i = 0; i < vReportHeading.Split('|').Length; i++)
                     {
-                        vReportHeader = Convert.ToString(vReportHeading.Split('|').GetValue(i)).Replace("<", "&lt;");
-                        XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='{vReportHeader.Replace("<", "&lt;")}'/>");
+                        vReportHeader = SecurityElement.Escape(Convert.ToString(vReportHeading.Split('|').GetValue(i)));
+                        XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='{vReportHeader}'/>");
                     }
                 }
                 else
                 {
-                    vReportHeader = Convert.ToString(vReportHeading).Replace("<", "&lt;");
-                    XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='{vReportHeader.Replace("<", "&lt;")}'/>");
+                    vReportHeader = SecurityElement.Escape(Convert.ToString(vReportHeading));
+                    XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='{vReportHeader}'/>");
                 }
             }
             XAML += string.Format($"        <TextBlock FontSize='14' Foreground='Black' Text='www.company.example'/>") + "    </StackPanel>" +
@@ -2125,14 +2125,6 @@ namespace AppControls
         {
         }
 
-        private void EmptyDefaultStream(EvraNex vTableView, string vReportCode, string vDefaultLayout)
-        {
-        }
-
-        private void EmptyShowDialogue(EvraNex vTableView)
-        {
-        }
-
         #region Custom Code
         public void Dispose()
         {
@@ -2142,10 +2134,6 @@ namespace AppControls
             deleteUnBoundColumn = null;
             _EmailParameter = null;
             PreviewKeyPressed = null;
-            // These hooks are static, so disposing any one grid clears them for every grid in the
-            // app.
-            ExcelOptHis = null;
-            ExecuteBaseFunc = null;
 
             selectionBox = null;
             _ActiveColumn = null;
@@ -2170,11 +2158,6 @@ namespace AppControls
 
             LoadedLayout = null;
             ReportCode = null;
-            // The static hooks end up null; callers check for null before use.
-            GetDefualtStream = EmptyDefaultStream;
-            ShowDialogue = EmptyShowDialogue;
-            GetDefualtStream = null;
-            ShowDialogue = null;
             if (Grid != null)
             {
                 Grid.IsEnabledChanged -= Grid_IsEnabledChanged;
