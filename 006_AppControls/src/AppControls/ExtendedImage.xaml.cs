@@ -55,8 +55,8 @@ namespace AppControls
         #region Properties
 
         /// <summary>
-        /// Raw bytes of the last file loaded from disk. Download writes these bytes, not the shown
-        /// ImageSource, so an image set only through ImageSource has nothing here to save.
+        /// Raw bytes of the last file loaded from disk. Download writes these bytes when present;
+        /// an image set only through ImageSource has nothing here and is saved from the shown bitmap.
         /// </summary>
         public byte[] ImageByte
         {
@@ -362,14 +362,15 @@ namespace AppControls
             bool? result = openFileDialog1.ShowDialog();
             if (result == true)
             {
-                // The stream is opened before the PNG name check, so a rejected file returns with
-                // the stream still open and no change event raised.
+                // The stream is opened before the PNG name check, so a rejected file closes it and
+                // returns with no change event raised.
                 Stream stream = openFileDialog1.OpenFile();
                 // Any path containing ".png" passes, even though the dialog filter also offers
                 // jpg, bmp and gif.
                 if (!openFileDialog1.FileName.ToLower().Contains(".png"))
                 {
                     var res = MessageHelper.Show("The file selected is not a PNG image, Please select a PNG Image");
+                    stream.Close();
                     return;
                 }
 
@@ -401,6 +402,10 @@ namespace AppControls
                 catch (Exception exp)
                 {
                     string tmp = exp.Message.ToString();
+                }
+                finally
+                {
+                    stream.Close();
                 }
 
             }
@@ -577,11 +582,20 @@ namespace AppControls
             bool? result = saveFileDlg.ShowDialog();
             if (result == true)
             {
-                BinaryWriter bwriter = new BinaryWriter(saveFileDlg.OpenFile());
-                // Writes the original file bytes unchanged. ImageByte is null when no file was
-                // loaded in this control.
-                bwriter.Write(ImageByte);
-                bwriter.Close();
+                using (BinaryWriter bwriter = new BinaryWriter(saveFileDlg.OpenFile()))
+                {
+                    // Writes the original file bytes unchanged. ImageByte is null when no file was
+                    // loaded in this control; then the shown bitmap is encoded as PNG.
+                    if (ImageByte != null)
+                        bwriter.Write(ImageByte);
+                    else
+                    {
+                        PngBitmapEncoder encoder = new PngBitmapEncoder();
+                        encoder.Frames.Add(BitmapFrame.Create(mBitmapSource));
+                        encoder.Save(bwriter.BaseStream);
+                    }
+                    bwriter.Close();
+                }
 
                 var res = MessageHelper.Show("File saved", "Save File", MsgBoxBtnType.Ok);
             }
