@@ -46,8 +46,6 @@ namespace AppControls
         {
             get
             {
-                Storyboard Transition = (Storyboard)this.TryFindResource("PullLegendDown");
-                Transition.Begin();
                 if (this.Visibility == Visibility.Visible)
                     return true;
                 else
