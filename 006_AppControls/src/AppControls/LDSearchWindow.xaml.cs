@@ -86,6 +86,7 @@ namespace AppControls
         {
             // Refresh stays disabled until the host assigns data through ItemsSource.
             if (grdSearchResult.ItemsSource == null) btnSrchRefresh.IsEnabled = false;
+            if (dxSearchWindow != null) dxSearchWindow.Content = null;
             dxSearchWindow = new DXWindow();
             dxSearchWindow.Title = Title;
             dxSearchWindow.WindowStartupLocation = System.Windows.WindowStartupLocation.CenterScreen;
@@ -101,6 +102,7 @@ namespace AppControls
         public void ShowDialog()
         {
             if (grdSearchResult.ItemsSource == null) btnSrchRefresh.IsEnabled = false;
+            if (dxSearchWindow != null) dxSearchWindow.Content = null;
             dxSearchWindow = new DXWindow();
             dxSearchWindow.Title = Title;
             dxSearchWindow.WindowStartupLocation = System.Windows.WindowStartupLocation.CenterScreen;
@@ -570,11 +572,11 @@ namespace AppControls
         private void chkSelectAll_checked(object sender, RoutedEventArgs e)
         {
             var visibleItems = ((IEnumerable<object>)grdSearchResult.VisibleItems).ToList();
-            // Header ticking affects only the visible (filtered) items. Reassigning ItemsSource to
-            // that list then drops the hidden rows from the grid.
+            // Header ticking affects only the visible (filtered) items. The hidden rows stay in
+            // the grid's data.
             visibleItems.ForEach(x => ((dynamic)x).chkSelectAll = Convert.ToBoolean((sender as CheckBox).IsChecked));
-            // Replacing ItemsSource makes the grid show the changed values.
-            grdSearchResult.ItemsSource = visibleItems;
+            // Refreshing the data makes the grid show the changed values.
+            grdSearchResult.RefreshData();
         }
 
         void LDSearchWindow_KeyDown(object sender, KeyEventArgs e)
@@ -593,6 +595,7 @@ namespace AppControls
                 // by the grid.
                 radioButtonConfirm.Focus();
                 btnSrchCnfm_Click(LDButton, new RoutedEventArgs());
+                e.Handled = true;
             }            
         }
         #endregion Key Event
