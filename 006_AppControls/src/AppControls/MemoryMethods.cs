@@ -316,7 +316,7 @@ namespace AppControls
 
         /// <summary>
         /// This clears the same set of values as the TextEdit overload, and also clears DateTime
-        /// and IsVisible.
+        /// and Visibility.
         /// </summary>
         public static void ClearPropertyValues(this DateEdit vDateEdit, FrameworkElement vFrameworkElement)
         {
@@ -348,7 +348,7 @@ namespace AppControls
                     ((DateEdit)vFrameworkElement).ClearValue(DateEdit.ForegroundProperty);
                     ((DateEdit)vFrameworkElement).ClearValue(DateEdit.IsReadOnlyProperty);
                     ((DateEdit)vFrameworkElement).ClearValue(DateEdit.IsEnabledProperty);
-                    ((DateEdit)vFrameworkElement).ClearValue(DateEdit.IsVisibleProperty);
+                    ((DateEdit)vFrameworkElement).ClearValue(DateEdit.VisibilityProperty);
                     ((DateEdit)vFrameworkElement).ClearValue(DateEdit.MaskAutoCompleteProperty);
                     ((DateEdit)vFrameworkElement).ClearValue(DateEdit.MaskCultureProperty);
                     ((DateEdit)vFrameworkElement).ClearValue(DateEdit.MaskProperty);
