@@ -86,9 +86,9 @@ namespace AppControls
 
         void MyBackStage_SelectedTabChanged(object sender, RibbonPropertyChangedEventArgs e)
         {
-            // Holds the newly selected tab despite its name; a tab that is not a MyTabItem makes
-            // the cast throw.
-            MyTabItem vOldValue = (MyTabItem)e.NewValue;
+            // Holds the newly selected tab despite its name; a tab that is not a MyTabItem gives
+            // null.
+            MyTabItem vOldValue = e.NewValue as MyTabItem;
             if (PreviousTab != null)
             {
                 if (PreviousTab != null && PreviousTab.TabContent != null)
