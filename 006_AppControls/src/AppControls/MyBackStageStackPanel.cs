@@ -99,7 +99,7 @@ namespace AppControls
         {
             if (e.Key == Key.Tab)
             {
-                Control c = new Control { };
+                Control c = Keyboard.FocusedElement as Control;
                 Control c1 = GetFirsFocusableChildOfParent(c);
                 if (c1 != null)
                 {
