@@ -399,7 +399,7 @@ namespace AppControls
                 {                        
                     case "initial size":
                         {
-                            _ChartControl.ExportToXlsx(Save.FileName, PrintSizeMode.ProportionalZoom);
+                            _ChartControl.ExportToImage(Save.FileName, new DevExpress.XtraPrinting.ImageExportOptions() { Format = System.Drawing.Imaging.ImageFormat.Jpeg }, PrintSizeMode.ProportionalZoom);
                             break;
                         }
                     case "Pdf":
