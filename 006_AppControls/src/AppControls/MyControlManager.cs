@@ -554,7 +554,9 @@ namespace AppControls
                         {
                             // The handler is added with handledEventsToo set to true, so it still
                             // sees keys the editor has already handled itself.
+                            edit.RemoveHandler(UIElement.KeyDownEvent, new KeyEventHandler(MyControlManager_KeyDown));
                             edit.AddHandler(UIElement.KeyDownEvent, new KeyEventHandler(MyControlManager_KeyDown), true);
+                            edit.Validate -= mBaseEdit_Validate;
                             edit.Validate += mBaseEdit_Validate;
                         }
                         else
@@ -687,8 +689,8 @@ namespace AppControls
                 int indexOf = pStrEditMask.IndexOf('.');
                 int total = pStrEditMask.Substring(pStrEditMask.IndexOf('.'), pStrEditMask.Length - pStrEditMask.IndexOf('.')).Length - 1;
 
-                // For "99\.99" this builds the regular mask (\d+3)\.(\d{2}).
-                pTextEdit.Mask = @"(\d+" + indexOf + @")\.(\d{" + total + "})";
+                // For "99\.99" this builds the regular mask (\d{1,3})\.(\d{2}).
+                pTextEdit.Mask = @"(\d{1," + indexOf + @"})\.(\d{" + total + "})";
                 pTextEdit.MaskType = MaskType.Regular;
                 pTextEdit.MaskUseAsDisplayFormat = true;
                 pTextEdit.MaskShowPlaceHolders = true;
@@ -745,7 +747,7 @@ namespace AppControls
                     }
                 }
                 edit.Mask = strPattern;
-                edit.MaskType = MaskType.Numeric;
+                edit.MaskType = MaskType.Regular;
 
             }
             catch (Exception)
@@ -801,7 +803,7 @@ namespace AppControls
         {
             GridColumn column = source as GridColumn;
             if (column.View == null)
-                ConfigureAttachToValueChanged(column, (bool)e.NewValue);
+                column.Dispatcher.BeginInvoke(new Action(() => ConfigureAttachToValueChanged(column, (bool)e.NewValue)));
             else
                 ConfigureAttachToValueChanged(column, (bool)e.NewValue);
         }
