@@ -61,11 +61,13 @@ namespace AppControls
                 data.Add(new Data { Data1 = "Data1", Data2 = "Data2" });
                 // Every settings change rebuilds the preview. Because the editors update on each
                 // keystroke or pick, each edit re-renders it.
-                excel.PropertyChanged += (s, e) =>
-                {
-                    SetExcelPreview();
-                };
+                excel.PropertyChanged += Excel_PropertyChanged;
             }
+        }
+
+        private void Excel_PropertyChanged(object sender, PropertyChangedEventArgs e)
+        {
+            SetExcelPreview();
         }
 
         public void SetExcelPreview()
@@ -104,6 +106,8 @@ namespace AppControls
         /// </summary>
         public void Dispose()
         {
+            if (excel != null)
+                excel.PropertyChanged -= Excel_PropertyChanged;
             excel = null;
             if (data != null)
                 data.Clear();
