@@ -17,6 +17,7 @@ using DevExpress.Xpf.Core.Native;
 using DevExpress.Xpf.Editors;
 using DevExpress.Data.Mask;
 using System.Reflection;
+using System.Runtime.CompilerServices;
 
 
 namespace AppControls
@@ -148,7 +149,8 @@ namespace AppControls
 
             //Listen to the changes of the property passed using the Binding mechanism via a dummy Dependency Property
             Binding mBinding = new Binding(propertyName) { Source = element };
-            DependencyProperty dependencyProperty = DependencyProperty.RegisterAttached("DependencyPropertyFor_" + propertyName, typeof(object), vOwner, new PropertyMetadata(callback));
+            DependencyProperty dependencyProperty = GetNotificationProperty(propertyName, vOwner);
+            mNotificationCallbacks.GetOrCreateValue(element)[dependencyProperty] = callback;
 
             element.SetBinding(dependencyProperty, mBinding);
 
@@ -158,9 +160,42 @@ namespace AppControls
 
         public static void RemoveRegisterForNotification(this FrameworkElement element, string propertyName, Type vOwner)
         {
-            DependencyProperty dependencyProperty = DependencyProperty.RegisterAttached("DependencyPropertyFor_" + propertyName, typeof(object), vOwner, new PropertyMetadata(null));
+            DependencyProperty dependencyProperty = GetNotificationProperty(propertyName, vOwner);
+            Dictionary<DependencyProperty, PropertyChangedCallback> mCallbacks;
+            if (mNotificationCallbacks.TryGetValue(element, out mCallbacks))
+            {
+                mCallbacks.Remove(dependencyProperty);
+            }
             element.SetValue(dependencyProperty, null);
 
+        }
+
+        private static readonly Dictionary<string, DependencyProperty> mNotificationProperties = new Dictionary<string, DependencyProperty>();
+        private static readonly ConditionalWeakTable<DependencyObject, Dictionary<DependencyProperty, PropertyChangedCallback>> mNotificationCallbacks = new ConditionalWeakTable<DependencyObject, Dictionary<DependencyProperty, PropertyChangedCallback>>();
+
+        private static DependencyProperty GetNotificationProperty(string propertyName, Type vOwner)
+        {
+            string mKey = vOwner.AssemblyQualifiedName + "|" + propertyName;
+            DependencyProperty mProperty;
+            lock (mNotificationProperties)
+            {
+                if (!mNotificationProperties.TryGetValue(mKey, out mProperty))
+                {
+                    mProperty = DependencyProperty.RegisterAttached("DependencyPropertyFor_" + propertyName, typeof(object), vOwner, new PropertyMetadata(OnNotificationChanged));
+                    mNotificationProperties.Add(mKey, mProperty);
+                }
+            }
+            return mProperty;
+        }
+
+        private static void OnNotificationChanged(DependencyObject d, DependencyPropertyChangedEventArgs e)
+        {
+            Dictionary<DependencyProperty, PropertyChangedCallback> mCallbacks;
+            PropertyChangedCallback mCallback;
+            if (mNotificationCallbacks.TryGetValue(d, out mCallbacks) && mCallbacks.TryGetValue(e.Property, out mCallback) && mCallback != null)
+            {
+                mCallback(d, e);
+            }
         }
 
 
