@@ -107,11 +107,14 @@ namespace AppControls
                 var dd = typeof(T).GetProperties(System.Reflection.BindingFlags.Instance |
                                    System.Reflection.BindingFlags.Public);
 
-                // Read-only properties are not filtered out. The first property that cannot be set
-                // ends the loop, and the properties after it keep their constructor values.
+                // Read-only properties are skipped, so the copy keeps its constructor values for
+                // those.
                 foreach (var item2 in dd)
                 {
-                    item2.SetValue(a, item2.GetValue(obj, null), null);
+                    if (item2.CanWrite)
+                    {
+                        item2.SetValue(a, item2.GetValue(obj, null), null);
+                    }
                 }
             }
             catch (Exception)
