@@ -169,21 +169,6 @@ namespace AppControls
             catch (Exception ex) { throw ex; }
         }
 
-        /// <summary>
-        /// Truncate the Value of a Key into the first caracter as integer.
-        /// </summary>
-        /// <param name="vKey"></param>
-        /// <returns></returns>
-        private static int TruncToInt(Key vKey)
-        {
-            var valueStr = vKey.ToString();
-            foreach (char item in valueStr)
-            {
-                return item;
-            }
-            return 0;
-        }
-
         public static bool TryExecuteKey(object vContainer,KeyEventArgs e)
         {
             bool result = false;
@@ -207,12 +192,12 @@ namespace AppControls
                     activeControl.ShowShortCuts = true;
                 }
 
-                if (TruncToInt(e.Key) == (int)ConsoleKey.UpArrow)
+                if (CurrWindowNavigator != null && e.SystemKey == Key.Up)
                 {
                     CurrWindowNavigator.VisibleAndFocusAndMeasure();
                     result = true;
                 }
-                else if (CurrMenuSearchPanel != null && TruncToInt(e.Key) == (int)ConsoleKey.LeftArrow)
+                else if (CurrMenuSearchPanel != null && e.SystemKey == Key.Left)
                 {
                     CurrMenuSearchPanel.ShowMenuSearchPanel();
                     result = true;
