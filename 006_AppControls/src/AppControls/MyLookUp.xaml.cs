@@ -227,7 +227,7 @@ namespace AppControls
                 {
                     if (!IsPopupOpen)
                         this.ShowPopup();
-                    if (this.GetGridControl() != null)
+                    if (this.GetGridControl() != null && this.GetGridControl().CurrentItem != null)
                     {
                         // CurrentItem must not be null here, and CHECKED must be a bool. The cast
                         // on the next line fails for a nullable bool holding null or for any other
@@ -612,9 +612,10 @@ namespace AppControls
                 case TemplateList.BranchMultHold:
                 case TemplateList.BranchMultHoldClear:
                 case TemplateList.Region:
-                    // Loaded fires again each time the control re-enters the visual tree. Each
-                    // time it does, these two subscriptions are added once more, and Dispose
-                    // removes only one of each.
+                    // Loaded fires again each time the control re-enters the visual tree. Any
+                    // earlier subscription is removed first, so each handler is attached once.
+                    this.KeyDown -= new KeyEventHandler(LookUpEdit1_KeyDown);
+                    this.PopupOpened -= new RoutedEventHandler(LookUpEdit1_PopupOpened);
                     this.KeyDown += new KeyEventHandler(LookUpEdit1_KeyDown);
                     this.PopupOpened += new RoutedEventHandler(LookUpEdit1_PopupOpened);
                     // The editor is read-only while the search style is text-editable. Typing then
