@@ -80,9 +80,11 @@ namespace AppControls
                     string Num = ((HNum < 0) || m_strValue.EndsWith(DecSp)) ? "" : m_strValue.Substring(0, HNum);
                     string ResultNum = string.Empty;
 
-                    MyNumberConverter obj = new MyNumberConverter(System.Convert.ToInt32(Num), MyNumberConverter.ConvertStyle.Asian);
+                    int NumVal, DecVal;
+                    if (!Int32.TryParse(Num, out NumVal) || !Int32.TryParse(Dec, out DecVal)) return string.Empty;
+                    MyNumberConverter obj = new MyNumberConverter(NumVal, MyNumberConverter.ConvertStyle.Asian);
                     ResultNum = obj.Convert();
-                    obj = new MyNumberConverter(System.Convert.ToInt32(Dec), MyNumberConverter.ConvertStyle.Asian);
+                    obj = new MyNumberConverter(DecVal, MyNumberConverter.ConvertStyle.Asian);
                     ResultNum = "مبلغ " + (ResultNum + " و " + obj.Convert()) + " ریال";
                     return ResultNum;
                 }
@@ -180,7 +182,7 @@ namespace AppControls
 
                     if (EC && System.Convert.ToInt32(amn) != 0)
                     {
-                        res = (ConvertHundreds(System.Convert.ToInt32(amn)) + " " + dah2[(Lev / 3) + 1] + " " + res);
+                        res = (ConvertHundreds(System.Convert.ToInt32(amn)) + " " + dah2[Lev / 3] + " " + res);
                     }
                     else if (!EC)
                     {
