@@ -50,7 +50,10 @@ namespace AppControls
                                                             x => x is SpinEdit) as SpinEdit;
 
                     if (columnSumEdits != null)
+                    {
                         columnSumEdits.Focus();
+                        e.Handled = true;
+                    }
                 }
                 else if (NextFocusElementSpin != null)
                 {
