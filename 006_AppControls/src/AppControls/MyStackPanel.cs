@@ -98,9 +98,8 @@ namespace AppControls
         {
             if (e.Key == Key.Tab)
             {
-                // A fresh Control is never inside this panel, so the search falls back to the
-                // first tab stop.
-                Control focusedElement = new Control();
+                // The search starts after the control that currently has keyboard focus.
+                Control focusedElement = Keyboard.FocusedElement as Control;
                 var nextComponent = this.GetFocusComponent(focusedElement);
                 if (nextComponent != null)
                 {
