@@ -123,13 +123,13 @@ namespace AppControls
 
 
         /// <summary>
-        /// Container and DXContainer may both be null, and this returns early in that case. Past
-        /// that check it casts Container without a null test, so only DXContainer being set throws
-        /// here; VisibleAndFocusAndMeasureAgain covers that case.
+        /// Container and DXContainer may both be null, and this returns early in that case. It
+        /// also returns early when only DXContainer is set; VisibleAndFocusAndMeasureAgain covers
+        /// that case.
         /// </summary>
         internal void VisibleAndFocusAndMeasure()
         {
-            if (Container == null && DXContainer == null)
+            if (Container == null)
                 return;
             int itemcount = ((DevExpress.Xpf.Docking.LayoutGroup)Container).Items.Count; //获取窗口数量
             if (itemcount == 0)                       //如果窗口数量为0
