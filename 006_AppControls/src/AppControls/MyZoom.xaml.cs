@@ -54,17 +54,17 @@ namespace AppControls
         }
         private void AnimationOutCmd(FrameworkElement grd, string property)
         {
-            // A width of 600 or more grows by 120. Example: 800 becomes 920.
+            // Width and height each grow by 120. Example: 800 becomes 920.
             var normalWidth = new DoubleAnimation()
             {
                 From = grd.Width,                
-                To = grd.Width < 600 ? 0 : grd.Width + 120,
+                To = grd.Width + 120,
                 Duration = TimeSpan.FromMilliseconds(500),
             };
             var normalHeight = new DoubleAnimation()
             {
                 From = grd.Height,
-                To = grd.Height < 400 ? 0 : grd.Height + 120,
+                To = grd.Height + 120,
                 Duration = TimeSpan.FromMilliseconds(500),
             };
 
