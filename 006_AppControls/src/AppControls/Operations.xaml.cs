@@ -107,7 +107,8 @@ namespace AppControls
 				Operations _Segment = (Operations)src;
 				if (!(bool)d.NewValue)
 					_Segment.ButtonSource.Hide(ButtonType.Add);
-				_Segment.SetTrackBarValue(ButtonType.Cancel);
+				if (_Segment.HasButton(ButtonType.Cancel))
+					_Segment.SetTrackBarValue(ButtonType.Cancel);
 			})));
 
 		/// <summary>
@@ -119,7 +120,8 @@ namespace AppControls
 
 			if (!(bool)d.NewValue)
 				_Segment.ButtonSource.Hide(ButtonType.Edit);
-			_Segment.SetTrackBarValue(ButtonType.Cancel);
+			if (_Segment.HasButton(ButtonType.Cancel))
+				_Segment.SetTrackBarValue(ButtonType.Cancel);
 		})));
 
 		/// <summary>
@@ -892,16 +894,18 @@ namespace AppControls
 
 		/// <summary>
 		/// Restores a button's enabled state from the first snapshot saved for its type. If no
-		/// snapshot exists, FirstOrDefault gives false, so the button is disabled.
+		/// snapshot exists, FirstOrDefault gives false, so the button is disabled. The snapshots for
+		/// that type are discarded once restored.
 		/// </summary>
 		private void DisableOldButton(ButtonSettings btn)
 		{
 			btn.IsEnabled = OldEnabledButton.Where(o => o.OldBtnType == btn.ButtonType).Select(o => o.EnableState).FirstOrDefault();
+			OldEnabledButton.RemoveAll(o => o.OldBtnType == btn.ButtonType);
 		}
 
 		/// <summary>
 		/// Save and Cancel are always enabled. Every other button has its current state recorded
-		/// and is then disabled. Snapshots only ever accumulate, so the first one recorded for a
+		/// and is then disabled. Snapshots accumulate until restored, so the first one recorded for a
 		/// type is the one restored later.
 		/// </summary>
 		private void DisableOtherButtons(ButtonSettings btn)
