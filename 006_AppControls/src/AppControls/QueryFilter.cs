@@ -80,9 +80,8 @@ namespace AppControls
 
         private void QueryFilterCriteria_Loaded(object sender, RoutedEventArgs e)
         {
-            // Only the flag is set here; the check box and the lookup keep their own state until
-            // the box is toggled.
-            IsCheckedEntireBranch = true;
+            // The flag follows the current state of the check box, which the lookup mirrors.
+            IsCheckedEntireBranch = !this.lkedBranch.IsEnabled;
         }
         #endregion
     }
