@@ -60,13 +60,12 @@ namespace FenraTo.AddonProxy {
         }
         public void UserConfigAsync(Model.Login.modUserConfig UserConfig, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                Model.Login.modUserConfig UserConfig1 = default(Model.Login.modUserConfig);
                 System.Exception _Exception = null;
                 try {
                     if (TwoTier)
-                        new BLL.bllUserConfig(CurrentUserObj).UserConfig(UserConfig1);
+                        new BLL.bllUserConfig(CurrentUserObj).UserConfig(UserConfig);
                     else
-                        ServiceFactory.CreateAddonServiceClient().UserConfig(UserConfig1);
+                        ServiceFactory.CreateAddonServiceClient().UserConfig(UserConfig);
                 }
                 catch (System.Exception e) {
                     _Exception = e;
@@ -520,11 +519,10 @@ namespace FenraTo.AddonProxy {
         }
         public void NilBrokerageAsync(string NilBrokerage, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                string NilBrokerage1 = default(string);
                 string mResult = default(string);
                 System.Exception _Exception = null;
                 try {
-                    mResult = ServiceFactory.CreateAddonServiceClient().NilBrokerage(NilBrokerage1);
+                    mResult = ServiceFactory.CreateAddonServiceClient().NilBrokerage(NilBrokerage);
                 }
                 catch (System.Exception e) {
                     _Exception = e;

@@ -46,11 +46,10 @@ namespace FenraTo.DayToDayProxy {
         public void getDospoatomarketinstructionAsync(string tcFilename, System.DateTime tdPoadate, string tcDpid, string tcTransfercritieria, System.DateTime tdExecutiondate, string CheqSeries, int tnFileType, int tncopies, string tcfilename, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
                 string p_OutputType = default(string);
-                string tcfilename1 = default(string);
                 Model.clsZipFile mResult = default(Model.clsZipFile);
                 System.Exception _Exception = null;
                 try {
-                    mResult = ServiceFactory.CreateDayToDayClient().getDospoatomarketinstruction(out p_OutputType, tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename1);
+                    mResult = ServiceFactory.CreateDayToDayClient().getDospoatomarketinstruction(out p_OutputType, tcFilename, tdPoadate, tcDpid, tcTransfercritieria, tdExecutiondate, CheqSeries, tnFileType, tncopies, tcfilename);
                 }
                 catch (System.Exception e) {
                     _Exception = e;
