@@ -431,7 +431,7 @@ namespace FenraTo.DayToDay
                 gcUds.Columns.Clear();
                 gcUds.Title = "Search Window";
                 string tcMssql1Param2 = "Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Dealer Code|Sub Code";
-                string lcColName = "AccountCode|AccountName|BranchCode|TerminalCode|Family|SubFamily|DealerCode|SubCode";
+                string lcColName = "AccountCode|AccountName|BranchCode|TerminalCode|SubFamily|Family|DealerCode|SubCode";
                 string lcVisible = "Y|Y|Y|Y|Y|Y|Y|Y";
                 string lcCol = "100|250|50|90|90|90|90|90";
                 string lcAllign = "C|C|C|C|C|C|C|C|";

@@ -959,7 +959,7 @@ namespace FenraTo.DayToDay
                 string tcColReadonly = string.Empty;
 
                 tcColCaption = "Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Dealer Code|Sub Code|Introducer|Relationship";
-                tcColFieldName = "OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|FAMILY|SUBFAMILY|DEALERCODE|SUBCODE|CINTRODUCERCODE|CRELATIONSHIPCODE";
+                tcColFieldName = "OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|SUBFAMILY|FAMILY|DEALERCODE|SUBCODE|CINTRODUCERCODE|CRELATIONSHIPCODE";
                 tcColVisible = "Y|Y|Y|Y|Y|Y|Y|Y|Y|Y";
                 tcColWidth = "100|250|90|90|90|90|90|90|90|90";
                 tcColType = "C|C|C|C|C|C|C|C|C|C";

@@ -155,7 +155,7 @@ namespace FenraTo.Master.ClientMaster.SplitModification
             gcUds.Columns.Clear();
             gcUds.Title = "Search Window";
             string tcColumns = "Select|Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Dealer Code|Sub Code";
-            string tcFields = "NSelect|OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|FAMILY|SUBFAMILY|DealerCode|SUBCODE";
+            string tcFields = "NSelect|OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|SUBFAMILY|FAMILY|DealerCode|SUBCODE";
             string tcAllowEditing = "Y|Y|Y|Y|Y|Y|Y|Y|Y";
             string tcWidth = "50|100|250|90|90|90|90|90|90";
             string tcAlignment = "K|C|C|C|C|C|C|C|C|";
