@@ -1081,6 +1081,9 @@ namespace FenraTo.SystemSupport.ExportData
         }
         void objUploader_UploadError(object sender, UploadErrorEventArgs e)
         {
+            IsLoading = false;
+            EnableDisableButtons(false, true, true,true);
+            EnableDisableControls(true);
             MessageHelper.Show(e.Message);
         }
         /// <summary>
