@@ -1047,6 +1047,7 @@ namespace FenraTo.SystemSupport.ExportData
 
         void UploadProgressBar_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
         {
+            this.IsLoading = false;
             MessageHelper.Show(e.Message);
         }
         public string UploadFile(FileInfo vFileInfo, string FileName, UploadControl UploadProgressBar)
