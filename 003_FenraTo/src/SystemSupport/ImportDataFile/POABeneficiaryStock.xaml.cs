@@ -708,19 +708,21 @@ namespace FenraTo.SystemSupport.ImportDataFile
 
                 if (OpenDiaglog.ShowDialog() == true)
                 {
-                    string npFileName = string.Empty;
+                    string npFileName = Convert.ToString(Guid.NewGuid());
                     tcMailMarginFileName = OpenDiaglog.FileName;
-                    if (((ButtonEdit)sender).Name == "ctxtFile")
-                        npFileName = tcFileName = Convert.ToString(Guid.NewGuid());
-                    else if (((ButtonEdit)sender).Name == "ctxtMarginFile")
-                        npFileName = tcMarginFileName = Convert.ToString(Guid.NewGuid());
 
                     base.IsLoading = true;
                     lcSpanInterestOnFile = UploadFile(new FileInfo(OpenDiaglog.FileName), npFileName, ctlUploadFile, "btnPath1", (ButtonEdit)sender);
+                    if (((ButtonEdit)sender).Name == "ctxtFile")
+                        tcFileName = npFileName;
+                    else if (((ButtonEdit)sender).Name == "ctxtMarginFile")
+                        tcMarginFileName = npFileName;
                 }
             }
             catch (Exception ex)
             {
+                base.IsLoading = false;
+                MessageHelper.Show(ex.Message);
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
