@@ -1346,6 +1346,8 @@ namespace FenraTo.SystemSupport.ImportDataFile
             }
             catch (Exception exp)
             {
+                IsLoading = false;
+                MessageHelper.Show(exp.Message);
                 FenraTo.LDErrorWriter.LDErrorWriter.WriteToErrorLog(exp.Message, exp.StackTrace, MethodBase.GetCurrentMethod().Name);
                 return null;
             }
