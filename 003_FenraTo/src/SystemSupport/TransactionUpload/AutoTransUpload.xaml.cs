@@ -1606,7 +1606,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
                 gcUds.Columns.Clear();
                 gcUds.Title = "Search Window";
                 string SecHeaderName = "Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Dealer Code|Sub Code";
-                string SecHeaderSource = "AccountCode|AccountName|BranchCode|TerminalCode|Family|SubFamily|DealerCode|SubCode";
+                string SecHeaderSource = "AccountCode|AccountName|BranchCode|TerminalCode|SubFamily|Family|DealerCode|SubCode";
                 string SecVisibleIndex = "Y|Y|Y|Y|Y|Y|Y|Y";
                 string SecHeaderWidth = "100|250|90|90|90|90|90|90";
                 string SecFormatMask = "C|C|C|C|C|C|C|C|";
