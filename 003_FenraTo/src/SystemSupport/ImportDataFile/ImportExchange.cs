@@ -532,11 +532,13 @@ namespace FenraTo.SystemSupport.ImportDataFile
 
         /// <summary>
         /// Builds a new tab with its own grid and table view on every call and adds it to tabDemat.
-        /// Earlier tabs are never removed, so running it again adds more tabs. The shared fields
+        /// A tab with the same heading from an earlier run is removed first. The shared fields
         /// dxTab, grid1 and dgv1 end up pointing at the newest tab.
         /// </summary>
         private void GenAutoPledgeTab(List<PoaMarginPledgeRequestSC> loPoaMarginPledgeRequestSC, string Heading)
         {
+            foreach (var loOldTab in tabDemat.Items.OfType<DXTabItem>().Where(x => Equals(x.Header, Heading)).ToList())
+                tabDemat.Items.Remove(loOldTab);
             dxTab = new DXTabItem { Header = Heading };
             grid1 = new GridControl { HorizontalAlignment = HorizontalAlignment.Stretch, VerticalAlignment = VerticalAlignment.Stretch };
             dgv1 = new EvraNex() { ShowTotalSummary = true, ShowGroupPanel = false };
