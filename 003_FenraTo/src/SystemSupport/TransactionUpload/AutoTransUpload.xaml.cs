@@ -922,6 +922,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
             }
          else
             {
+                gcUds.RadioButtonChecked -= new EventHandler(gcUds_RadioButtonChecked);
                 gcUds.RadioButtonChecked += new EventHandler(gcUds_RadioButtonChecked);
                 gcUds.ShowDialog();
             }
@@ -1180,6 +1181,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
         {
             if (tcMnuOptionName == "Auto Trade Upload")
             {
+                gcUds.RadioButtonChecked -= new EventHandler(gcUds_RadioButtonChecked);
                 gcUds.RadioButtonChecked += new EventHandler(gcUds_RadioButtonChecked);
                 gcUds.ShowDialog();
             }
