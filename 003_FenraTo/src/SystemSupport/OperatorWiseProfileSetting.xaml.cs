@@ -131,7 +131,7 @@ namespace FenraTo.SystemSupport
                     }
                 }
                 
-                if (_OperList != null && !string.IsNullOrEmpty(_OperList[0].ClientCode))
+                if (_OperList != null && _OperList.Count > 0 && !string.IsNullOrEmpty(_OperList[0].ClientCode))
                 {
                     string strWhere = " and Substr(Ldfibs.Code,1,2)='In' and oowncode='" + _OperList[0].ClientCode.Trim().Replace("'", "''") + "'";
                     sobj = ServiceFactory.CreateSystemSupportClient();
