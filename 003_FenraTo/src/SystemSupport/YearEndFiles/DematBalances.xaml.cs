@@ -257,7 +257,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 		{
 			// Each OK click creates a new client and subscribes again, so unsubscribing here keeps
 			// one completion per call.
-			mClient.getDematBalCompleted -= new EventHandler<getDematBalCompletedEventArgs>(mClient_getDematBalCompleted);
+			((SystemSupportServiceClient)sender).getDematBalCompleted -= new EventHandler<getDematBalCompletedEventArgs>(mClient_getDematBalCompleted);
 			this.IsLoading = false;
 			if (DeCompressor.ErrorHandle(e.Error))
 			{
@@ -308,7 +308,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 
 		private void objQuanevo_getSettlementDetailsCompleted(object sender, getSettlementDetailsCompletedEventArgs e)
 		{
-			objQuanevo.getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
+			((QuanevoDataServiceClient)sender).getSettlementDetailsCompleted -= new EventHandler<getSettlementDetailsCompletedEventArgs>(objQuanevo_getSettlementDetailsCompleted);
 			this.IsLoading = false;
 			try
 			{
