@@ -402,7 +402,7 @@ namespace FenraTo.SystemSupport.YearEndFiles
 
             // The handler is detached before the result is read, so a repeated search subscribes
             // afresh.
-            mClient.getImportExchangeTransdateCompleted -= new EventHandler<getImportExchangeTransdateCompletedEventArgs>(mClient_getImportExchangeTransdateCompleted);
+            ((SystemSupportServiceClient)sender).getImportExchangeTransdateCompleted -= new EventHandler<getImportExchangeTransdateCompletedEventArgs>(mClient_getImportExchangeTransdateCompleted);
 
             if (DeCompressor.ErrorHandle(e.Error, string.Empty, null, string.Empty))
             {
