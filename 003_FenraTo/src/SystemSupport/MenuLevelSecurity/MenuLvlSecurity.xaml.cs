@@ -457,6 +457,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
                 var loginByteArray = DeCompressor.GetCompressedByteArray(serializedmeneuString);
                 objUploader = new Uploader(lcXmlFileName, loginByteArray);
                 objUploader.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(objUploader_FileUploadCompleted);
+                objUploader.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
                 objUploader.StartUpload();
                 return;
             }
@@ -660,6 +661,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             var byteArray = DeCompressor.GetCompressedByteArray(serializedmeneuString);
             objUploader = new Uploader(lcXmlFileName, byteArray);
             objUploader.FileUploadCompleted += new EventHandler<DevExpress.Xpf.Controls.UploadItemEventArgs>(objUploader_FileUploadCompleted);
+            objUploader.UploadError += new EventHandler<DevExpress.Xpf.Controls.UploadErrorEventArgs>(objUploader_UploadError);
             objUploader.StartUpload();
         }
         void mClient1_insertfiledirectCompleted(object sender, MasterProxy.insertfiledirectCompletedEventArgs e)
@@ -982,6 +984,10 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             {
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, System.Reflection.MethodBase.GetCurrentMethod().Name);
             }
+        }
+        void objUploader_UploadError(object sender, DevExpress.Xpf.Controls.UploadErrorEventArgs e)
+        {
+            MessageHelper.Show(e.Message);
         }
         void loWebServerMenu_UpdateInsertMenusCompleted(object sender, SystemSupportProxy.UpdateInsertMenusCompletedEventArgs e)
         {
