@@ -96,7 +96,7 @@ namespace AppControls
                 }
                 else
                 {
-                    SelectedItem = ((TextEditBase)Combo).Text;
+                    SelectedItem = Combo.SelectedItem;
                     SelectedIndexChangedHandler(((TextEditBase)Combo).Text);
                 }
             }
