@@ -120,9 +120,11 @@ namespace AppControls
                 string Num = ((HNum < 0) || m_strValue.EndsWith(DecSp)) ? "" : m_strValue.Substring(0, HNum);
                 string ResultNum = string.Empty;
 
-                MyNumberConverter obj = new MyNumberConverter(System.Convert.ToInt32(Num), MyNumberConverter.ConvertStyle.English);
+                int NumVal, DecVal;
+                if (!Int32.TryParse(Num, out NumVal) || !Int32.TryParse(Dec, out DecVal)) return string.Empty;
+                MyNumberConverter obj = new MyNumberConverter(NumVal, MyNumberConverter.ConvertStyle.English);
                 ResultNum = obj.Convert();
-                obj = new MyNumberConverter(System.Convert.ToInt32(Dec), MyNumberConverter.ConvertStyle.English);
+                obj = new MyNumberConverter(DecVal, MyNumberConverter.ConvertStyle.English);
                 ResultNum = ResultNum + " point " + obj.Convert();
                 return ResultNum;
             }
