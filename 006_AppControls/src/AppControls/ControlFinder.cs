@@ -10,14 +10,10 @@ namespace AppControls
     {
         public static void RegisterForNotification(string propertyName, FrameworkElement element, Type vOwner, PropertyChangedCallback callback)
         {
-            Binding bind = new Binding(propertyName);
-            bind.Source = element;
-
-            // A new attached property is registered on every call. Registering the same name for
-            // the same owner twice throws, so each propertyName can be used once per owner type.
-            // The callback fires whenever the bound element property changes.
-            DependencyProperty prop = DependencyProperty.RegisterAttached("ListenAttached" + propertyName, typeof(object), vOwner, new PropertyMetadata(callback));
-            var bindingExpression = element.SetBinding(prop, bind);
+            // MyExtendedMethods registers the attached property once per name and owner and keeps
+            // the callback per element, so the same screen can be opened again. The callback fires
+            // whenever the bound element property changes.
+            element.RegisterForNotification(propertyName, vOwner, callback);
         }
 
         public static T FindParent<T>(UIElement control) where T : UIElement
