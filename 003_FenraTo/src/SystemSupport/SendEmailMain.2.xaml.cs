@@ -121,6 +121,7 @@ namespace FenraTo.SystemSupport
         private void getFinStatmnt()
         {
             objFinancialStGridFilter = new FinancialGridFilter();
+            strQuery = strQueryForWindow = string.Empty;
             FinStamtClient = string.Join(",", listClients.Where(x => x.cStatus == "Y").Select(y => y.cClientCode));
             if (FinStamtClient.Trim() != string.Empty)
             {
