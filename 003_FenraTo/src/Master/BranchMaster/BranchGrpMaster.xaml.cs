@@ -225,10 +225,8 @@ namespace FenraTo.Master.BranchMaster
                     mSearchBox.ItemsSource = mTemp;
                     mTemp = null;
                 }
-                mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             }
-            else
-                mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
+            mSearchBox.RadioButtonChecked -= new EventHandler(mSearchBox_RadioButtonChecked);
             tcSubString = null;
             lcFilter = null;
         }
