@@ -706,10 +706,8 @@ namespace FenraTo.Master.BranchMaster
                     }
                     mTemp = null;
                 }
-                this.mSearchBox.RadioButtonChecked -= new System.EventHandler(this.mSearchBox_RadioButtonChecked);
             }
-            else
-                this.mSearchBox.RadioButtonChecked -= new System.EventHandler(this.mSearchBox_RadioButtonChecked);
+            this.mSearchBox.RadioButtonChecked -= new System.EventHandler(this.mSearchBox_RadioButtonChecked);
 
             tcSubString = null;
             lcFilter = null;
