@@ -99,9 +99,7 @@ namespace FenraTo.Master
         public void CancleClick()
         {
             CurrCRUDState = string.Empty;
-            myPager.IsEnabled = true;
-            FillDetails("Normal");
-            ReadOnly(true);
+            crud.CancelFunc();
             crud.CommitTransaction();
         }
         #endregion
