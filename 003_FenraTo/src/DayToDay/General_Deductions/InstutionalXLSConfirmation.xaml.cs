@@ -668,8 +668,6 @@ namespace FenraTo.DayToDay.General_Deductions
                                 mClientSearch.ItemsSource = clientData.Distinct().OrderBy(x => x.FIBSACCT).ToList();
                                 MessageHelper.Show("No data found", "Data");
                             }
-                            mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
-                            mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
                             mClientSearch.GridControl.ShowLoadingPanel = false;
                         }
                     }
@@ -694,8 +692,6 @@ namespace FenraTo.DayToDay.General_Deductions
                                 mClientSearch.ItemsSource = compClient.Distinct().OrderBy(x => x.FIBSACCT).ToList();
                                 MessageHelper.Show("No data found", "Data");
                             }
-                            mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
-                            mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
                             mClientSearch.GridControl.ShowLoadingPanel = false;
                         }
                     }
@@ -739,8 +735,6 @@ namespace FenraTo.DayToDay.General_Deductions
                             mClientSearch.ItemsSource = compClient.Distinct().OrderBy(x => x.FIBSACCT).ToList();
                             MessageHelper.Show("No data found", "Data");
                         }
-                        mClientSearch.RadioButtonChecked -= new EventHandler(mClientSearch_RadioButtonChecked);
-                        mClientSearch.RadioButtonChecked += new EventHandler(mClientSearch_RadioButtonChecked);
                         mClientSearch.GridControl.ShowLoadingPanel = false;
                     }
                 }
