@@ -112,8 +112,8 @@ namespace FenraTo.DayToDay.General_Deductions
         /// </summary>
         private void ExportExcel()
         {
-            // IsLoading is set before the null check, so every branch that exports, and the
-            // empty-grid branch, must clear it again.
+            // IsLoading is set before the null check and cleared again once the export, or the
+            // empty-grid check, is done.
             IsLoading = true;
             if (grNBFCVal.ItemsSource != null)
             {
@@ -132,8 +132,6 @@ namespace FenraTo.DayToDay.General_Deductions
                     string strValues = string.Empty;
                     strTableFilename = TalteTra.ExportToExcel.ExportDataGrid(grNBFCVal, "NBFCValuation", "NBFCValuation", HeaderText, CurrentCompany.Telnofen, strNote, strValues, AppResources.XLVersion);
                     Cursor = Cursors.Arrow;
-
-                    IsLoading = false;
                 }
                 else if (OptionName == "brAddonUtili1225")
                 {
@@ -144,7 +142,6 @@ namespace FenraTo.DayToDay.General_Deductions
                     string strValues = string.Empty;
                     strTableFilename = TalteTra.ExportToExcel.ExportDataGrid(grNBFCVal, "MarketRateInsert", "MarketRateInsert", HeaderText, CurrentCompany.Telnofen, strNote, strValues, AppResources.XLVersion);
                     Cursor = Cursors.Arrow;
-                    IsLoading = false;
                 }
                 else if (OptionName == "brSEBIQtrlyR2491")
                 {
@@ -158,7 +155,6 @@ namespace FenraTo.DayToDay.General_Deductions
                     string strValues = string.Empty;
                     strTableFilename = TalteTra.ExportToExcel.ExportDataGrid(grNBFCVal, "SEBIQtrlySum", "SEBIQtrlySum", HeaderText, CurrentCompany.Telnofen, strNote, strValues, AppResources.XLVersion);
                     Cursor = Cursors.Arrow;
-                    IsLoading = false;
                 }
                 else if (OptionName == "brGeneralDed114")
                 {
@@ -169,7 +165,6 @@ namespace FenraTo.DayToDay.General_Deductions
                     string strValues = string.Empty;
                     strTableFilename = TalteTra.ExportToExcel.ExportDataGrid(grNBFCVal, "StkPriceMod", "StkPriceMod", HeaderText, CurrentCompany.Telnofen, strNote, strValues, AppResources.XLVersion);
                     Cursor = Cursors.Arrow;
-                    IsLoading = false;
                 }
                 else if (OptionName == "brexpindfl2541")
                 {
@@ -206,14 +201,9 @@ namespace FenraTo.DayToDay.General_Deductions
                         strTableFilename = TalteTra.ExportToExcel.ExportDataGrid(grNBFCVal, "SebiMTFDtls", "SebiMTFDtls", HeaderText, CurrentCompany.Telnofen, strNote, strValues, AppResources.XLVersion);
                     }
                     Cursor = Cursors.Arrow;
-                    IsLoading = false;
                 }
-                IsLoading = false;
             }
-            else
-            {
-                IsLoading = false;
-            }
+            IsLoading = false;
         }
 
         /// <summary>
