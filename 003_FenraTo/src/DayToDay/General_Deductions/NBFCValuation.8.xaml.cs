@@ -503,46 +503,32 @@ namespace FenraTo.DayToDay.General_Deductions
 
                         for (int j = 0; j < sa.Length; j++)
                         {
-                            // Only the first line, while _row is still 1, is searched for the
-                            // UCC_CODE header. Its column index j is then used on the following
-                            // lines.
-                            if (_row == 1)
+                            // Lines are searched for the UCC_CODE header until it is found. Its
+                            // column index j is then used on the following lines.
+                            if (sa[j].Equals("UCC_CODE"))
                             {
-                                if (sa[j].Equals("UCC_CODE"))
+                                // Data lines are read until a blank line or the end of the
+                                // file.
+                                for (b = Convert.ToString(textreader.ReadLine());
+                                     !(String.IsNullOrEmpty(a) || String.IsNullOrWhiteSpace(b));
+                                     b = Convert.ToString(textreader.ReadLine()))
                                 {
-                                    // Data lines are read until a blank line or the end of the
-                                    // file.
-                                    for (b = Convert.ToString(textreader.ReadLine());
-                                         !(String.IsNullOrEmpty(a) || String.IsNullOrWhiteSpace(b));
-                                         b = Convert.ToString(textreader.ReadLine()))
+                                   try
                                     {
-                                       try
-                                        {
-                                        String[] sb = b.Split(',');
+                                    String[] sb = b.Split(',');
 
-                                        // SLNO is the running counter. The account code is the
-                                        // field at the header's column position.
-                                        _dtSusAcc.Rows.Add(_row, sb[j].ToString());
-                                        _row = _row + 1;
-                                        // The loop goes on to the next account line.
-                                        continue;
-                                        }
-                                        catch (Exception ex) { MessageBox.Show("File is empty"); }
+                                    // SLNO is the running counter. The account code is the
+                                    // field at the header's column position.
+                                    _dtSusAcc.Rows.Add(_row, sb[j].ToString());
+                                    _row = _row + 1;
                                     }
-                                    return _dtSusAcc;
+                                    catch (Exception ex) { MessageBox.Show("File is empty"); }
                                 }
-                            }
-                            else
-                            {
-                                // An empty row is added for each field of a line read after the
-                                // header phase.
-                                _dtSusAcc.Rows.Add();
-                                _row = _row + 1;
+                                return _dtSusAcc;
                             }
                         }
                     }
-                    // The table is returned even when no UCC_CODE header was found, in which case
-                    // it may hold only empty rows.
+                    // The table is returned empty when no UCC_CODE header was found.
                     return _dtSusAcc;
                }
                 return null;
