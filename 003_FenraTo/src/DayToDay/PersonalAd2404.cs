@@ -25,8 +25,6 @@ namespace FenraTo.DayToDay
 	{
 		private SearchBox grdColumnGenerate = null;
 
-		private DayToDayServiceClient mClient = null;
-
 		private List<DayToDayServiceClient> mClients = new List<DayToDayServiceClient>();
 
 		private AddonServiceClient _AddonProxy = null;
@@ -229,16 +227,16 @@ namespace FenraTo.DayToDay
 						this.tnAngleSelection = 5;
 					}
 					// A new client and handler are made for each category, so each reply arrives
-					// on its own and tabs are added in reply order, not selection order. The
-					// mClient field keeps only the client created last.
+					// on its own and tabs are added in reply order, not selection order. Every
+					// client is kept in mClients so Dispose can detach and abort it.
 					base.IsLoading = true;
-					this.mClient = ServiceFactory.CreateDayToDayClient();
-					this.mClients.Add(this.mClient);
-					this.mClient.getQuasalixDetailsCompleted += new EventHandler<getQuasalixDetailsCompletedEventArgs>(this.mClient_getQuasalixDetailsCompleted);
+					DayToDayServiceClient client = ServiceFactory.CreateDayToDayClient();
+					this.mClients.Add(client);
+					client.getQuasalixDetailsCompleted += new EventHandler<getQuasalixDetailsCompletedEventArgs>(this.mClient_getQuasalixDetailsCompleted);
 					// The user state carries "<code>|<name>", for example "4|Bank" or
 					// "1|Collateral (FD BGR)". The completion handler splits it on '|' to pick the
 					// column layout and the tab header, so the code must come first.
-					this.mClient.getQuasalixDetailsAsync(this.tnAngleSelection, this.FileName, this.tnAngleSelection + "|" + text);
+					client.getQuasalixDetailsAsync(this.tnAngleSelection, this.FileName, this.tnAngleSelection + "|" + text);
 				}
 			}
 			return true;
@@ -787,7 +785,6 @@ namespace FenraTo.DayToDay
 				this._AddonProxy.Abort();
 				this._AddonProxy = null;
 			}
-			this.mClient = null;
 			foreach (DayToDayServiceClient client in this.mClients)
 			{
 				client.getQuasalixDetailsCompleted -= new EventHandler<getQuasalixDetailsCompletedEventArgs>(this.mClient_getQuasalixDetailsCompleted);
