@@ -345,7 +345,6 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 bwidth = "100|100|150|70|80|80|80|80|80|80|100|150|100|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90";
                 bdatatype = "D|C|C|C|C|C|C|C|C|C|C|C|C|N3|N3|N3|N3|N3|N|N|N|N|N2|N2|N2|N3|N2|N2|N2|N3|N3|N2";
                 bformatstring = "N|N|N|N|N|N|N|N|N|N|N|N|N|Y|Y|Y|Y|Y|Y|N|N|N|Y|Y|Y|Y|Y|Y|Y|Y|Y|N";
-                generateCol.Generate(bcaption, bfieldname, breadonly, bwidth, bdatatype, bformatstring, gdexp);
             }
 
             else if (FormType == "brDematStock2893")
@@ -358,7 +357,6 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 bwidth = "100|100|150|70|80|80|80|80|80|80|100|150|100|90|90|90|90|90|90|90|90|90|90|90|90|90|90|90";
                 bdatatype = "D|C|C|C|C|C|C|C|C|C|C|C|C|N2|N2|N|N|N|N|N4|N2|N2|N2|N2|N2|N2|N2|N2";
                 bformatstring = "N|N|N|N|N|N|N|N|N|N|N|N|N|Y|Y|Y|N|N|N|Y|Y|Y|Y|Y|Y|Y|Y|Y|Y";
-                generateCol.Generate(bcaption, bfieldname, breadonly, bwidth, bdatatype, bformatstring, gdexp);
             }
             // These two form types generate their columns with the existing view; the
             // others get a fresh table view before generation.
@@ -370,7 +368,7 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 tblview.ShowGroupPanel = false;
                 generateCol.ShowColumnChooser(false);
             }
-            else if (gdexp.Columns.Count == 0)
+            else
             {
                 generateCol.Generate(bcaption, bfieldname, breadonly, bwidth, bdatatype, bformatstring, gdexp);
             }
