@@ -96,6 +96,19 @@ namespace FenraTo.DayToDay.DematShInOutward
         }
 
         /// <summary>
+        /// A grid lookup found no usable client. This wipes the looked-up details of the row being
+        /// edited. The row keeps only the typed code, and its cells are opened again for manual
+        /// entry.
+        /// </summary>
+        private void GridClientNotFound()
+        {
+            MessageHelper.Show("Client Code Does Not Exist in the Client Master", "No Data", gridAllocateDetails, (ColumnBase)gridAllocateDetails.Columns["CCLIENTCODE"]);
+            listallocategrid[gridrowhandle].CCLIENTNAME = listallocategrid[gridrowhandle].CDPCode = listallocategrid[gridrowhandle].CDPID = listallocategrid[gridrowhandle].CBrCd = listallocategrid[gridrowhandle].CODE = null;
+            listallocategrid[gridrowhandle].NProdCd = null;
+            gQty.AllowEditing = gflag.AllowEditing = gDpCode.AllowEditing = gDCCode.AllowEditing = DefaultBoolean.True;
+        }
+
+        /// <summary>
         /// Completion handler for the async client-code lookup. What it does depends on calledfrom:
         /// "Client" and "ClientSelection" fill header fields in param, and "grid" fills the
         /// allocation row at gridrowhandle. Any exception is only written to the error log, so a
@@ -182,13 +195,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                         }
                         else if (calledfrom == "grid")
                         {
-                            MessageHelper.Show("Client Code Does Not Exist in the Client Master", "No Data", gridAllocateDetails, (ColumnBase)gridAllocateDetails.Columns["CCLIENTCODE"]);
-                            // This wipes the looked-up details of the row being edited. The row
-                            // keeps only the typed code, and its cells are opened again for manual
-                            // entry.
-                            listallocategrid[gridrowhandle].CCLIENTNAME = listallocategrid[gridrowhandle].CDPCode = listallocategrid[gridrowhandle].CDPID = listallocategrid[gridrowhandle].CBrCd = listallocategrid[gridrowhandle].CODE = null;
-                            listallocategrid[gridrowhandle].NProdCd = null;
-                            gQty.AllowEditing = gflag.AllowEditing = gDpCode.AllowEditing = gDCCode.AllowEditing = DefaultBoolean.True;
+                            GridClientNotFound();
                             return;
                         }
                         else
@@ -234,10 +241,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                             {
                                 btnbasic.EnableButton(ButtonType.SearchButton, false);
                                 CheckingClCd = "";
-                                MessageHelper.Show("Client Code Does Not Exist in the Client Master", "No Data", gridAllocateDetails, (ColumnBase)gridAllocateDetails.Columns["CCLIENTCODE"]);
-                                listallocategrid[gridrowhandle].CCLIENTNAME = listallocategrid[gridrowhandle].CDPCode = listallocategrid[gridrowhandle].CDPID = listallocategrid[gridrowhandle].CBrCd = listallocategrid[gridrowhandle].CODE = null;
-                                listallocategrid[gridrowhandle].NProdCd = null;
-                                gQty.AllowEditing = gflag.AllowEditing = gDpCode.AllowEditing = gDCCode.AllowEditing = DefaultBoolean.True;
+                                GridClientNotFound();
                                 return;
                             }
 
