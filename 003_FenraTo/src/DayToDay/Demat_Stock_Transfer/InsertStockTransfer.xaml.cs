@@ -420,17 +420,17 @@ namespace FenraTo.DayToDay.Demat_Stock_Transfer
                 }
                 if (param.Qty.HasValue && param.Qty.GetValueOrDefault() > 0)
                 {
-                    // The received quantity may be stored signed, so its absolute value is the
-                    // upper bound. For example, NGIVQTY -500 allows up to 500.
+                    // rowdoubleclickeditem must be set by a double-click first. After Refresh it
+                    // is null, so a record must be selected again.
                     if (rowdoubleclickeditem == null)
                     {
                         this.txtqty.Focus();
                         e.SetError("Please select the record");
                         return;
                     }
+                    // The received quantity may be stored signed, so its absolute value is the
+                    // upper bound. For example, NGIVQTY -500 allows up to 500.
                     var qty = new double?(Math.Abs(Convert.ToDouble(rowdoubleclickeditem.NGIVQTY)));
-                    // rowdoubleclickeditem must be set by a double-click first. After Refresh it
-                    // is null, so a record must be selected again.
                     var name = rowdoubleclickeditem.CCLIENTNAME.Trim();
                     if (param.Qty.GetValueOrDefault() > qty.GetValueOrDefault() && param.Qty.HasValue && qty.HasValue)
                     {
