@@ -188,9 +188,6 @@ namespace FenraTo.DayToDay
                 {
                     if (lstDefaulterClient.Count > 0)
                     {
-                        // ItemsSource is cleared first so the grid rebinds even when the same list
-                        // instance is assigned again.
-                        grConDefaulter.ItemsSource = null;
                         grConDefaulter.ItemsSource = lstDefaulterClient;
                         ActControl.EnableButton(ButtonType.Save, true);
                         vwDefaulter.Focus();
