@@ -17,16 +17,6 @@ namespace FenraTo.MISReports
     {
         #region Color Formatting
         /// <summary>
-        /// Numeric value of a cell; text that is not a number counts as 0 and keeps the default look.
-        /// </summary>
-        private static double CellNumber(object value)
-        {
-            double val;
-            double.TryParse(Convert.ToString(value), out val);
-            return val;
-        }
-
-        /// <summary>
         /// Handler for one grid's RequestCellDisplayTemplate event. Each sibling below has the same
         /// shape and differs only in its column lists, so a column belongs to one grid's handler
         /// and is matched by exact, case-sensitive property name. A column in neither list keeps
@@ -36,10 +26,10 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strBusinessName" || e.Cell.Property == "strAccountName" || e.Cell.Property == "strAccountNo" || e.Cell.Property == "strAccountType" || e.Cell.Property == "strBankName" || e.Cell.Property == "strBranchName")
             {
-                double val = CellNumber(e.Cell.Value);
-                // Only a strictly positive value switches the template. Zero, negative values and
-                // null all fall through and keep the default look, e.g. 1 gets SuccessTemplate
-                // while 0 and -1 do not.
+                double val = bllBase.Double2(e.Cell.Value);
+                // Only a strictly positive value switches the template. Zero, negative values,
+                // null and text that is not a number all fall through and keep the default look,
+                // e.g. 1 gets SuccessTemplate while 0 and -1 do not.
                 if (val > 0)
                 {
                     // The name must match a template key known to the grid. The template is chosen
@@ -49,7 +39,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "strIFSCCode" || e.Cell.Property == "strMICRCode" || e.Cell.Property == "strCurrencyCode" || e.Cell.Property == "intOrder")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     // Same numeric rule as above; positive values in these columns are shown with
@@ -66,7 +56,7 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strBusinessName" || e.Cell.Property == "strOfficeNo" || e.Cell.Property == "strOfficeExtNo")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "SuccessTemplate" };
@@ -74,7 +64,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "strUserInviteNo" || e.Cell.Property == "strProdCode" || e.Cell.Property == "strClientIP" || e.Cell.Property == "intOrder")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "WarningTemplate" };
@@ -89,7 +79,7 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strBusinessName" || e.Cell.Property == "strAddressType" || e.Cell.Property == "strAddress1" || e.Cell.Property == "strAddress2" || e.Cell.Property == "strAddress3" || e.Cell.Property == "strCityCode" || e.Cell.Property == "strCountryCode")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "SuccessTemplate" };
@@ -97,7 +87,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "strPincode" || e.Cell.Property == "strStateCode" || e.Cell.Property == "intOrder")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "WarningTemplate" };
@@ -112,7 +102,7 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strBusinessName" || e.Cell.Property == "strBankAddress1" || e.Cell.Property == "strBankAddress2" || e.Cell.Property == "strBankAddress3" || e.Cell.Property == "strCountryCode" || e.Cell.Property == "strOtherCode1" || e.Cell.Property == "strOtherCode2" || e.Cell.Property == "strOtherCode3")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "SuccessTemplate" };
@@ -120,7 +110,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "strBankAddType" || e.Cell.Property == "intOrder" || e.Cell.Property == "strStateCode" || e.Cell.Property == "strCityCode" || e.Cell.Property == "strPincode")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "WarningTemplate" };
@@ -136,7 +126,7 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strRBusinessName" || e.Cell.Property == "strRequestorName" || e.Cell.Property == "strRBusinessName" || e.Cell.Property == "strAddressType" || e.Cell.Property == "strAddress1" || e.Cell.Property == "strAddress2" || e.Cell.Property == "strCountryCode" || e.Cell.Property == "strPincode" || e.Cell.Property == "strStateCode" || e.Cell.Property == "strCityCode" || e.Cell.Property == "strRequestorType")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "SuccessTemplate" };
@@ -144,7 +134,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "intOrder" || e.Cell.Property == "strRequestorType")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "WarningTemplate" };
@@ -159,7 +149,7 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strBusinessName" || e.Cell.Property == "strUseDefinedCatCode" || e.Cell.Property == "strUseDefinedCode")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "SuccessTemplate" };
@@ -167,7 +157,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "strUValue" || e.Cell.Property == "strUserProject" || e.Cell.Property == "strUserClient" || e.Cell.Property == "intOrder")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "WarningTemplate" };
@@ -182,7 +172,7 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strBusinessName" || e.Cell.Property == "strEmailScheduleID" || e.Cell.Property == "strFTPScheduleID")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "SuccessTemplate" };
@@ -190,7 +180,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "strFTPFilePath" || e.Cell.Property == "strFTPFileLocation" || e.Cell.Property == "strFTPPPKPath" || e.Cell.Property == "strUserName" || e.Cell.Property == "strPWD" || e.Cell.Property == "strPassphreases" || e.Cell.Property == "strFTPDeleteAfterTransfer" || e.Cell.Property == "intOrder")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "WarningTemplate" };
@@ -206,7 +196,7 @@ namespace FenraTo.MISReports
         {
             if (e.Cell.Property == "strBusinessName" || e.Cell.Property == "strSourceFile" || e.Cell.Property == "strSeparatorChar" || e.Cell.Property == "strRecordChar" || e.Cell.Property == "strFileName" || e.Cell.Property == "strFromBalanceDate" || e.Cell.Property == "strFromTransDate" || e.Cell.Property == "strToTransDate" || e.Cell.Property == "strFromValueDate" || e.Cell.Property == "strTRDefaultValue")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "SuccessTemplate" };
@@ -214,7 +204,7 @@ namespace FenraTo.MISReports
             }
             else if (e.Cell.Property == "strPDF" || e.Cell.Property == "strSplitBy" || e.Cell.Property == "intSheetNo" || e.Cell.Property == "strSheetName" || e.Cell.Property == "strTXTCFormatName" || e.Cell.Property == "strInstructionKey" || e.Cell.Property == "strTIDefaultValue" || e.Cell.Property == "strFromMatchCriteria" || e.Cell.Property == "strFromColumnInstruction" || e.Cell.Property == "strFromColumnInstruction1" || e.Cell.Property == "strFromColumnInstruction2" || e.Cell.Property == "strFromColumnInstruction3" || e.Cell.Property == "strFromColumnInstruction4" || e.Cell.Property == "strToMatchCritaria" || e.Cell.Property == "strToColumnInstruction" || e.Cell.Property == "strToColumnInstruction1" || e.Cell.Property == "strToColumnInstruction2" || e.Cell.Property == "strToColumnInstruction3" || e.Cell.Property == "strToColumnInstruction4" || e.Cell.Property == "strElectronicsFileFormat" || e.Cell.Property == "strCredits" || e.Cell.Property == "strCreditsValue" || e.Cell.Property == "strDebits" || e.Cell.Property == "strDebitsValue" || e.Cell.Property == "strInstructionNo" || e.Cell.Property == "strInstKeyDeafultValue" || e.Cell.Property == "strIDefaultValue" || e.Cell.Property == "strSearchColumnHeading" || e.Cell.Property == "strSearchColumnHeading1" || e.Cell.Property == "strSearchColumnHeading2" || e.Cell.Property == "strSearchColumnHeading3" || e.Cell.Property == "strSearchColumnHeading4" || e.Cell.Property == "strValue" || e.Cell.Property == "strActionColumnHeading" || e.Cell.Property == "strActionColumnHeading1" || e.Cell.Property == "strActionColumnHeading2" || e.Cell.Property == "strActionColumnHeading3" || e.Cell.Property == "strActionColumnHeading4" || e.Cell.Property == "strActionValue" || e.Cell.Property == "strActionValue1" || e.Cell.Property == "strActionValue2" || e.Cell.Property == "strActionValue3" || e.Cell.Property == "strActionValue4")
             {
-                double val = CellNumber(e.Cell.Value);
+                double val = bllBase.Double2(e.Cell.Value);
                 if (val > 0)
                 {
                     e.Templates = new string[] { "WarningTemplate" };
