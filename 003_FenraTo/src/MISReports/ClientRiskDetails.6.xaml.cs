@@ -41,6 +41,8 @@ namespace FenraTo.MISReports
 
             if (Convert.ToBoolean(e.NewValue))
             {
+                // Blanking selectionCriteria stops the service call below, since no master
+                // list is needed while a whole dimension applies.
                 selectionCriteria = string.Empty;
                 if (chkedt == chkEntireZone)
                 {
@@ -83,44 +85,36 @@ namespace FenraTo.MISReports
                     lookupFamily.IsEnabled = false;
                     lookupFamily.Text = string.Empty;
                     this.checkForFamilyFilter("");
-                    // Blanking selectionCriteria stops the service call below, since no master
-                    // list is needed while the whole family dimension applies.
-                    selectionCriteria = string.Empty;
                 }
                 else if (chkedt == chkSubGroupSelection)
                 {
                     lookupSubFamily.Text = string.Empty;
                     lookupSubFamily.IsEnabled = false;
                     this.checkForSubFamilyFilter("");
-                    selectionCriteria = string.Empty;
                 }
                 else if (chkedt == chkEntireTeam)
                 {
                     lookUpTeamLeader.Text = string.Empty;
                     lookUpTeamLeader.IsEnabled = false;
                     this.checkForTeamLeader("");
-                    selectionCriteria = string.Empty;
                 }
                 else if (chkedt == chkEntireIntroducer)
                 {
                     lookUpIntroducer.Text = string.Empty;
                     lookUpIntroducer.IsEnabled = false;
                     this.checkForIntroducer("");
-                    selectionCriteria = string.Empty;
                 }
                 else if (chkedt == chkEntireRelation)
                 {
                     lookUpRelation.Text = string.Empty;
                     lookUpRelation.IsEnabled = false;
                     this.checkForRelation("");
-                    selectionCriteria = string.Empty;
                 }
                 else if (chkedt == chkEntireDealer)
                 {
                     lookUpDealer.Text = string.Empty;
                     lookUpDealer.IsEnabled = false;
                     this.checkForDealer("");
-                    selectionCriteria = string.Empty;
                 }
 
             }
