@@ -234,10 +234,9 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                 // depend on those exact captions.
                 if (cboSelectionCriteria.Text.Contains("Product Group"))
                 {
-                    // Product Group adds one to the base value of 1 used without it, so repeated
-                    // double-clicks send the same Angleselection.
-                    tnAngleselection = 1;
-                    tnAngleselection = 1 + tnAngleselection;
+                    // Product Group sends 2, one above the base value of 1 used without it, so
+                    // repeated double-clicks send the same Angleselection.
+                    tnAngleselection = 2;
                     tnProductgroup = 1;
                 }
 

@@ -209,10 +209,9 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
             // option's display name must stay exactly as written here.
             if (cboSelectionCriteria.Text.Contains("Product Group"))
             {
-                // Product Group adds one to the base value of 1 used without it, so repeated
-                // refreshes send the same Angleselection.
-                tnAngleselection = 1;
-                tnAngleselection = 1 + tnAngleselection;
+                // Product Group sends 2, one above the base value of 1 used without it, so
+                // repeated refreshes send the same Angleselection.
+                tnAngleselection = 2;
                 tnProductgroup = 1;
             }
             else
