@@ -605,32 +605,17 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                     if (_objNotionalPrfLossFilterCriteria != null)
                         _objNotionalPrfLossFilterCriteria.tlIncludebf = (chkIncludebf.IsChecked.GetValueOrDefault() == true) ? true : false;
 
-                    if (chkPageSkip.IsChecked.GetValueOrDefault() == true)
-                    {
-                        if (FormName == FormNameDefined.UltimateStatus)
-                            _objUltimateStatusDeliveryCriteria.PageSkipPerClient = 1;
-                        else if (FormName == FormNameDefined.Notional || FormName == FormNameDefined.Transaction)
-                            _objNotionalPrfLossFilterCriteria.PageSkipPerClient = 1;
-                        else if (FormName == FormNameDefined.SpanMargin)
-                            _objClientSpanMarginCriteria.PageSkipPerClient = 1;
-                        else if (FormName == FormNameDefined.DelSharesDemat)
-                            _objDelSharesDematCriteria.PageSkipPerClient = 1;
-                        else if (FormName == FormNameDefined.RunningBalance)
-                            _objRunningBalanceCriteria.PageSkipPerClient = 1;
-                    }
-                    else
-                    {
-                        if (FormName == FormNameDefined.UltimateStatus)
-                            _objUltimateStatusDeliveryCriteria.PageSkipPerClient = 0;
-                        else if (FormName == FormNameDefined.Notional || FormName == FormNameDefined.Transaction)
-                            _objNotionalPrfLossFilterCriteria.PageSkipPerClient = 0;
-                        else if (FormName == FormNameDefined.SpanMargin)
-                            _objClientSpanMarginCriteria.PageSkipPerClient = 0;
-                        else if (FormName == FormNameDefined.DelSharesDemat)
-                            _objDelSharesDematCriteria.PageSkipPerClient = 0;
-                        else if (FormName == FormNameDefined.RunningBalance)
-                            _objRunningBalanceCriteria.PageSkipPerClient = 0;
-                    }
+                    int lnPageSkip = (chkPageSkip.IsChecked.GetValueOrDefault() == true) ? 1 : 0;
+                    if (FormName == FormNameDefined.UltimateStatus)
+                        _objUltimateStatusDeliveryCriteria.PageSkipPerClient = lnPageSkip;
+                    else if (FormName == FormNameDefined.Notional || FormName == FormNameDefined.Transaction)
+                        _objNotionalPrfLossFilterCriteria.PageSkipPerClient = lnPageSkip;
+                    else if (FormName == FormNameDefined.SpanMargin)
+                        _objClientSpanMarginCriteria.PageSkipPerClient = lnPageSkip;
+                    else if (FormName == FormNameDefined.DelSharesDemat)
+                        _objDelSharesDematCriteria.PageSkipPerClient = lnPageSkip;
+                    else if (FormName == FormNameDefined.RunningBalance)
+                        _objRunningBalanceCriteria.PageSkipPerClient = lnPageSkip;
                     // Any previous preview for the active form is closed and its loading indicator
                     // shown before the new request.
                     loadingdxform();
