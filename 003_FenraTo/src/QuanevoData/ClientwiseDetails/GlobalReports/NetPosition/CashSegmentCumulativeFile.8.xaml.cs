@@ -239,10 +239,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.NetPosition
                     butNameFrom.Focus();
                 }
                 #endregion
-                if (objFile != null) objFile.Close();
-                if (fileStream != null) fileStream.Close();
-                objFile = null;
-                fileStream = null;
                 dialog = null;
             }
             catch (Exception excp1)
