@@ -982,6 +982,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         {
             double nRate = 0.0;
             double nCutoffRate = 0.0;
+            double nBlockPct = 0.0;
             double lcStkValue = 0.0;
             string cClientCode = string.Empty;
             string cOnlyLedgerBalance = "Y";
@@ -1000,12 +1001,12 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 cClientCode = (leAccCode.SelectedItem as getClientlisttable).OOWNCODE;
                 lcCutOffTime = (leAccCode.SelectedItem as getClientlisttable).cCutOffTime;
                 cOnlyLedgerBalance = (leAccCode.SelectedItem as getClientlisttable).cOnlyLedgerBalance;
+                nBlockPct = (leAccCode.SelectedItem as getClientlisttable).nBlockPercentage;
             }
 
             if (OptionTyp == "brDematStock2752")
             {
                 double nTotStkPickup = _list.Select(x => x.nStkpickup).Sum();
-                double nBlockPct = leAccCode.SelectedItem != null ? (leAccCode.SelectedItem as getClientlisttable).nBlockPercentage : 0.0;
                 double nTotStkValue = (nTotStkPickup * nRate * nBlockPct / 100);
                 
                 if (nTotStkValue > Math.Abs(_LedgerBalance))
