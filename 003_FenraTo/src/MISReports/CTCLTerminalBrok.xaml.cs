@@ -251,7 +251,7 @@ namespace FenraTo.MISReports
                     // result leaves Save as it was.
                     lSaveAllowed = Convert.ToBoolean(e.Result[0]);
                     navCrud.EnableButton(ButtonType.Save, lSaveAllowed);
-                    if (!Convert.ToBoolean(e.Result[0]))
+                    if (!lSaveAllowed)
                     {
                         MessageHelper.Show("You do not have rights to access this option");
                     }
