@@ -124,9 +124,8 @@ namespace FenraTo.ClientMaster
                     leproofid.AutoComplete = true;
                 }
 
-                // This subscription runs on every completed lookup load. If the load repeats,
-                // dtdob_LostFocus is attached again and runs once per subscription on each
-                // validation.
+                // This subscription runs on every completed lookup load. The handler is detached
+                // first, so a repeated load leaves it attached once.
                 dtdob.Validate -= dtdob_LostFocus;
                 dtdob.Validate += dtdob_LostFocus;
 
