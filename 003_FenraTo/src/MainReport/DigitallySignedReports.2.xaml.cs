@@ -456,7 +456,7 @@ namespace FenraTo.MainReport
             this.IsLoading = false;
             objReport.getFinStatmntDatFilesCompleted -= new EventHandler<FenraTo.ReportDataProxy.getFinStatmntDatFilesCompletedEventArgs>(objReport_getFinStatmntDatFilesCompleted);
             // Only the first status entry is marked here. The files are combined only when every
-            // entry in pdfStatuslist reads "Completed".
+            // entry in pdfStatuslist reads "Completed" or "No data available".
             if (DeCompressor.ErrorHandle(e.Error) && e.Result != null)
             {
                 pdfStatuslist[0].FileStatus = "Completed";

@@ -62,8 +62,8 @@ namespace FenraTo.MainReport
             if (DeCompressor.ErrorHandle(e.Error) && e.Result != null)
             {
                 // Slot 5 of pdfStatuslist tracks the financial statement; the combined step runs
-                // only when every slot reads "Completed", so this callback alone never triggers
-                // CombineDatFiles unless the other reports are already done.
+                // only when every slot reads "Completed" or "No data available", so this callback
+                // alone never triggers CombineDatFiles unless the other reports are already done.
                 pdfStatuslist[5].FileStatus = "Completed";
                 // The server returns a zip name; the .dat name is derived by swapping the
                 // extension and prefixing RptLocation, e.g. "Ft_001.zip" becomes RptLocation +
