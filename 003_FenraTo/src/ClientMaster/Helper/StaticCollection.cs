@@ -386,25 +386,15 @@ namespace FenraTo.ClientMaster.Helper
             }
         }
         /// <summary>
-        /// Acts on Space only. ComboBoxEdit and LookUpEditBase branches are exclusive, so a
-        /// control that is both is toggled once by the ComboBoxEdit branch.
+        /// Acts on Space only. A ComboBoxEdit is a LookUpEditBase, so it is toggled once by the
+        /// LookUpEditBase branch.
         /// </summary>
         public void ComboBoxKey(object sender, KeyEventArgs e)
         {
             var control = (Control)sender;
             if (e.Key == Key.Space)
             {
-                if (control is ComboBoxEdit)
-                {
-                    var control2 = (ComboBoxEdit)control;
-                    if (control2.IsPopupOpen && control2.IsReadOnly)
-                        control2.ClosePopup();
-                    else
-                        control2.ShowPopup();
-                }
-                // This branch matches the ComboBoxEdit one: it closes the popup only when it is
-                // already open and read-only, and otherwise shows it.
-                else if (control is LookUpEditBase)
+                if (control is LookUpEditBase)
                 {
                     var control2 = (LookUpEditBase)control;
                     if (control2.IsPopupOpen && control2.IsReadOnly)
