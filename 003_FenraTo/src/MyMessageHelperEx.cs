@@ -42,13 +42,6 @@ namespace FenraTo
                 if (objWebException.Status == WebExceptionStatus.RequestCanceled)
                     return;
                 AppControls.MessageHelper.Show(objWebException.StackTrace, objWebException.Message);
-                if (vBaseControl != null)
-                {
-                    if (vBaseControl.CurrCRUDControl != null)
-                        vBaseControl.CurrCRUDControl.CancelTransaction();
-                    if (vBaseControl.IsLoading)
-                        vBaseControl.IsLoading = false;
-                }
             }
             else
             {
@@ -82,17 +75,17 @@ namespace FenraTo
                             break;
                     }
                 }
-                // Without a base control there is no screen state to reset. This is the path taken
-                // by the overload without a control.
-                if (vBaseControl == null)
-                    return;
-                // The transaction is cancelled before loading is cleared, so the screen never
-                // leaves loading with pending edits still open.
-                if (vBaseControl.CurrCRUDControl != null)
-                    vBaseControl.CurrCRUDControl.CancelTransaction();
-                if (vBaseControl.IsLoading)
-                    vBaseControl.IsLoading = false;
             }
+            // Without a base control there is no screen state to reset. This is the path taken
+            // by the overload without a control.
+            if (vBaseControl == null)
+                return;
+            // The transaction is cancelled before loading is cleared, so the screen never
+            // leaves loading with pending edits still open.
+            if (vBaseControl.CurrCRUDControl != null)
+                vBaseControl.CurrCRUDControl.CancelTransaction();
+            if (vBaseControl.IsLoading)
+                vBaseControl.IsLoading = false;
         }
         /// <summary>
         /// Shows the error.
