@@ -1259,9 +1259,8 @@ namespace AppControls
                 ErrorWindow.Result vRslt = MessageHelper.Show("Do you wish to view the pdf export?");
                 if (saveFileDialogReport.ShowDialog() == true)
                     this._PrintableControlLink.ExportToPdf(saveFileDialogReport.FileName);
-                if (activeBaseControl != null) activeBaseControl.IsLoading = false;
             }
-            else if (activeBaseControl != null) activeBaseControl.IsLoading = false;
+            if (activeBaseControl != null) activeBaseControl.IsLoading = false;
         }
         
         /// <summary>
