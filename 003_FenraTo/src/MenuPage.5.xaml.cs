@@ -615,16 +615,25 @@ namespace FenraTo
             // skipped.
             if (!IsSettingPanelOpen)
             {
-                _DoubleAnimationSettingPage.Completed -= _DoubleAnimationSettingPage_Completed;
-                _DoubleAnimationSettingPage = null;
-                stkPnlSettingPage.Visibility = Visibility.Hidden;
-                mySettingPage.ApplySetting_Click -= mySettingPage_ApplySetting_Click;
-                mySettingPage.CancelSetting_Click -= mySettingPage_CancelSetting_Click;
-                mySettingPage.Dispose();
-                mySettingPage = null;
-                stkPnlSettingPage.Children.Clear();
+                RemoveSettingPage();
                 MemoryMethods.GarbageCollection(this);
             }
+        }
+        /// <summary>
+        /// Detaches the slide animation and the page's buttons, disposes the setting page and
+        /// empties its panel.
+        /// </summary>
+        private void RemoveSettingPage()
+        {
+            if (_DoubleAnimationSettingPage != null)
+                _DoubleAnimationSettingPage.Completed -= _DoubleAnimationSettingPage_Completed;
+            _DoubleAnimationSettingPage = null;
+            stkPnlSettingPage.Visibility = Visibility.Hidden;
+            mySettingPage.ApplySetting_Click -= mySettingPage_ApplySetting_Click;
+            mySettingPage.CancelSetting_Click -= mySettingPage_CancelSetting_Click;
+            mySettingPage.Dispose();
+            mySettingPage = null;
+            stkPnlSettingPage.Children.Clear();
         }
         /// <summary>
         /// Disposes the common controls.
@@ -657,16 +666,8 @@ namespace FenraTo
                     tabMySettings.ControlPane = null;
                 }if (mySettingPage != null)
                 {
-                    if (_DoubleAnimationSettingPage != null)
-                        _DoubleAnimationSettingPage.Completed -= _DoubleAnimationSettingPage_Completed;
-                    _DoubleAnimationSettingPage = null;
-                    stkPnlSettingPage.Visibility = Visibility.Hidden;
                     IsSettingPanelOpen = false;
-                    mySettingPage.ApplySetting_Click -= mySettingPage_ApplySetting_Click;
-                    mySettingPage.CancelSetting_Click -= mySettingPage_CancelSetting_Click;
-                    mySettingPage.Dispose();
-                    mySettingPage = null;
-                    stkPnlSettingPage.Children.Clear();
+                    RemoveSettingPage();
                 }
                 if (_myreport != null)
                 {
