@@ -404,7 +404,9 @@ namespace FenraTo
                     {
                         // The form is reset only when there is no transport error and the reply
                         // code is "99". In every other case the editors keep the user's text.
-                        if (DeCompressor.ErrorHandle(e1.Error) && e1.Result.Substring(0, 2) == "99")
+                        if (!DeCompressor.ErrorHandle(e1.Error))
+                            return;
+                        if (e1.Result.Substring(0, 2) == "99")
                         {
                             rchHeader.HtmlText = "";
                             rchFooter.HtmlText = "";
@@ -417,8 +419,7 @@ namespace FenraTo
                         }
                         // The update path shows the server text from the fourth character on. The
                         // insert path below shows the whole reply on failure.
-                        if (e1.Error == null)
-                            MessageHelper.Show(e1.Result.Substring(3));
+                        MessageHelper.Show(e1.Result.Substring(3));
                     };
                     loWebSrv.UpdateFooterDetailAsync(new Liquidation { CLETTERNAME = txtSaveLayout.Text, CFOOTERBLOB = ByteFinalArray }, null);
                 }
@@ -438,7 +439,9 @@ namespace FenraTo
                     DayToDayServiceClient loWebSrv = ServiceFactory.CreateDayToDayClient();
                     loWebSrv.SaveFooterDetailCompleted += (src, e1) =>
                     {
-                        if (DeCompressor.ErrorHandle(e1.Error) && e1.Result.Substring(0, 2) == "99")
+                        if (!DeCompressor.ErrorHandle(e1.Error))
+                            return;
+                        if (e1.Result.Substring(0, 2) == "99")
                         {
                             rchHeader.HtmlText = "";
                             rchFooter.HtmlText = "";
@@ -450,7 +453,7 @@ namespace FenraTo
                             crud.CommitTransaction();
                             MessageHelper.Show("Letter Layout Saved Successfully");
                         }
-                        else if (e1.Error == null)
+                        else
                             MessageHelper.Show(e1.Result);
                     };
                     // New layouts are always saved with CDEFAULT set to "N".
