@@ -140,14 +140,13 @@ namespace AppControls
 		{
 			if (SelectedIndexChangedHandler != null)
 			{
+				SelectedItem = cboBkType.SelectedItem;
 				if (cboBkType.StyleSettings == null)
 				{
-					SelectedItem = cboBkType.SelectedItem;
 					SelectedIndexChangedHandler(cboBkType.SelectedItem);
 				}
 				else
 				{
-					SelectedItem = cboBkType.SelectedItem;
 					SelectedIndexChangedHandler(cboBkType.Text);
 				}
 			}
