@@ -126,13 +126,12 @@ namespace AppControls
             // With no subscriber the selection is left untouched and nothing is raised.
             if (SelectedIndexChangedHandler != null)
             {
+                 SelectedItem = cboExchange.SelectedItem;
                  if (this.cboExchange.StyleSettings == null) {
-                    SelectedItem = cboExchange.SelectedItem;
                     SelectedIndexChangedHandler(((LookUpEditBase)cboExchange).SelectedItem);
                  }
                  else
                  {
-                    SelectedItem = cboExchange.SelectedItem;
                     SelectedIndexChangedHandler(((TextEditBase)cboExchange).Text);
                  }
             }
