@@ -89,14 +89,13 @@ namespace AppControls
         {
             if (SelectedIndexChangedHandler != null)
             {
+                SelectedItem = Combo.SelectedItem;
                 if (this.Combo.StyleSettings == null)
                 {
-                    SelectedItem = Combo.SelectedItem;
                     SelectedIndexChangedHandler(((LookUpEditBase)Combo).SelectedItem);
                 }
                 else
                 {
-                    SelectedItem = Combo.SelectedItem;
                     SelectedIndexChangedHandler(((TextEditBase)Combo).Text);
                 }
             }
