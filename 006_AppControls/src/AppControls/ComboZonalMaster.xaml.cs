@@ -116,16 +116,15 @@ namespace AppControls
             // With no subscriber, selection changes are ignored.
             if (SelectedIndexChanged != null)
             {
+                this.SelectedItem = this.cboZone.SelectedItem;
                 if (cboZone.StyleSettings == null)
                 {
-                    this.SelectedItem = this.cboZone.SelectedItem;
                     this.SelectedIndexChanged(cboZone.SelectedItem);
                 }
                 else
                 {
                     // In checked mode subscribers receive the editor text rather than an item, so
                     // handlers must accept either a data item or a string.
-                    this.SelectedItem = this.cboZone.SelectedItem;
                     this.SelectedIndexChanged(cboZone.Text);
                 }
             }
