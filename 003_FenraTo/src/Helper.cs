@@ -69,7 +69,7 @@ namespace FenraTo
         public static string ExchBookSettle(LookUpEdit ExchBookSett, out string Exchange, out string Booktype, out int settle, string lcoption = "")
         {
             Exchange = string.Empty; Booktype = string.Empty; settle = 0;
-            string str = "Sauda"; int lnCnt = 0; string strwhere = string.Empty;
+            int lnCnt = 0; string strwhere = string.Empty;
             string lcdisText = string.Empty;
 
             // An editor with no items source returns "" without any message, while a source with
@@ -88,7 +88,7 @@ namespace FenraTo
                         // These four group codes switch the table alias to FoSauda for that row
                         // only; each row starts again from Sauda. With "Delcheck" the alias stays
                         // Sauda for all rows.
-                        str = "Sauda";
+                        string str = "Sauda";
                         if (item.GROUPCODE == "FU" || item.GROUPCODE == "YA" || item.GROUPCODE == "YF" || item.GROUPCODE == "FB")
                         {
                             if (lcoption != "Delcheck") str = "FoSauda";
