@@ -594,7 +594,6 @@ namespace AppControls
                         encoder.Frames.Add(BitmapFrame.Create(mBitmapSource));
                         encoder.Save(bwriter.BaseStream);
                     }
-                    bwriter.Close();
                 }
 
                 var res = MessageHelper.Show("File saved", "Save File", MsgBoxBtnType.Ok);
