@@ -229,9 +229,8 @@ namespace AppControls
                         this.ShowPopup();
                     if (this.GetGridControl() != null && this.GetGridControl().CurrentItem != null)
                     {
-                        // CurrentItem must not be null here, and CHECKED must be a bool. The cast
-                        // on the next line fails for a nullable bool holding null or for any other
-                        // type.
+                        // CHECKED must be a bool. The cast on the next line fails for a nullable
+                        // bool holding null or for any other type.
                         PropertyInfo mPropertyInfo = this.GetGridControl().CurrentItem.GetType().GetProperty("CHECKED");
                         if (mPropertyInfo != null)
                             mPropertyInfo.SetValue(this.GetGridControl().CurrentItem, !(Boolean)mPropertyInfo.GetValue(this.GetGridControl().CurrentItem, null), null);
