@@ -142,7 +142,8 @@ namespace AppControls
 
         /// <summary>
         /// The callback fires whenever the bound property on element changes, because the binding
-        /// targets an attached property whose metadata holds the callback.
+        /// targets an attached property, registered once per name and owner, whose change handler
+        /// calls the callback kept for this element.
         /// </summary>
         public static Binding RegisterForNotification(this FrameworkElement element, string propertyName, Type vOwner,  PropertyChangedCallback callback)
         {
