@@ -659,12 +659,9 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
         {
             TabControl.SelectedIndex = 0;
             Model.getFirmSecuritySC lsupr = mGridGenrater.GridControl.SelectedItem as Model.getFirmSecuritySC;
-            if (lsupr != null)
-            {
-                grdFirmLvlSecu.ItemsSource = null;
-                leOperator.IsEnabled = true;
-            }
             if (lsupr == null) return;            
+            grdFirmLvlSecu.ItemsSource = null;
+            leOperator.IsEnabled = true;
             leOperator.Text = lsupr.cOperator;           
         }
 
