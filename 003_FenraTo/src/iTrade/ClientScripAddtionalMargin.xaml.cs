@@ -904,8 +904,7 @@ namespace FenraTo.iTrade
                     MessageHelper.Show("Details not Updated", "Client Scrip Additional Margin");
                     crud.CancelTransaction();
                 }
-
-                if (lcpath1 == "99")
+                else
                 {
                     grdClScriptAddMar.Focus();
                     grdClScriptAddMar.ItemsSource = null;
