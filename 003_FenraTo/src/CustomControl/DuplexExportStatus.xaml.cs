@@ -221,8 +221,6 @@ namespace FenraTo.CustomControl
             {
                 try
                 {
-                    bsyIndctr.IsBusy = false;
-
                     DownloadEngine = new DownloadEngine();
                     DownloadEngine.DownloadFileCompleted += DownloadEngine_DownloadFileCompleted;
                     // The service result plus ".zip" is both the file that is downloaded and the
