@@ -177,14 +177,12 @@ namespace FenraTo.SystemSupport
                 // Every reply refills the pickers, so a role added since then appears. Only the
                 // first reply sets the selection.
                 bool firstLoad = cboOperator.ItemsSource == null;
-                {
-                    cboOperator.ItemsSource = cboMenuasuser.ItemsSource = lstdata; 
-                    cboOperator.ValueMember = cboOperator.DisplayMember = cboMenuasuser.ValueMember = cboMenuasuser.DisplayMember = ("RoleID");
-                    // Setting the index can raise SelectedIndexChanged and so call GetList before
-                    // the GetList call below, which means the grids may be built twice on first
-                    // load.
-                    if (firstLoad) cboOperator.SelectedIndex = 0;
-                }
+                cboOperator.ItemsSource = cboMenuasuser.ItemsSource = lstdata; 
+                cboOperator.ValueMember = cboOperator.DisplayMember = cboMenuasuser.ValueMember = cboMenuasuser.DisplayMember = ("RoleID");
+                // Setting the index can raise SelectedIndexChanged and so call GetList before
+                // the GetList call below, which means the grids may be built twice on first
+                // load.
+                if (firstLoad) cboOperator.SelectedIndex = 0;
                 // Rebuilds the grids for whichever operator is selected. After a save this shows
                 // the server's new state.
                 GetList();
