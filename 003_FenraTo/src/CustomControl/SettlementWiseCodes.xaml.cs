@@ -864,18 +864,7 @@ namespace FenraTo.CustomControl
                     EnableControls(false);
                     navCrudOK.EnableButton(AppControls.ButtonType.CANCEL, true);
                     tcMainstring = string.Empty;
-                    if (cboSorting.Text == "Codewise")
-                    {
-                        tcSortingBy = "OOWNCODE";
-                    }
-                    else if (cboSorting.Text == "Alphabetical")
-                    {
-                        tcSortingBy = "FIBSACCT";
-                    }
-                    else
-                    {
-                        tcSortingBy = "BRCODE";
-                    }
+                    tcSortingBy = SortingField();
                     int tnformtype = 2;
                     if (this.FormType == FormTypeName.FRMSETTLEMENTWISECODES)
                     {
@@ -951,6 +940,26 @@ namespace FenraTo.CustomControl
             }
         }
 
+        /// <summary>
+        /// The field the client list is sorted on: Codewise sorts on OOWNCODE, Alphabetical on
+        /// FIBSACCT, and anything else on BRCODE.
+        /// </summary>
+        private string SortingField()
+        {
+            if (cboSorting.Text == "Codewise")
+            {
+                return "OOWNCODE";
+            }
+            else if (cboSorting.Text == "Alphabetical")
+            {
+                return "FIBSACCT";
+            }
+            else
+            {
+                return "BRCODE";
+            }
+        }
+
         #endregion
 
         #region Events
@@ -996,7 +1005,7 @@ namespace FenraTo.CustomControl
                         {
                             tcMainstring = string.Format(" and Ldfibs.OOWNCODE ='{0}' ", ctxtAccCode.Text.Replace("'", "''"));
                             objservice.getClientListDetailsCompleted += new EventHandler<QueryDataProxy.getClientListDetailsCompletedEventArgs>(objservice_getClientListDetailsCompleted);
-                            objservice.getClientListDetailsAsync(tcMainstring, cboSorting.Text == "Codewise" ? "OOWNCODE" : (cboSorting.Text == "Alphabetical" ? "FIBSACCT" : "BRCODE"), tnformtype, tnMarkettype);
+                            objservice.getClientListDetailsAsync(tcMainstring, SortingField(), tnformtype, tnMarkettype);
                         }
                     }
                 }
