@@ -253,6 +253,9 @@ namespace AppControls
         /// </summary>
         private void _Timer_Tick(object sender, EventArgs e)
         {
+            if (flippers == null || flippers.Count == 0)
+                return;
+
             flippers.Where(r => r.Key == TimerType.Seconds).FirstOrDefault().Value.Flip((DateTime.Now - _start).Seconds, (DateTime.Now - _start).Seconds);
 
             // The seconds part is 0 about once a minute. _prevNum counts these rollovers.
@@ -262,8 +265,8 @@ namespace AppControls
                 flippers.Where(r => r.Key == TimerType.Minutes).FirstOrDefault().Value.Flip((DateTime.Now - _start).Minutes, (DateTime.Now - _start).Minutes);
             }
 
-            // Hours flip when the count of minute rollovers reaches 60.
-            if(_prevNum == 60)
+            // Hours flip when the elapsed hours change.
+            if((DateTime.Now - _start).Hours != _prevNumHour)
             {
                 flippers.Where(r => r.Key == TimerType.Hours).FirstOrDefault().Value.Flip((DateTime.Now - _start).Hours, (DateTime.Now - _start).Hours);
             }
