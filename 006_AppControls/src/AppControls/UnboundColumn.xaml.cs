@@ -100,7 +100,6 @@ namespace AppControls
             gridCol.Width = width;
             // Allow and force Unbound Column Expression to come up
             gridCol.AllowUnboundExpressionEditor = true;
-            gridCol.EditSettings = new DevExpress.Xpf.Editors.Settings.TextEditSettings();
             // Add this column to Grid 
             grControl.Columns.Add(gridCol);
             // Force Pop up Expression Editor
