@@ -205,7 +205,7 @@ namespace AppControls
 
 		/// <summary>
 		/// Chains the next chunk until the running total reaches the item size, then raises the
-		/// completion events and disposes the item.
+		/// completion events before taking the item off the queue and disposing it.
 		/// </summary>
 		private void _WebClient_UploadDataCompleted(object sender, UploadDataCompletedEventArgs e)
 		{
@@ -227,8 +227,12 @@ namespace AppControls
 					if ((TotalUploadCompleted != null))
 						TotalUploadCompleted(this, EventArgs.Empty);
 
-					if (itemInfo != null)
+					// Removed only after TotalUploadCompleted, whose handlers check that the control
+					// still holds the item.
+					if (itemInfo != null) {
+						Items.Remove(itemInfo);
 						itemInfo.Dispose();
+					}
 				}
 			}
 		}
