@@ -60,7 +60,7 @@ namespace AppControls
             set
             {
                 errorMessage = value;
-                NotifyPropertyChanged("ErrorContent");
+                NotifyPropertyChanged("ErrorMessage");
             }
         }
 
