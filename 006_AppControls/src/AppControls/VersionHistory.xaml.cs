@@ -91,7 +91,7 @@ namespace AppControls
                     {
                         // On a failed request the handler does nothing, so the version list keeps
                         // the items of the previous month.
-                        if (src1.Error == null)
+                        if (src1.Error == null && this.lstDataGrid != null)
                         {
                             using (StreamReader reader = new StreamReader(src1.Result))
                             {
@@ -140,7 +140,7 @@ namespace AppControls
                 Uri src = new Uri(string.Format(this.MyDomainURL + "FileList/AccResources_{0}\\Versions", this.cmboFinYear.Text.Substring(0, 4)), UriKind.RelativeOrAbsolute);
                 wc.OpenReadCompleted += (obj, src1) =>
                     {
-                        if (src1.Error == null)
+                        if (src1.Error == null && this.cmboMonth != null)
                         {
                             using (StreamReader reader = new StreamReader(src1.Result))
                             {
@@ -189,7 +189,7 @@ namespace AppControls
                 wc = new WebClient();
                 wc.OpenReadCompleted += (obj, src1) =>
                     {
-                        if (src1.Error == null)
+                        if (src1.Error == null && this.cmboFinYear != null)
                         {
                             StreamReader reader = new StreamReader(src1.Result);
                             try
@@ -299,7 +299,7 @@ namespace AppControls
                 WebClient wc = new WebClient();
                 wc.OpenReadCompleted += (obj, src1) =>
                     {
-                        if (src1.Error == null)
+                        if (src1.Error == null && this.pdfViewer != null)
                         {
                             using (StreamReader reader = new StreamReader(src1.Result))
                             {
