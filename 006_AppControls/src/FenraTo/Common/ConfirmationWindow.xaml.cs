@@ -125,6 +125,10 @@ namespace FenraTo.Common
             }
 
             var dialog = new ConfirmationWindow(message, stackTraceToDisplay);
+            // The constructor's callers pass a title as the second argument, so the trace is
+            // added to the message here.
+            if (!string.IsNullOrEmpty(stackTraceToDisplay))
+                dialog.txtBlockError.Text += Environment.NewLine + stackTraceToDisplay;
 
             // Blocks the caller until OK or Cancel sets DialogResult and the window closes.
             dialog.ShowDialog();
