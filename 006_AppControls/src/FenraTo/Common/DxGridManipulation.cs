@@ -51,8 +51,8 @@ namespace FenraTo.Common
 
             //bind the handlers to the Menu
             Delete_btn.ItemClick += new ItemClickEventHandler(btnDeleteColumnItem_ItemClick);
-            UploadGridSummaryVisible_btn.ItemClick += new ItemClickEventHandler(btnColumnItem_ItemClick);
-            UploadColumnCaption_btn.ItemClick += new ItemClickEventHandler(btnTotalSummaryItem_ItemClick);
+            UploadGridSummaryVisible_btn.ItemClick += new ItemClickEventHandler(btnTotalSummaryItem_ItemClick);
+            UploadColumnCaption_btn.ItemClick += new ItemClickEventHandler(btnCaptionItem_ItemClick);
 
             //Add the Menu that I create to the Menu of the grid
             e.Customizations.Add(Delete_btn);
