@@ -21,6 +21,7 @@ using DevExpress.XtraPrinting;
 using DevExpress.Xpf.Core;
 using DevExpress.Spreadsheet;
 using System.ServiceModel;
+using System.Security;
 
 namespace FenraTo
 {
@@ -64,11 +65,12 @@ namespace FenraTo
             // Process save file dialog box results  
             if (result == true)
             {
-                // The text after the first dot of the chosen name, upper-cased, picks the output
-                // layout: "report.xml" gives "XML" and "report.csv" gives "CSV". Any other
-                // extension, "xls" included, matches neither case in BuildStringOfRow, so no row
-                // text is built.
-                string ext = dialog.SafeFileName.Substring(dialog.SafeFileName.IndexOf('.') + 1).ToUpper();
+                // The extension of the chosen name, upper-cased, picks the output layout:
+                // "report.csv" gives "CSV", and any other extension, "xls" and "xml" included,
+                // gives the "XML" layout.
+                string ext = System.IO.Path.GetExtension(dialog.SafeFileName).TrimStart('.').ToUpper();
+                if (ext != "CSV")
+                    ext = "XML";
 
                 StringBuilder strBuilder = new StringBuilder();
 
@@ -103,7 +105,7 @@ namespace FenraTo
                     lstFields.Clear();
                     for (int columnIndex = 0; columnIndex <= dGrid.Columns.Count - 1; columnIndex++)
                     {
-                        if (dGrid.Columns[columnIndex].Visible == false)
+                        if (dGrid.Columns[columnIndex].Visible == false || dGrid.Columns[columnIndex].HeaderCaption.Equals("Selection"))
                             continue;
 
                         // A null cell value becomes an empty string, so the formatting below
@@ -248,6 +250,9 @@ namespace FenraTo
                     // red in parentheses, and zero.
                     sw.WriteLine("          <ss:NumberFormat ss:Format=\"#,##0.00Cr;[Red](#,##0.00Cr);0.00Cr\"></ss:NumberFormat>          ");
                     sw.WriteLine("    </ss:Style> ");
+                    sw.WriteLine("      <ss:Style ss:ID=\"docheader\"/>");
+                    sw.WriteLine("      <ss:Style ss:ID=\"subheading\"/>");
+                    sw.WriteLine("      <ss:Style ss:ID=\"description\"/>");
                     sw.WriteLine("  </ss:Styles>");
                     sw.WriteLine("  <ss:Worksheet ss:Name=\"" + lcWorkSheetName + "\">");
                     sw.WriteLine("  <ss:Table>");
@@ -259,7 +264,7 @@ namespace FenraTo
 
                 if (ext == "XML")
                 {
-                    sw.WriteLine("   </ss:Table>");
+                    sw.WriteLine("   <ss:Row>");
                     // colFormula has one slot per grid column, hidden ones included, and is
                     // indexed by the column's position. This keeps it in step with
                     // dGrid.Columns[i] in the loop that writes the totals.
@@ -279,19 +284,18 @@ namespace FenraTo
                     {
                         // Hidden columns are skipped here just as they are in the data rows. This
                         // keeps each total under its own column.
-                        if (dGrid.Columns[i].Visible == true)
+                        if (dGrid.Columns[i].Visible == true && !dGrid.Columns[i].HeaderCaption.Equals("Selection"))
                         {
                             if (colFormula[i] != "")
                             {
-                                sw.WriteLine("     <Cell ss:StyleID=\"blockColumnDataNumbersTStyle\"><Data ss:Type=\"String\">" + colFormula[i] + "</Data></Cell>");
+                                sw.WriteLine("     <Cell ss:StyleID=\"blockColumnDataNumbersTStyle\" ss:Formula=\"" + colFormula[i] + "\"/>");
                             }
                             else
                             {
                                 if (i == 0)
                                 {
-                                    // MergeAcross="6" makes the "Total" label span seven cells,
-                                    // starting from the first column.
-                                    sw.WriteLine("     <Cell ss:StyleID=\"blockColumnData\" ss:MergeAcross=\"6\"><Data ss:Type=\"String\">Total</Data><NamedCell ss:Name=\"_FilterDatabase\"/></Cell>\r\n ");
+                                    // The "Total" label sits in the cell of the first column.
+                                    sw.WriteLine("     <Cell ss:StyleID=\"blockColumnData\"><Data ss:Type=\"String\">Total</Data><NamedCell ss:Name=\"_FilterDatabase\"/></Cell>\r\n ");
                                 }
                                 else
                                 {
@@ -301,6 +305,7 @@ namespace FenraTo
                         }
                     }
                     sw.WriteLine("   </ss:Row>");
+                    sw.WriteLine("   </ss:Table>");
 
                     sw.WriteLine("  <ss:WorksheetOptions xmlns=\"urn:schemas-microsoft-com:office:excel\">");
                     sw.WriteLine("      <x:PageSetup>");
@@ -345,7 +350,7 @@ namespace FenraTo
                 case "XML":
                     // Only header cells carry the _FilterDatabase named cell. Data cells are
                     // written without it.
-                    return String.Format("             <Cell ss:StyleID=\"" + lcStyle + "\"><Data ss:Type=\"String\">{0}</Data>" + (lcStyle == "header" ? "<NamedCell ss:Name=\"_FilterDatabase\"/>" : "") + "</Cell>", data);
+                    return String.Format("             <Cell ss:StyleID=\"" + lcStyle + "\"><Data ss:Type=\"String\">{0}</Data>" + (lcStyle == "header" ? "<NamedCell ss:Name=\"_FilterDatabase\"/>" : "") + "</Cell>", SecurityElement.Escape(data));
 
                 case "CSV":
                     // Embedded quotes are doubled and line breaks are removed, so each value stays
