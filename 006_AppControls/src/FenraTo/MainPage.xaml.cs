@@ -96,8 +96,8 @@ namespace FenraTo
                 else
                 {
                     TruckExit();
-                    // Hiding waits for the storyboard to finish. The handler detaches itself after
-                    // hiding, so each false assignment hides once.
+                    // Hiding waits for the storyboard to finish and is skipped if loading has
+                    // started again by then. The handler detaches itself each time it runs.
                     driveOutAnim = (this.TryFindResource("DriveInAnim") as Storyboard);
                     driveOutAnim.Completed += new EventHandler(driveOutAnim_Completed);
                 }
@@ -106,7 +106,8 @@ namespace FenraTo
 
         void driveOutAnim_Completed(object sender, EventArgs e)
         {
-            this.Visibility = Visibility.Hidden;
+            if (!_isloading)
+                this.Visibility = Visibility.Hidden;
             driveOutAnim.Completed -= new EventHandler(driveOutAnim_Completed);
         }
 
