@@ -308,7 +308,7 @@ namespace Silverlight.Controls.HotKeys
 
         private void PerformPlacement(double horizontalOffset, double verticalOffset)//for bounds
         {
-            double num = Application.Current.MainWindow.ActualHeight;
+            double num = 1.0;
             Popup parentPopup = this.ParentPopup;
             // The offsets passed in are replaced. The popup is lifted by a third of its own height
             // and moved right by its own width.
