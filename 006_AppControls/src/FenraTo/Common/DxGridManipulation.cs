@@ -50,7 +50,7 @@ namespace FenraTo.Common
             UploadColumnCaption_btn.Content = "變更項目名稱";
 
             //bind the handlers to the Menu
-            Delete_btn.ItemClick += new ItemClickEventHandler(btnDeleteColumnItem_ItemClick);
+            Delete_btn.ItemClick += new ItemClickEventHandler(btnColumnItem_ItemClick);
             UploadGridSummaryVisible_btn.ItemClick += new ItemClickEventHandler(btnTotalSummaryItem_ItemClick);
             UploadColumnCaption_btn.ItemClick += new ItemClickEventHandler(btnCaptionItem_ItemClick);
 
