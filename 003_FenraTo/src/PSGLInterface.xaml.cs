@@ -999,10 +999,10 @@ namespace FenraTo
             string lcformat;
             if (oFileDialog.ShowDialog() == true)
             {
-                // The format is taken from the text after the first dot in the chosen file name.
-                // For example, "a.b.xml" gives "B.XML", which matches neither XML nor CSV, so rows
-                // and the workbook wrapper are left out.
-                lcformat = oFileDialog.SafeFileName.Substring(oFileDialog.SafeFileName.IndexOf('.') + 1).ToUpper();
+                // The format is taken from the chosen file name's extension. For example, "a.b.xml"
+                // gives "XML"; an extension that is neither XML nor CSV leaves out rows and the
+                // workbook wrapper.
+                lcformat = System.IO.Path.GetExtension(oFileDialog.SafeFileName).TrimStart('.').ToUpper();
                 StringBuilder sb = new StringBuilder();
                 // This null check runs only after the user has picked a file. An empty ItemsSource
                 // returns before any file is opened or written.

@@ -1307,7 +1307,7 @@ namespace FenraTo
                 {
                     if (sfd.ShowDialog() == true)
                     {
-                        string Format = sfd.SafeFileName.Substring(sfd.SafeFileName.IndexOf('.') + 1).ToUpper();
+                        string Format = System.IO.Path.GetExtension(sfd.SafeFileName).TrimStart('.').ToUpper();
                         StringBuilder strBuilderOfAllRows = new StringBuilder();
                         if (dGrid.ItemsSource == null)
                         {
@@ -1603,7 +1603,7 @@ namespace FenraTo
                 switch (format)
                 {
                     case "XML":
-                        return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data);
+                        return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data));
                     case "CSV":
                         // encoding quotes
                         return string.Format("\"{0}\"", data.Replace("\"", "\"\"\"").Replace("\n", "").Replace("\r", ""));

@@ -137,11 +137,10 @@ namespace FenraTo
             if(dlg.ShowDialog() == true)
             {
                 StreamWriter swFile;
-               // The output format is the text after the first dot of the chosen file name, in
-               // upper case. For example, "close.xml" gives "XML". Only "XML" gets the workbook
-               // wrapper, styles and total row. For any other extension the cells are written
-               // bare.
-               strFormat =  dlg.SafeFileName.Substring(dlg.SafeFileName.IndexOf(".") + 1).ToUpper();
+               // The output format is the extension of the chosen file name, in upper case. For
+               // example, "close.xml" gives "XML". Only "XML" gets the workbook wrapper, styles and
+               // total row. For any other extension the cells are written bare.
+               strFormat =  System.IO.Path.GetExtension(dlg.SafeFileName).TrimStart('.').ToUpper();
                strData = new StringBuilder();
                 lstFields = new List<string>();
 
@@ -524,7 +523,7 @@ namespace FenraTo
 
         /// <summary>
         /// Wraps one value as a String cell for XML, as a quoted field for CSV, or returns it
-        /// unchanged for any other format. The value is inserted as-is, with no XML escaping.
+        /// unchanged for any other format. The XML value is escaped.
         /// </summary>
         public static string FormatField(string data, string format, string lcStyle)
         {
@@ -532,7 +531,7 @@ namespace FenraTo
             switch (Val)
             {
                 case "XML":
-                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data);
+                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data));
                 case "CSV":
                     // For CSV, line breaks are removed so a value cannot split a record across
                     // lines.

@@ -730,10 +730,10 @@ namespace FenraTo
                 string result = "";
                 if (dialog.ShowDialog() == true)
                 {
-                    // The extension is everything after the first dot, upper-cased, so
-                    // "tax.report.xml" gives "REPORT.XML". Only an exact "XML" gets the workbook
-                    // wrapper, "CSV" gets comma rows, and anything else is written raw.
-                    string fileExt = dialog.SafeFileName.Substring(dialog.SafeFileName.IndexOf('.') + 1).ToUpper();
+                    // The extension is upper-cased, so "tax.report.xml" gives "XML". Only "XML"
+                    // gets the workbook wrapper, "CSV" gets comma rows, and anything else is
+                    // written raw.
+                    string fileExt = System.IO.Path.GetExtension(dialog.SafeFileName).TrimStart('.').ToUpper();
 
                     StringBuilder strBuilder = new StringBuilder();
                     if (dGrid.ItemsSource == null)
@@ -983,7 +983,7 @@ namespace FenraTo
                 switch (format)
                 {
                     case "XML":
-                        return string.Format(@"<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data);
+                        return string.Format(@"<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data));
                     case "CSV":
                         // For CSV, embedded quotes are doubled and line breaks are removed, so
                         // every field stays on one line inside quotes.

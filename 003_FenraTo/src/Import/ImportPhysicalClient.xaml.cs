@@ -298,10 +298,10 @@ namespace FenraTo.Import
                 lcFullPath = string.Empty;
                 if (objSFD.ShowDialog() == true)
                 {
-                    // The format is the text after the first dot in the full path, upper-cased.
-                    // For example, "out.csv" gives "CSV", while "my.data.txt" gives "DATA.TXT",
-                    // which FormatField treats as the default.
-                    strFormat = objSFD.FileName.Substring((objSFD.FileName.IndexOf('.') + 1)).ToUpper();
+                    // The format is the file's extension, upper-cased. For example, "out.csv"
+                    // gives "CSV", while "my.data.txt" gives "TXT", which FormatField treats as
+                    // the default.
+                    strFormat = System.IO.Path.GetExtension(objSFD.FileName).TrimStart('.').ToUpper();
                     strBuilder = new StringBuilder();
                     lstFields = new List<string>();
                     foreach (ODINWebContact lioDataTable in mExportlist)
@@ -373,7 +373,7 @@ namespace FenraTo.Import
             switch (format)
             {
                 case "XML":
-                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data.Trim());
+                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data.Trim()));
                 case "CSV":
                     return string.Format("{0}", data.Replace("\"", "\"\"\"").Replace("\n", "").Replace("\r", "")); ;
                 default:

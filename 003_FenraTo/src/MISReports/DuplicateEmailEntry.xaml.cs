@@ -357,11 +357,10 @@ namespace FenraTo.MISReports
             string lcResult = string.Empty;
             if (objSFD.ShowDialog() == true)
             {
-                // The format is the text after the first dot in the file name, in upper case:
-                // "DuplicateEmail.xml" gives "XML". Only "XML" gets the workbook wrapper and only
-                // "CSV" gets quoting. Any other name, such as "a.b.xml", which gives "B.XML",
-                // writes the raw cell text with no separators.
-                strFormat = objSFD.SafeFileName.Substring(objSFD.SafeFileName.IndexOf('.') + 1).ToUpper();
+                // The format is the file name's extension, in upper case: "DuplicateEmail.xml"
+                // gives "XML". Only "XML" gets the workbook wrapper and only "CSV" gets quoting.
+                // Any other extension writes the raw cell text with no separators.
+                strFormat = System.IO.Path.GetExtension(objSFD.SafeFileName).TrimStart('.').ToUpper();
                 strBuilder = new StringBuilder();
                 if (dGrid.ItemsSource == null)
                 {

@@ -820,9 +820,8 @@ namespace FenraTo.MISReports
             switch (format)
             {
                 case "XML":
-                    // Every value is written as a String cell and is not XML-escaped, so a value
-                    // containing '<' or '&' makes the XML file invalid.
-                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data);
+                    // Every value is written as an XML-escaped String cell.
+                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data));
                 case "CSV":
                     // Line breaks are stripped so that each grid row stays on one CSV line. Quotes
                     // are not escaped.
