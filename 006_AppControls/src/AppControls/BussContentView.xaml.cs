@@ -105,7 +105,6 @@ namespace AppControls
                 }
 
                 item1.AllowUnboundExpressionEditor = true;
-                item1.EditSettings = new DevExpress.Xpf.Editors.Settings.TextEditSettings();
 
                 // The column is added to the grid before the expression editor is opened on it.
                 CurrGridControl.Columns.Add(item1);
