@@ -71,7 +71,8 @@ namespace FenraTo.CustomControl
                 else 
                 {
                     TruckExit();
-                    // The handler removes itself, so each exit collapses the control once.
+                    // The handler removes itself, so each exit collapses the control at most once,
+                    // and not if loading has started again.
                     driveOutAnim.Completed += driveOutAnim_Completed;
                 }
             }
@@ -79,7 +80,8 @@ namespace FenraTo.CustomControl
 
         private void driveOutAnim_Completed(object sender, EventArgs e)
         {
-            this.Visibility = Visibility.Collapsed;
+            if (!_IsLoading)
+                this.Visibility = Visibility.Collapsed;
             driveOutAnim.Completed -= driveOutAnim_Completed;
         }
         #endregion
