@@ -197,11 +197,11 @@ namespace AppControls
                                             // columns, MergeAcross is 1 and the first value spans
                                             // 2 cells. With no grouping the merge value is clamped
                                             // to 0.
-                                            WorksheetString.AppendFormat(string.Format(@"<Cell ss:MergeAcross=""{2}"" ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine, (GroupCnt - 1) < 0 ? 0 : GroupCnt - 1), HoldValue);
+                                            WorksheetString.AppendFormat(string.Format(@"<Cell ss:MergeAcross=""{2}"" ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine, (GroupCnt - 1) < 0 ? 0 : GroupCnt - 1), System.Security.SecurityElement.Escape(HoldValue));
                                         }
                                         else
                                         {
-                                            WorksheetString.AppendFormat(string.Format(@"<Cell ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine), HoldValue);
+                                            WorksheetString.AppendFormat(string.Format(@"<Cell ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine), System.Security.SecurityElement.Escape(HoldValue));
                                         }
 
                                         // getCellValue adds "_Total" for numeric values. Stripping
@@ -258,7 +258,7 @@ namespace AppControls
                                                 {
                                                     rowstyle = rowstyle.Replace("_Total", string.Empty);
 
-                                                    WorksheetString.AppendFormat(string.Format(@"<Cell ss:MergeAcross=""{2}"" ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine, (GroupCnt > 1 ? ((j - RowLevel) >= 0 ? (j - RowLevel) : 0) : (j - 1))), ((DevExpress.Xpf.Grid.BaseColumn)(GroupedCols[RowLevel])).Header + " " + GroupValue);
+                                                    WorksheetString.AppendFormat(string.Format(@"<Cell ss:MergeAcross=""{2}"" ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine, (GroupCnt > 1 ? ((j - RowLevel) >= 0 ? (j - RowLevel) : 0) : (j - 1))), System.Security.SecurityElement.Escape(((DevExpress.Xpf.Grid.BaseColumn)(GroupedCols[RowLevel])).Header + " " + GroupValue));
                                                     j = 0;
                                                     matched = true;
                                                     // GroupValue is cleared after the caption is written
@@ -308,7 +308,7 @@ namespace AppControls
                                 {
                                     // When there are no group summaries, the caption alone fills
                                     // the row, merged across RowLevel extra cells.
-                                    WorksheetString.AppendFormat(string.Format(@"<Cell ss:MergeAcross=""{2}"" ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine, RowLevel), ((DevExpress.Xpf.Grid.BaseColumn)(GroupedCols[RowLevel])).Header + " " + GroupValue);
+                                    WorksheetString.AppendFormat(string.Format(@"<Cell ss:MergeAcross=""{2}"" ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine, RowLevel), System.Security.SecurityElement.Escape(((DevExpress.Xpf.Grid.BaseColumn)(GroupedCols[RowLevel])).Header + " " + GroupValue));
                                 }
                                 rowstyle = rowstyle.Replace("_Total", string.Empty);
                                 vLevel++;
@@ -396,13 +396,14 @@ namespace AppControls
 
                                         // Underlying string, DateTime and bool values become
                                         // String cells. Everything else, including null, becomes a
-                                        // Number cell. Angle brackets are escaped in both cases so
-                                        // the text cannot break the XML.
+                                        // Number cell. String cells are XML-escaped and Number cells
+                                        // have their angle brackets escaped, so the text cannot break
+                                        // the XML.
                                         if (m_gridControl.GetCellValue(i, m_gridControl.Columns[vColumn.FieldName]) != null && (m_gridControl.GetCellValue(i, m_gridControl.Columns[vColumn.FieldName]).GetType() == typeof(string)
                                                                         || m_gridControl.GetCellValue(i, m_gridControl.Columns[vColumn.FieldName]).GetType() == typeof(DateTime)
                                                                         || m_gridControl.GetCellValue(i, m_gridControl.Columns[vColumn.FieldName]).GetType() == typeof(bool)))
                                         {
-                                            WorksheetString.AppendFormat(string.Format(@"<Cell ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine), HoldValue.Replace("<", "&lt;").Replace(">", "&gt;"));
+                                            WorksheetString.AppendFormat(string.Format(@"<Cell ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine), System.Security.SecurityElement.Escape(HoldValue));
                                         }
                                         else
                                         {
