@@ -1215,9 +1215,7 @@ namespace FenraTo.DayToDay
                             {
 
                                 string lcVarFile = UploadFile(new FileInfo(oFDialog.FileName), "test", UploadVar);
-                                // The extension is everything from the first '.', so a name such
-                                // as "a.b.csv" yields ".b.csv" and is rejected as not being a CSV.
-                                string extension = lcVarFile.Substring(lcVarFile.IndexOf('.'));
+                                string extension = System.IO.Path.GetExtension(lcVarFile);
                                 if (extension.ToUpper().Equals(".CSV"))
                                 {
                                 }
