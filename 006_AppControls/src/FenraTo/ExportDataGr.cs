@@ -85,9 +85,7 @@ namespace FenraTo
 
                 foreach (var c in dGrid.Columns)
                 {
-                    // The header row leaves out hidden columns and the column captioned
-                    // "Selection".
-                    if (c.HeaderCaption.Equals("Selection") || !c.Visible)
+                    if (!IsExported(c))
                         continue;
 
                     lstFields.Add(FormatField((dynamic)c.HeaderCaption, ext, "header"));
@@ -105,7 +103,7 @@ namespace FenraTo
                     lstFields.Clear();
                     for (int columnIndex = 0; columnIndex <= dGrid.Columns.Count - 1; columnIndex++)
                     {
-                        if (dGrid.Columns[columnIndex].Visible == false || dGrid.Columns[columnIndex].HeaderCaption.Equals("Selection"))
+                        if (!IsExported(dGrid.Columns[columnIndex]))
                             continue;
 
                         // A null cell value becomes an empty string, so the formatting below
@@ -282,9 +280,7 @@ namespace FenraTo
 
                     for (int i = 0; i <= colFormula.Length - 1; i++)
                     {
-                        // Hidden columns are skipped here just as they are in the data rows. This
-                        // keeps each total under its own column.
-                        if (dGrid.Columns[i].Visible == true && !dGrid.Columns[i].HeaderCaption.Equals("Selection"))
+                        if (IsExported(dGrid.Columns[i]))
                         {
                             if (colFormula[i] != "")
                             {
@@ -342,6 +338,12 @@ namespace FenraTo
             return rString;
         }
 
+        // The header, the data rows and the totals leave out the same columns (hidden ones and
+        // the one captioned "Selection"), so each value and total sits under its own caption.
+        private static bool IsExported(GridColumn column)
+        {
+            return column.Visible && !column.HeaderCaption.Equals("Selection");
+        }
 
         public static String FormatField(String data, String format, String lcStyle)
         {
