@@ -1318,8 +1318,8 @@ namespace FenraTo
             switch (lcFormat)
             {
                 case "XML":
-                    // Data has &, < and > escaped so the workbook stays well-formed.
-                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;"));
+                    // Data is XML-escaped so the workbook stays well-formed.
+                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data));
                 case "CSV":
                     // CSV quoting doubles any embedded quotes and strips line breaks, so each
                     // record stays on one line.

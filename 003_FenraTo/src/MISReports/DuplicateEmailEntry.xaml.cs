@@ -426,10 +426,10 @@ namespace FenraTo.MISReports
                     loxmlwr.WriteLine("<?mso-application progid=\"Excel.Sheet\"?>");
                     loxmlwr.WriteLine("<Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\">");
                     loxmlwr.WriteLine("<DocumentProperties xmlns=\"urn:schemas-microsoft-com:office:office\">");
-                    loxmlwr.WriteLine("<Author>" + EscapeXml(CurrentCompany.Telnofen) + "</Author>");
+                    loxmlwr.WriteLine("<Author>" + System.Security.SecurityElement.Escape(CurrentCompany.Telnofen) + "</Author>");
                     loxmlwr.WriteLine("<Created>" + System.DateTime.Now.ToLocalTime().ToLongDateString() + "</Created>");
                     loxmlwr.WriteLine("<LastSaved>" + System.DateTime.Now.ToLocalTime().ToLongDateString() + "</LastSaved>");
-                    loxmlwr.WriteLine("<Company>" + EscapeXml(CurrentCompany.Telnofen) + "</Company>");
+                    loxmlwr.WriteLine("<Company>" + System.Security.SecurityElement.Escape(CurrentCompany.Telnofen) + "</Company>");
                     loxmlwr.WriteLine("<Version>12.00</Version>");
                     loxmlwr.WriteLine("</DocumentProperties>");
                     loxmlwr.WriteLine("<Styles>");
@@ -619,25 +619,20 @@ namespace FenraTo.MISReports
         /// <summary>
         /// Wraps one value for the given format. XML makes a string cell with the given style. CSV
         /// quotes the value, doubles any quotes and removes line breaks, so "a\"b" becomes
-        /// "\"a\"\"b\"". XML values have &amp;, &lt; and &gt; escaped.
+        /// "\"a\"\"b\"". XML values are escaped.
         /// </summary>
         private static string FormatField(string data, string format, string lcStyle)
         {
             switch (format)
             {
                 case "XML":
-                    return String.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", EscapeXml(data));
+                    return String.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data));
                 case "CSV":
                     return String.Format("\"{0}\"",
                       data.Replace("\"", "\"\"").Replace("\n", "").Replace("\r", ""));
                 default:
                     return data;
             }
-        }
-
-        private static string EscapeXml(string data)
-        {
-            return data.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;");
         }
 
         /// <summary>
@@ -700,7 +695,7 @@ namespace FenraTo.MISReports
                             // the user sees them.
                             lcFirmCriteria = "  Firm Number : " + ccboFirmnumber.DisplayText;
                         }
-                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + EscapeXml(CurrentCompany.Telnofen.ToUpper()) + "</Data></Cell></Row>");
+                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + System.Security.SecurityElement.Escape(CurrentCompany.Telnofen.ToUpper()) + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">Duplicate Email Entry for the Financial Year " + CurrentCompany.FinancialYear + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + lcEntireFirmCriteria + lcFirmCriteria + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"34\">");
