@@ -3,7 +3,7 @@ using System;
 namespace FenraTo.DayToDay.CBPayment
 {
     // The product-customisation record, the user's tax record and the parameter lookup that the
-    // pay-to-release handler (.3) reads. This version holds, loads and sets none of them (App and
+    // pay-to-release handler (.ControlEvents) reads. This version holds, loads and sets none of them (App and
     // AppControls.ApplicationSettings have no such members), so reading them throws; the handler's
     // catch then ends the load of margin-funding rows with a positive request.
     public partial class PaymentDetermination
