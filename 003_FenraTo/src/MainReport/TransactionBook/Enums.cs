@@ -3,7 +3,7 @@ namespace FenraTo.MainReport.TransactionBook
 {
     /// <summary>
     /// The names TransactionBook compares OptionType, group codes, selections and reply states
-    /// with (written from their callers in TransactionBook.13.xaml.cs; no file of the source holds them).
+    /// with (written from their callers in TransactionBook.ServiceCallbacks.cs; no file of the source holds them).
     /// </summary>
     public static class Enums
     {
