@@ -3,7 +3,7 @@ using System.Runtime.Serialization;
 
 namespace FenraTo.Master
 {
-    // Written from its one reader (ClientMaster/SplitDetailsModification/cliUccDetails.6.xaml.cs, FillText: the KRA
+    // Written from its one reader (ClientMaster/SplitDetailsModification/cliUccDetails.FillText.cs, FillText: the KRA
     // section of the client's UCC details, slot 1 of the reply); the screen's usings name it in this namespace.
     [DataContract]
     public class getkradetails
