@@ -23,7 +23,7 @@ Partial Public Class RkDataConnect
         Return Convert.ToDateTime(row(index))
     End Function
 
-    ' RkDataConnect.8
+    ' RkDataConnect.MarginShortfall
     Private Shared Function ReadDateTimeField(ByVal row As DataRow) As Date
         Return DateAt(row, 0)
     End Function
@@ -124,7 +124,7 @@ Partial Public Class RkDataConnect
         Return DecimalAt(row, 32)
     End Function
 
-    ' RkDataConnect.9
+    ' RkDataConnect.CapitalMTMRisk
     Private Shared Function GetDateField01(ByVal row As DataRow) As Date
         Return DateAt(row, 0)
     End Function
@@ -174,7 +174,7 @@ Partial Public Class RkDataConnect
         Return DecimalAt(row, 15)
     End Function
 
-    ' RkDataConnect.10
+    ' RkDataConnect.CapitalMarginRisk
     Private Shared Function GetDateField02(ByVal row As DataRow) As Date
         Return DateAt(row, 0)
     End Function

@@ -1,7 +1,7 @@
 ' STAND-IN. Hidden strings that the code reaches by number or by scrambled constant name rather than
 ' through the Support helpers: the coLic/coTable constants and their decrypt/GetEnvObjects reader
-' (RkDataConnect.4), the language lookups (ClientExchangeBill, TransactionRegister) and the constants
-' of the Commons module (RkDataConnect.7), and the ciphers whose keys are not in the source
+' (RkDataConnect.LDRakshakMethods), the language lookups (ClientExchangeBill, TransactionRegister) and the constants
+' of the Commons module (RkDataConnect.RemoteCall), and the ciphers whose keys are not in the source
 ' (ClsEncrDecr, LDRakshakBase.ClsSecurity and its ENC_KEY). The tables and keys behind them are not
 ' part of the source: every member throws NotSupportedException. Nothing is decoded and no text
 ' stands in their place.
