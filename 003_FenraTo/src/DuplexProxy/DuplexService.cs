@@ -6,7 +6,7 @@ namespace FenraTo.DuplexProxy {
     [System.ServiceModel.ServiceContractAttribute(Namespace="", ConfigurationName="DuplexProxy.DuplexService", CallbackContract=typeof(FenraTo.DuplexProxy.DuplexServiceCallback))]
     public interface DuplexService {
         
-        // The margin-bill run the digitally signed reports start (MainReport/DigitallySignedReports.3); the screen reads
+        // The margin-bill run the digitally signed reports start (MainReport/DigitallySignedReports.MarginDailyContract); the screen reads
         // only the error of its reply. Parameters the screen passes as literals are named by position.
         [System.ServiceModel.OperationContractAttribute(Action="urn:DuplexService/CreateMarginBill", ReplyAction="urn:DuplexService/CreateMarginBillResponse")]
         void CreateMarginBill(System.DateTime tdTodaydate, System.DateTime tdEnddate, System.DateTime tdVardate, System.DateTime tdBentopooldate, int tnAngleselection, string ReportName, string tcClientfilter, string tcMainstring, string tcSubstring, string tcClispecfilter, int tnIncludePoastocks, int tnScripvarmargin, int tnPersonalstocks, System.DateTime tdT1receiptsdate, int tnClearbalance, int tnEntireexchange, string tcExchangetype, System.DateTime tdMarketdate, int tnMasterstock, string tcClientNameFilter, int tnExcludeEConfirmation, string FileMiddleName, int p22, string tcOutputFormat, string RptLocation, string p25, string p26, int p27, int tnIncludelasclientstock, int tnCliforshortstockdays, int Create, int tntnBenToPoolActual, System.DateTime tdBentopoolenddate, string p33, string p34);

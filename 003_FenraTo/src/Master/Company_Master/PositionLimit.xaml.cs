@@ -56,7 +56,7 @@ namespace FenraTo.Master.Company_Master
             cboExchangeBooktype.SelectedIndex = 0;
             Dispatcher.BeginInvoke(() => { cboExchangeBooktype.Focus(); });
             // Button 23 starts disabled until the role check and a non-empty load turn it on.
-            navcrud.EnableButton((ButtonType)23, false);
+            navcrud.EnableButton(ButtonType.Save, false);
 
         }
 
@@ -249,7 +249,7 @@ namespace FenraTo.Master.Company_Master
                 // and the Save button state. A later load with rows restores the button from
                 // lSaveEnable.
                 lSaveEnable = Convert.ToBoolean(e.Result[0]);
-                navcrud.EnableButton((ButtonType)23, (Convert.ToBoolean(e.Result[0])));
+                navcrud.EnableButton(ButtonType.Save, (Convert.ToBoolean(e.Result[0])));
             }
         }
         #endregion
@@ -291,13 +291,13 @@ namespace FenraTo.Master.Company_Master
                         grdPosLimit.ItemsSource = lstPoslmt;
                         // The Save button turns on only when rows were loaded and the role allows
                         // saving. An empty result turns it off whatever the role.
-                        navcrud.EnableButton((ButtonType)23, (lSaveEnable));
+                        navcrud.EnableButton(ButtonType.Save, (lSaveEnable));
                     }
                     else
                     {
                         MessageHelper.Show("No Details exist for Selected Criteria", "Message", cboExchangeBooktype);
                         grdPosLimit.ItemsSource = null;
-                        navcrud.EnableButton((ButtonType)23, false);
+                        navcrud.EnableButton(ButtonType.Save, false);
                     }
                 }
             }
