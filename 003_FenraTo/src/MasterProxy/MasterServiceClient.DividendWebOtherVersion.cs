@@ -1,4 +1,4 @@
-// Moved here from MasterServiceClient.50.cs: calls of another version (setup dividend reference, web portal
+// Moved here from MasterServiceClient.DealerBranchAsync.cs: calls of another version (setup dividend reference, web portal
 // brokerage, web authentication) whose operations, and for three of them parameter types, no file declares;
 // no screen calls them. This piece stays pending (MasterProxy/Pending.props).
 namespace FenraTo.MasterProxy {
