@@ -14,7 +14,7 @@ namespace FenraTo.MasterProxy {
         }
         
         public void UpdateUserdefinedrecAsync(string tcClientCode, Model.UserdefinedDetailsSC muserdefined, object userState = null) {
-            // The operation is UpdateCluserdefined; UpdateCluserdefinedCall (MasterServiceClient.66) runs it and
+            // The operation is UpdateCluserdefined; UpdateCluserdefinedCall (MasterServiceClient.PledgeRmsAsync) runs it and
             // raises UpdateUserdefinedrecCompleted.
             UpdateCluserdefinedCall call = new UpdateCluserdefinedCall { Client = this, tcClientCode = tcClientCode, muserdefined = muserdefined, userState = userState };
             System.Threading.Tasks.Task.Factory.StartNew(call.Run);
