@@ -77,11 +77,11 @@ namespace AppControls
                                     {
                                         foreach (KeyValuePair<Button, ToolTip> x in DisposeTooltip)
                                         {
-                                            Button key_btn = (Button)x.Key;
+                                            Button key_btn = x.Key;
 
                                             if (btn.Equals(key_btn))
                                             {
-                                                ToolTip tp = (ToolTip)x.Value;
+                                                ToolTip tp = x.Value;
                                                 tp.IsOpen = false;
                                                 tp.Visibility = Visibility.Collapsed;
                                             }
@@ -104,8 +104,8 @@ namespace AppControls
                     // alone would leave the popups on screen.
                     foreach (KeyValuePair<Button, ToolTip> x in DisposeTooltip)
                     {
-                        Button key_btn = (Button)x.Key;
-                        ToolTip tp = (ToolTip)x.Value;
+                        Button key_btn = x.Key;
+                        ToolTip tp = x.Value;
                         tp.IsOpen = false;
                         tp.Visibility = Visibility.Collapsed;
                     }

@@ -829,8 +829,8 @@ namespace AppControls
         public void ClearGridRowValidation(EvraNex vFocusableObject, int vFocusRowHadle)
         {
             // Matches on both row handle and view, so an equal handle in a different grid is kept.
-            var toRemove = ValidationCollector.Where(X => (X as ValidationSettings).FocusRowHadle == vFocusRowHadle &&
-                    (X as ValidationSettings).ValidationControl == vFocusableObject).ToList();
+            var toRemove = ValidationCollector.Where(X => X.FocusRowHadle == vFocusRowHadle &&
+                    X.ValidationControl == vFocusableObject).ToList();
             for (var Index = toRemove.Count - 1; Index >= 0; Index--)
             {
                 ValidationCollector.Remove(toRemove[Index]);

@@ -103,12 +103,12 @@ namespace AppControls
         /// </summary>
         public object TextPrev
         {
-            get { return (object)GetValue(TextPrevProperty); }
+            get { return GetValue(TextPrevProperty); }
             set { SetValue(TextPrevProperty, value); }
         }
         public object TextNext
         {
-            get { return (object)GetValue(TextNextProperty); }
+            get { return GetValue(TextNextProperty); }
             set { SetValue(TextNextProperty, value); }
         }
         #endregion

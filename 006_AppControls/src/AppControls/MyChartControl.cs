@@ -604,7 +604,7 @@ namespace AppControls
             _ComboBoxLabel.SelectedIndexChanged += _ComboBoxLabel_SelectedIndexChanged;
             // The item order fixes the indices the resize handler relies on: 0 is TwoColumns and 2
             // is Inside.
-            _ComboBoxLabel.ItemsSource = new List<PieLabelPosition>() { PieLabelPosition.TwoColumns, PieLabelPosition.Outside, PieLabelPosition.Inside } as List<PieLabelPosition>;            
+            _ComboBoxLabel.ItemsSource = new List<PieLabelPosition>() { PieLabelPosition.TwoColumns, PieLabelPosition.Outside, PieLabelPosition.Inside };            
             // Raises the selection handler at once, which applies TwoColumns to the label.
             _ComboBoxLabel.SelectedIndex = 0;
             _GroupFrame_PieLabel.Content = _ComboBoxLabel;

@@ -59,7 +59,7 @@ namespace AppControls
 
             if (vContainer != null)
             {
-                activeControl = (BaseControl)vContainer;
+                activeControl = vContainer;
                 if (activeControl.ActAsTabControl)
                 {
                     var selectedBaseTabItem = (DevExpress.Xpf.Core.DXTabItem)activeControl.TabControl.SelectedItem;
@@ -71,7 +71,7 @@ namespace AppControls
             }
             else if (vContainer != null)
             {
-                activeControl = (BaseControl)vContainer;
+                activeControl = vContainer;
             }
             return activeControl;
         }

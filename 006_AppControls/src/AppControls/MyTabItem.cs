@@ -81,7 +81,7 @@ namespace AppControls
 
         public object VisibilityChanged
         {
-            get { return (object)GetValue(VisibilityChangedProperty); }
+            get { return GetValue(VisibilityChangedProperty); }
             set { SetValue(VisibilityChangedProperty, value); }
         }
 
@@ -100,7 +100,7 @@ namespace AppControls
 
         public object VisibilityLayoutGroupChanged
         {
-            get { return (object)GetValue(VisibilityLayoutGroupChangedProperty); }
+            get { return GetValue(VisibilityLayoutGroupChangedProperty); }
             set { SetValue(VisibilityLayoutGroupChangedProperty, value); }
         }
 

@@ -94,7 +94,7 @@ namespace AppControls
             // The next line starts on Columns[1] (Surname). It needs at least two generated
             // columns, or the indexer throws.
             bool blRtn = GridControl.Focus();
-            ((DevExpress.Xpf.Grid.GridControl)GridControl).CurrentColumn = ((System.Collections.ObjectModel.Collection<DevExpress.Xpf.Grid.GridColumn>)((DevExpress.Xpf.Grid.GridControl)GridControl).Columns)[1];
+            GridControl.CurrentColumn = ((System.Collections.ObjectModel.Collection<DevExpress.Xpf.Grid.GridColumn>)GridControl.Columns)[1];
 
             ((DevExpress.Xpf.Grid.DataViewBase)GridView).ShowEditor();
             // Owner ties the dialog to the main window. ShowDialog then blocks the caller until

@@ -234,7 +234,7 @@ namespace AppControls
             }
             else
             {
-                if ((string)this.CheckBoxRangeUDS1.SelectedItem == LibraryMessages.IDS_UDS)
+                if (this.CheckBoxRangeUDS1.SelectedItem == LibraryMessages.IDS_UDS)
                 {
                     this.btnUDS.IsEnabled = true;
                     this.btnFromName.IsEnabled = false;
