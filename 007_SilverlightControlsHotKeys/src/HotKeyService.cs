@@ -150,7 +150,7 @@ namespace Silverlight.Controls.HotKeys
             var hotKey = ConvertToHotKey(HotKey);
             hotKey.Owner = owner as FrameworkElement;
             owner.SetValue(HotKeyObjectProperty, hotKey);
-            ((owner as Control) as Control).Loaded += new RoutedEventHandler(HotKeyService_Loaded);
+            (owner as Control).Loaded += new RoutedEventHandler(HotKeyService_Loaded);
             // Dictionary.Add throws on a duplicate key, so registering again replaces the earlier
             // entry.
             if (elements.ContainsKey(owner))
