@@ -46,9 +46,7 @@ namespace AppControls
                 else
                 {
                     // Non-zero values are shown as their own text with any "$--" sequence removed.
-                    string dec1 = System.Convert.ToString(value).Replace("$--", "");
-                    
-                    return dec1;
+                    return System.Convert.ToString(value).Replace("$--", "");
                 }
             }
             catch (Exception ex)
@@ -560,9 +558,7 @@ namespace AppControls
         }
         public static byte[] ImageToByteArray(BitmapSource bitmapSource)
         {
-            byte[] imageData = null;
-
-            return imageData;
+            return null;
         }
     }
     public class ValidationErrorTypeToRequiredConverter : IValueConverter

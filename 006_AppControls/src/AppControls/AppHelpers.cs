@@ -215,8 +215,7 @@ namespace AppControls
             if (tcMessage.ToUpper().Contains("LOCAL MESSAGE"))
                 tcMessage = "Local network message : \r\n Possibility your session timeout. Please relogin to this window and try saving again \r\n" +
                                 "\r\n Original Message : \r\n ";
-            string lcMessage = tcMessage;
-            return lcMessage;
+            return tcMessage;
         }
     }
 

@@ -1067,8 +1067,7 @@ namespace AppControls
         private MyLoadingPanel ConfigureMyLoadingPanelAndReturnIT()
         {
 
-            var a = new MyLoadingPanel() { IsOpen = false, VerticalAlignment = System.Windows.VerticalAlignment.Center, HorizontalAlignment = System.Windows.HorizontalAlignment.Center };
-            return a;
+            return new MyLoadingPanel() { IsOpen = false, VerticalAlignment = System.Windows.VerticalAlignment.Center, HorizontalAlignment = System.Windows.HorizontalAlignment.Center };
         }
         MyLoadingPanel _MyLoadingPanel = null;
         #endregion

@@ -948,8 +948,7 @@ namespace AppControls
         public RowState? GetRowState(int vFocusedRowHandle)
         {
             DependencyObject tempRow = Grid.GetRowState(vFocusedRowHandle, false);
-            RowState? retVal = MyControlManager.GetRowState(tempRow);
-            return retVal;
+            return MyControlManager.GetRowState(tempRow);
         }
 
         public Dictionary<T, RowState> GetRowStates<T>()

@@ -451,11 +451,10 @@ namespace AppControls
 
         private Border CreateBorder()
         {
-            Border mBorder = new Border
+            return new Border
             {
                 Background = new SolidColorBrush(Colors.White)
             };
-            return mBorder;
         }
 
         /// <summary>
@@ -463,14 +462,13 @@ namespace AppControls
         /// </summary>
         private Border BorderPopUpContainer()
         {
-            Border mBorder = new Border
+            return new Border
             {
                 Background = new SolidColorBrush(Color.FromArgb(255, 110, 110, 110)),
                 Margin = new Thickness(0, 0, 0, 0),
                 Padding = new Thickness(2)
 
             };
-            return mBorder;
 
         }
 

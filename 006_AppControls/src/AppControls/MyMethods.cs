@@ -144,12 +144,10 @@ namespace AppControls
         {
             string m_strRGB = ControlLib.Resources.RGB;
 
-            string m_strColorRGB = m_strRGB +
+            return m_strRGB +
                 vColor.Value.R.ToString(ControlLib.Resources.ConvertColorToRGB_EmptyStringAndX) +
                 vColor.Value.G.ToString(ControlLib.Resources.ConvertColorToRGB_EmptyStringAndX) +
                 vColor.Value.B.ToString(ControlLib.Resources.ConvertColorToRGB_EmptyStringAndX);
-
-            return m_strColorRGB;
         }
 
         /// <summary>
