@@ -481,8 +481,7 @@ namespace Silverlight.Controls.HotKeys
             placement = ValidatePlacement(target, placement, plugin, width, height);
             Point[] parr = GetPointArray(target, placement, plugin, width, height);
             int index = GetIndex(plugin, width, height, parr);
-            Point pos = CalculatePoint(target, placement, plugin, width, height, parr, index, bounds);
-            return pos;
+            return CalculatePoint(target, placement, plugin, width, height, parr, index, bounds);
         }
 
         /// <summary>
