@@ -596,7 +596,7 @@ void btnBasic_ReconcileClick()
             try
             {
                 IsLoading = true;
-                mclient = (MainReportsServiceClient)ServiceFactory.CreateMainReportsClient();
+                mclient = ServiceFactory.CreateMainReportsClient();
                 mclient.AutoposReconcileCompleted += new EventHandler<AutoposReconcileCompletedEventArgs>(client_AutoposReconcileCompleted);
                 mclient.AutoposReconcileAsync(tdTrandate);
             }
@@ -735,7 +735,7 @@ void btnBasic_ReconcileClick()
                     // which must parse as numbers, with Ignore Amount as a whole number.
                     uploader.FileUploadCompleted += new EventHandler<UploadItemEventArgs>((src, e2) =>
                     {
-                        mclient = (MainReportsServiceClient)ServiceFactory.CreateMainReportsClient();
+                        mclient = ServiceFactory.CreateMainReportsClient();
                         mclient.AutoPositionsqoffSaveCompleted += new EventHandler<AutoPositionsqoffSaveCompletedEventArgs>(mclient_AutoPositionsqoffSaveCompleted);
                         mclient.AutoPositionsqoffSaveAsync(tdTrandate, Convert.ToDouble(ntxtMinBrok.Text), Convert.ToDouble(ntxtBrokPerc.Text), Convert.ToDouble(ntxtLimitOrder.Text), Convert.ToDouble(ntxtSquareOffMarketPerc.Text), Convert.ToString(cboSqoffMethod.DisplayText), Convert.ToInt32(ntxtIgnoreAmount.Text), lcfileName);
                         mList = null;
@@ -811,7 +811,7 @@ void btnBasic_ReconcileClick()
 
                 GenerateReportCode();
 
-                mclient = (MainReportsServiceClient)ServiceFactory.CreateMainReportsClient();
+                mclient = ServiceFactory.CreateMainReportsClient();
                 mclient.AutoPositionsqoffCompleted += new EventHandler<AutoPositionsqoffCompletedEventArgs>(mclient_AutoPositionsqoffCompleted);
                 // The boxes must hold numbers, and Ignore Amount must be a whole number. Otherwise
                 // Convert throws before the request is sent, and the catch re-enables Refresh

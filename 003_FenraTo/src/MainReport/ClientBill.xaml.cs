@@ -157,7 +157,7 @@ namespace FenraTo.MainReport
             objClientBillFilterCriteria = pDataContext;
             AddDefaultValues(pCalledForZoom);
             listClients = pClientList;
-            _listSettlementEntity = (List<getSettlementMaster>)pExchangeBookType;
+            _listSettlementEntity = pExchangeBookType;
             this.Loaded += new RoutedEventHandler(ClientBill_Loaded);
 
             navCrud.IsEnabled = false;

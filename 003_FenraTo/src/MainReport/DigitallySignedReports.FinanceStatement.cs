@@ -117,7 +117,7 @@ namespace FenraTo.MainReport
             objFinancialStGridFilter.IgnoreExchange = param.ComnEntireExch == 1 ? 0 : 1;
             objFinancialStGridFilter.PerticularExchange = param.ComnEntireExch == 1 ? 0 : 1;
             objFinancialStGridFilter.ExchangeName = param.ComnExchtype;
-            objFinStFilterCriteria.EntireSegment = (int)param.EntrSegmnt;
+            objFinStFilterCriteria.EntireSegment = param.EntrSegmnt;
 
             objFinancialStGridFilter.PerticularBranch = 0;
             objFinStFilterCriteria.IgnoreFirmNumber = 0;
@@ -131,7 +131,7 @@ namespace FenraTo.MainReport
             objFinStFilterCriteria.Criteria = " ";
             objFinStFilterCriteria.CriteriaEnum = ClientCriteria.All;
             objFinStFilterCriteria.EntireBranch = 1;
-            objFinStFilterCriteria.EntireExchange = (int)param.ComnEntireExch;
+            objFinStFilterCriteria.EntireExchange = param.ComnEntireExch;
             objFinStFilterCriteria.EntireOperation = 1;
             objFinStFilterCriteria.ExchangeName = param.ComnEntireExch == 1 ? string.Empty : param.ComnExchtype;
             objFinStFilterCriteria.FinConfirmation = 0;

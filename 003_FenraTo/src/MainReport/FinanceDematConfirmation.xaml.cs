@@ -1173,12 +1173,12 @@ namespace FenraTo.MainReport
                     ccboSendOutput.IsEnabled = true;
                     ctxtSpecialMessage.IsEnabled = false;
                     {
-                        var EnB = ((bool)(((ccboSendOutput.SelectedItem as tblld).Str1 == "Window Preview") ? true : false));
-                        dtpToDate.IsEnabled = (bool)(((ccboSendOutput.SelectedItem as tblld).Str1 == "Window Preview") ? true : false);
+                        var EnB = (((ccboSendOutput.SelectedItem as tblld).Str1 == "Window Preview") ? true : false);
+                        dtpToDate.IsEnabled = (((ccboSendOutput.SelectedItem as tblld).Str1 == "Window Preview") ? true : false);
                         dtpFromDate.IsEnabled = EnB;
                     }
                     chkEntireExchange.IsEnabled = true;
-                    ccboExchange.IsEnabled = (bool)(chkEntireExchange.IsChecked == false ? true : false);
+                    ccboExchange.IsEnabled = (chkEntireExchange.IsChecked == false ? true : false);
                     ccboSelectionCriteria.IsEnabled = true;
                     ccboStocksDataCriteria.IsEnabled = true;
                     ccboNamingConvention.IsEnabled = true;

@@ -1557,7 +1557,7 @@ namespace FenraTo.MainReport
                 _Regioncode.Last().PropertyChanged -= new PropertyChangedEventHandler(_Regioncode_PropertyChanged);
             }
 
-            if ((object)chkEntireProduct != null)
+            if (chkEntireProduct != null)
             {
                 chkEntireProduct.Loaded -= new RoutedEventHandler(chkEntireProduct_Loaded);
                 chkEntireProduct.Checked -= new RoutedEventHandler(chkEntireProduct_Checked);

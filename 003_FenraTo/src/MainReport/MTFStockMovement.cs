@@ -213,7 +213,7 @@ namespace FenraTo.MainReport
                             for (index = 0; index < search.molSelectedItems.Count; index++)
                             {
 
-                                KeyValuePair<string, object> item = ((System.Collections.Generic.Dictionary<string, object>)search.molSelectedItems).ElementAt<KeyValuePair<string, object>>((int)index);
+                                KeyValuePair<string, object> item = search.molSelectedItems.ElementAt<KeyValuePair<string, object>>((int)index);
                                 foreach (object x1 in (item.Value as IList<object>))
                                     _listclient.Add((x1 as Model.getClientlisttable));
                             }

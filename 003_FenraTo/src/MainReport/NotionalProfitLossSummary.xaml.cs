@@ -605,7 +605,7 @@ namespace FenraTo.MainReport
                 if (gridNotionalPrftLossSummary.IsValidRowHandle(dgvNotionalPrftLossSummary.FocusedRowHandle)
                     && _listNotionalProfitLossSummaryEntity.Count > 0)
                 {
-                    NotionalProfitLossSummaryEntity _focusEntity = (NotionalProfitLossSummaryEntity)((GridControl)gridNotionalPrftLossSummary).CurrentItem;
+                    NotionalProfitLossSummaryEntity _focusEntity = (NotionalProfitLossSummaryEntity)gridNotionalPrftLossSummary.CurrentItem;
                     if (_focusEntity != null)
                     {
                         // The detail query is filtered by the focused client's code alone; date

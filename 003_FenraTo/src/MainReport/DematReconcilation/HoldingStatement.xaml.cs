@@ -1265,9 +1265,9 @@ namespace FenraTo.MainReport.DematReconcilation
                         SelectedText = usrCourierReport.ctxtUdsSel.Text + (usrCourierReport.ctxtUdsSel.Text.Trim() == string.Empty ? "" : ",");
                         loSelectedList = new List<Model.getCourierMasterSearch>();
 
-                        for (short j = 0; j < ((Dictionary<string, object>)mSearchBox.molSelectedItems).Count; j++)
+                        for (short j = 0; j < mSearchBox.molSelectedItems.Count; j++)
                         {
-                            var loSelectItem = ((Dictionary<string, object>)mSearchBox.molSelectedItems).ElementAt(j);
+                            var loSelectItem = mSearchBox.molSelectedItems.ElementAt(j);
                             foreach (var item in loSelectItem.Value as IList<object>)
                             {
                                 loSelectedList.Add(item as Model.getCourierMasterSearch);

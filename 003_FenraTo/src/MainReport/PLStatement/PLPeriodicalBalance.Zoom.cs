@@ -133,7 +133,7 @@ namespace FenraTo.MainReport.PLStatement
 
                 sRepWndTrialBlScr.cdZone.Visibility = System.Windows.Visibility.Visible;
                 sRepWndTrialBlScr.cdZone.Text = cbcZone.DisplayText;
-                ((DevExpress.Xpf.Editors.ComboBoxEdit)(sRepWndTrialBlScr.cbcZone)).Visibility = System.Windows.Visibility.Hidden;
+                sRepWndTrialBlScr.cbcZone.Visibility = System.Windows.Visibility.Hidden;
 
                 sRepWndTrialBlScr.cdRegion.Visibility = System.Windows.Visibility.Visible;
                 sRepWndTrialBlScr.cdRegion.Text = leRegion.DisplayText;
@@ -145,15 +145,15 @@ namespace FenraTo.MainReport.PLStatement
 
                 sRepWndTrialBlScr.cdExchange.Visibility = System.Windows.Visibility.Visible;
                 sRepWndTrialBlScr.cdExchange.Text = cbcExchange.DisplayText;
-                ((DevExpress.Xpf.Editors.ComboBoxEdit)(sRepWndTrialBlScr.cbcExchange)).Visibility = System.Windows.Visibility.Hidden;
+                sRepWndTrialBlScr.cbcExchange.Visibility = System.Windows.Visibility.Hidden;
 
                 sRepWndTrialBlScr.cdProduct.Visibility = System.Windows.Visibility.Visible;
                 sRepWndTrialBlScr.cdProduct.Text = cbcProduct.DisplayText;
-                ((DevExpress.Xpf.Editors.ComboBoxEdit)(sRepWndTrialBlScr.cbcProduct)).Visibility = System.Windows.Visibility.Hidden;
+                sRepWndTrialBlScr.cbcProduct.Visibility = System.Windows.Visibility.Hidden;
 
                 sRepWndTrialBlScr.cdFirm.Visibility = System.Windows.Visibility.Visible;
                 sRepWndTrialBlScr.cdFirm.Text = cbcFirm.DisplayText;
-                ((DevExpress.Xpf.Editors.ComboBoxEdit)(sRepWndTrialBlScr.cbcFirm)).Visibility = System.Windows.Visibility.Hidden;
+                sRepWndTrialBlScr.cbcFirm.Visibility = System.Windows.Visibility.Hidden;
 
                 // The period is fixed to the one on this screen.
                 sRepWndTrialBlScr.ddpdtStart.IsEnabled = false;

@@ -603,7 +603,7 @@ namespace FenraTo.MainReport.TransactionBook
                 SaveDialog.FilterIndex = 1;
                 if (SaveDialog.ShowDialog() == true)
                 {
-                    BinaryWriter writer = new BinaryWriter((Stream)SaveDialog.OpenFile());
+                    BinaryWriter writer = new BinaryWriter(SaveDialog.OpenFile());
                     writer.Write(zipFile);
                     writer.Close();
                     writer = null;

@@ -529,7 +529,7 @@ namespace FenraTo.MainReport.TransactionBook
 
                 // Only rows marked "U" are exported when any exist; otherwise the whole grid is
                 // sent. The grid source must be a List<getotpnonconfirmationsqoff>.
-                List<getotpnonconfirmationsqoff> _modmarginpledgersv1dataentity = ((List<getotpnonconfirmationsqoff>)(object)grdTrnBook.ItemsSource).Where(row => row.ROWSTATE == "U").ToList();
+                List<getotpnonconfirmationsqoff> _modmarginpledgersv1dataentity = ((List<getotpnonconfirmationsqoff>)grdTrnBook.ItemsSource).Where(row => row.ROWSTATE == "U").ToList();
                 if (_modmarginpledgersv1dataentity != null & _modmarginpledgersv1dataentity.Count > 0)
                 {
                     this.IsLoading = true;

@@ -93,15 +93,15 @@ namespace FenraTo.MainReport.TransactionBook
                         // and differ only in the value they pass.
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                     }
                     else 
@@ -134,15 +134,15 @@ namespace FenraTo.MainReport.TransactionBook
                 {
                     if (_PrintOptionsSC.OutputIndex == 0)
                     {
-                        PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                        PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                     }
                     else if (_PrintOptionsSC.OutputIndex == 1)
                     {
-                        PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                        PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                     }
                     else if (_PrintOptionsSC.OutputIndex == 3)
                     {
-                        PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                        PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                     }
                 }
                 else
@@ -199,15 +199,15 @@ namespace FenraTo.MainReport.TransactionBook
                     {
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                     }
                     else
@@ -303,15 +303,15 @@ namespace FenraTo.MainReport.TransactionBook
                         // shift. Index 2 with an option type not listed above produces no output.
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                     }
                 }
@@ -340,15 +340,15 @@ namespace FenraTo.MainReport.TransactionBook
                     {
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                     }
                     else
@@ -381,15 +381,15 @@ namespace FenraTo.MainReport.TransactionBook
                     {
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                     }
                     else
@@ -423,15 +423,15 @@ namespace FenraTo.MainReport.TransactionBook
                     {
                         if (_PrintOptionsSC.OutputIndex == 0)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 1)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                         else if (_PrintOptionsSC.OutputIndex == 3)
                         {
-                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, (int)_PrintOptionsSC.OutputIndex + 1, null);
+                            PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, _PrintOptionsSC.OutputIndex + 1, null);
                         }
                     }
                     else

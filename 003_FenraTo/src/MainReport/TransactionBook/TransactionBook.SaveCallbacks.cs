@@ -215,7 +215,7 @@ namespace FenraTo.MainReport.TransactionBook
             {
                string lcIpAddress = CurrentUser.MyIpAddress;
                // OleClass true marks the source as "Branch", false as "H.O.".
-               string lcSource = ((bool)CurrentUser.OleClass == true ? "Branch" : "H.O.");
+               string lcSource = (CurrentUser.OleClass == true ? "Branch" : "H.O.");
 
                this._DayToDay = ServiceFactory.CreateDayToDayClient();
                this._DayToDay.saveSEBIMtfOTPCompleted += new System.EventHandler<FenraTo.DayToDayProxy.saveSEBIMtfOTPCompletedEventArgs>(_DayToDay_saveSEBIMtfOTPCompleted);
