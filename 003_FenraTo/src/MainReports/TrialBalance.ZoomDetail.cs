@@ -55,13 +55,13 @@ namespace FenraTo.MainReports
                 // lnEntireExchange and PerticularExchange are always set as opposites. 1 for the
                 // entire exchange means not a particular one, and the exchange name is sent only
                 // when one exchange is chosen.
-                if (!(bool)chkExchFlag)
+                if (!chkExchFlag)
                 {
                     lnEntireExchange = 1;
                     PerticularExchange = 0;
                     _ExchangeName = string.Empty;
                 }
-                else if ((bool)chkExchFlag)
+                else if (chkExchFlag)
                 {
                     lnEntireExchange = 0;
                     PerticularExchange = 1;
@@ -70,12 +70,12 @@ namespace FenraTo.MainReports
                 // The branch flag uses the opposite sense to the exchange flag. When chkBranchFlag
                 // is true, lnEntireBranch is 1 and the branch text is passed, and lnEntireBranch
                 // is later sent as PerticularBranch.
-                if (!(bool)chkBranchFlag)
+                if (!chkBranchFlag)
                 {
                     lnEntireBranch = 0;
                     _lcBranch = string.Empty;
                 }
-                else if ((bool)chkBranchFlag)
+                else if (chkBranchFlag)
                 {
                     lnEntireBranch = 1;
                     _lcBranch = leBranch.Text;
@@ -83,7 +83,7 @@ namespace FenraTo.MainReports
                 // tnIgnorefirmnumber is 0 only when the firm flag is set and the chosen firm
                 // equals the current company's firm number. Every other case ignores the firm
                 // number and passes cbcFirm.Text.
-                if ((bool)chkFirmFlag)
+                if (chkFirmFlag)
                 {
                     if (cbcFirm.Text == CurrentCompany.Firmnumber)
                     {
@@ -96,7 +96,7 @@ namespace FenraTo.MainReports
                         _Firmname = cbcFirm.Text;
                     }
                 }
-                else if (!(bool)chkFirmFlag)
+                else if (!chkFirmFlag)
                 {
                     tnIgnorefirmnumber = 1;
                     _Firmname = cbcFirm.Text;

@@ -422,9 +422,9 @@ namespace FenraTo.MainReports
                     lnEntireProduct = 0;
                     SelectedText = "";
 
-                    for (int i = 0; i <= ((ObservableCollection<object>)cbcProduct.SelectedItems).Count - 1; i++)
+                    for (int i = 0; i <= cbcProduct.SelectedItems.Count - 1; i++)
                     {
-                        string _SelectedText = ((Model.GetProductMaster)((ObservableCollection<object>)cbcProduct.SelectedItems)[i]).NPRODUCTCODE + "-" + ((Model.GetProductMaster)((ObservableCollection<object>)cbcProduct.SelectedItems)[i]).CPRODUCTDESCRIPTION;
+                        string _SelectedText = ((Model.GetProductMaster)cbcProduct.SelectedItems[i]).NPRODUCTCODE + "-" + ((Model.GetProductMaster)cbcProduct.SelectedItems[i]).CPRODUCTDESCRIPTION;
 
 
                         SelectedText = SelectedText + _SelectedText + ",";
