@@ -1286,7 +1286,7 @@ namespace FenraTo.MISReports
                 {
                     // NROWNUMBER numbers templates, not rows. All rows of one template share the
                     // same value, so the highest value is the page count given to the pager.
-                    this.LastRecordNumber = list.Max(p => (int)(p.NROWNUMBER));
+                    this.LastRecordNumber = list.Max(p => p.NROWNUMBER);
                     myPager.InitializePager(LastRecordNumber);
 
                     for (int i = 0; i < list.Count; i++)

@@ -1179,7 +1179,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                                     mGridControl.ItemsSource = _lstSpanPenalty;
                                     dtTab.Content = mGridControl;
                                     ListGrid.Add(mGridControl);
-                                    ListsheetNames.Add(((DXTabItem)dtTab).Header.ToString());
+                                    ListsheetNames.Add(dtTab.Header.ToString());
                                     TabCtrl.Items.Add(dtTab);
                                 }
                             }

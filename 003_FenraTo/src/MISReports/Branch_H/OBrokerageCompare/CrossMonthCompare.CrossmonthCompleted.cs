@@ -46,7 +46,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
                 // The loading flag is cleared before the result is checked, so it ends on the
                 // error path too.
                 IsLoading = false;
-                ((Xceed.Wpf.Toolkit.BusyIndicator)bsyIndctr).IsBusy = false;
+                bsyIndctr.IsBusy = false;
                 // The inputs are enabled again on every completion, before the result is checked,
                 // so the user can change them and retry after an error.
                 TextEnableDisable(true);

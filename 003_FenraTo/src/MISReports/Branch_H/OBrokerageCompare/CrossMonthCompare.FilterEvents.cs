@@ -45,7 +45,7 @@ namespace FenraTo.MISReports.Branch_H.OBrokerageCompare
 
                         // Shows the code of the branch that sorts first by BRANCHNAME, or empty
                         // text when no branch matched.
-                        leBranch.Text = SelectBranch.Count == 0 ? "" : ((List<GetBranchMaster>)NewFiteredItems.ToList()).FirstOrDefault().BRANCHCODE;
+                        leBranch.Text = SelectBranch.Count == 0 ? "" : NewFiteredItems.ToList().FirstOrDefault().BRANCHCODE;
                     }
                 }
 
