@@ -1911,7 +1911,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
 
             objQuanevo = ServiceFactory.CreateQuanevoDataClient();
             objQuanevo.getBranchDetailsCompleted += new EventHandler<getBranchDetailsCompletedEventArgs>(objQuanevo_getBranchDetailsCompleted);
-            objQuanevo.getBranchDetailsAsync((short)lnOptType);
+            objQuanevo.getBranchDetailsAsync(lnOptType);
         }
 
         private void OblgCashGridColumnGenerator(GridControl grid1, string Operation="", string WapEnable="")

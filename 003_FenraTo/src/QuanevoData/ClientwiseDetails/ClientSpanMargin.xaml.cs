@@ -258,7 +258,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         private void DeleteRow()
         {
 
-            AppControls.ErrorWindow.Result res = MessageHelper.Show("Would you like to Delete this Row ?", "Delete Row", (MsgBoxBtnType)MsgBoxBtnType.YesNo);
+            AppControls.ErrorWindow.Result res = MessageHelper.Show("Would you like to Delete this Row ?", "Delete Row", MsgBoxBtnType.YesNo);
             if (res == AppControls.ErrorWindow.Result.Yes)
             {
                 if (_DeletedListCustodian == null)
@@ -1447,7 +1447,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                         {
                             if (_ListCustodian != null)
                             {
-                                AppControls.ErrorWindow.Result clear = MessageHelper.Show("Would you like clear Existing Data ?", "Message", (AppControls.MsgBoxBtnType)MsgBoxBtnType.YesNo);
+                                AppControls.ErrorWindow.Result clear = MessageHelper.Show("Would you like clear Existing Data ?", "Message", MsgBoxBtnType.YesNo);
                                 if (clear == AppControls.ErrorWindow.Result.Yes)
                                     _ListCustodian = null;
                                 else
@@ -1498,7 +1498,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
             {
                 if (OptionTyp == "brDematStock2726" || OptionTyp == "brDematStock2752")
                 {
-                    GridCellMenuInfo gridMenuInfo = (((DevExpress.Xpf.Grid.DataControlPopupMenu)dgvClientSpanMargin.GridMenu).MenuInfo as GridCellMenuInfo);
+                    GridCellMenuInfo gridMenuInfo = (dgvClientSpanMargin.GridMenu.MenuInfo as GridCellMenuInfo);
                     if (gridMenuInfo != null && (gridMenuInfo.Row != null))
                         dgvClientSpanMargin.FocusedRowHandle = gridMenuInfo.Row.RowHandle.Value;
                     DeleteRow();
@@ -2162,7 +2162,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 if (e.Result != null && !string.IsNullOrWhiteSpace(e.Result.ZipName))
                 {
                     MemoryStream ms = new MemoryStream(DeCompressor.UnZip(e.Result, true, e.Result.ZipName.Substring(e.Result.ZipName.Length - 3, 3)));
-                    AppControls.ErrorWindow.Result export = MessageHelper.Show("Do you want to download Offer for Sale file?", "Message", (AppControls.MsgBoxBtnType)MsgBoxBtnType.YesNo);
+                    AppControls.ErrorWindow.Result export = MessageHelper.Show("Do you want to download Offer for Sale file?", "Message", MsgBoxBtnType.YesNo);
 
                     if (export == AppControls.ErrorWindow.Result.Yes)
                     {
@@ -2179,7 +2179,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                             ms.WriteTo(_fil);
                             _fil.Close();
 
-                            AppControls.ErrorWindow.Result export1 = MessageHelper.Show("File Downloaded Successfully", "Message", (AppControls.MsgBoxBtnType)MsgBoxBtnType.Ok);
+                            AppControls.ErrorWindow.Result export1 = MessageHelper.Show("File Downloaded Successfully", "Message", MsgBoxBtnType.Ok);
                             if (export1 == AppControls.ErrorWindow.Result.Ok)
                                 DeCompressor.UnZipFileOpen(sf.FileName);
                         }
@@ -2507,7 +2507,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         {
             if (ValidateRows())
             {
-                AppControls.ErrorWindow.Result result = MessageHelper.Show("Do you want to Save the Details? ", TitleHint, (MsgBoxBtnType)MsgBoxBtnType.YesNo);
+                AppControls.ErrorWindow.Result result = MessageHelper.Show("Do you want to Save the Details? ", TitleHint, MsgBoxBtnType.YesNo);
                 if (result == AppControls.ErrorWindow.Result.Yes)
                 {
                     List<modCstdlTrdPOAReq> _ListCustodian = gridClientSpanMargin.ItemsSource as List<modCstdlTrdPOAReq>;

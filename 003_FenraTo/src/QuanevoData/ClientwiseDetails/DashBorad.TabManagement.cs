@@ -146,7 +146,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                     {
                         vData.AccountNumber = "Y";
                         if (cboSelectOption != null)
-                            ((ObservableCollection<Object>)cboSelectOption.SelectedItems).Add(vData);
+                            cboSelectOption.SelectedItems.Add(vData);
                     }
                     else
                     {
@@ -154,13 +154,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                             || vData.CValueMember == "ClientInformation" || vData.CMSBank == "Client_Information")
                         {
                             if (cboSelectOption != null)
-                                ((ObservableCollection<Object>)cboSelectOption.SelectedItems).Add(vData);
+                                cboSelectOption.SelectedItems.Add(vData);
                         }
                         else
                         {
                             vData.AccountNumber = "N";
                             if (cboSelectOption != null)
-                                ((ObservableCollection<Object>)cboSelectOption.SelectedItems).Remove(vData);
+                                cboSelectOption.SelectedItems.Remove(vData);
                         }
                     }
                 }

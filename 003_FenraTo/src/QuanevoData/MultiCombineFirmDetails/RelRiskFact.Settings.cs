@@ -58,7 +58,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails {
                 // stale or empty (such as from a trailing ';') add nothing.
                 GetMarRiskMonitor loh = SelCri.Where(x => x.Cri_Code == item).FirstOrDefault();
                 if (loh != null)
-                    ((ObservableCollection<object>)cboSelectionCriteria.SelectedItems).Add(loh);
+                    cboSelectionCriteria.SelectedItems.Add(loh);
             }
 
             Helper.getDicTextEdit(loDic, "ntxtHaircut", ntxtHaircut);
@@ -88,7 +88,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails {
             {
                 foreach (var item in ccboExchange.ItemsSource as List<ExchangeMaster>)
                 {
-                    ((ObservableCollection<object>)ccboExchange.SelectedItems).Remove(item);
+                    ccboExchange.SelectedItems.Remove(item);
                 }
             }
             foreach (var item in codes)
@@ -96,7 +96,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails {
                 // Codes are matched by exact, case-sensitive string equality against Ex_Code.
                 ExchangeMaster loh = (ccboExchange.ItemsSource as List<ExchangeMaster>).Where(x => x.Ex_Code == item).FirstOrDefault();
                 if (loh != null)
-                    ((ObservableCollection<object>)ccboExchange.SelectedItems).Add(loh);
+                    ccboExchange.SelectedItems.Add(loh);
             }
 
             if (nchkEntireFirmnumber != null) Helper.getDicCheckEdit(loDic, "nchkEntireFirmnumber", nchkEntireFirmnumber);
@@ -108,14 +108,14 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails {
                 // selected.
                 foreach (var item in ccboFirmnumber.ItemsSource as List<GetFirmMaster>)
                 {
-                    ((ObservableCollection<object>)ccboFirmnumber.SelectedItems).Remove(item);
+                    ccboFirmnumber.SelectedItems.Remove(item);
                 }
             }
             foreach (var item in codes)
             {
                 GetFirmMaster loh = (ccboFirmnumber.ItemsSource as List<GetFirmMaster>).Where(x => x.Firm_Code == item).FirstOrDefault();
                 if (loh != null)
-                    ((ObservableCollection<object>)ccboFirmnumber.SelectedItems).Add(loh);
+                    ccboFirmnumber.SelectedItems.Add(loh);
             }
             Helper.getDicSpinEdit(loDic, "nspnClTypeforComp", nspnClTypeforComp);
             Helper.getDicSpinEdit(loDic, "nspnProdTypeforComp", nspnProdTypeforComp);

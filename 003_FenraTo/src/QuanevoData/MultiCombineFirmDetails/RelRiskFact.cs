@@ -110,7 +110,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
 
                 if (ntxtProfitpercentage.DisplayText != string.Empty)
                 {
-                    tnProfitpercentage = (double)Convert.ToDouble(ntxtProfitpercentage.Text);
+                    tnProfitpercentage = Convert.ToDouble(ntxtProfitpercentage.Text);
                     if (tnProfitpercentage < 0)
                     {
                         MessageHelper.Show("Profit % should be greater than or equal to Zero", "Profit %", ntxtProfitpercentage);
@@ -120,7 +120,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                 else tnProfitpercentage = 0;
                 if (ntxtHaircut.DisplayText != string.Empty)
                 {
-                    tnHaircut = (double)Convert.ToDouble(ntxtHaircut.Text);
+                    tnHaircut = Convert.ToDouble(ntxtHaircut.Text);
                     if (tnHaircut < 0)
                     {
                         MessageHelper.Show("Hair Cut % should be greater than or equal to Zero", "Hair Cut %", ntxtHaircut);
@@ -160,7 +160,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                     {
                         // The cast assumes the combo's SelectedItems is an ObservableCollection of
                         // GetFirmMaster items; any other element type fails the cast.
-                        ObservableCollection<object> myFirmnumberselected = (ObservableCollection<object>)ccboFirmnumber.SelectedItems;
+                        ObservableCollection<object> myFirmnumberselected = ccboFirmnumber.SelectedItems;
                         for (int i = 0; i <= myFirmnumberselected.Count - 1; i++)
                         {
                             Model.GetFirmMaster mymiCusers = new Model.GetFirmMaster();
@@ -176,7 +176,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                 }
                 else
                 {
-                    ObservableCollection<object> myFirmnumberselected = (ObservableCollection<object>)ccboFirmnumber.SelectedItems;
+                    ObservableCollection<object> myFirmnumberselected = ccboFirmnumber.SelectedItems;
                     for (int i = 0; i <= myFirmnumberselected.Count - 1; i++)
                     {
                         Model.GetFirmMaster mymiCusers = new Model.GetFirmMaster();
@@ -204,7 +204,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                     }
                     else
                     {
-                        ObservableCollection<object> myExchangeselected = (ObservableCollection<object>)ccboExchange.SelectedItems;
+                        ObservableCollection<object> myExchangeselected = ccboExchange.SelectedItems;
                         for (int i = 0; i <= myExchangeselected.Count - 1; i++)
                         {
                             Model.ExchangeMaster myExchange = new Model.ExchangeMaster();
@@ -216,7 +216,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                 }
                 else
                 {
-                    ObservableCollection<object> myExchangeselected = (ObservableCollection<object>)ccboExchange.SelectedItems;
+                    ObservableCollection<object> myExchangeselected = ccboExchange.SelectedItems;
                     for (int i = 0; i <= myExchangeselected.Count - 1; i++)
                     {
                         Model.ExchangeMaster myExchange = new Model.ExchangeMaster();

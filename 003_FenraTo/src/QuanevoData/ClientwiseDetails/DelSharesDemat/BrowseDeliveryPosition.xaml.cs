@@ -188,7 +188,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.DelSharesDemat
         {
             // Both item sources are cleared before the grid fields are nulled, so the grids let go
             // of their bound rows while they are still reachable.
-            grdTop.ItemsSource = grdBottom.ItemsSource = (object)null;
+            grdTop.ItemsSource = grdBottom.ItemsSource = null;
             // After this the grid fields are null. A FocusedRowChanged raised later passes nulls
             // to the focus helpers, and their null checks make that call do nothing.
             grdTop = grdBottom = null;

@@ -188,7 +188,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
                         // focused row, the pick is ignored.
                         if (frmSearch.GridControl.IsValidRowHandle(frmSearch.TableView.FocusedRowHandle))
                         {
-                            var SelectedRow = (((GridControl)frmSearch.GridControl).SelectedItem as getClientlisttable);
+                            var SelectedRow = (frmSearch.GridControl.SelectedItem as getClientlisttable);
 
                             if (IsRangeFromSelected)
                             {

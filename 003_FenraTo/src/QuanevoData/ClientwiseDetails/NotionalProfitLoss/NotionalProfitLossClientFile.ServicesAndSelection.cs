@@ -219,9 +219,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                         // Notional forms generate through the notional screen, all others through
                         // the transactions screen, with the same arguments.
                         if (FormName == FormNameDefined.Notional)
-                            _NotionalProfitLossDerScreen.GenIndividualPDF(_objSpecParam, lstClientsPDF, null, (string)e.tcFileName, _objNotionalPrfLossFilterCriteria);
+                            _NotionalProfitLossDerScreen.GenIndividualPDF(_objSpecParam, lstClientsPDF, null, e.tcFileName, _objNotionalPrfLossFilterCriteria);
                         else
-                            _TransactionsScreen.GenIndividualPDF(_objSpecParam, lstClientsPDF, null, (string)e.tcFileName, _objNotionalPrfLossFilterCriteria);
+                            _TransactionsScreen.GenIndividualPDF(_objSpecParam, lstClientsPDF, null, e.tcFileName, _objNotionalPrfLossFilterCriteria);
                     }
                     else
                     {

@@ -259,7 +259,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.NotionalProfitLoss
                     objQuanevo.getClientListCompleted += new EventHandler<getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
                     // The cash and F&O prefixes from the criteria are joined to the same filter
                     // text, so one filter serves both segments.
-                    objQuanevo.getClientListAsync((int)_objNotionalPrfLossFilterCriteria.ClientListAngleSelection, _objNotionalPrfLossFilterCriteria.SortingBy,
+                    objQuanevo.getClientListAsync(_objNotionalPrfLossFilterCriteria.ClientListAngleSelection, _objNotionalPrfLossFilterCriteria.SortingBy,
                                                                _objNotionalPrfLossFilterCriteria.CashString + _ClientFilter, _objNotionalPrfLossFilterCriteria.FoString + _ClientFilter, _objNotionalPrfLossFilterCriteria.tcStartclientcode, _objNotionalPrfLossFilterCriteria.tcEndclientcode, _objNotionalPrfLossFilterCriteria.tcStartclientname, _objNotionalPrfLossFilterCriteria.tcEndclientname, _objNotionalPrfLossFilterCriteria.tcClientfilter, 0, 0, 0, default(DateTime));
                 }
             }

@@ -152,20 +152,20 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
 
                             tcBeneficiaryfilter += "|" + _PrintOptionsSC.PrintOption;
 
-                            loWebSrv.getStockAgeingAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, (string)leExch.Text, tHoldDate, tcBeneficiaryfilter, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : (string)leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : (string)leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : (string)leZone.Text, dtDateMarketDt.DateTime, _PrintOptionsSC.PrintOption);
+                            loWebSrv.getStockAgeingAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, leExch.Text, tHoldDate, tcBeneficiaryfilter, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : leZone.Text, dtDateMarketDt.DateTime, _PrintOptionsSC.PrintOption);
                         }
 
 
                         else if (OptionName.Equals("brHoldingDet1625"))
                         {
                             loWebSrv.getPledgeHoldingCompleted += new EventHandler<FenraTo.ReportDataProxy.getPledgeHoldingCompletedEventArgs>(loWebSrv_getPledgeHoldingCompleted);
-                            loWebSrv.getPledgeHoldingAsync(tHoldDate, tdMarketdate, tcBeneficiaryfilter, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : (string)leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : (string)leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : (string)leZone.Text, _PrintOptionsSC.PrintOption);
+                            loWebSrv.getPledgeHoldingAsync(tHoldDate, tdMarketdate, tcBeneficiaryfilter, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : leZone.Text, _PrintOptionsSC.PrintOption);
                         }
 
                         else
                         {
                             loWebSrv.getBeneficiaryholdingCompleted += new EventHandler<FenraTo.ReportDataProxy.getBeneficiaryholdingCompletedEventArgs>(loWebSrv_getBeneficiaryholdingCompleted);
-                            loWebSrv.getBeneficiaryholdingAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, (string)leExch.Text, tHoldDate, tcBeneficiaryfilter, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : (string)leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : (string)leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : (string)leZone.Text, dtDateMarketDt.DateTime, _PrintOptionsSC.PrintOption);
+                            loWebSrv.getBeneficiaryholdingAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, leExch.Text, tHoldDate, tcBeneficiaryfilter, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : leZone.Text, dtDateMarketDt.DateTime, _PrintOptionsSC.PrintOption);
                         }
                     }
 
@@ -201,13 +201,13 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                             loData.getStockAgeingDosfileCompleted +=
                               new EventHandler<FenraTo.QueryDataProxy.getStockAgeingDosfileCompletedEventArgs>(loData_getStockAgeingDosfileCompleted);
 
-                            loData.getStockAgeingDosfileAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, (string)leExch.Text, tHoldDate, tcBeneficiaryfilter,
-                                (string)usrBillPrintOption.ctxtFilename.Text.ToString(), Convert.ToInt32(_PrintOptionsSC.NoofCopies),
+                            loData.getStockAgeingDosfileAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, leExch.Text, tHoldDate, tcBeneficiaryfilter,
+                                usrBillPrintOption.ctxtFilename.Text.ToString(), Convert.ToInt32(_PrintOptionsSC.NoofCopies),
                                 _PrintOptionsSC.PrintOption,
                           lcBendpdet,
                      CurrentCompany.CRUNDATE,
                      CurrentCompany.CRUNTIME,
-                                chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : (string)leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : (string)leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : (string)leZone.Text, dtDateMarket.DateTime, null);
+                                chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : leZone.Text, dtDateMarket.DateTime, null);
 
 
 
@@ -241,7 +241,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                            new EventHandler<FenraTo.QueryDataProxy.getPledgeDetailsDosFileCompletedEventArgs>(loData_getPledgeDetailsDosFileCompleted);
                             loData.getPledgeDetailsDosFileAsync(tHoldDate1, tdMarketdate,
                                 tcBeneficiaryfilter,
-                chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : (string)leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : (string)leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : (string)leZone.Text,
+                chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : leZone.Text,
                                 _PrintOptionsSC.cFileName,
                                 _PrintOptionsSC.NoofCopies, _PrintOptionsSC.PrintOption, null);
                         }
@@ -249,11 +249,11 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                         {
                             loData.getBenholdingdosfileCompleted +=
                               new EventHandler<FenraTo.QueryDataProxy.getBenholdingdosfileCompletedEventArgs>(loData_getBenholdingdosfileCompleted);
-                            loData.getBenholdingdosfileAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, (string)leExch.Text, tHoldDate, tcBeneficiaryfilter,
+                            loData.getBenholdingdosfileAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, leExch.Text, tHoldDate, tcBeneficiaryfilter,
                                 _PrintOptionsSC.cFileName,
                                 _PrintOptionsSC.NoofCopies, _PrintOptionsSC.PrintOption,
                           lcBendpdet,
-                chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : (string)leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : (string)leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : (string)leZone.Text, dtDateMarketDt.DateTime, _PrintOptionsSC.PrintOption);
+                chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : leZone.Text, dtDateMarketDt.DateTime, _PrintOptionsSC.PrintOption);
                         }
                     }
                     else
@@ -261,8 +261,8 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                         loData = ServiceFactory.CreateQuanevoDataClient();
                         loData.getBenholdingsumCompleted +=
                           new EventHandler<FenraTo.QueryDataProxy.getBenholdingsumCompletedEventArgs>(loData_getBenholdingsumCompleted);
-                        loData.getBenholdingsumAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, (string)leExch.Text, tHoldDate, tcBeneficiaryfilter,
-                            chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : (string)leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : (string)leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : (string)leZone.Text, dtDateMarketDt.DateTime, "", null);
+                        loData.getBenholdingsumAsync(chkExch.IsChecked.GetValueOrDefault() && chkExch.IsChecked != null ? 1 : 0, leExch.Text, tHoldDate, tcBeneficiaryfilter,
+                            chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? 1 : 0, chkBranchSelection.IsChecked.GetValueOrDefault() && chkBranchSelection.IsChecked != null ? "" : leBranch.Text, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? 1 : 0, chkEntireRegion.IsChecked.GetValueOrDefault() && chkEntireRegion.IsChecked != null ? "" : leRegion.Text, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? 1 : 0, chkEntireZone.IsChecked.GetValueOrDefault() && chkEntireZone.IsChecked != null ? "" : leZone.Text, dtDateMarketDt.DateTime, "", null);
                     }
 
                     dxZoom.Content = null;

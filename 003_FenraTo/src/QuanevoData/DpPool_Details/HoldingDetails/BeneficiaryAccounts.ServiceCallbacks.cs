@@ -415,7 +415,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                         }
                         Beneholding.Parameters["pcBendpcode"].Value = lcBendpdet;
                         Beneholding.Parameters["pcBendpid"].Value = string.Empty;
-                        Beneholding.Parameters["pcExchange"].Value = (bool)(chkExch.IsChecked == true) ? "All Exchanges" : leExch.Text;
+                        Beneholding.Parameters["pcExchange"].Value = (chkExch.IsChecked == true) ? "All Exchanges" : leExch.Text;
                         // This takes the first ten characters of the culture-formatted date and
                         // time. It assumes the short date fills exactly ten characters, as in
                         // dd/MM/yyyy.
@@ -502,7 +502,7 @@ namespace FenraTo.QuanevoData.DpPool_Details.HoldingDetails
                         }
                         Beneholding.Parameters["pcBendpcode"].Value = lcBendpdet;
                         Beneholding.Parameters["pcBendpid"].Value = string.Empty;
-                        Beneholding.Parameters["pcExchange"].Value = (bool)(chkExch.IsChecked == true) ? "All Exchanges" : leExch.Text;
+                        Beneholding.Parameters["pcExchange"].Value = (chkExch.IsChecked == true) ? "All Exchanges" : leExch.Text;
                         Beneholding.Parameters["tdTransactiondate"].Value = dtDateUpto.DateTime.ToString().Substring(0, 10);
                         Beneholding.Parameters["tdMarketDate"].Value = tdMarketdate.ToString("dd/MM/yyyy").Substring(0, 10);
                         new ReportModel(Beneholding, this, null);
