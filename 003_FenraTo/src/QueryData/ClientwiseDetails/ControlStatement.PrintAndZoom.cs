@@ -430,7 +430,7 @@ namespace FenraTo.QueryData.ClientwiseDetails
             int RowCode = 1; string FirmNumber = ""; string BranchCode = "";
             string FirmCodes = lcFirmFilter; DateTime POADt = DateTime.ParseExact(Helper.year4Dig(this.ddpPOADate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
             DateTime SpanDt = DateTime.ParseExact(Helper.year4Dig(this.ddpSPANDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB")); DateTime MktDate = DateTime.ParseExact(Helper.year4Dig(this.ddpMarketDate.DisplayText), "dd/MM/yyyy", new System.Globalization.CultureInfo("en-GB"));
-            int nProductCode = (int)SelClient.NPRODUCTCODE;
+            int nProductCode = SelClient.NPRODUCTCODE;
             string ClientCode = SelClient.ClientCode;
             string ClientBranchCode = SelClient.BrCode;
             // AngleSelection 99 and Ignzerobals 0 are sent to the breakup service as they stand.

@@ -176,12 +176,12 @@ namespace FenraTo.QueryData.ClientwiseDetails
                 // Only one of these six code ranges is filled, the one named by the sub-query
                 // criteria, and only when both codes are non-blank. Its value is "start,end", for
                 // example "A001,A050". All the others stay empty.
-                ls_FromCode = (((string)leStartCode.Text).Trim() != string.Empty && ((string)leEndCode.Text).Trim() != string.Empty && ((string)this.cboSubQueryCriteria.Text).Trim() == "Family") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
-                ls_FromSubcode = (((string)leStartCode.Text).Trim() != string.Empty && ((string)leEndCode.Text).Trim() != string.Empty && ((string)this.cboSubQueryCriteria.Text).Trim() == "Sub Group") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
-                ls_FromTeamLeader = (((string)leStartCode.Text).Trim() != string.Empty && ((string)leEndCode.Text).Trim() != string.Empty && ((string)this.cboSubQueryCriteria.Text).Trim() == "Team Leader") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
-                ls_FromIntroducer = (((string)leStartCode.Text).Trim() != string.Empty && ((string)leEndCode.Text).Trim() != string.Empty && ((string)this.cboSubQueryCriteria.Text).Trim() == "Introducer") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
-                ls_FromRm = (((string)leStartCode.Text).Trim() != string.Empty && ((string)leEndCode.Text).Trim() != string.Empty && ((string)this.cboSubQueryCriteria.Text).Trim() == "Relationship Manager") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
-                ls_FromDealer = (((string)leStartCode.Text).Trim() != string.Empty && ((string)leEndCode.Text).Trim() != string.Empty && ((string)this.cboSubQueryCriteria.Text).Trim() == "Dealer") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
+                ls_FromCode = (leStartCode.Text.Trim() != string.Empty && leEndCode.Text.Trim() != string.Empty && this.cboSubQueryCriteria.Text.Trim() == "Family") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
+                ls_FromSubcode = (leStartCode.Text.Trim() != string.Empty && leEndCode.Text.Trim() != string.Empty && this.cboSubQueryCriteria.Text.Trim() == "Sub Group") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
+                ls_FromTeamLeader = (leStartCode.Text.Trim() != string.Empty && leEndCode.Text.Trim() != string.Empty && this.cboSubQueryCriteria.Text.Trim() == "Team Leader") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
+                ls_FromIntroducer = (leStartCode.Text.Trim() != string.Empty && leEndCode.Text.Trim() != string.Empty && this.cboSubQueryCriteria.Text.Trim() == "Introducer") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
+                ls_FromRm = (leStartCode.Text.Trim() != string.Empty && leEndCode.Text.Trim() != string.Empty && this.cboSubQueryCriteria.Text.Trim() == "Relationship Manager") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
+                ls_FromDealer = (leStartCode.Text.Trim() != string.Empty && leEndCode.Text.Trim() != string.Empty && this.cboSubQueryCriteria.Text.Trim() == "Dealer") ? Convert.ToString(leStartCode.Text) + "," + Convert.ToString(leEndCode.Text) : "";
 
                 if ((IsEntireCompany == false))
                 {
@@ -224,12 +224,12 @@ namespace FenraTo.QueryData.ClientwiseDetails
 
                 if (IsEntireRegion == false)
                 {
-                    FilterRegion = ((string)this.leRegion.Text).Trim();
+                    FilterRegion = this.leRegion.Text.Trim();
                 }
 
                 if (IsEntireBranch == false)
                 {
-                    FilterBranch = ((string)this.leBranch.Text).Trim();
+                    FilterBranch = this.leBranch.Text.Trim();
                 }
                 // "Screen" fetches the statement for display. Every other option sends it to the
                 // report service for printing or export.

@@ -183,28 +183,28 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                             frmSearch.Hide();
                             if (ControlHasFocus == "LEVEL1")
                             {
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode1 = _Get.OOWNCODE;
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName1 = _Get.FIBSACCT;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode1 = _Get.OOWNCODE;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName1 = _Get.FIBSACCT;
                             }
                             if (ControlHasFocus == "LEVEL2")
                             {
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode2 = _Get.OOWNCODE;
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName2 = _Get.FIBSACCT;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode2 = _Get.OOWNCODE;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName2 = _Get.FIBSACCT;
                             }
                             if (ControlHasFocus == "LEVEL3")
                             {
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode3 = _Get.OOWNCODE;
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName3 = _Get.FIBSACCT;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode3 = _Get.OOWNCODE;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName3 = _Get.FIBSACCT;
                             }
                             if (ControlHasFocus == "LEVEL4")
                             {
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode4 = _Get.OOWNCODE;
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName4 = _Get.FIBSACCT;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode4 = _Get.OOWNCODE;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName4 = _Get.FIBSACCT;
                             }
                             if (ControlHasFocus == "SCode")
                             {
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubscriptionCode = _Get.OOWNCODE;
-                                _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubscriptionSeriesName = _Get.FIBSACCT;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubscriptionCode = _Get.OOWNCODE;
+                                _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubscriptionSeriesName = _Get.FIBSACCT;
                             }
                         }
                     }
@@ -237,10 +237,10 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                 getNarrationmaster recNo = (Model.getNarrationmaster)SelectedRecordNo;
                 if (recNo != null && _listBillDataGenerationEntity.Count > 0)
                 {
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].Narration1 = recNo.NARRATION1;
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].Narration2 = recNo.NARRATION2;
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].Narration3 = recNo.NARRATION3;
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].Narration4 = recNo.NARRATION4;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].Narration1 = recNo.NARRATION1;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].Narration2 = recNo.NARRATION2;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].Narration3 = recNo.NARRATION3;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].Narration4 = recNo.NARRATION4;
                 }
             }
             catch (Exception ex)
@@ -256,10 +256,10 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                 getNarrationmaster recNo = (Model.getNarrationmaster)SelectedRecordNo;
                 if (recNo != null && _listBillDataGenerationEntity.Count > 0)
                 {
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubNARRATION1 = recNo.NARRATION1;
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubNARRATION2 = recNo.NARRATION2;
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubNARRATION3 = recNo.NARRATION3;
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubNARRATION4 = recNo.NARRATION4;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubNARRATION1 = recNo.NARRATION1;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubNARRATION2 = recNo.NARRATION2;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubNARRATION3 = recNo.NARRATION3;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubNARRATION4 = recNo.NARRATION4;
                 }
             }
             catch (Exception ex)
@@ -275,8 +275,8 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                 Model.getSeriesmaster recNo = (Model.getSeriesmaster)SelectedRecordNo;
                 if (recNo != null && _listBillDataGenerationEntity.Count > 0 && dgvSettlement.FocusedRowHandle >= 0)
                 {
-                    if (_listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].PostingEnable)
-                        _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].Number = Convert.ToInt32(recNo.LASTSERIESNO) + 1;
+                    if (_listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].PostingEnable)
+                        _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].Number = Convert.ToInt32(recNo.LASTSERIESNO) + 1;
                 }
             }
             catch (Exception ex)
@@ -289,13 +289,13 @@ namespace FenraTo.QueryData.ScripwiseDetails {
         {
             if (gridSettlement.IsValidRowHandle(dgvSettlement.FocusedRowHandle))
             {
-                if (_listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode1 != null)
+                if (_listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode1 != null)
                 {
-                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel1.Text) + "' ", 3, "LevelCode1", _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle]);
+                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel1.Text) + "' ", 3, "LevelCode1", _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle]);
                     ButCrud.EnableButton(ButtonType.Close, false);
                 }
                 else
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName1 = string.Empty;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName1 = string.Empty;
             }
         }
 
@@ -303,13 +303,13 @@ namespace FenraTo.QueryData.ScripwiseDetails {
         {
             if (gridSettlement.IsValidRowHandle(dgvSettlement.FocusedRowHandle))
             {
-                if (_listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode2 != null)
+                if (_listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode2 != null)
                 {
-                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel2.Text) + "' ", 3, "LevelCode2", _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle]);
+                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel2.Text) + "' ", 3, "LevelCode2", _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle]);
                     ButCrud.EnableButton(ButtonType.Close, false);
                 }
                 else
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName2 = string.Empty;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName2 = string.Empty;
             }
         }
 
@@ -317,13 +317,13 @@ namespace FenraTo.QueryData.ScripwiseDetails {
         {
             if (gridSettlement.IsValidRowHandle(dgvSettlement.FocusedRowHandle))
             {
-                if (_listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode3 != null)
+                if (_listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode3 != null)
                 {
-                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel3.Text) + "' ", 3, "LevelCode3", _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle]);
+                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel3.Text) + "' ", 3, "LevelCode3", _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle]);
                     ButCrud.EnableButton(ButtonType.Close, false);
                 }
                 else
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName3 = string.Empty;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName3 = string.Empty;
             }
         }
 
@@ -331,13 +331,13 @@ namespace FenraTo.QueryData.ScripwiseDetails {
         {
             if (gridSettlement.IsValidRowHandle(dgvSettlement.FocusedRowHandle))
             {
-                if (_listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelCode4 != null)
+                if (_listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelCode4 != null)
                 {
-                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel4.Text) + "' ", 3, "LevelCode4", _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle]);
+                    GetClinetName(" and Oowncode='" + SqlSafe(txtLevel4.Text) + "' ", 3, "LevelCode4", _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle]);
                     ButCrud.EnableButton(ButtonType.Close, false);
                 }
                 else
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].LevelName4 = string.Empty;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].LevelName4 = string.Empty;
             }
         }
 
@@ -345,13 +345,13 @@ namespace FenraTo.QueryData.ScripwiseDetails {
         {
             if (gridSettlement.IsValidRowHandle(dgvSettlement.FocusedRowHandle))
             {
-                if (_listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubscriptionCode != null)
+                if (_listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubscriptionCode != null)
                 {
-                    GetClinetName(" and Oowncode='" + SqlSafe(txtSCode.Text) + "' ", 3, "SCode", _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle]);
+                    GetClinetName(" and Oowncode='" + SqlSafe(txtSCode.Text) + "' ", 3, "SCode", _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle]);
                     ButCrud.EnableButton(ButtonType.Close, false);
                 }
                 else
-                    _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].SubscriptionSeriesName = string.Empty;
+                    _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].SubscriptionSeriesName = string.Empty;
             }
         }
 
@@ -1782,7 +1782,7 @@ namespace FenraTo.QueryData.ScripwiseDetails {
                     _Get = this.mSearchAcBox.GridControl.CurrentItem as Model.GetSetupAccountsSearch;
                     if (_Get != null)
                     {
-                        _listBillDataGenerationEntity[(int)dgvSettlement.FocusedRowHandle].TDSAcc = _Get.OOWNCODE;
+                        _listBillDataGenerationEntity[dgvSettlement.FocusedRowHandle].TDSAcc = _Get.OOWNCODE;
                     }
                 }
                 #region CleanUP
