@@ -743,8 +743,7 @@ namespace FenraTo.MainReport
 
         private string PrepareSortingOption()
         {
-            var lcStr = Convert.ToString(cboSorting.EditValue) == string.Empty ? "OOWNCODE" : Convert.ToString(cboSorting.EditValue);
-            return lcStr;
+            return Convert.ToString(cboSorting.EditValue) == string.Empty ? "OOWNCODE" : Convert.ToString(cboSorting.EditValue);
         }
 
         private void CallGetClientBill(bool IsBrowseClick = false, bool pCalledForZoom = false)

@@ -623,8 +623,7 @@ namespace FenraTo.MainReport
 
             // Validation runs after the dialog closes, so a failed check discards the chosen print
             // options without a request.
-            var ErrorPopupFunctionreturn = ErrorPopupFunction();
-            if (ErrorPopupFunctionreturn)
+            if (ErrorPopupFunction())
             {
                 if (this._PrintOptionsSC.PrintOption != null)
                 {

@@ -307,12 +307,9 @@ namespace FenraTo.MainReport
             List<TransactionEntity> entity = null;
             // The result is only unpacked when the call reported no error. On any failure the grid
             // keeps its previous rows.
-            bool boolResult = DeCompressor.ErrorHandle(e.Error);
-
-            if (boolResult)
+            if (DeCompressor.ErrorHandle(e.Error))
             {
-                bool CurrResult = DeCompressor.Execute<List<TransactionEntity>>(e.Result, out entity);
-                if (CurrResult)
+                if (DeCompressor.Execute<List<TransactionEntity>>(e.Result, out entity))
                 {
                     // The list replaces the grid source whole, with no merge into earlier rows.
                     grClTransZoom.ItemsSource = entity;

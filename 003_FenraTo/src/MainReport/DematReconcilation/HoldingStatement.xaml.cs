@@ -442,8 +442,7 @@ namespace FenraTo.MainReport.DematReconcilation
                 bool IsOnlyCusa = false;
                 if (lcOptionType == "DematRecon499")
                 {
-                    bool isSuccess = CheckCUSAAccounts(true, out IsOnlyCusa);
-                    if (!isSuccess)
+                    if (!CheckCUSAAccounts(true, out IsOnlyCusa))
                         return;
                     if (IsOnlyCusa)
                     {

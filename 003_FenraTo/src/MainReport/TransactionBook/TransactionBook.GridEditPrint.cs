@@ -87,8 +87,7 @@ namespace FenraTo.MainReport.TransactionBook
                     if (e.Cell.Property == "chkImage")
                     {
                         // Only checking the box fetches the image. Unchecking it does nothing.
-                        bool chkimg = (bool)e.Cell.Value;
-                        if (chkimg)
+                        if ((bool)e.Cell.Value)
                         {
 
                             var CurrentrowC = e.Row as ModSebiFlushClient;

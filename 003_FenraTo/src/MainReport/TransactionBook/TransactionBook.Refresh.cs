@@ -270,8 +270,7 @@ namespace FenraTo.MainReport.TransactionBook
 
                 // In pending mode the click moves pending demat requests to in process instead of
                 // fetching the register, and the grid is not cleared.
-                bool IsPending = ccboStatus.SelectedItem == null ? false : (ccboStatus.SelectedItem as tblYear).Year.Equals("PENDING - IN PROCESS") ? true : false;
-                if (IsPending)
+                if (ccboStatus.SelectedItem == null ? false : (ccboStatus.SelectedItem as tblYear).Year.Equals("PENDING - IN PROCESS") ? true : false)
                 {
                     mClient.LDSave_DematPenToInProcCompleted += new EventHandler<FenraTo.MainReportProxy.LDSave_DematPenToInProcCompletedEventArgs>(mClient_LDSave_DematPenToInProcCompleted);
                     mClient.LDSave_DematPenToInProcAsync();
