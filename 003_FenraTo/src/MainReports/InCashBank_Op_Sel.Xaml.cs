@@ -195,9 +195,7 @@ namespace FenraTo.MainReports
 
             // The result is the last day of that month. For example, "February" with 2024 gives 29
             // Feb 2024, and with 2023 gives 28 Feb 2023.
-            DateTime dtMonth = new DateTime(iYear, intMonthNumber, DateTime.DaysInMonth(iYear, intMonthNumber));
-
-            return dtMonth;
+            return new DateTime(iYear, intMonthNumber, DateTime.DaysInMonth(iYear, intMonthNumber));
         }
 
         private void VisibleControls()
