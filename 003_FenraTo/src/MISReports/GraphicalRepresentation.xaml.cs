@@ -575,8 +575,7 @@ namespace FenraTo.MISReports
 
         public string GetTitle()
         {
-            string GraphTitle = "Graphical Representation";
-            return GraphTitle;
+            return "Graphical Representation";
         }
 
         public System.Windows.Controls.Control DefaultFocusableControl

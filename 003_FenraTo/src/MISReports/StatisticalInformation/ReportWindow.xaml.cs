@@ -1014,9 +1014,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         }
         private double CalculateMarketValue()
         {
-            double _MarketValue = 0;
-
-            return _MarketValue;
+            return 0;
 
 
 
@@ -1134,8 +1132,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         {
             try
             {
-                List<tblCollateralDet> lst = mList.Where(x => x.ClientCode == ClientCode).ToList();
-                return lst;
+                return mList.Where(x => x.ClientCode == ClientCode).ToList();
             }
             catch (Exception ex)
             {
@@ -1315,8 +1312,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         {
             if (DeCompressor.ErrorHandle(e.Error, "", null, ""))
             {
-                bool isEConfirmation = chkIsConfirmation.IsChecked == false ? false : true;
-                if (isEConfirmation) ExportNonEClient(); else sendEmail();
+                if (chkIsConfirmation.IsChecked == false ? false : true) ExportNonEClient(); else sendEmail();
             }
         }
         protected void sendEmail()
@@ -2180,8 +2176,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 byte[] data = dsImage as byte[];
                 if (data == null)
                     return null;
-                Stream myStream = new MemoryStream(data);
-                return myStream;
+                return new MemoryStream(data);
             }
         }
         #endregion
