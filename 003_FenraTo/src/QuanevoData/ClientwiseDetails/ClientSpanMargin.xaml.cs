@@ -1588,8 +1588,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
 
                     if (e.Column.FieldName == "cClientcode" && !string.IsNullOrWhiteSpace(Convert.ToString(e.Value)))
                     {
-                        bool retValue = CheckDuplicateClientCode(info.cClientcode);
-                        if (!retValue)
+                        if (!CheckDuplicateClientCode(info.cClientcode))
                         {
                             if (string.IsNullOrWhiteSpace(info.cScripcode) && objStkInfo != null)
                                 info.cScripcode = objStkInfo.OOWNCODE;

@@ -581,8 +581,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports
 
         private string PrepareSortingOption()
         {
-            string fcSortOrder = (Convert.ToString(cboSortingq.Text) == string.Empty ? "OOWNCODE" : Convert.ToString(cboSortingq.EditValue));
-            return fcSortOrder;
+            return (Convert.ToString(cboSortingq.Text) == string.Empty ? "OOWNCODE" : Convert.ToString(cboSortingq.EditValue));
         }
 
 
