@@ -581,8 +581,7 @@ namespace FenraTo.QueryData.BrokerageDetails
                             {
                                 // Whole-code test on the listed codes, so "A1" is still added
                                 // when "A10" is already listed.
-                                bool checking = ctxtUdsSelection.Text.Split(',').Contains(lvSelectedData.OOWNCODE);
-                                if (!checking)
+                                if (!ctxtUdsSelection.Text.Split(',').Contains(lvSelectedData.OOWNCODE))
                                 {
                                     lsCodechk = lsCodechk + lvSelectedData.OOWNCODE + ",";
                                 }
