@@ -780,7 +780,7 @@ namespace FenraTo.QuanevoData.FinancialDetails
                         // the grid's ItemsSource. The total is the sum of NTOTEXP over all branch
                         // rows, shown with two decimals.
                         this.loSum = DeCompressor.Execute<List<getBranchwiseExpense>>(lo[0].ListItem); 
-                        this.txtFinance.Content = ((double)this.loSum.Sum(item => (double)item.NTOTEXP)).ToString("n2");
+                        this.txtFinance.Content = this.loSum.Sum(item => item.NTOTEXP).ToString("n2");
                         if (lo != null && lo.Count > 5)
                         {
                             var acctl = DeCompressor.Execute<List<getBranchwiseExpense>>(lo[5].ListItem);

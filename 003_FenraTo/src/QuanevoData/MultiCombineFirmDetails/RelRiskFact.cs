@@ -133,7 +133,7 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                 // tnOssalesper further down.
                 if (ntxtOssalesper.DisplayText != string.Empty)
                 {
-                    lnOssalesper = (double)Convert.ToDouble(ntxtOssalesper.Text);
+                    lnOssalesper = Convert.ToDouble(ntxtOssalesper.Text);
                     // Outstanding sales may be negative; only a magnitude above 100 is refused, so
                     // -100 and 100 are both accepted.
                     if (Math.Abs(lnOssalesper) > 100)
