@@ -157,7 +157,7 @@ namespace FenraTo.MainReport
             objClientBillFilterCriteria = pDataContext;
             AddDefaultValues(pCalledForZoom);
             listClients = pClientList;
-            _listSettlementEntity = (List<getSettlementMaster>)pExchangeBookType;
+            _listSettlementEntity = pExchangeBookType;
             this.Loaded += new RoutedEventHandler(ClientBill_Loaded);
 
             navCrud.IsEnabled = false;
@@ -743,8 +743,7 @@ namespace FenraTo.MainReport
 
         private string PrepareSortingOption()
         {
-            var lcStr = Convert.ToString(cboSorting.EditValue) == string.Empty ? "OOWNCODE" : Convert.ToString(cboSorting.EditValue);
-            return lcStr;
+            return Convert.ToString(cboSorting.EditValue) == string.Empty ? "OOWNCODE" : Convert.ToString(cboSorting.EditValue);
         }
 
         private void CallGetClientBill(bool IsBrowseClick = false, bool pCalledForZoom = false)
