@@ -389,7 +389,7 @@ namespace FenraTo.DayToDay
                             lcTradeCode = leClAccount.Text;
                         // A missing product selection is sent as 0, the same code the product
                         // callbacks select as the default entry.
-                        int lcProduct = (cboProductCat.SelectedItem == null) ? 0 : (int)((Productdesc)cboProductCat.SelectedItem).NPRODUCTCODE;
+                        int lcProduct = (cboProductCat.SelectedItem == null) ? 0 : ((Productdesc)cboProductCat.SelectedItem).NPRODUCTCODE;
                         // The recalculation flag travels as "ReCalBrok~" plus the option name; an
                         // empty string means no recalculation.
                         string llReCal = nchkReCal.IsChecked == true ? "ReCalBrok~" + OptionName : "";
@@ -545,7 +545,7 @@ namespace FenraTo.DayToDay
                 // The product is read here, before the selection is cleared further down, so every
                 // matched row gets the product that was chosen when the recalculation was
                 // requested.
-                int lcProduct = cboProductCat.SelectedItem != null ? (int)((Productdesc)cboProductCat.SelectedItem).NPRODUCTCODE : 0;
+                int lcProduct = cboProductCat.SelectedItem != null ? ((Productdesc)cboProductCat.SelectedItem).NPRODUCTCODE : 0;
                 string lcReplaceCode = leTrfClAccount.Text;
                 string lcReplaceBrCode = loRange.CCOMMONBRANCHCODE;
                 if (lst != null)

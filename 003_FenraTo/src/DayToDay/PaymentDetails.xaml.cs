@@ -544,9 +544,9 @@ namespace FenraTo.DayToDay
 
         private void MyButtonEdit_Click(object sender, MouseButtonEventArgs e)
         {
-            if (!BankDetails && !((ButtonEdit)this.cboClientCode).DisplayText.Equals(string.Empty))
+            if (!BankDetails && !this.cboClientCode.DisplayText.Equals(string.Empty))
             {
-                TempCode = ((ButtonEdit)this.cboClientCode).DisplayText;
+                TempCode = this.cboClientCode.DisplayText;
                 genListCheckDupRec(TempCode);
             }
         }

@@ -47,7 +47,7 @@ namespace FenraTo.DayToDay.CBPayment
       this.cboExchange.ItemsSource = (IEnumerable) DeCompressor.Execute<List<Model.getExchangemaster>>(listContainerList[1].ListItem, string.Empty);
       // The currency whose NPREFERENCE is "1" is preselected. If none has it, FirstOrDefault gives
       // null and nothing is selected.
-      this.cboExchange.SelectedItem = (object) ((IEnumerable<Model.getExchangemaster>) ((IEnumerable<Model.getExchangemaster>) (List<Model.getExchangemaster>) this.cboExchange.ItemsSource).Where<Model.getExchangemaster>((Func<Model.getExchangemaster, bool>) (x => x.NPREFERENCE == "1"))).FirstOrDefault<Model.getExchangemaster>();
+      this.cboExchange.SelectedItem = ((IEnumerable<Model.getExchangemaster>) (List<Model.getExchangemaster>) this.cboExchange.ItemsSource).Where<Model.getExchangemaster>((Func<Model.getExchangemaster, bool>) (x => x.NPREFERENCE == "1")).FirstOrDefault<Model.getExchangemaster>();
       this.leBranchMaster.ItemsSource = (IEnumerable) DeCompressor.Execute<List<Model.GetBranchMaster>>(listContainerList[2].ListItem, string.Empty);
       this.leBranchMaster.SelectedIndex = 0;
       if (!string.IsNullOrWhiteSpace(e.DefBranch))
@@ -118,7 +118,7 @@ namespace FenraTo.DayToDay.CBPayment
       // When no client bank details come back, third-party cheques are not accepted.
       if (this.BankNameSC == null || this.BankNameSC.Count < 1)
         this.ThirdpartychqAccept = false;
-      ((DevExpress.Xpf.Grid.LookUp.LookUpEditSettings) this.colBankName.EditSettings).ItemsSource = (object) this.BankNameSC;
+      ((DevExpress.Xpf.Grid.LookUp.LookUpEditSettings) this.colBankName.EditSettings).ItemsSource = this.BankNameSC;
       this.colBankName.AllowEditing = DefaultBoolean.False;
     }
 
@@ -305,7 +305,7 @@ namespace FenraTo.DayToDay.CBPayment
             // A blank entry keeps the bank lookup from being empty.
             if (this.BankNameSC.Count == 0)
               this.BankNameSC.Add(new Model.BankDetails() { ClientCode = "", Bankcode = "", BankName = "", chequeno = 0.0, Account = "" });
-            ((DevExpress.Xpf.Grid.LookUp.LookUpEditSettings) this.colBankName.EditSettings).ItemsSource = (object) this.BankNameSC;
+            ((DevExpress.Xpf.Grid.LookUp.LookUpEditSettings) this.colBankName.EditSettings).ItemsSource = this.BankNameSC;
             // After a valid account, focus moves straight to the Dr/Cr editor.
             this.grAutoCashBank.CurrentColumn = (ColumnBase) this.colDrCr;
             this.grAutoCashBank.View.ShowEditor();
@@ -376,7 +376,7 @@ namespace FenraTo.DayToDay.CBPayment
           // The new row copies the four narrations of the focused row, so repeated narration need
           // not be retyped.
           this.loBrowse22.Add(new Model.CashBankFillGrid() { AcCode = " ", AcName = " ", DrCr = "Dr", DrAmount = 0.0, CrAmount = 0.0, Narration = (string) this.grAutoCashBank.GetCellValue(this.grvwAutoCashBank.FocusedRowHandle, "Narration"), Narrat2 = (string) this.grAutoCashBank.GetCellValue(this.grvwAutoCashBank.FocusedRowHandle, "Narrat2"), Narrat3 = (string) this.grAutoCashBank.GetCellValue(this.grvwAutoCashBank.FocusedRowHandle, "Narrat3"), Narrat4 = (string) this.grAutoCashBank.GetCellValue(this.grvwAutoCashBank.FocusedRowHandle, "Narrat4"), Temp = " ", Bankcode = " " });
-          this.grAutoCashBank.ItemsSource = (object) this.loBrowse22;
+          this.grAutoCashBank.ItemsSource = this.loBrowse22;
           this.grAutoCashBank.View.CommitEditing();
           // The new row is focused on AcCode with only the debit amount focusable, matching the
           // debit-only state set after validation.

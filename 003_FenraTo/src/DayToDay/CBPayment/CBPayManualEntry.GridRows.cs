@@ -108,18 +108,18 @@ namespace FenraTo.DayToDay.CBPayment
         {
             // A right-click does not move focus by itself. Focusing the clicked row first makes
             // the add or delete act on that row and not on the one focused before.
-            var row = ((EvraNex)grvwAutoCashBank).GridMenu.MenuInfo as GridCellMenuInfo;
+            var row = grvwAutoCashBank.GridMenu.MenuInfo as GridCellMenuInfo;
             if (row != null && row.Row != null)
-                ((EvraNex)grvwAutoCashBank).FocusedRowHandle = row.Row.RowHandle.Value;
+                grvwAutoCashBank.FocusedRowHandle = row.Row.RowHandle.Value;
             if (!ZoomFlag)
                 CreateRow();
         }
         
         private void deleteRowItem_ItemClick(object sender, ItemClickEventArgs e)
         {
-            var row = ((EvraNex)grvwAutoCashBank).GridMenu.MenuInfo as GridCellMenuInfo;
+            var row = grvwAutoCashBank.GridMenu.MenuInfo as GridCellMenuInfo;
             if (row != null && row.Row != null)
-                ((EvraNex)grvwAutoCashBank).FocusedRowHandle = row.Row.RowHandle.Value;
+                grvwAutoCashBank.FocusedRowHandle = row.Row.RowHandle.Value;
             if (!ZoomFlag)
                 DeleteRow();
         }
@@ -138,7 +138,7 @@ namespace FenraTo.DayToDay.CBPayment
                                 ErrorWindow.Result loResult = MessageHelper.Show("Would you like to Delete this Row ?", "Delete Row", MsgBoxBtnType.btnYesNo);
                                 if (loResult == 0)
                                 {
-                                    if (((EvraNex)grvwAutoCashBank).FocusedRowHandle == 0 & grAutoCashBank.VisibleRowCount == 1)
+                                    if (grvwAutoCashBank.FocusedRowHandle == 0 & grAutoCashBank.VisibleRowCount == 1)
                                     {
                                         MessageHelper.Show("You can’t Delete the First Entry in the Grid Control", "Message", true, grAutoCashBank, grAutoCashBank.Columns["AcCode"]);
                                         return;
@@ -147,7 +147,7 @@ namespace FenraTo.DayToDay.CBPayment
                                     // marked with CBGCOLOR "A" and stays in loBrowse22.
                                     // ShowingEditor then blocks editing on it.
                                     if (lcMode == "ADD")
-                                        grvwAutoCashBank.DeleteRow(((EvraNex)grvwAutoCashBank).FocusedRowHandle);
+                                        grvwAutoCashBank.DeleteRow(grvwAutoCashBank.FocusedRowHandle);
                                     else
                                     {
                                         ((grAutoCashBank.SelectedItem) as CashBankFillGrid).CBGCOLOR = "A";

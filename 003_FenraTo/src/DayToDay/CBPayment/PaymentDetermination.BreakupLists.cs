@@ -429,11 +429,11 @@ namespace FenraTo.DayToDay.CBPayment
                               select new MarRiskMonitor.tblNetstock()
                               {
                                   ClientCode = (string)xmldata.Element("CCLIENTCODE") ?? "Default Name",
-                                  MutualScrip = (((string)xmldata.Element("NMUTUALSCRIP").Value) == "0") ? "N" : "Y",
+                                  MutualScrip = (xmldata.Element("NMUTUALSCRIP").Value == "0") ? "N" : "Y",
                                   ScripCode = (string)xmldata.Element("CSCRIPCODE") ?? "Default Name",
                                   ScripName = (string)xmldata.Element("CSCRIPNAME") ?? "Default Name",
-                                  Approved = (((string)xmldata.Element("NAPPROVED").Value) == "0") ? "N" : "Y",
-                                  Illiquid = (((string)xmldata.Element("NILLIQUID").Value) == "0") ? "N" : "Y",
+                                  Approved = (xmldata.Element("NAPPROVED").Value == "0") ? "N" : "Y",
+                                  Illiquid = (xmldata.Element("NILLIQUID").Value == "0") ? "N" : "Y",
                                   NetStocks = (double)xmldata.Element("NNETSTOCKS"),
                                   MarketRate = (double)xmldata.Element("NMARKETRATE"),
                                   BenBValue = (double)xmldata.Element("NBENBVALUE"),

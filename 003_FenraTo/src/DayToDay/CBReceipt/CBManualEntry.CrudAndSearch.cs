@@ -168,10 +168,10 @@ namespace FenraTo.DayToDay.CBReceipt
             {
                 // ToString throws on a null first narration cell. The exception is logged and no
                 // narration is copied.
-                string Narration1 = ((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION1").ToString();
-                string Narration2 = Convert.ToString(((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION2"));
-                string Narration3 = Convert.ToString(((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION3"));
-                string Narration4 = Convert.ToString(((GridControl)(_NarrationMaster.GridControl)).GetCellValue(SelectedRecordNo, "NARRATION4"));
+                string Narration1 = (_NarrationMaster.GridControl).GetCellValue(SelectedRecordNo, "NARRATION1").ToString();
+                string Narration2 = Convert.ToString((_NarrationMaster.GridControl).GetCellValue(SelectedRecordNo, "NARRATION2"));
+                string Narration3 = Convert.ToString((_NarrationMaster.GridControl).GetCellValue(SelectedRecordNo, "NARRATION3"));
+                string Narration4 = Convert.ToString((_NarrationMaster.GridControl).GetCellValue(SelectedRecordNo, "NARRATION4"));
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narration"], Narration1);
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narrat2"], Narration2);
                 grAutoCashBank.SetCellValue(grAutoCashBank.View.FocusedRowHandle, grAutoCashBank.Columns["Narrat3"], Narration3);

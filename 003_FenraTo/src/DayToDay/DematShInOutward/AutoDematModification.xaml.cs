@@ -1135,7 +1135,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                     if (cboTransType.Text.Equals("Inward"))
                         x.CRECDEPOSITORY = selecteddpitem.CGIVDEPOSITORY; else x.CGIVDEPOSITORY = selecteddpitem.CGIVDEPOSITORY;
                     x.CINTERNALCODE = _CurrentClient.CINTERNALCODE;
-                    x.NPRODUCTCODE = (int)selecteddpitem.NPRODCODE;
+                    x.NPRODUCTCODE = selecteddpitem.NPRODCODE;
                     x.CPRODUCTDESCRIPTION = selecteddpitem.CPRODUCTDESCRIPTION;
                 }
             }

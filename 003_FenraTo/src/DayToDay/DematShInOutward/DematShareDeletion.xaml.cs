@@ -444,7 +444,7 @@ namespace FenraTo.DayToDay.DematShInOutward
                     string lcTransType = ((tblld)cboTransType.SelectedItem).Str1;
                     string lcTransDepository = ((tblld)cboDepository.SelectedItem).Str1;
                     string lcTmpSt = CashString.Contains("Sauda") ? CashString.Replace("Sauda", "Demat") : CashString;
-                    DateTime lcPayoutDate = ((List<getSettlementMaster>)(leExchBookType.ItemsSource as List<getSettlementMaster>)).Where(m1 => m1.NSelect == true).Select(m1 => m1.PAYOUT_DATE_S).ToList().Max();
+                    DateTime lcPayoutDate = (leExchBookType.ItemsSource as List<getSettlementMaster>).Where(m1 => m1.NSelect == true).Select(m1 => m1.PAYOUT_DATE_S).ToList().Max();
                     loWebSrv = ServiceFactory.CreateDayToDayClient();
                     if (OptionTyp.Equals("brshphysic127"))
                     {
@@ -703,7 +703,7 @@ namespace FenraTo.DayToDay.DematShInOutward
             {
                 tcTempSettlement = tcTempSettlement.Contains("Demat") ? tcTempSettlement.Replace("Demat", "Shrinout") : tcTempSettlement;
                 FoString = FoString.Contains("Demat") ? FoString.Replace("Demat", "Shrinout") : FoString;
-                List<getSettlementMaster> SelectExchange = ((List<getSettlementMaster>)(leExchBookType.ItemsSource as List<getSettlementMaster>)).Where(m1 => m1.NSelect == true).ToList();
+                List<getSettlementMaster> SelectExchange = (leExchBookType.ItemsSource as List<getSettlementMaster>).Where(m1 => m1.NSelect == true).ToList();
                 loWebSrv = ServiceFactory.CreateDayToDayClient();
                 loWebSrv.CheckSettleLockCompleted += new EventHandler<DayToDayProxy.CheckSettleLockCompletedEventArgs>(loWebSrv_CheckSettleLockCompleted);
                 loWebSrv.CheckSettleLockAsync(SelectExchange, null);
@@ -770,11 +770,11 @@ namespace FenraTo.DayToDay.DematShInOutward
                         leExchBookType.IsReadOnly = false;
                         Dispatcher.BeginInvoke(new Action(() => { leExchBookType.Focus(); }));
                         dtFrom.DateTime = dtTransDt.DateTime;
-                        dtTo.DateTime = ((List<getSettlementMaster>)(leExchBookType.ItemsSource as List<getSettlementMaster>)).Where(m1 => m1.NSelect == true).Select(m1 => m1.PAYOUT_DATE_S).ToList().Max();
+                        dtTo.DateTime = (leExchBookType.ItemsSource as List<getSettlementMaster>).Where(m1 => m1.NSelect == true).Select(m1 => m1.PAYOUT_DATE_S).ToList().Max();
                         if (OptionTyp.Equals("brshphysic127"))
                         {
                             dtFromDate.DateTime = dtTransDt.DateTime;
-                            dtToDate.DateTime = ((List<getSettlementMaster>)(leExchBookType.ItemsSource as List<getSettlementMaster>)).Where(m1 => m1.NSelect == true).Select(m1 => m1.PAYOUT_DATE_S).ToList().Max();
+                            dtToDate.DateTime = (leExchBookType.ItemsSource as List<getSettlementMaster>).Where(m1 => m1.NSelect == true).Select(m1 => m1.PAYOUT_DATE_S).ToList().Max();
                         }
                     }
                 }

@@ -571,16 +571,16 @@ namespace FenraTo.DayToDay.DematShInOutward
                 {
                     this.gridAllocateDetails.View.ShowEditor();
                     // A close with nothing selected returns false and leaves the row unchanged.
-                    if (((ListBoxEdit)lcListBox).EditValue == null)
+                    if (lcListBox.EditValue == null)
                     {
                         return false;
                     }
                     // The selected entry writes DP code, DP ID and the depository into the focused
                     // row. The depository is NSDL for IDs starting with "IN" and CDSL otherwise.
-                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPCode = ((Model.CLDetMasterSC)((ListBoxEdit)lcListBox).SelectedItem).DPCode;
-                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPID = ((Model.CLDetMasterSC)((ListBoxEdit)lcListBox).SelectedItem).DPID;
+                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPCode = ((Model.CLDetMasterSC)lcListBox.SelectedItem).DPCode;
+                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].CDPID = ((Model.CLDetMasterSC)lcListBox.SelectedItem).DPID;
 
-                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].gvnDepository = ((Model.CLDetMasterSC)((ListBoxEdit)lcListBox).SelectedItem).DPID.StartsWith("IN") ? "NSDL" : "CDSL";
+                    listallocategrid[gridAllocateDetails.View.FocusedRowHandle].gvnDepository = ((Model.CLDetMasterSC)lcListBox.SelectedItem).DPID.StartsWith("IN") ? "NSDL" : "CDSL";
                     // Editing then continues at column index 6.
                     this.gridAllocateDetails.CurrentColumn = gridAllocateDetails.Columns[6];
                     this.gridAllocateDetails.View.ShowEditor();

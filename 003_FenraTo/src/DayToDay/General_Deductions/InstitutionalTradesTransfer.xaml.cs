@@ -1395,12 +1395,12 @@ namespace FenraTo.DayToDay.General_Deductions
                         return;
                     }
                     tnBrokpercont = 0;
-                    lnfocusedrowhandle = ((GridControl)grConClientCumulative).View.FocusedRowHandle;
+                    lnfocusedrowhandle = grConClientCumulative.View.FocusedRowHandle;
                     marketrate = 0;
                     actualbrokpervalue = 0;
                     brokerage = 0;
 
-                    OrderTradeDet loOrdDet = ((GridControl)grConClientCumulative).GetRow(lnfocusedrowhandle) as OrderTradeDet;
+                    OrderTradeDet loOrdDet = grConClientCumulative.GetRow(lnfocusedrowhandle) as OrderTradeDet;
                     qty = Convert.ToInt32(loOrdDet.Quantity);
                     marketrate = loOrdDet.Marketrate;
                     // This is the brokerage as a percentage of the trade value, reduced by 0.0001.

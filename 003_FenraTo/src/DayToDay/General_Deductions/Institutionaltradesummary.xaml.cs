@@ -300,7 +300,7 @@ namespace FenraTo.DayToDay.General_Deductions
                             // and the contract value is "0".
                             if (loInst.icTurnbrok.Equals("Y") && loInst.icContract.Equals("0"))
                             {
-                                ErrorWindow.Result ldResult = (ErrorWindow.Result)MessageHelper.Show("Do you want to Update Turnover Brokerage? ", "", MsgBoxBtnType.YesNo);
+                                ErrorWindow.Result ldResult = MessageHelper.Show("Do you want to Update Turnover Brokerage? ", "", MsgBoxBtnType.YesNo);
                                 if (ldResult == ErrorWindow.Result.Yes)
                                 {
                                     StartLoadingPanel("Processing");
@@ -342,7 +342,7 @@ namespace FenraTo.DayToDay.General_Deductions
                             break;
                         case Key.F12:
                             lbFunctionkey = true;
-                            ErrorWindow.Result ErrResult = (ErrorWindow.Result)MessageHelper.Show("Do you want to Restore Market Rate? ", "", MsgBoxBtnType.YesNo);
+                            ErrorWindow.Result ErrResult = MessageHelper.Show("Do you want to Restore Market Rate? ", "", MsgBoxBtnType.YesNo);
                             if (ErrResult == ErrorWindow.Result.Yes) //use Case for to retore market rate.
                             {
                                 StartLoadingPanel("Processing");

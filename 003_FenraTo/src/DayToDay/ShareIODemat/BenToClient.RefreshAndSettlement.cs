@@ -46,7 +46,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         _Grossl = (List<GrossNotionalDel>)this.grBenToClientBranch.ItemsSource;
                         foreach (var _Gross in _Grossl.Where(p => p._SEL == true))
                         {
-                            _Gross.NQUANTITYGIVEN = ((BenToClientSC)_BentoCl).PERMITQTY;
+                            _Gross.NQUANTITYGIVEN = _BentoCl.PERMITQTY;
                         }
 
                         grBenToClientBranch.RefreshData();
@@ -81,7 +81,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         _modDematdelReq = (List<modDematdelReq>)this.grBenToClientBranch.ItemsSource;
                         foreach (var _MDDR in _modDematdelReq.Where(p => p._SEL == true))
                         {
-                            _MDDR.NQUANTITYGIVEN = ((BenToClientSC)_BentoCl).PERMITQTY;
+                            _MDDR.NQUANTITYGIVEN = _BentoCl.PERMITQTY;
                         }
 
                         grBenToClientBranch.RefreshData();

@@ -354,7 +354,7 @@ namespace FenraTo.DayToDay.General_Deductions.HoldingTransaction
         {
             if (completedWork)
             {
-                Model.getClientlisttable itemsource = ((DevExpress.Xpf.Grid.TableView)search.TableView).DataControl.SelectedItem as Model.getClientlisttable;
+                Model.getClientlisttable itemsource = search.TableView.DataControl.SelectedItem as Model.getClientlisttable;
 
                 if (itemsource != null)
                 {
