@@ -218,10 +218,10 @@ namespace FenraTo.Import
                     tcSeries = (leSeries.SelectedItem as Model.getSeriesmaster).SERIESCODE;
                     tcBankcode = ((TextEdit)mylookupBankCode).Text;
                     tcExchange = ((TextEdit)ccboExchange).Text;
-                    tcNarration1 = ((TextEdit)ctxtNarration1).Text;
-                    tcNarration2 = ((TextEdit)ctxtNarration2).Text;
-                    tcNarration3 = ((TextEdit)ctxtNarration3).Text;
-                    tcNarration4 = ((TextEdit)ctxtNarration4).Text;
+                    tcNarration1 = ctxtNarration1.Text;
+                    tcNarration2 = ctxtNarration2.Text;
+                    tcNarration3 = ctxtNarration3.Text;
+                    tcNarration4 = ctxtNarration4.Text;
                     tcFiletype = ((TextEdit)cboFileType).Text;
                     // The file type picks the selection mode: "Now" gives 2, "DION" gives 3, and
                     // any other text gives 1.
