@@ -121,7 +121,7 @@ namespace FenraTo.SystemSupport
                 }
             });
 
-            ((DevExpress.Xpf.Grid.GridControl)datagrid).ItemsSource = _SettingOptions;
+            datagrid.ItemsSource = _SettingOptions;
             // All boxes are checked after the handlers are attached and the rows exist, so each
             // Checked event moves its row from "Not Selected" to "Pending..." at start-up.
             chkEmail.IsChecked = chkWCFDuplexService.IsChecked = chkFtpPath.IsChecked = chkAppDependencies.IsChecked = chkPortNo.IsChecked = chkWCFSebi.IsChecked = true;

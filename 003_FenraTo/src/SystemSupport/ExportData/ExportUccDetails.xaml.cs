@@ -316,14 +316,14 @@ namespace FenraTo.SystemSupport.ExportData
             }
         }
         void ctxtFromClient_SearchClicked(object sender, AppControls.SimpleSearchEditArgs e)
-            {if((bool)ctxtFromClient.IsEnabled ){lbStartClientcode = true;}
+            {if(ctxtFromClient.IsEnabled ){lbStartClientcode = true;}
                 Searchrecord();
             }
 
       
         void ctxtEndClient_SearchClicked(object sender, AppControls.SimpleSearchEditArgs e)
         {
-            if( (bool)ctxtEndClient.IsEnabled){lbStartClientcode = false;}
+            if( ctxtEndClient.IsEnabled){lbStartClientcode = false;}
             Searchrecord();
         }
         void btnBasic_Clearclick()

@@ -338,7 +338,7 @@ namespace FenraTo.SystemSupport.ExportData
                 }
                 else
                 {
-                    var ans = MessageHelper.Show("Do you want to calculate the Actual Position", "Actual Position", (MsgBoxBtnType)MsgBoxBtnType.YesNo);
+                    var ans = MessageHelper.Show("Do you want to calculate the Actual Position", "Actual Position", MsgBoxBtnType.YesNo);
                     if (ans == ErrorWindow.Result.Yes)
                         globalposmargincalc();
                 }
@@ -347,7 +347,7 @@ namespace FenraTo.SystemSupport.ExportData
 
         private bool CommandSaveSetting()
         {
-            var ans = MessageHelper.Show("Do you want to Save ?", "", (MsgBoxBtnType)MsgBoxBtnType.YesNo);
+            var ans = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.YesNo);
             if (ans == ErrorWindow.Result.Yes)
             {
                 IsLoading = true;

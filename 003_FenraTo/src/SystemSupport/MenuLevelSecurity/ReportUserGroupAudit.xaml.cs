@@ -1340,35 +1340,35 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
         {
             if (tcOptionName == "brusreport2156")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"User List Report";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "User List Report";
             }
             else if (tcOptionName == "brusreport2157")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"User Group Profile";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "User Group Profile";
             }
             else if (tcOptionName == "brusreport2161")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"User Profile Audit";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "User Profile Audit";
             }
             else if (tcOptionName == "brusreport2158")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"User Oracle Audit";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "User Oracle Audit";
             }
             else if (tcOptionName == "brusreport2160")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"User Audit Report";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "User Audit Report";
             }
             else if (tcOptionName == "brusreport2162")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"User Audit Group Profile";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "User Audit Group Profile";
             }
             else if (tcOptionName == "brusreport2164")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"User Log-On Report";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "User Log-On Report";
             }
             else if (tcOptionName == "brclistats1699")
             {
-                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = (string)"Device Wise Turnover";
+                (TabControl.Items[0] as DevExpress.Xpf.Core.DXTabItem).Header = "Device Wise Turnover";
             }
         }
 

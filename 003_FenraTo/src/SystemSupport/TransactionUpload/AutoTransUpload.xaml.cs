@@ -1583,7 +1583,7 @@ namespace FenraTo.SystemSupport.TransactionUpload
             try
             {
                 string lcWhere = string.Empty;
-                string lcStr = ((global::System.Windows.Controls.ContentControl)((object)sender)).Content.ToString();
+                string lcStr = ((global::System.Windows.Controls.ContentControl)sender).Content.ToString();
                 if (lcStr != "Refresh" & lcStr != "Confirm")
                 {
                     if (lcStr == "All")
