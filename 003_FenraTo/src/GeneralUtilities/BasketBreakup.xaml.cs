@@ -295,9 +295,9 @@ namespace FenraTo.GeneralUtilities
 
             grdBasketBreakup.SetCellValue(lnRowhandle, grdBasketBreakup.Columns["CSAUDATYPE"], string.Empty);
             // The numeric cells are set to an int zero.
-            grdBasketBreakup.SetCellValue(lnRowhandle, grdBasketBreakup.Columns["NPRODUCTCODE"], (int)0);
-            grdBasketBreakup.SetCellValue(lnRowhandle, grdBasketBreakup.Columns["NFINALRATE"], (int)0);
-            grdBasketBreakup.SetCellValue(lnRowhandle, grdBasketBreakup.Columns["NBROKPERCONTRACT"], (int)0);
+            grdBasketBreakup.SetCellValue(lnRowhandle, grdBasketBreakup.Columns["NPRODUCTCODE"], 0);
+            grdBasketBreakup.SetCellValue(lnRowhandle, grdBasketBreakup.Columns["NFINALRATE"], 0);
+            grdBasketBreakup.SetCellValue(lnRowhandle, grdBasketBreakup.Columns["NBROKPERCONTRACT"], 0);
             // Pending edits are committed so the new values reach the bound item before further
             // processing.
             vwBasketBreakupPos.CommitEditing();

@@ -360,7 +360,7 @@ namespace FenraTo.GeneralUtilities
 
                     if (strOptionName == "Birth Date SMS")
                     {
-                        ccboFirmnumber.EditValue = (object)CurrentCompany.Firmnumber;
+                        ccboFirmnumber.EditValue = CurrentCompany.Firmnumber;
                     }
 
                 }

@@ -215,10 +215,10 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                     List<Model.SCBeneficiaryIDMap> lstDp = DeCompressor.Execute<List<Model.SCBeneficiaryIDMap>>(lstContainer[2].ListItem, string.Empty);
                     if (lstDp.Count > 0)
                     {
-                        ((LookUpEdit)leDpDetails).ItemsSource = lstDp;
-                        ((LookUpEdit)leDpDetails).DisplayMember = "DPID";
-                        ((LookUpEdit)leDpDetails).ValueMember = "DPCode";
-                        ((LookUpEdit)leDpDetails).SelectedIndex = 0;
+                        leDpDetails.ItemsSource = lstDp;
+                        leDpDetails.DisplayMember = "DPID";
+                        leDpDetails.ValueMember = "DPCode";
+                        leDpDetails.SelectedIndex = 0;
                     }
                     else
                     {
@@ -240,7 +240,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         private void leDpDetails_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
             Model.SCBeneficiaryIDMap lcdp = leDpDetails.SelectedItem as Model.SCBeneficiaryIDMap;
-            ((TextEdit)ctxtDPCode).Text = lcdp != null ? lcdp.DPCode : String.Empty;
+            ctxtDPCode.Text = lcdp != null ? lcdp.DPCode : String.Empty;
                
         }
                 #region IBaseControl Members

@@ -51,7 +51,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             getTabHeading("PageHeader");
             InitializeComponent();
             IsLoading = true;
-            _CurrActionControl = (ActionControl)btnbasic;
+            _CurrActionControl = btnbasic;
             this.prgrBar.StyleSettings = new ProgressBarMarqueeStyleSettings();
 
             Actionfunction();

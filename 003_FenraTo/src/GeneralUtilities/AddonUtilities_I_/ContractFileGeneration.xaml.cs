@@ -1162,7 +1162,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                 IsLoading = false;
                 if (DeCompressor.ErrorHandle(e.Error))
                 {
-                    DuplexStatusByte _status = (DuplexStatusByte)e.ReportStatusn;
+                    DuplexStatusByte _status = e.ReportStatusn;
                     List<DuplexStatus> lstStatus = (List<DuplexStatus>)Serialization.Server.Deserialize(_status.ClientDetails);
                     if (mlist != null && mlist.Count > 0)
                     {
@@ -1240,7 +1240,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             try
             {
                 StartLoadingPanel("Loading");
-                Model.ReportStatusByre _status = (Model.ReportStatusByre)e.ReportStatusn;
+                Model.ReportStatusByre _status = e.ReportStatusn;
                 List<ReportStatus> lst = (List<ReportStatus>)Serialization.Server.Deserialize(_status.ClientDetails);
                 foreach (var item in lst)  //clientcontractstatus
                 {

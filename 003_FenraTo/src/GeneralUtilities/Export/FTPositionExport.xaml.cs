@@ -310,9 +310,9 @@ namespace FenraTo.GeneralUtilities.Export
 					version = "3.0.44-M"
 				});
 				this.liIgnorProd.Visibility = Visibility.Visible;
-				this.layOptExp.Label = (object)"Option Writer";
-				this.liDealerMaster.Label = (object)"Implement Dealer";
-				this.liExchangeSelection.Label = (object)"Dealer Exchange";
+				this.layOptExp.Label = "Option Writer";
+				this.liDealerMaster.Label = "Implement Dealer";
+				this.liExchangeSelection.Label = "Dealer Exchange";
 				this._loadedForm = "Equate";
 			}
 			else if (this.Option == "brOmnesys1849" || this.Option == "brNOWFrontEn2451")
@@ -374,7 +374,7 @@ namespace FenraTo.GeneralUtilities.Export
 					{
 						version = "SP16"
 					});
-					this.lytExHead.Label = (object)"Transaction Date";
+					this.lytExHead.Label = "Transaction Date";
 					this.lytExch1.Visibility = Visibility.Visible;
 					this.lyBooktype.Visibility = Visibility.Visible;
 					this.lytSelCrt.Visibility = Visibility.Visible;
@@ -413,7 +413,7 @@ namespace FenraTo.GeneralUtilities.Export
 					});
 					this.cboSelectionCriteria.DisplayMember = "Criteria";
 					this.cboSelectionCriteria.ValueMember = "Criteria";
-					this.cboSelectionCriteria.ItemsSource = (object)this.SelCri;
+					this.cboSelectionCriteria.ItemsSource = this.SelCri;
 					this.cbProductCategory.Width = 150.0;
 				}
 				else
@@ -427,7 +427,7 @@ namespace FenraTo.GeneralUtilities.Export
 						version = "4.3"
 					});
 				}
-				this.lytDetailTab.Header = (object)"SEBI MTF Position";
+				this.lytDetailTab.Header = "SEBI MTF Position";
 			}
 			else if (this.Option == "br_4qt12dtru2912" || this.Option == "brexrupee2925")
 			{
@@ -467,8 +467,8 @@ namespace FenraTo.GeneralUtilities.Export
 			// For the two SEBI MTF options cboExportDataFor is hidden and unbound, and
 			// AssignParameters sends an empty value for them, so it is never read.
 			if (this.Option != "brAsianCERCF2684" && this.Option != "brOmnesys2690")
-				this.cboExportDataFor.ItemsSource = (object)this.mExportData;
-			this.cboVersionControl.ItemsSource = (object)this.mVersion;
+				this.cboExportDataFor.ItemsSource = this.mExportData;
+			this.cboVersionControl.ItemsSource = this.mVersion;
 			this.mExposer = new List<WriterExposure>()
 			{
 				new WriterExposure()
@@ -523,7 +523,7 @@ namespace FenraTo.GeneralUtilities.Export
 				{
 					exposer = "Asian Cost"
 				});
-			this.cboWriterExposer.ItemsSource = (object)this.mExposer;
+			this.cboWriterExposer.ItemsSource = this.mExposer;
 			// Each action callback returns true whether or not the export found data. The outcome
 			// is reported through message boxes instead.
 			this.actionCtrl.ExportFunc = new System.Func<bool>(() => {
@@ -541,7 +541,7 @@ namespace FenraTo.GeneralUtilities.Export
 			if (this.Option == "brftmenu1126" || this.Option == "brValteToFro2177" || (this.Option == "brAsianCERCF1283" || this.Option == "brOmnesys1849") || this.Option == "brNOWFrontEn2451")
 			{
 				this.liIgnorProd.Visibility = Visibility.Visible;
-				this.liIgnorProd.Label = (object)"Common Internet Dealer";
+				this.liIgnorProd.Label = "Common Internet Dealer";
 				if (this.Option == "brftmenu1126")
 				{
 					this.lyRBIRefDt.Visibility = Visibility.Visible;
@@ -590,22 +590,22 @@ namespace FenraTo.GeneralUtilities.Export
 			if (this.Option == "brAsianCERCF2684" || this.Option == "brOmnesys2690")
 			{
 				this.tabItem = new DXTabItem();
-				this.tabItem.Header = (object)"BSE";
+				this.tabItem.Header = "BSE";
 				this.tabItem.ContentTemplate = this.Resources["gridSEBIMTFPosition"] as DataTemplate;
 				this.dxTabExchangeCtrl.Items.Add((object)this.tabItem);
 				this.tabItem = new DXTabItem();
-				this.tabItem.Header = (object)"NSE";
+				this.tabItem.Header = "NSE";
 				this.tabItem.ContentTemplate = this.Resources["gridSEBIMTFPosition22"] as DataTemplate;
 				this.dxTabExchangeCtrl.Items.Add((object)this.tabItem);
 			}
 			else
 			{
 				this.tabItem = new DXTabItem();
-				this.tabItem.Header = (object)"Exchange - Actual Position";
+				this.tabItem.Header = "Exchange - Actual Position";
 				this.tabItem.ContentTemplate = this.Resources["gridTemplate"] as DataTemplate;
 				this.dxTabExchangeCtrl.Items.Add((object)this.tabItem);
 				this.tabItem = new DXTabItem();
-				this.tabItem.Header = (object)"Exchange - Exported Position";
+				this.tabItem.Header = "Exchange - Exported Position";
 				this.tabItem.ContentTemplate = this.Resources["gridTemplateExport"] as DataTemplate;
 				this.dxTabExchangeCtrl.Items.Add((object)this.tabItem);
 			}
@@ -620,7 +620,7 @@ namespace FenraTo.GeneralUtilities.Export
 		{
 			if (this.Option != "brftmenu2706")
 			{
-				System.Collections.Generic.List<object> list = Enumerable.ToList<object>(Enumerable.OfType<object>((System.Collections.IEnumerable)((ComboBoxEdit)this.cboExchange).SelectedItems));
+				System.Collections.Generic.List<object> list = Enumerable.ToList<object>(Enumerable.OfType<object>((System.Collections.IEnumerable)this.cboExchange.SelectedItems));
 				foreach (object obj in list)
 				{
 					getExchangemaster exchangeItem = obj as getExchangemaster;
@@ -713,18 +713,18 @@ namespace FenraTo.GeneralUtilities.Export
 				// template is set again. Resetting Source to null first makes the
 				// CollectionViewSource raise a change even when the same list is assigned.
 				newSelectedItem.ContentTemplate = (DataTemplate)null;
-				newSelectedItem.Content = (object)null;
+				newSelectedItem.Content = null;
 				if (((object)newSelectedItem.Header).ToString().Contains("BSE"))
 				{
 					newSelectedItem.ContentTemplate = this.Resources["gridSEBIMTFPosition"] as DataTemplate;
-					(this.Resources["exportViewSource"] as CollectionViewSource).Source = (object)null;
-					(this.Resources["exportViewSource"] as CollectionViewSource).Source = (object)this.mBSEData;
+					(this.Resources["exportViewSource"] as CollectionViewSource).Source = null;
+					(this.Resources["exportViewSource"] as CollectionViewSource).Source = this.mBSEData;
 				}
 				if (((object)newSelectedItem.Header).ToString().Contains("NSE"))
 				{
 					newSelectedItem.ContentTemplate = this.Resources["gridSEBIMTFPosition22"] as DataTemplate;
-					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = (object)null;
-					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = (object)this.mNSEData;
+					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = null;
+					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = this.mNSEData;
 				}
 			}
 			else
@@ -736,7 +736,7 @@ namespace FenraTo.GeneralUtilities.Export
 				if (newSelectedItem == null)
 					return;
 				newSelectedItem.ContentTemplate = (DataTemplate)null;
-				newSelectedItem.Content = (object)null;
+				newSelectedItem.Content = null;
 				// The "Exported Position" tab is shown through gridTemplate and exportViewSource,
 				// and the "Actual Position" tab through gridTemplateExport and
 				// exportViewSourceGrid. The template names are crossed relative to the tab names,
@@ -748,15 +748,15 @@ namespace FenraTo.GeneralUtilities.Export
 					// real tabs, because the early return covers the blank placeholders only while
 					// the dictionary is empty.
 					this.mPositionExport = this.dictPositionExport[((object)newSelectedItem.Header).ToString()];
-					(this.Resources["exportViewSource"] as CollectionViewSource).Source = (object)null;
-					(this.Resources["exportViewSource"] as CollectionViewSource).Source = (object)this.mPositionExport;
+					(this.Resources["exportViewSource"] as CollectionViewSource).Source = null;
+					(this.Resources["exportViewSource"] as CollectionViewSource).Source = this.mPositionExport;
 				}
 				if (((object)newSelectedItem.Header).ToString().Contains("Actual Position"))
 				{
 					newSelectedItem.ContentTemplate = this.Resources["gridTemplateExport"] as DataTemplate;
 					this.mPositionExportGrid = this.dictPositionExportGrid[((object)newSelectedItem.Header).ToString()];
-					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = (object)null;
-					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = (object)this.mPositionExportGrid;
+					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = null;
+					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = this.mPositionExportGrid;
 				}
 			}
 		}
@@ -917,7 +917,7 @@ namespace FenraTo.GeneralUtilities.Export
 					this.sRepHdr = "MTF Position File for the Financial Year : " + CurrentCompany.FinancialYear + "|Date : " + this.dteTranDate.DateTime.ToString("dd/MM/yyyy");
 					this.lcColorField = "CCLINAME";
 					this.lcColor = "Cyan";
-					this.lcStr = TalteTra.ExportToExcel.ExportDataGrid((GridControl)this.grMTFResult, this.fileName, "FTPosition", this.sRepHdr, CurrentCompany.Telnofen, this.lcColorField, this.lcColor, AppResources.XLVersion, 0, (System.Windows.Controls.Control)null);
+					this.lcStr = TalteTra.ExportToExcel.ExportDataGrid(this.grMTFResult, this.fileName, "FTPosition", this.sRepHdr, CurrentCompany.Telnofen, this.lcColorField, this.lcColor, AppResources.XLVersion, 0, (System.Windows.Controls.Control)null);
 					if (this.lcStr != "")
 					{
 						// The helper's result text carries the prefixes "99~" or "01~", which are
@@ -944,7 +944,7 @@ namespace FenraTo.GeneralUtilities.Export
 				DataTemplate dataTemplate = ((DXTabItem)this.dxTabExchangeCtrl.SelectedTabItem).ContentTemplate;
 				UIElement uIElement = dataTemplate.LoadContent() as UIElement;
 				GridControl gridControl = ControlFinder.FindControlByType<GridControl>((DependencyObject)uIElement);
-				gridControl.ItemsSource = (object)null;
+				gridControl.ItemsSource = null;
 				if (this.exchange.Contains("Exported Position"))
 				{
 					// The view source is cast back to its list type. If the selected tab holds
@@ -973,7 +973,7 @@ namespace FenraTo.GeneralUtilities.Export
 					this.sRepHdr = "FT Position File for the Financial Year : " + CurrentCompany.FinancialYear + "|Exchange : " + this.exchange + "|Date : " + this.dteTranDate.DateTime.ToString("dd/MM/yyyy");
 					this.lcColorField = "CCLINAME";
 					this.lcColor = "Cyan";
-					this.lcStr = TalteTra.ExportToExcel.ExportDataGrid((GridControl)gridControl, this.fileName, "FTPosition", this.sRepHdr, CurrentCompany.Telnofen, this.lcColorField, this.lcColor, AppResources.XLVersion, 0, (System.Windows.Controls.Control)null);
+					this.lcStr = TalteTra.ExportToExcel.ExportDataGrid(gridControl, this.fileName, "FTPosition", this.sRepHdr, CurrentCompany.Telnofen, this.lcColorField, this.lcColor, AppResources.XLVersion, 0, (System.Windows.Controls.Control)null);
 					if (this.lcStr != "")
 					{
 						MessageHelper.Show(this.lcStr.Replace("99~", "").Replace("01~", ""), "Excel Generated");
@@ -1011,20 +1011,20 @@ namespace FenraTo.GeneralUtilities.Export
 				this.ListExchangeMst = DeCompressor.Execute<List<getExchangemaster>>(this.mListContainer[0].ListItem, string.Empty);
 				this.ListProductMst = DeCompressor.Execute<List<GetProductMaster>>(this.mListContainer[1].ListItem, string.Empty);
 				this.lcBookType = DeCompressor.Execute<List<Booktype>>(this.mListContainer[2].ListItem, string.Empty);
-				this.cboExchange.ItemsSource = (object)this.ListExchangeMst;
+				this.cboExchange.ItemsSource = this.ListExchangeMst;
 				if (this.Option == "brAsianCERCF2684" || this.Option == "brOmnesys2690" || this.Option == "brftmenu2706")
 				{
 					this.cbProductCategory.ValueMember = "CPRODUCTDESCRIPTION";
 					this.cbProductCategory.DisplayMember = "CPRODUCTDESCRIPTION";
-					this.cbProductCategory.ItemsSource = (object)this.ListProductMst;
+					this.cbProductCategory.ItemsSource = this.ListProductMst;
 					this.cbProductCategory.SelectedIndex = 0;
 					if (this.Option == "brftmenu2706")
 					{
-						this.cboExchange1.ItemsSource = (object)this.ListExchangeMst;
+						this.cboExchange1.ItemsSource = this.ListExchangeMst;
 						this.cboExchange1.SelectedIndex = 0;
 						// Book types start out filtered to the first exchange, comparing trimmed
 						// codes, to match cboExchange1 being set to index 0 just above.
-						this.cboBooktype.ItemsSource = (object)Enumerable.ToList<Booktype>(Enumerable.Where<Booktype>(this.lcBookType, (Booktype x) => x.Code.Trim() == this.ListExchangeMst[0].CODE.Trim()));
+						this.cboBooktype.ItemsSource = Enumerable.ToList<Booktype>(Enumerable.Where<Booktype>(this.lcBookType, (Booktype x) => x.Code.Trim() == this.ListExchangeMst[0].CODE.Trim()));
 						this.cboBooktype.DisplayMember = "BookType";
 						this.cboBooktype.ValueMember = "BookType";
 						this.cboBooktype.SelectedIndex = 0;
@@ -1033,7 +1033,7 @@ namespace FenraTo.GeneralUtilities.Export
 						this.cboExchange1.SelectedIndexChanged += new RoutedEventHandler(this.cboExchange_SelectedIndexChanged);
 					}
 					else
-						((ComboBoxEdit)this.cboExchange).SelectAllItems();
+						this.cboExchange.SelectAllItems();
 				}
 				this.cboExchange.Focus();
 			}
@@ -1045,7 +1045,7 @@ namespace FenraTo.GeneralUtilities.Export
 				return;
 			// Book types are re-filtered whenever the single exchange changes. The book type
 			// selection is not reset here.
-			this.cboBooktype.ItemsSource = (object)Enumerable.ToList<Booktype>(Enumerable.Where<Booktype>(this.lcBookType, (Booktype x) => x.Code.Trim() == (this.cboExchange1.SelectedItem as getExchangemaster).CODE.Trim()));
+			this.cboBooktype.ItemsSource = Enumerable.ToList<Booktype>(Enumerable.Where<Booktype>(this.lcBookType, (Booktype x) => x.Code.Trim() == (this.cboExchange1.SelectedItem as getExchangemaster).CODE.Trim()));
 		}
 
 		private void webSrv_FtderivativespositionCompleted(object sender, FtderivativespositionCompletedEventArgs e)
@@ -1101,15 +1101,15 @@ namespace FenraTo.GeneralUtilities.Export
 						// the tabs room.
 						this.mainGroupBox.IsCollapsed = true;
 						DXTabItem tabItem1 = this.getTabItem();
-						tabItem1.Header = (object)(exportedPositions[0].EXCHANGE + " - Actual Position");
+						tabItem1.Header = (exportedPositions[0].EXCHANGE + " - Actual Position");
 						this.dxTabExchangeCtrl.Items.Add((object)tabItem1);
 						DXTabItem tabItem2 = this.getTabItem();
-						tabItem2.Header = (object)(exportedPositions[0].EXCHANGE + " - Exported Position");
+						tabItem2.Header = (exportedPositions[0].EXCHANGE + " - Exported Position");
 						this.dxTabExchangeCtrl.Items.Add((object)tabItem2);
 					}
 				}
-				((GridControl)this.grExportResult).ItemsSource = (object)null;
-				((GridControl)this.grExportResult).ItemsSource = (object)exportStatusList;
+				this.grExportResult.ItemsSource = null;
+				this.grExportResult.ItemsSource = exportStatusList;
 				if (zipFile != null)
 				{
 					// When the service returns no vSingleFile, the whole zip is offered for
@@ -1133,7 +1133,7 @@ namespace FenraTo.GeneralUtilities.Export
 								// pop-up.
 								if (nullable.GetValueOrDefault() && nullable.HasValue)
 								{
-									BinaryWriter binaryWriter = new BinaryWriter((Stream)this.objSFD.OpenFile());
+									BinaryWriter binaryWriter = new BinaryWriter(this.objSFD.OpenFile());
 									binaryWriter.Write(zipFile.ZipStream);
 									binaryWriter.Close();
 									AppControls.ErrorWindow.Result result1 = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.Ok);
@@ -1184,7 +1184,7 @@ namespace FenraTo.GeneralUtilities.Export
 							bool? nullable = this.objSFD.ShowDialog();
 							if (nullable.GetValueOrDefault() && nullable.HasValue)
 							{
-								StreamWriter streamWriter = new StreamWriter((Stream)this.objSFD.OpenFile());
+								StreamWriter streamWriter = new StreamWriter(this.objSFD.OpenFile());
 								streamWriter.Write(streamReader.ReadToEnd());
 								streamWriter.Close();
 								AppControls.ErrorWindow.Result result1 = MessageHelper.Show("Files Download successfully", "Download Completed", MsgBoxBtnType.Ok);
@@ -1204,8 +1204,8 @@ namespace FenraTo.GeneralUtilities.Export
 			if (this.dxTabExchangeCtrl.Items.Count == 0)
 			{
 				this.createBlankGrid();
-				(this.Resources["exportViewSource"] as CollectionViewSource).Source = (object)null;
-				(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = (object)null;
+				(this.Resources["exportViewSource"] as CollectionViewSource).Source = null;
+				(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = null;
 			}
 		}
 
@@ -1237,7 +1237,7 @@ namespace FenraTo.GeneralUtilities.Export
 						}
 						else
 						{
-							((GridControl)this.grMTFResult).ItemsSource = (this.mPositionMTFExport);
+							this.grMTFResult.ItemsSource = (this.mPositionMTFExport);
 						}
 					}
 					if (zipFile != null)
@@ -1263,7 +1263,7 @@ namespace FenraTo.GeneralUtilities.Export
 								bool? nullable = this.objSFD.ShowDialog();
 								if (nullable.GetValueOrDefault() && nullable.HasValue)
 								{
-									StreamWriter streamWriter = new StreamWriter((Stream)this.objSFD.OpenFile());
+									StreamWriter streamWriter = new StreamWriter(this.objSFD.OpenFile());
 									streamWriter.Write(streamReader.ReadToEnd());
 									streamWriter.Close();
 									AppControls.ErrorWindow.Result saveResult = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.Ok);
@@ -1319,12 +1319,12 @@ namespace FenraTo.GeneralUtilities.Export
 							// The tab header is the bare exchange name.
 							// dxTabExchangeCtrl_SelectionChanged picks the BSE or NSE template by
 							// checking whether the header contains those strings.
-							this.tabItem.Header = (object)this.mPositionExport22[0].EXCHANGE;
+							this.tabItem.Header = this.mPositionExport22[0].EXCHANGE;
 							this.dxTabExchangeCtrl.Items.Add((object)this.tabItem);
 						}
 					}
-					((GridControl)this.grExportResult).ItemsSource = (object)null;
-					((GridControl)this.grExportResult).ItemsSource = (object)exportStatusList;
+					this.grExportResult.ItemsSource = null;
+					this.grExportResult.ItemsSource = exportStatusList;
 					if (zipFile != null)
 					{
 						if (e.vSingleFile == null)
@@ -1342,7 +1342,7 @@ namespace FenraTo.GeneralUtilities.Export
 									bool? nullable = this.objSFD.ShowDialog();
 									if (nullable.GetValueOrDefault() && nullable.HasValue)
 									{
-										BinaryWriter binaryWriter = new BinaryWriter((Stream)this.objSFD.OpenFile());
+										BinaryWriter binaryWriter = new BinaryWriter(this.objSFD.OpenFile());
 										binaryWriter.Write(zipFile.ZipStream);
 										binaryWriter.Close();
 										AppControls.ErrorWindow.Result saveResult = MessageHelper.Show("Files saved successfully", "Saved Completed", MsgBoxBtnType.OkCancel);
@@ -1383,7 +1383,7 @@ namespace FenraTo.GeneralUtilities.Export
 								bool? nullable = this.objSFD.ShowDialog();
 								if (nullable.GetValueOrDefault() && nullable.HasValue)
 								{
-									StreamWriter streamWriter = new StreamWriter((Stream)this.objSFD.OpenFile());
+									StreamWriter streamWriter = new StreamWriter(this.objSFD.OpenFile());
 									streamWriter.Write(streamReader.ReadToEnd());
 									streamWriter.Close();
 									AppControls.ErrorWindow.Result downloadResult = MessageHelper.Show("Files Download successfully", "Download Completed", MsgBoxBtnType.Ok);
@@ -1402,8 +1402,8 @@ namespace FenraTo.GeneralUtilities.Export
 			if (this.dxTabExchangeCtrl.Items.Count == 0)
 			{
 				this.createBlankGrid();
-				(this.Resources["exportViewSource"] as CollectionViewSource).Source = (object)null;
-				(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = (object)null;
+				(this.Resources["exportViewSource"] as CollectionViewSource).Source = null;
+				(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = null;
 			}
 		}
 
@@ -1480,13 +1480,13 @@ namespace FenraTo.GeneralUtilities.Export
 			this.lcColorField = (string)null;
 			this.lcColor = (string)null;
 			this.lcStr = (string)null;
-			this.cboExportDataFor.ItemsSource = (object)null;
-			this.cboVersionControl.ItemsSource = (object)null;
-			this.cboWriterExposer.ItemsSource = (object)null;
-			this.cboExchange.ItemsSource = (object)null;
-			this.cbProductCategory.ItemsSource = (object)null;
-			((GridControl)this.grExportResult).ItemsSource = (object)null;
-			this.cboBooktype.ItemsSource = (object)null;
+			this.cboExportDataFor.ItemsSource = null;
+			this.cboVersionControl.ItemsSource = null;
+			this.cboWriterExposer.ItemsSource = null;
+			this.cboExchange.ItemsSource = null;
+			this.cbProductCategory.ItemsSource = null;
+			this.grExportResult.ItemsSource = null;
+			this.cboBooktype.ItemsSource = null;
 			this.mPositionExport = (List<ModFTPositionExport>)null;
 			this.mPositionExportGrid = (List<FTPositionExportGrid>)null;
 			this.mPositionExport22 = (List<ModSEBIMFTPosition>)null;
@@ -1508,9 +1508,9 @@ namespace FenraTo.GeneralUtilities.Export
 			if (this.Option != "brAsianCERCF2684" && this.Option != "brOmnesys2690" && this.Option != "brftmenu2706")
 			{
 				if ((this.Resources["exportViewSource"] as CollectionViewSource) != null)
-					(this.Resources["exportViewSource"] as CollectionViewSource).Source = (object)null;
+					(this.Resources["exportViewSource"] as CollectionViewSource).Source = null;
 				if ((this.Resources["exportViewSourceGrid"] as CollectionViewSource) != null)
-					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = (object)null;
+					(this.Resources["exportViewSourceGrid"] as CollectionViewSource).Source = null;
 			}
 			this.dictPositionExportGrid = (Dictionary<string, List<FTPositionExportGrid>>)null;
 			this.dictPositionExport = (Dictionary<string, List<ModFTPositionExport>>)null;
@@ -1521,7 +1521,7 @@ namespace FenraTo.GeneralUtilities.Export
 			this.mExportStatus = (List<ExportStatus>)null;
 			// The status group is detached from the window before the window reference is dropped,
 			// releasing lytExportResult from its parent.
-			this.winErrorWindow.Content = (object)null;
+			this.winErrorWindow.Content = null;
 			this.winErrorWindow = (DXWindow)null;
 			this.grFTPositionDetails = (GridControl)null;
 			this.grdColumnGenerate = (SearchBox)null;
@@ -1562,8 +1562,8 @@ namespace FenraTo.GeneralUtilities.Export
 			this.dxTabExchangeCtrl = (DXTabControl)null;
 			this.lytExportResult = (LayoutGroup)null;
 			this.grExportResult = (GridControl)null;
-			this.DataContext = (object)null;
-			this.Content = (object)null;
+			this.DataContext = null;
+			this.Content = null;
 		}
 	}
 }
