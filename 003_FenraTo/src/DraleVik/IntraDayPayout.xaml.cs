@@ -898,7 +898,7 @@ namespace FenraTo.DraleVik
             objUploader.FileUploadCompleted -= new EventHandler<UploadItemEventArgs>(objUploader_FileUploadCompleted);
             // The save request is sent only after the zip has fully uploaded; the handler is
             // detached first so a later upload does not call it twice.
-            if (((string)e.ItemInfo.State.ToString()) == "Uploaded")
+            if (e.ItemInfo.State.ToString() == "Uploaded")
             {
                 string lcCallOpr = "INTRADAY";
                 _Proxy.SetPaymentRequest_SaveCompleted += new EventHandler<SetPaymentRequest_SaveCompletedEventArgs>(_Proxy_SetPaymentRequest_SaveCompleted);
