@@ -39,8 +39,7 @@ namespace FenraTo.DayToDay.General_Deductions
 			{
 				';'
 			});
-			bool flag = array.Length > 0;
-			if (flag)
+			if (array.Length > 0)
 			{
 				string[] array2 = array;
 				for (int i = 0; i < array2.Length; i++)
@@ -50,8 +49,7 @@ namespace FenraTo.DayToDay.General_Deductions
 					{
 						'-'
 					});
-					bool flag2 = array3.Length > 2;
-					if (flag2)
+					if (array3.Length > 2)
 					{
 						if (_Alias.ToUpperInvariant() == "SAUDA")
 						{
@@ -89,8 +87,7 @@ namespace FenraTo.DayToDay.General_Deductions
 						}
 					}
 				}
-				bool flag5 = text.Length > 0;
-				if (flag5)
+				if (text.Length > 0)
 				{
 					text = string.Format(" and ({0}) ", text.Substring(0, text.Length - 2));
 				}
@@ -100,18 +97,15 @@ namespace FenraTo.DayToDay.General_Deductions
 
 		private void CheckSettlement()
 		{
-			bool flag = this._listSettlementEntity != null && this._listSettlementEntity.Count > 0;
-			if (flag)
+			if (this._listSettlementEntity != null && this._listSettlementEntity.Count > 0)
 			{
 				this._listselected = (from p in this._listSettlementEntity
 				where p.NSelect.Equals(true)
 				select p).ToList<Model.getSettlementMaster>();
 			}
-			bool flag2 = this._listselected != null && this._listselected.Count > 0;
-			if (flag2)
+			if (this._listselected != null && this._listselected.Count > 0)
 			{
-				bool flag3 = this._listselected.Count > 2;
-				if (flag3)
+				if (this._listselected.Count > 2)
 				{
 					AppControls.MessageHelper.Show("Settlement can not be select more than two", "Settlement Problem", this.cboExchangeBooktype2);
 					return;
@@ -121,15 +115,13 @@ namespace FenraTo.DayToDay.General_Deductions
 				this.tnSecSettlement = 0;
 				for (int i = 0; i < this._listselected.Count; i++)
 				{
-					bool flag4 = i == 0;
-					if (flag4)
+					if (i == 0)
 					{
 						this.tcFirstExchange = this._listselected[i].EXCHCODE;
 						this.tcFirstBookType = this._listselected[i].GROUPCODE;
 						this.tnFirstSettlement = this._listselected[i].VALLAN;
 					}
-					bool flag5 = i == 1;
-					if (flag5)
+					if (i == 1)
 					{
 						this.tcSecExchangecode = this._listselected[i].EXCHCODE;
 						NBFCValuation nbfcvaluation = this;
@@ -149,11 +141,9 @@ namespace FenraTo.DayToDay.General_Deductions
 			this._listselected = (from p in this.cboExchBkSebimtf.ItemsSource as List<Model.getSettlementMaster>
 			where p.NSelect.Equals(true)
 			select p).ToList<Model.getSettlementMaster>();
-			bool flag6 = this._listselected != null && this._listselected.Count > 0;
-			if (flag6)
+			if (this._listselected != null && this._listselected.Count > 0)
 			{
-				bool flag7 = this._listselected.Count > 2;
-				if (flag7)
+				if (this._listselected.Count > 2)
 				{
 					AppControls.MessageHelper.Show("Settlement can not be select more than two", "Settlement Problem", this.cboExchBkSebimtf);
 				}
@@ -161,8 +151,7 @@ namespace FenraTo.DayToDay.General_Deductions
 				{
 					for (int i = 0; i < this._listselected.Count; i++)
 					{
-						bool flag8 = i == 0;
-						if (flag8)
+						if (i == 0)
 						{
 							this.tcBuyExchangecode = this._listselected[i].EXCHCODE;
 							this.tcBuyBooktypecode = this._listselected[i].GROUPCODE;
@@ -170,8 +159,7 @@ namespace FenraTo.DayToDay.General_Deductions
 							this.tcOperation = this._listselected[i].OPERATION;
 							this.tdFinanceplusdate = this._listselected[i].PAYIN_DATE_F;
 						}
-						bool flag9 = i == 1;
-						if (flag9)
+						if (i == 1)
 						{
 							this.tcBuySecExchangecode = this._listselected[i].EXCHCODE;
 							NBFCValuation nbfcvaluation3 = this;
@@ -361,24 +349,20 @@ namespace FenraTo.DayToDay.General_Deductions
 
 		private void leScrip_LostFocus(object sender, DevExpress.Xpf.Editors.ValidationEventArgs e)
 		{
-			bool flag = e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.EditValue;
-			if (flag)
+			if (e.UpdateSource == DevExpress.Xpf.Editors.Validation.Native.UpdateEditorSource.EditValue)
 			{
-				bool flag2 = !string.IsNullOrEmpty(this.leScrip.Text);
-				if (flag2)
+				if (!string.IsNullOrEmpty(this.leScrip.Text))
 				{
 					base.IsLoading = true;
 					string tcExchangeSqlOption = this.PrepareExchangeOption("Sauda");
 					string tcFOExchangeSqlOption = this.PrepareExchangeOption("fosauda");
 					int tnModule = 3;
 					string scripCode = this.leScrip.Text.Replace("'", "''");
-					bool flag3 = !string.IsNullOrWhiteSpace(tcExchangeSqlOption);
-					if (flag3)
+					if (!string.IsNullOrWhiteSpace(tcExchangeSqlOption))
 					{
 						tcExchangeSqlOption = tcExchangeSqlOption + " and Company.Oowncode='" + scripCode + "'";
 					}
-					bool flag4 = !string.IsNullOrWhiteSpace(tcFOExchangeSqlOption);
-					if (flag4)
+					if (!string.IsNullOrWhiteSpace(tcFOExchangeSqlOption))
 					{
 						tcFOExchangeSqlOption = tcFOExchangeSqlOption + " and Company.Oowncode='" + scripCode + "'";
 					}
@@ -391,18 +375,14 @@ namespace FenraTo.DayToDay.General_Deductions
 
 		private void ntxtBonusMulti_LostFocus(object sender, System.Windows.RoutedEventArgs e)
 		{
-			bool flag = !string.IsNullOrWhiteSpace(this.ntxtBonusMulti.Text);
-			if (flag)
+			if (!string.IsNullOrWhiteSpace(this.ntxtBonusMulti.Text))
 			{
-				bool flag2 = Convert.ToDouble(this.ntxtBonusMulti.Text) == 0.0;
-				if (!flag2)
+				if (!(Convert.ToDouble(this.ntxtBonusMulti.Text) == 0.0))
 				{
 					this.grdStrikePrice.ItemsSource = null;
-					bool flag3 = !string.IsNullOrWhiteSpace(this.leScrip.Text);
-					if (flag3)
+					if (!string.IsNullOrWhiteSpace(this.leScrip.Text))
 					{
-						bool flag4 = !string.IsNullOrWhiteSpace(this.cboExchangeBooktype.Text);
-						if (flag4)
+						if (!string.IsNullOrWhiteSpace(this.cboExchangeBooktype.Text))
 						{
 							this.getStrikePriceDtls(this.tcExchange, this.tcBookType, this.tnSettlement, this.leScrip.Text);
 						}

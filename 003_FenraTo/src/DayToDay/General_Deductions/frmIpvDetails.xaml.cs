@@ -692,8 +692,7 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 MyMessageHelper.ShowMessage("Un-Supported file format, Can't preview !!!");
             }
-            ImageSource imgSrc = biImg as ImageSource;
-            return imgSrc;
+            return biImg as ImageSource;
         }
 
         void DisableOtpOptions(bool IsEnabled)

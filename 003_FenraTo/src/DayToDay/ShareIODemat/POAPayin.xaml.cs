@@ -97,21 +97,17 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void dtpTranDate_LostFocus(object sender, ValidationEventArgs e)
         {
-            bool flag = e.UpdateSource == UpdateEditorSource.LostFocus;
-            if (flag)
+            if (e.UpdateSource == UpdateEditorSource.LostFocus)
             {
                 DateEdit dateEdit = sender as DateEdit;
-                bool flag2 = dateEdit.EditValue == null;
-                if (flag2)
+                if (dateEdit.EditValue == null)
                 {
                     // An empty date falls back to today before the company year range check.
                     dateEdit.DateTime = DateTime.Now;
                 }
-                bool flag3 = Helper.DateCheck(dtpTranDate, CurrentCompany.Startdate, CurrentCompany.Enddate, null);
-                if (flag3)
+                if (Helper.DateCheck(dtpTranDate, CurrentCompany.Startdate, CurrentCompany.Enddate, null))
                 {
-                    bool flag4 = leExchBookType.ItemsSource == null;
-                    if (flag4)
+                    if (leExchBookType.ItemsSource == null)
                     {
                         CallSettlement(dtpTranDate.DateTime, "dtpTranDate");
                     }
@@ -123,8 +119,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         IEnumerable<getSettlementMaster> lcSin = _ListFilled;
                         Func<getSettlementMaster, bool> predicate = (getSettlementMaster p) => p.OP_DATE.Equals(dtpTranDate.DateTime.Date) && (p.GROUPCODE == "NM" || p.GROUPCODE == "NN" || p.GROUPCODE == "RN");
                         int num = lcSin.Where(predicate).Count<getSettlementMaster>();
-                        bool flag5 = num == 0;
-                        if (flag5)
+                        if (num == 0)
                         {
                             CallSettlement(dtpTranDate.DateTime, "dtpTranDate");
                         }
@@ -135,8 +130,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void cboTranto_SelectedIndexChanged(object sender, RoutedEventArgs e)
         {
-            bool flag = !string.IsNullOrWhiteSpace(cboTranto.Text);
-            if (flag)
+            if (!string.IsNullOrWhiteSpace(cboTranto.Text))
             {
                 // The pickup column header follows the chosen transfer target.
                 grdAutoBen.Columns["NSTKPICKUP"].Header = cboTranto.Text;
@@ -145,8 +139,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void txtDPID_Validate(object sender, ValidationEventArgs e)
         {
-            bool flag = e.UpdateSource == UpdateEditorSource.LostFocus && !string.IsNullOrWhiteSpace(txtDPID.Text);
-            if (flag)
+            if (e.UpdateSource == UpdateEditorSource.LostFocus && !string.IsNullOrWhiteSpace(txtDPID.Text))
             {
                 IsLoading = true;
                 // The handler is added for each call and removed in the completion handler, so
@@ -160,8 +153,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         {
             IsLoading = false;
             _DayToDayProxy.getDepositoryCompleted -= new EventHandler<getDepositoryCompletedEventArgs>(_DayToDayProxy_getDepositoryCompleted);
-            bool flag = DeCompressor.ErrorHandle(e.Error);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error))
             {
                 // Only an NSDL result locks Transfer To to its first entry; any other result is
                 // treated as CDSL and leaves it free.
@@ -219,8 +211,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     // comparing sizes. Example: shortage -150 and entry 200 resets pickup to 150.
                     double num = bllBase.Double(grdAutoBen.GetCellValue(e.RowHandle, grdAutoBen.Columns["NTOTALSHORTAGE"]).ToString().Replace("-", ""));
                     double num2 = Convert.ToDouble(string.Format("{0:0.00}", e.Value.ToString().Replace("-", "")));
-                    bool flag5 = num2 > num;
-                    if (flag5)
+                    if (num2 > num)
                     {
                         int rowHandle2 = e.RowHandle;
                         GridColumn column2 = grdAutoBen.Columns["NSTKPICKUP"];
@@ -229,8 +220,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         // The message is built from the Transfer To text so it names the same
                         // target as the column header.
                         ErrorWindow.Result result = MessageHelper.Show(cboTranto.Text + " Quantity cannot be greater than Shortage Quantity");
-                        bool flag6 = result == ErrorWindow.Result.OK;
-                        if (flag6)
+                        if (result == ErrorWindow.Result.OK)
                         {
                             Dispatcher dispatcher = Dispatcher;
                             // Focus goes back to the same cell after the dialog closes; it is
@@ -275,16 +265,14 @@ namespace FenraTo.DayToDay.ShareIODemat
             // Ticking LAS Client clears Ignore NBFC and disables both NBFC controls. Leaving it
             // ticks Ignore NBFC and enables them again only if they had been disabled.
             _POAPayinEntity.chkLASCl = (cboSelectionCriteria.Text.Contains("LAS Client") ? ((short)1) : ((short)0));
-            bool flag = _POAPayinEntity.chkLASCl == 1;
-            if (flag)
+            if (_POAPayinEntity.chkLASCl == 1)
             {
                 _POAPayinEntity.chkIgNBFC = 0;
                 _POAPayinEntity.EnableFirm = (_POAPayinEntity.EnableIgNBFC = false);
             }
             else
             {
-                bool flag2 = _POAPayinEntity.chkLASCl == 0 && !_POAPayinEntity.EnableIgNBFC;
-                if (flag2)
+                if (_POAPayinEntity.chkLASCl == 0 && !_POAPayinEntity.EnableIgNBFC)
                 {
                     _POAPayinEntity.chkIgNBFC = 1;
                     _POAPayinEntity.EnableFirm = (_POAPayinEntity.EnableIgNBFC = true);
@@ -295,8 +283,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             bool flag3 = !lOffBuy;
             if (flag3)
             {
-                bool flag4 = cboSelectionCriteria.Text.Contains("Offer for Buy");
-                if (flag4)
+                if (cboSelectionCriteria.Text.Contains("Offer for Buy"))
                 {
                     lOffBuy = true;
                     ScripUDS();
@@ -306,12 +293,10 @@ namespace FenraTo.DayToDay.ShareIODemat
                     lOffBuy = false;
                 }
             }
-            bool flag5 = cboSelectionCriteria.Text.Contains("Mark Quantity As Zero");
-            if (flag5)
+            if (cboSelectionCriteria.Text.Contains("Mark Quantity As Zero"))
             {
                 ErrorWindow.Result result = MessageHelper.Show("Do you want to Mark All Quantity to Zero", "Mark to Zero", MsgBoxBtnType.YesNo);
-                bool flag6 = result == ErrorWindow.Result.OK;
-                if (flag6)
+                if (result == ErrorWindow.Result.OK)
                 {
                     List<POAPayinGridEntity> list = grdAutoBen.ItemsSource as List<POAPayinGridEntity>;
                     // When a filter hides rows (visible count differs from the list), only visible
@@ -328,8 +313,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     }
                     else
                     {
-                        bool flag8 = list != null && list.Count > 0;
-                        if (flag8)
+                        if (list != null && list.Count > 0)
                         {
                             list.ForEach(delegate (POAPayinGridEntity x)
                             {
@@ -408,8 +392,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void usrPrintOption_OkClickEvent(object sender, EventArgs e)
         {
-            bool flag = string.IsNullOrWhiteSpace(txtCheque.Text);
-            if (flag)
+            if (string.IsNullOrWhiteSpace(txtCheque.Text))
             {
                 MessageHelper.Show("Cheque # can not be left Empty", "Cheque # Problem", usrPrintOption.ccboOutput);
             }
@@ -428,8 +411,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 List<POAPayinGridEntity> list = (from x in source
                                                  where x.NSTKPICKUP != 0.0
                                                  select x).ToList<POAPayinGridEntity>();
-                bool flag2 = list != null && list.Count > 0;
-                if (flag2)
+                if (list != null && list.Count > 0)
                 {
                     objUploader = new Uploader(string.Empty, DeCompressor.ExecuteCompressInByte(list));
                     objUploader.UploadError += new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
@@ -450,8 +432,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void txt99Rea_KeyDown(object sender, KeyEventArgs e)
         {
-            bool flag = e.Key == Key.Space;
-            if (flag)
+            if (e.Key == Key.Space)
             {
                 txt99Rea.ShowPopup();
             }
@@ -476,8 +457,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void PageLoad()
         {
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 lblFirm.Visibility = Visibility.Collapsed;
                 layEarly.Visibility = Visibility.Visible;
@@ -490,8 +470,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
             else
             {
-                bool flag2 = OptionName == "brPowerofAtt1460";
-                if (flag2)
+                if (OptionName == "brPowerofAtt1460")
                 {
                     laygDateHeader.Header = "NBFC Firm Selection";
                     crud.ShowSave = (crud.ShowImport = (crud.ShowSMS = false));
@@ -522,8 +501,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             ButtonEnable(false, true, false, false, true, false, false);
             leExchBookType.PopupClosed += new ClosePopupEventHandler(leExchBookType_PopupClosed);
             txtDPID.Validate += new ValidateEventHandler(txtDPID_Validate);
-            bool flag4 = OptionName == "brPowerofAtt1458";
-            if (flag4)
+            if (OptionName == "brPowerofAtt1458")
             {
                 _POAPayinEntity.Financedate = DateTime.Now;
             }
@@ -551,8 +529,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         private void FillDetails()
         {
             List<GetMarRiskMonitor> list = new List<GetMarRiskMonitor>();
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 list.Add(new GetMarRiskMonitor
                 {
@@ -793,8 +770,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         /// </summary>
         private bool CommandSaveSetting()
         {
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - Securities Firm POA Payin - Save Settings Click", 1458, null);
@@ -805,25 +781,21 @@ namespace FenraTo.DayToDay.ShareIODemat
             if (flag2)
             {
                 _lstSavedSett = new GetSaveSecFirmPOAPayIn();
-                bool flag3 = !string.IsNullOrWhiteSpace(this.txtBatchNo.Text);
-                if (flag3)
+                if (!string.IsNullOrWhiteSpace(this.txtBatchNo.Text))
                 {
                     // Batch number and cheque are parsed as numbers here; non-numeric text throws.
                     _lstSavedSett.ntxtBatchNo = Convert.ToDouble(this.txtBatchNo.Text);
                 }
-                bool flag4 = !string.IsNullOrWhiteSpace(txtCerSub.Text);
-                if (flag4)
+                if (!string.IsNullOrWhiteSpace(txtCerSub.Text))
                 {
                     _lstSavedSett.ctxtCerSub = txtCerSub.Text;
                 }
                 _lstSavedSett.lchkIgNBFC = ((chkIgNBFC.IsChecked == true) ? true : false);
-                bool flag5 = ccboFirm.ItemsSource != null;
-                if (flag5)
+                if (ccboFirm.ItemsSource != null)
                 {
                     _lstSavedSett.cccboFirm = ccboFirm.Text;
                 }
-                bool flag6 = cboSelectionCriteria.ItemsSource != null;
-                if (flag6)
+                if (cboSelectionCriteria.ItemsSource != null)
                 {
                     for (int i = 0; i <= cboSelectionCriteria.SelectedItems.Count - 1; i++)
                     {
@@ -832,38 +804,31 @@ namespace FenraTo.DayToDay.ShareIODemat
                         _lstSavedSett.ccboSelectionCriteria = _lstSavedSett.ccboSelectionCriteria + (cboSelectionCriteria.SelectedItems[i] as GetMarRiskMonitor).Criteria.ToString() + ";";
                     }
                 }
-                bool flag7 = !string.IsNullOrWhiteSpace(txtDPID.Text);
-                if (flag7)
+                if (!string.IsNullOrWhiteSpace(txtDPID.Text))
                 {
                     _lstSavedSett.ctxtDPID = txtDPID.Text;
                 }
-                bool flag8 = cboTranto.ItemsSource != null;
-                if (flag8)
+                if (cboTranto.ItemsSource != null)
                 {
                     _lstSavedSett.ncboTranto = this.cboTranto.SelectedIndex;
                 }
-                bool flag9 = !string.IsNullOrWhiteSpace(txtCheque.Text);
-                if (flag9)
+                if (!string.IsNullOrWhiteSpace(txtCheque.Text))
                 {
                     _lstSavedSett.ctxtCheque = Convert.ToDouble(this.txtCheque.Text);
                 }
-                bool flag10 = !string.IsNullOrWhiteSpace(txtSeries.Text);
-                if (flag10)
+                if (!string.IsNullOrWhiteSpace(txtSeries.Text))
                 {
                     _lstSavedSett.ctxtSeries = txtSeries.Text;
                 }
-                bool flag11 = !string.IsNullOrWhiteSpace(txtPOACode.Text);
-                if (flag11)
+                if (!string.IsNullOrWhiteSpace(txtPOACode.Text))
                 {
                     _lstSavedSett.ctxtPOACode = txtPOACode.Text;
                 }
-                bool flag12 = !string.IsNullOrWhiteSpace(txtPOAID.Text);
-                if (flag12)
+                if (!string.IsNullOrWhiteSpace(txtPOAID.Text))
                 {
                     _lstSavedSett.ctxtPOAID = txtPOAID.Text;
                 }
-                bool flag13 = leReasons.ItemsSource != null;
-                if (flag13)
+                if (leReasons.ItemsSource != null)
                 {
                     _lstSavedSett.cleReasons = leReasons.Text;
                 }
@@ -894,8 +859,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
             else
             {
-                bool flag14 = result == ErrorWindow.Result.No;
-                if (flag14)
+                if (result == ErrorWindow.Result.No)
                 {
                     new CommonAsyncMethods().DeleteeDefSetting("brPowerofAtt1458");
                 }
@@ -924,8 +888,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         private void _MISReportProxy_SaveLayoutGridCompleted(object sender, SaveLayoutGridCompletedEventArgs e)
         {
             _MISReportProxy.SaveLayoutGridCompleted -= new EventHandler<SaveLayoutGridCompletedEventArgs>(_MISReportProxy_SaveLayoutGridCompleted);
-            bool flag = DeCompressor.ErrorHandle(e.Error);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error))
             {
                 MessageHelper.Show(e.Result, "Layout Window");
             }
@@ -936,19 +899,16 @@ namespace FenraTo.DayToDay.ShareIODemat
         /// </summary>
         private void CommandSMS()
         {
-            bool flag = grdAutoBen.ItemsSource != null;
-            if (flag)
+            if (grdAutoBen.ItemsSource != null)
             {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-                bool flag2 = OptionName == "brPowerofAtt1458";
-                if (flag2)
+                if (OptionName == "brPowerofAtt1458")
                 {
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - Securities Firm POA Payin - SMS Click", 1458, null);
                 }
                 else
                 {
-                    bool flag3 = OptionName == "brPowerofAtt1460";
-                    if (flag3)
+                    if (OptionName == "brPowerofAtt1460")
                     {
                         mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - NBFC POA Payin - SMS Click", 1460, null);
                     }
@@ -992,8 +952,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         /// </summary>
         private void CommandClear()
         {
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - Securities Firm POA Payin -  Clear Data Click", 1458, null);
@@ -1008,8 +967,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         /// </summary>
         private bool CommandImport()
         {
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 mOptionHistory = ServiceFactory.CreateAddonServiceClient();
                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - Securities Firm POA Payin - Import Click", 1458, null);
@@ -1024,8 +982,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             if (flag3)
             {
                 List<POAPayinGridEntity> list = (List<POAPayinGridEntity>)grdAutoBen.ItemsSource;
-                bool flag4 = list != null && list.Count > 0;
-                if (flag4)
+                if (list != null && list.Count > 0)
                 {
                     Stream stream = openFileDialog.OpenFile();
                     StreamReader streamReader = new StreamReader(stream);
@@ -1042,8 +999,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         {
                         "|"
                         }, StringSplitOptions.None);
-                        bool flag5 = lcStr.Length == 6;
-                        if (flag5)
+                        if (lcStr.Length == 6)
                         {
                             // Scrip is field 3 and client is field 4. One line updates every row
                             // that matches all five keys.
@@ -1115,8 +1071,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void UploadProgressBar_FileUploadCompleted(object sender, UploadItemEventArgs e)
         {
-            bool flag = this.UploadedSuccessfully != null;
-            if (flag)
+            if (this.UploadedSuccessfully != null)
             {
                 this.UploadedSuccessfully(sender, e);
             }
@@ -1134,15 +1089,13 @@ namespace FenraTo.DayToDay.ShareIODemat
         private void CommandPrint()
         {
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - Securities Firm POA Payin - Print Click", 1458, null);
             }
             else
             {
-                bool flag2 = OptionName == "brPowerofAtt1460";
-                if (flag2)
+                if (OptionName == "brPowerofAtt1460")
                 {
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - NBFC POA Payin - Print Click", 1460, null);
                 }
@@ -1224,15 +1177,13 @@ namespace FenraTo.DayToDay.ShareIODemat
             // The Refresh and Confirm buttons raise the same event and are ignored here.
             if (content != "Refresh" && content != "Confirm")
             {
-                bool flag = content == "All";
-                if (flag)
+                if (content == "All")
                 {
                     tcSerch = string.Empty;
                 }
                 else
                 {
-                    bool flag2 = content == "0-9";
-                    if (flag2)
+                    if (content == "0-9")
                     {
                         // The "0-9" bucket matches names whose first character is outside ASCII 65
                         // to 90 (A to Z).
@@ -1258,12 +1209,10 @@ namespace FenraTo.DayToDay.ShareIODemat
             this.mSearchBox.GridControl.ShowLoadingPanel = false;
             this.ScripDetails = new List<GetCompanyList>();
             List<ListContainer> listItems = new List<ListContainer>();
-            bool flag = DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out listItems, true);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out listItems, true))
             {
                 this.ScripDetails = DeCompressor.Execute<List<GetCompanyList>>(listItems[0].ListItem, "");
-                bool flag2 = this.ScripDetails.Count == 0;
-                if (flag2)
+                if (this.ScripDetails.Count == 0)
                 {
                     MessageHelper.Show("No data found for selection");
                     this.mSearchBox.ItemsSource = null;
@@ -1394,8 +1343,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 // An empty settlement clause means no settlement is ticked; refresh stops with a
                 // message.
                 tcTempSettlement = Helper.ExchBookSettle(this.leExchBookType, out exchcode, out rookies, out a, "POAPAYIN");
-                bool flag2 = string.IsNullOrWhiteSpace(tcTempSettlement);
-                if (flag2)
+                if (string.IsNullOrWhiteSpace(tcTempSettlement))
                 {
                     MessageHelper.Show("Settlement Details cannot be left empty", "Message Box", this.leExchBookType);
                     result = false;
@@ -1427,8 +1375,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         string tcSeFinWhrDemat = Helper.ExchBookSettle(this.leEarExchBookType, out exchcode, out rookies, out a, "POAPAYIN").Replace("Sauda.", "Demat.");
                         DateTime poaDate = _POAPayinEntity.POADate;
                         string ctxtDPID = _POAPayinEntity.txtDPID;
-                        bool flag4 = string.IsNullOrWhiteSpace(ctxtDPID);
-                        if (flag4)
+                        if (string.IsNullOrWhiteSpace(ctxtDPID))
                         {
                             MessageHelper.Show("DP details cannot left empty", "Message Box", this.txtDPID);
                             result = false;
@@ -1470,8 +1417,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                             int nchkMultDP = Helper.ComboSelectedItem(this.cboSelectionCriteria, "Multi-DP");
                             int nNBFCPOA = Helper.ComboSelectedItem(this.cboSelectionCriteria, "POA in NBFC");
                             string cNBFCFirmCode = string.Empty;
-                            bool flag7 = OptionName == "brPowerofAtt1460" && this.cboFirm.SelectedItem != null;
-                            if (flag7)
+                            if (OptionName == "brPowerofAtt1460" && this.cboFirm.SelectedItem != null)
                             {
                                 cNBFCFirmCode = (this.cboFirm.SelectedItem as GetFirmMaster).CUSERFIRMCODE;
                             }
@@ -1482,8 +1428,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                             string eXCHCODE = string.Empty;
                             int VALLAN = 0;
                             string OPERATION = string.Empty;
-                            bool flag8 = nchkOffForBuy == 1;
-                            if (flag8)
+                            if (nchkOffForBuy == 1)
                             {
                                 List<getSettlementMaster> lscls2 = (from x in (List<getSettlementMaster>)this.leExchBookType.ItemsSource
                                                                     where x.NSelect
@@ -1498,8 +1443,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                     result = false;
                                     return result;
                                 }
-                                bool flag10 = lscls2[0].GROUPCODE == "TE" || lscls2[0].GROUPCODE == "DL" || lscls2[0].GROUPCODE == "OU";
-                                if (flag10)
+                                if (lscls2[0].GROUPCODE == "TE" || lscls2[0].GROUPCODE == "DL" || lscls2[0].GROUPCODE == "OU")
                                 {
                                     exchcode = lscls2[0].EXCHCODE;
                                     eXCHCODE = lscls2[0].GROUPNAME;
@@ -1577,23 +1521,20 @@ namespace FenraTo.DayToDay.ShareIODemat
         private bool CommandExcel()
         {
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - Securities Firm POA Payin - Excel Click", 1458, null);
             }
             else
             {
-                bool flag2 = OptionName == "brPowerofAtt1460";
-                if (flag2)
+                if (OptionName == "brPowerofAtt1460")
                 {
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - NBFC POA Payin - Excel Click", 1460, null);
                 }
             }
             List<GridControl> list = new List<GridControl>();
             List<string> list2 = new List<string>();
-            bool flag3 = grdAutoBen.ItemsSource != null;
-            if (flag3)
+            if (grdAutoBen.ItemsSource != null)
             {
                 list.Add(grdAutoBen);
                 list2.Add("POAPayIn");
@@ -1621,8 +1562,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         private bool CommandSave()
         {
             ErrorWindow.Result result = MessageHelper.Show("Do you want save?", "Save", MsgBoxBtnType.YesNo);
-            bool flag = result == ErrorWindow.Result.OK;
-            if (flag)
+            if (result == ErrorWindow.Result.OK)
             {
                 IsLoading = true;
                 myFlipper.StartTimer();
@@ -1654,15 +1594,13 @@ namespace FenraTo.DayToDay.ShareIODemat
         private void ExportData(string FileName)
         {
             mOptionHistory = ServiceFactory.CreateAddonServiceClient();
-            bool flag = OptionName == "brPowerofAtt1458";
-            if (flag)
+            if (OptionName == "brPowerofAtt1458")
             {
                 mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - Securities Firm POA Payin - Export Click", 1458, null);
             }
             else
             {
-                bool flag2 = OptionName == "brPowerofAtt1460";
-                if (flag2)
+                if (OptionName == "brPowerofAtt1460")
                 {
                     mOptionHistory.OptionHistoryAsync("DaytoDay", "Demat Stock Transfer - POWER OF ATTORNEY MENU - NBFC POA Payin - Export Click", 1460, null);
                 }
@@ -1709,8 +1647,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             List<getSettlementMaster> list = (from x in leExchBookType.ItemsSource as List<getSettlementMaster>
                                               where x.NSelect
                                               select x).ToList<getSettlementMaster>();
-            bool flag3 = list != null && list.Count > 0;
-            if (flag3)
+            if (list != null && list.Count > 0)
             {
                 // The operation comes from the first ticked settlement; with none ticked it stays
                 // empty.
@@ -1725,8 +1662,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         {
             IsLoading = false;
             ErrorWindow.Result result = MessageHelper.Show("File Downloaded Successfully", "Export Completed", MsgBoxBtnType.OK);
-            bool flag = result == ErrorWindow.Result.Yes;
-            if (flag)
+            if (result == ErrorWindow.Result.Yes)
             {
                 DeCompressor.UnZipFileOpen(DownloadFile);
             }
@@ -1746,8 +1682,7 @@ namespace FenraTo.DayToDay.ShareIODemat
 
         private void getSettlement(List<getSettlementMaster> lstStlemntMstr, string OptionName)
         {
-            bool flag = lstStlemntMstr.Count > 0;
-            if (flag)
+            if (lstStlemntMstr.Count > 0)
             {
                 // These groups are ticked by default whenever settlements load.
                 foreach (getSettlementMaster item in from x in lstStlemntMstr
@@ -1756,8 +1691,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 {
                     item.NSelect = true;
                 }
-                bool flag2 = OptionName == "dtpTranDate";
-                if (flag2)
+                if (OptionName == "dtpTranDate")
                 {
                     // Groups FU, YA, YF and FB are never offered.
                     leExchBookType.ItemsSource = (from obj in lstStlemntMstr
@@ -1768,8 +1702,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 }
                 else
                 {
-                    bool flag3 = OptionName == "dtpEarPaDate";
-                    if (flag3)
+                    if (OptionName == "dtpEarPaDate")
                     {
                         leEarExchBookType.ItemsSource = (from obj in lstStlemntMstr
                                                          where obj.GROUPCODE != "FU" && obj.GROUPCODE != "YA" && obj.GROUPCODE != "YF" && obj.GROUPCODE != "FB"
@@ -1786,14 +1719,12 @@ namespace FenraTo.DayToDay.ShareIODemat
         /// </summary>
         private void FormatComboString(string OptionName)
         {
-            bool flag = lstStlemntMstr != null;
-            if (flag)
+            if (lstStlemntMstr != null)
             {
                 _listselected = (from p in lstStlemntMstr
                                  where p.NSelect.Equals(true)
                                  select p).ToList<getSettlementMaster>();
-                bool flag2 = _listselected != null && _listselected.Count == 0;
-                if (flag2)
+                if (_listselected != null && _listselected.Count == 0)
                 {
                     if (OptionName == "dtpTranDate")
                     {
@@ -1827,8 +1758,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             IsLoading = false;
             lstStlemntMstr = new List<getSettlementMaster>();
             List<ListContainer> listItems = null;
-            bool flag = DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out listItems, true);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out listItems, true))
             {
                 lstStlemntMstr = DeCompressor.Execute<List<getSettlementMaster>>(listItems[0].ListItem, "");
                 getSettlement(lstStlemntMstr, Convert.ToString(e.UserState));
@@ -1849,8 +1779,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             IsLoading = false;
             List<ListContainer> listItems = null;
             _listReasons = new List<GetBeneficiaryToPool>();
-            bool flag = DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out listItems, true);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, out listItems, true))
             {
                 lstStlemntMstr = DeCompressor.Execute<List<getSettlementMaster>>(listItems[0].ListItem, "");
                 getSettlement(lstStlemntMstr, "dtpTranDate");
@@ -1859,19 +1788,16 @@ namespace FenraTo.DayToDay.ShareIODemat
                 list = (from obj in list
                         where obj.CUSERFIRMCODE != CurrentCompany.Firmnumber
                         select obj).ToList<GetFirmMaster>();
-                bool flag2 = list != null && list.Count > 0;
-                if (flag2)
+                if (list != null && list.Count > 0)
                 {
                     ccboFirm.ItemsSource = (cboFirm.ItemsSource = list);
                     List<GetFirmMaster> list2 = (List<GetFirmMaster>)ccboFirm.ItemsSource;
                     int num = ccboFirm.Items.Count;
-                    bool flag3 = list.Count > 0;
-                    if (flag3)
+                    if (list.Count > 0)
                     {
                         for (int i = 0; i <= list2.Count - 1; i++)
                         {
-                            bool flag4 = list2[i].CUSERFIRMCODE.ToString() == CurrentCompany.Firmnumber;
-                            if (flag4)
+                            if (list2[i].CUSERFIRMCODE.ToString() == CurrentCompany.Firmnumber)
                             {
                                 ccboFirm.SelectedIndex = (cboFirm.SelectedIndex = i);
                             }
@@ -1886,8 +1812,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                          select x).ToList<GetBeneficiaryToPool>();
                 leReasons.ValueMember = "NReasonCode";
                 leReasons.DisplayMember = "CReasonName";
-                bool flag5 = OptionName == "brPowerofAtt1458" && listItems[3].ListItem != null;
-                if (flag5)
+                if (OptionName == "brPowerofAtt1458" && listItems[3].ListItem != null)
                 {
                     _lstSavedSett = (ServerSerialization.Client.Deserialize(listItems[3].ListItem) as GetSaveSecFirmPOAPayIn);
                     AssignSetting();
@@ -1902,54 +1827,44 @@ namespace FenraTo.DayToDay.ShareIODemat
         /// </summary>
         private void AssignSetting()
         {
-            bool flag = _lstSavedSett != null;
-            if (flag)
+            if (_lstSavedSett != null)
             {
                 this.txtBatchNo.Text = Convert.ToString(_lstSavedSett.ntxtBatchNo);
-                bool flag3 = _lstSavedSett.ctxtCerSub != null;
-                if (flag3)
+                if (_lstSavedSett.ctxtCerSub != null)
                 {
                     this.txtCerSub.Text = _lstSavedSett.ctxtCerSub;
                 }
                 chkIgNBFC.IsChecked = new bool?(_lstSavedSett.lchkIgNBFC);
-                bool flag5 = _lstSavedSett.cccboFirm != null;
-                if (flag5)
+                if (_lstSavedSett.cccboFirm != null)
                 {
                     ccboFirm.Text = _lstSavedSett.cccboFirm;
                 }
-                bool flag6 = _lstSavedSett.ccboSelectionCriteria != null;
-                if (flag6)
+                if (_lstSavedSett.ccboSelectionCriteria != null)
                 {
                     cboSelectionCriteria.Text = _lstSavedSett.ccboSelectionCriteria;
                 }
-                bool flag7 = _lstSavedSett.ctxtDPID != null;
-                if (flag7)
+                if (_lstSavedSett.ctxtDPID != null)
                 {
                     txtDPID.Text = _lstSavedSett.ctxtDPID;
                 }
-                bool flag8 = cboTranto.ItemsSource != null;
-                if (flag8)
+                if (cboTranto.ItemsSource != null)
                 {
                     cboTranto.SelectedIndex = Convert.ToInt32(_lstSavedSett.ncboTranto);
                 }
                 txtCheque.Text = Convert.ToString(_lstSavedSett.ctxtCheque);
-                bool flag10 = _lstSavedSett.ctxtSeries != null;
-                if (flag10)
+                if (_lstSavedSett.ctxtSeries != null)
                 {
                     txtSeries.Text = _lstSavedSett.ctxtSeries;
                 }
-                bool flag11 = _lstSavedSett.ctxtPOACode != null;
-                if (flag11)
+                if (_lstSavedSett.ctxtPOACode != null)
                 {
                     txtPOACode.Text = _lstSavedSett.ctxtPOACode;
                 }
-                bool flag12 = _lstSavedSett.ctxtPOAID != null;
-                if (flag12)
+                if (_lstSavedSett.ctxtPOAID != null)
                 {
                     txtPOAID.Text = _lstSavedSett.ctxtPOAID;
                 }
-                bool flag13 = _lstSavedSett.cleReasons != null;
-                if (flag13)
+                if (_lstSavedSett.cleReasons != null)
                 {
                     leReasons.Text = _lstSavedSett.cleReasons;
                 }
@@ -1978,12 +1893,10 @@ namespace FenraTo.DayToDay.ShareIODemat
             myFlipper.StopTimer();
             _DayToDayProxy.poatomarketinstructionCompleted -= new EventHandler<poatomarketinstructionCompletedEventArgs>(_DayToDayProxy_poatomarketinstructionCompleted);
             List<POAPayinGridEntity> lscls = null;
-            bool flag = DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<POAPayinGridEntity>>(e.Result, out lscls, true);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<POAPayinGridEntity>>(e.Result, out lscls, true))
             {
                 grdAutoBen.ItemsSource = lscls;
-                bool flag2 = OptionName == "brPowerofAtt1458";
-                if (flag2)
+                if (OptionName == "brPowerofAtt1458")
                 {
                     // Only the 1458 variant lets users edit pickup; the mask allows three
                     // decimals.
@@ -2005,11 +1918,9 @@ namespace FenraTo.DayToDay.ShareIODemat
         {
             // Option routes the upload result: "SAVE" saves, "EXPORT" exports, "Print" prints.
             objUploader.FileUploadCompleted -= new EventHandler<UploadItemEventArgs>(objUploader_FileUploadCompleted);
-            bool flag = e.ItemInfo.State.ToString() == "Uploaded";
-            if (flag)
+            if (e.ItemInfo.State.ToString() == "Uploaded")
             {
-                bool flag2 = Option == "SAVE";
-                if (flag2)
+                if (Option == "SAVE")
                 {
                     _DayToDayProxy = ServiceFactory.CreateDayToDayClient();
                     _DayToDayProxy.setPoastkupdateCompleted += new EventHandler<setPoastkupdateCompletedEventArgs>(_DayToDayProxy_setPoastkupdateCompleted);
@@ -2017,15 +1928,13 @@ namespace FenraTo.DayToDay.ShareIODemat
                 }
                 else
                 {
-                    bool flag3 = Option == "EXPORT";
-                    if (flag3)
+                    if (Option == "EXPORT")
                     {
                         ExportData(e.ItemInfo.Name);
                     }
                     else
                     {
-                        bool flag4 = Option == "Print";
-                        if (flag4)
+                        if (Option == "Print")
                         {
                             // Output index 2 goes to the report preview service; the other indices
                             // go to the DayToDay print call.
@@ -2050,8 +1959,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
             else
             {
-                bool flag6 = Option == "EXPORT";
-                if (flag6)
+                if (Option == "EXPORT")
                 {
                     crud.EnableButton(ButtonType.ExportButton, true);
                 }
@@ -2066,11 +1974,9 @@ namespace FenraTo.DayToDay.ShareIODemat
             _DayToDayProxy.poaExportCompleted -= new EventHandler<poaExportCompletedEventArgs>(_DayToDayProxy_poaExportCompleted);
             IsLoading = false;
             myFlipper.StopTimer();
-            bool flag = DeCompressor.ErrorHandle(e.Error) && e.Result != null;
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error) && e.Result != null)
             {
-                bool flag2 = !string.IsNullOrWhiteSpace(e.WarningMsg);
-                if (flag2)
+                if (!string.IsNullOrWhiteSpace(e.WarningMsg))
                 {
                     MessageHelper.Show(e.WarningMsg);
                 }
@@ -2095,8 +2001,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         MessageHelper.Show("Data Uploaded successfully thru DP Secure API Please check the status Column");
                     }
                     byte[] array = e.Result.ZipStream;
-                    bool flag5 = Helper.ComboSelectedItem(cboSelectionCriteria, "Encrypt File") == 1 && e.loGrid != null;
-                    if (flag5)
+                    if (Helper.ComboSelectedItem(cboSelectionCriteria, "Encrypt File") == 1 && e.loGrid != null)
                     {
                         string text = PrintFactory.WriteTextFile(e.Result.ZipStream, e.Result.ZipName, true);
                         // Encryption runs only if Encrypt.exe is in the system directory. Files
@@ -2124,8 +2029,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                     };
                                 }
                             }
-                            bool flag7 = files != null && files.Length != 0;
-                            if (flag7)
+                            if (files != null && files.Length != 0)
                             {
                                 MessageHelper.Show("Encrypted file save on this folder " + Path.GetDirectoryName(files[0]));
                                 Process.Start(Path.GetDirectoryName(files[0]) ?? "");
@@ -2133,8 +2037,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         }
                     }
                     ErrorWindow.Result result = MessageHelper.Show("Would you like to Download File ?", "File Download", MsgBoxBtnType.YesNo);
-                    bool flag8 = result == ErrorWindow.Result.OK;
-                    if (flag8)
+                    if (result == ErrorWindow.Result.OK)
                     {
                         SaveFileDialog fileDialog = new SaveFileDialog();
                         fileDialog.DefaultExt = "*.zip";
@@ -2142,15 +2045,13 @@ namespace FenraTo.DayToDay.ShareIODemat
                         fileDialog.DefaultFileName = e.Result.ZipName;
                         fileDialog.FilterIndex = 1;
                         bool? flag9 = fileDialog.ShowDialog();
-                        bool flag10 = flag9.GetValueOrDefault() == true && flag9 != null;
-                        if (flag10)
+                        if (flag9.GetValueOrDefault() == true && flag9 != null)
                         {
                             BinaryWriter binaryWriter = new BinaryWriter(fileDialog.OpenFile());
                             binaryWriter.Write(array);
                             binaryWriter.Close();
                             ErrorWindow.Result result2 = MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.OK);
-                            bool flag11 = result2 == ErrorWindow.Result.Yes;
-                            if (flag11)
+                            if (result2 == ErrorWindow.Result.Yes)
                             {
                                 DeCompressor.UnZipFileOpen(fileDialog.FileName);
                             }
@@ -2161,8 +2062,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     bool flag12 = OptionName == "brPowerofAtt1458" && Helper.ComboSelectedItem(cboSelectionCriteria, "Offer for Buy") == 1;
                     if (flag12)
                     {
-                        bool flag13 = grdAutoBen.ItemsSource != null;
-                        if (flag13)
+                        if (grdAutoBen.ItemsSource != null)
                         {
                             List<POAPayinGridEntity> list = grdAutoBen.ItemsSource as List<POAPayinGridEntity>;
                             PrintingCharges ctrl = new PrintingCharges("jvforblockfinance", list);
@@ -2185,8 +2085,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             _DayToDayProxy.setPoastkupdateCompleted -= new EventHandler<setPoastkupdateCompletedEventArgs>(_DayToDayProxy_setPoastkupdateCompleted);
             IsLoading = false;
             myFlipper.StopTimer();
-            bool flag = DeCompressor.ErrorHandle(e.Error);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error))
             {
                 ButtonEnable(false, true, false, false, true, false, false);
                 MessageHelper.Show(e.Result);
@@ -2198,11 +2097,9 @@ namespace FenraTo.DayToDay.ShareIODemat
             _WindowRep.getDospoatomarketinstructionCompleted -= new EventHandler<ReportDataProxy.getDospoatomarketinstructionCompletedEventArgs>(_WindowRep_getDospoatomarketinstructionCompleted);
             IsLoading = false;
             myFlipper.StopTimer();
-            bool flag = DeCompressor.ErrorHandle(e.Error);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error))
             {
-                bool flag2 = e.Result != null;
-                if (flag2)
+                if (e.Result != null)
                 {
                     string outputtype = e.p_OutputType;
                     ReportPreviewModel rptM = new ReportPreviewModel
@@ -2217,8 +2114,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     rptM.Parameters["POADt"].Value = dtpPOA.DateTime.ToString("dd/MM/yyyy");
                     rptM.Parameters["Series"].Value = txtSeries.Text + "~" + txtCheque.Text;
                     string depository = "CDSL";
-                    bool flag3 = !string.IsNullOrWhiteSpace(txtDPID.Text) && txtDPID.Text.Substring(0, 2) == "IN";
-                    if (flag3)
+                    if (!string.IsNullOrWhiteSpace(txtDPID.Text) && txtDPID.Text.Substring(0, 2) == "IN")
                     {
                         depository = "NSDL";
                     }
@@ -2238,11 +2134,9 @@ namespace FenraTo.DayToDay.ShareIODemat
             IsLoading = false;
             myFlipper.StopTimer();
             _DayToDayProxy.getDospoatomarketinstructionCompleted -= new EventHandler<DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs>(_DayToDayProxy_getDospoatomarketinstructionCompleted);
-            bool flag = DeCompressor.ErrorHandle(e.Error);
-            if (flag)
+            if (DeCompressor.ErrorHandle(e.Error))
             {
-                bool flag2 = e.Result != null;
-                if (flag2)
+                if (e.Result != null)
                 {
                     // Index 0 prints in mode 1, index 1 in mode 2, index 3 in mode 4; any other
                     // index does nothing.
@@ -2253,11 +2147,9 @@ namespace FenraTo.DayToDay.ShareIODemat
                     }
                     else
                     {
-                        bool flag4 = this._PrintOptionsSC.OutputIndex == 1;
-                        if (!flag4)
+                        if (!(this._PrintOptionsSC.OutputIndex == 1))
                         {
-                            bool flag5 = this._PrintOptionsSC.OutputIndex == 3;
-                            if (!flag5)
+                            if (!(this._PrintOptionsSC.OutputIndex == 3))
                             {
                                 return;
                             }
@@ -2309,8 +2201,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         /// </summary>
         public void Dispose()
         {
-            bool flag = _DayToDayProxy != null;
-            if (flag)
+            if (_DayToDayProxy != null)
             {
                 _DayToDayProxy.Abort();
                 _DayToDayProxy.getDepositoryCompleted -= new EventHandler<getDepositoryCompletedEventArgs>(_DayToDayProxy_getDepositoryCompleted);
@@ -2322,46 +2213,39 @@ namespace FenraTo.DayToDay.ShareIODemat
                 _DayToDayProxy.getDospoatomarketinstructionCompleted -= new EventHandler<DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs>(_DayToDayProxy_getDospoatomarketinstructionCompleted);
                 _DayToDayProxy = null;
             }
-            bool flag2 = mOptionHistory != null;
-            if (flag2)
+            if (mOptionHistory != null)
             {
                 mOptionHistory.Abort();
                 mOptionHistory = null;
             }
-            bool flag3 = _MainReportProxy != null;
-            if (flag3)
+            if (_MainReportProxy != null)
             {
                 _MainReportProxy.Abort();
                 _MainReportProxy.getSettlementmasterCompleted -= new EventHandler<FenraTo.MainReportProxy.getSettlementmasterCompletedEventArgs>(_MainReportProxy_getSettlementmasterCompleted);
                 _MainReportProxy = null;
             }
-            bool flag4 = _WindowRep != null;
-            if (flag4)
+            if (_WindowRep != null)
             {
                 _WindowRep.Abort();
                 _WindowRep.getDospoatomarketinstructionCompleted -= new EventHandler<ReportDataProxy.getDospoatomarketinstructionCompletedEventArgs>(_WindowRep_getDospoatomarketinstructionCompleted);
                 _WindowRep = null;
             }
-            bool flag5 = objUploader != null;
-            if (flag5)
+            if (objUploader != null)
             {
                 objUploader.UploadError -= new EventHandler<UploadErrorEventArgs>(objUploader_UploadError);
                 objUploader.FileUploadCompleted -= new EventHandler<UploadItemEventArgs>(objUploader_FileUploadCompleted);
                 objUploader = null;
             }
             UploadImport = null;
-            bool flag6 = usrPrintOption != null;
-            if (flag6)
+            if (usrPrintOption != null)
             {
                 usrPrintOption.OkClickEvent -= new EventHandler(usrPrintOption_OkClickEvent);
             }
-            bool flag7 = dxBillPrint != null;
-            if (flag7)
+            if (dxBillPrint != null)
             {
                 dxBillPrint.Closed -= new EventHandler(dxBillPrint_Closed);
             }
-            bool flag8 = mSearchBox != null;
-            if (flag8)
+            if (mSearchBox != null)
             {
                 mSearchBox.SearchDone -= new LDSearchWindow.WorkDoneEventHandler(mSearchBox_SearchDone);
                 mSearchBox.Closed -= new EventHandler(UdsSearch_Closed);
@@ -2377,8 +2261,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             cboSelectionCriteria.PopupClosed -= new ClosePopupEventHandler(cboSelectionCriteria_PopupClosed);
             txt99Rea.KeyDown -= new KeyEventHandler(txt99Rea_KeyDown);
             leReasons.SelectedIndexChanged -= new RoutedEventHandler(leReasons_SelectedIndexChanged);
-            bool flag9 = chkIgNBFC != null;
-            if (flag9)
+            if (chkIgNBFC != null)
             {
                 chkIgNBFC.EditValueChanged -= new EditValueChangedEventHandler(chkIgNBFC_EditValueChanged);
             }
