@@ -366,9 +366,8 @@ namespace FenraTo.GeneralUtilities
                 }
             }
 
-            bool bValue = true;
 
-            return bValue;
+            return true;
         }
 
         private void CreateRow()

@@ -38,8 +38,7 @@ namespace FenraTo.GeneralUtilities
 		private void grdBasketBreakup_CurrentItemChanged(object sender, CurrentItemChangedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = e.NewItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC == null;
-			if (!flag)
+			if (!(exchSpanMarginSC == null))
 			{
 				bool nselect = exchSpanMarginSC.Nselect;
 				if (nselect)
@@ -109,8 +108,7 @@ namespace FenraTo.GeneralUtilities
 		private void chkSelectAll_checked(object sender, RoutedEventArgs e)
 		{
 			List<ExchSpanMarginSC> list = new List<ExchSpanMarginSC>();
-			bool flag = this.grdBasketBreakup.ItemsSource != null;
-			if (flag)
+			if (this.grdBasketBreakup.ItemsSource != null)
 			{
 				list = (List<ExchSpanMarginSC>)this.grdBasketBreakup.ItemsSource;
 				list.ForEach(delegate(ExchSpanMarginSC x)
@@ -160,14 +158,12 @@ namespace FenraTo.GeneralUtilities
 		{
 			try
 			{
-				bool flag = completedWork;
-				if (flag)
+				if (completedWork)
 				{
 					this.search.SearchDone -= this.search_SearchDone;
 					this.search.SearchDone += this.search_SearchDone;
 					getClientlisttable getClientlisttable = this.search.TableView.DataControl.SelectedItem as getClientlisttable;
-					bool flag2 = getClientlisttable != null;
-					if (flag2)
+					if (getClientlisttable != null)
 					{
 						this.grdBasketBreakup.SetCellValue(this.vwBasketBreakupPos.FocusedRowHandle, this.grdBasketBreakup.Columns["COOWNCODE"], getClientlisttable.OOWNCODE);
 						this.grdBasketBreakup.SetCellValue(this.grdBasketBreakup.View.FocusedRowHandle, this.grdBasketBreakup.Columns["FIBSACCT"], getClientlisttable.FIBSACCT);
@@ -204,11 +200,9 @@ namespace FenraTo.GeneralUtilities
 				// A new master client is created on every click, and the completed handler is
 				// attached to that instance only.
 				this.mClientDt = ServiceFactory.CreateMasterClient();
-				bool flag = text2 != "Refresh" && text2 != "Confirm";
-				if (flag)
+				if (text2 != "Refresh" && text2 != "Confirm")
 				{
-					bool flag2 = text2 == "All";
-					if (flag2)
+					if (text2 == "All")
 					{
 						text = string.Empty;
 					}
@@ -218,11 +212,9 @@ namespace FenraTo.GeneralUtilities
 					// mClientDt_GetInstitutionalClientCompleted.
 					this.search.GridControl.ShowLoadingPanel = true;
 				}
-				bool flag3 = text2 == "Refresh";
-				if (flag3)
+				if (text2 == "Refresh")
 				{
-					bool flag4 = text2 == "All";
-					if (flag4)
+					if (text2 == "All")
 					{
 						text = string.Empty;
 					}
@@ -296,28 +288,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtSSO3FileName_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) || !File.Exists(exchSpanMarginSC2.CCERTIFICATESUB);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) || !File.Exists(exchSpanMarginSC2.CCERTIFICATESUB))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) && File.Exists(exchSpanMarginSC2.CCERTIFICATESUB);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) && File.Exists(exchSpanMarginSC2.CCERTIFICATESUB))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.CCERTIFICATESUB;
 						}
@@ -345,24 +333,21 @@ namespace FenraTo.GeneralUtilities
 			if (this.mClient != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag = exchSpanMarginSC == null;
-				if (!flag)
+				if (!(exchSpanMarginSC == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag5 = false;
-					bool flag2 = string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) || !File.Exists(exchSpanMarginSC.CORDERBY);
-					if (flag2)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) || !File.Exists(exchSpanMarginSC.CORDERBY))
 					{
 						bool? flag3 = openFileDialog.ShowDialog();
 						flag5 = flag3 != true;
 					}
 					if (!flag5)
 					{
-						bool flag6 = !string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) && File.Exists(exchSpanMarginSC.CORDERBY);
-						if (flag6)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) && File.Exists(exchSpanMarginSC.CORDERBY))
 						{
 							openFileDialog.FileName = exchSpanMarginSC.CORDERBY;
 						}
@@ -380,28 +365,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtSSO3FileName2_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) || !File.Exists(exchSpanMarginSC2.CNINERESON);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) || !File.Exists(exchSpanMarginSC2.CNINERESON))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) && File.Exists(exchSpanMarginSC2.CNINERESON);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) && File.Exists(exchSpanMarginSC2.CNINERESON))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.CNINERESON;
 						}
@@ -419,28 +400,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtSSO3FileName3_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) || !File.Exists(exchSpanMarginSC2.CDEPOSITORY);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) || !File.Exists(exchSpanMarginSC2.CDEPOSITORY))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) && File.Exists(exchSpanMarginSC2.CDEPOSITORY);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) && File.Exists(exchSpanMarginSC2.CDEPOSITORY))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.CDEPOSITORY;
 						}
@@ -458,28 +435,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtDeliveryFileName_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) || !File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) || !File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) && File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) && File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.TCEXCHMARGINFILE;
 						}
@@ -526,12 +499,10 @@ namespace FenraTo.GeneralUtilities
 			try
 			{
 				this.frmSearch.SearchDone -= this.frmSearch_SearchDone;
-				bool flag = completedWork;
-				if (flag)
+				if (completedWork)
 				{
 					ModClientMTC modClientMTC = this.frmSearch.GridControl.SelectedItem as ModClientMTC;
-					bool flag2 = modClientMTC != null;
-					if (flag2)
+					if (modClientMTC != null)
 					{
 						completedWork = false;
 						// An empty account code means no real client was picked, so the row is
@@ -575,8 +546,7 @@ namespace FenraTo.GeneralUtilities
 		/// </summary>
 		private void vwBasketBreakupPos_KeyDown(object sender, KeyEventArgs e)
 		{
-			bool flag = e.Key == Key.Return;
-			if (flag)
+			if (e.Key == Key.Return)
 			{
 				this.vwBasketBreakupPos.CommitEditing();
 			}
@@ -594,8 +564,7 @@ namespace FenraTo.GeneralUtilities
 			}
 			else
 			{
-				bool flag2 = this.OptionName == "brImpindfile2406" || this.OptionName == "brImpindfile2407" || this.OptionName == "brImpindfile2424";
-				if (flag2)
+				if (this.OptionName == "brImpindfile2406" || this.OptionName == "brImpindfile2407" || this.OptionName == "brImpindfile2424")
 				{
 					// The date is checked against the company year only for the three import
 					// options listed. Other options load without that check.

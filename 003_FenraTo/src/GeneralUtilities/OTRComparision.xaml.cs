@@ -650,8 +650,7 @@ namespace FenraTo.GeneralUtilities
         #region GetTitle
         public string GetTitle()
         {
-            string RetStr = "Exchange and Our OTR Reconciliation";
-            return RetStr;
+            return "Exchange and Our OTR Reconciliation";
         }
         #endregion
 
