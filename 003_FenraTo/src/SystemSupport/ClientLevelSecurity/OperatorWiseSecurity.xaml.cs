@@ -420,24 +420,22 @@ namespace FenraTo.SystemSupport.ClientLevelSecurity
         /// </summary>
         private List<tblld> listYesNo()
         {
-            List<tblld> _lYesNo = new List<tblld>()
+            return new List<tblld>()
             {
                 {new tblld{Str1="Y",Str2="Y"}},
                 {new tblld{Str1="N",Str2="N"}}
             };
-            return _lYesNo;
         }
 
         private List<tblld> listApplicable()
         {
-            List<tblld> _lApplicableTo = new List<tblld>()
+            return new List<tblld>()
             {
                 {new tblld{Str1="Restrict Add",Str2="1"}},
                 {new tblld{Str1="Restrict Edit",Str2="2"}},
                 {new tblld{Str1="Restrict Delete",Str2="3"}},
                 {new tblld{Str1="Restrict View",Str2="4"}},
             };
-            return _lApplicableTo;
         }
 
         #endregion Data Filling

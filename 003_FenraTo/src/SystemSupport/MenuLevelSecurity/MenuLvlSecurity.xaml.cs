@@ -510,8 +510,7 @@ namespace FenraTo.SystemSupport.MenuLevelSecurity
             {
                 byte[] encDataByte = new byte[password.Length];
                 encDataByte = System.Text.Encoding.UTF8.GetBytes(password);
-                string encodedPassword = Convert.ToBase64String(encDataByte);
-                return encodedPassword;
+                return Convert.ToBase64String(encDataByte);
             }
             catch (Exception ex)
             {
