@@ -191,8 +191,7 @@ namespace FenraTo.DayToDay.General_Deductions
 				this.lcColumnVisible = string.Empty;
 				this.lcColumnSummary = string.Empty;
 				AppControls.SearchBox searchBox = new AppControls.SearchBox();
-				bool flag = OptionType == "brAddonUtili1225";
-				if (flag)
+				if (OptionType == "brAddonUtili1225")
 				{
 					this.tbNBFCVal.Header = "Market Rate";
 					this.lcFieldHeader = "Scrip Code|Security Name|Market Rate";
@@ -204,8 +203,7 @@ namespace FenraTo.DayToDay.General_Deductions
 				}
 				else
 				{
-					bool flag2 = OptionType == "brGeneralDed1875";
-					if (flag2)
+					if (OptionType == "brGeneralDed1875")
 					{
 						this.lcFieldHeader = "Dp ID|Dp Code|Scrip Code|Security Name|Valuation Factor";
 						this.lcFieldName = "icBenDPCode|inBenDPID|icScripCode|icSecurityName|inValFactor";
@@ -216,8 +214,7 @@ namespace FenraTo.DayToDay.General_Deductions
 					}
 					else
 					{
-						bool flag3 = OptionType == "brGeneralDed114";
-						if (flag3)
+						if (OptionType == "brGeneralDed114")
 						{
 							this.lcFieldHeader = "Client Code|Client Name|Terminal Code|Family|Sub Code|Branch Code|Sub Family|Dealer Code|Team Leader|Introducer Code|Relationship Code|Stock Exchange Code|Scrip Code|Security Name|Product Code|Multiplier|Exchange|BookType|BookType Code|Settlement|Transaction Date|Strike Price|OT|Instrument Type|Base Unit|Unit of Measurement|Unit of Trading|Tradable Lot|Price Numerator|Price Demominator|General Numerator|General Denominator|Expiry Date|Operation|B/F Qty|B/F Value|B/F Avg.|Purchase Qty.|Purchase Value|Purchase Avg.|Sales Qty.|Sales Value|Sales Avg.|Net Qty.|Net Value|Net Avg.|Old Client Id|Trading Member Code|Parent Broker|Havala Rate";
 							this.lcFieldName = "CCLIENTCODE|CCLIENTNAME|CTERMCODE|CFAMILY|CSUBCODE|CBRANCHCODE|CSUBFAMILY|CDEALERCODE|CTEAMLEADER|CINTRODUCERCODE|CRELATIONSHIPCODE|NSTOCKEXCHANGECODE|CSCRIPCODE|CSCRIPNAME|NPRODUCTCODE|NMULTIPLIER|CEXCHCODE|CBOOKTYPE|CBOOKTYPECODE|NVALLAN|DDTOFTRAN|NSTRIKEPRICE|COPTIONTYPE|CINSTRUTYP|NBASEUNIT|CUNITOFMEASUREMENT|CUNITOFTRADING|NTRADEABLELOT|NPRICENUMERATOR|NPRICEDENOMINATOR|NGENERALNUMERATOR|NGENERALDENOMINATOR|DEXPIRYDATE|COPERATION|NBFQTY|NBFVALUE|NBFAVERAGE|NPURCHQTY|NPURCHVALUE|NPURCHAVG|NSALESQTY|NSALESVALUE|NSALESAVG|NNETQTY|NNETVALUE|NNETAVG|COLDCLIENTID|CTRADINGMEMBERCODE|CPARENTBROKER|NHAVALARATE";
@@ -228,8 +225,7 @@ namespace FenraTo.DayToDay.General_Deductions
 						}
 						else
 						{
-							bool flag4 = OptionType == "brSEBIQtrlyR2491";
-							if (flag4)
+							if (OptionType == "brSEBIQtrlyR2491")
 							{
 								this.lcFieldHeader = "Client Code|Client Name|Family|Family Name|Dealer Code|Dealer Name|Team Leader Name|Introducer Code|Introducer Name|Terminal Code|Sub Family|Sub Family Name|Relationship Code|Relationship Name|Region Code|Region Name|Zonal Code|Zonal Name|Branch Code|Branch Name|Opening Date|Prev 1 Qtr Day|Prev 2 Qtr Days|Prev 3 Qtr Days|Prev Last Day|Prev 4 Qtr Days|1 Qtr Day|Qtr 1 Days|Pending Qtr 1 Days|2 Qtr Day|Qtr 2 Days|Pending Qtr 2 Days|3 Qtr Day|Qtr 3 Days|Pending Qtr 3 Days|4 Qtr Day|Qtr 4 Days|Pending Qtr 4 Days|National Head Code|National Head Name|Regional Head Code|Regional Head Name|Regional Manager Code|Regional Manager Name|Area Manager Code|Area Manager Name|Branch Manager Code|Branch Manager Name|Cluster Head Code|Cluster Head Name|Team Manager Code|Authorization Type|Authorization date|Ledger Balance";
 								this.lcFieldName = "CCLIENTCODE|CCLIENTNAME|CFAMILY|Cfamilyname|CDEALERCODE|Cdealername|Cteamleadername|CINTRODUCERCODE|Cintroducername|CTERMCODE|CSUBFAMILY|Csubfamilyname|CRELATIONSHIPCODE|Crelationshipname|CREGIONCODE|CREGIONNAME|CZONALCODE|CZONALNAME|CBRANCHCODE|CBRANCHNAME|DOPENINGDATE|DPREV1QTRDAY|DPREV2QTRDAY|DPREV3QTRDAY|DPREVLASTDAY|NPREVQTR4DAYS|D1QTRDAY|NQTR1DAYS|NPENDINGQTR1DAYS|D2QTRDAY|NQTR2DAYS|NPENDINGQTR2DAYS|D3QTRDAY|NQTR3DAYS|NPENDINGQTR3DAYS|D4QTRDAY|NQTR4DAYS|NPENDINGQTR4DAYS|Cnationalheadcode|Cnationalheadname|Cregionalheadcode|Cregionalheadname|Cregionalmanagercode|Cregionalmanagername|Careamanagercode|Careamanagername|Cbranchmanagercode|Cbranchmanagername|Cclusterheadcode|Cclusterheadname|Cteammanagercode|cAuthorizationtype|dAuthorizationdate|nledbalance";
@@ -240,8 +236,7 @@ namespace FenraTo.DayToDay.General_Deductions
 							}
 							else
 							{
-								bool flag5 = OptionType == "brSEBIQtrlyR2819";
-								if (flag5)
+								if (OptionType == "brSEBIQtrlyR2819")
 								{
 									this.lcFieldHeader = "Client Code|Client Name|Scrip Code|Scrip Name|Quantity|Unsettled Position|Demat Quantity|Branch Code|Family|Sub Family|Sub Code|Term Code|Dealer Code|Introducer Code|Team Leader|Relationship Code|Stk. Difference";
 									this.lcFieldName = "CCLIENTCODE|CCLIENTNAME|CSCRIPCODE|CSCRIPNAME|nQuantity|NUNSETTLEDPOS|nDematQuantity|CBRCODE|CFAMILY|CSUBFAMILY|CSUBCODE|CTERMCODE|CDEALERCODE|CINTRODUCERCODE|CTEAMLEADER|CRELATIONSHIPCODE|NDIFFERENCE";
@@ -252,8 +247,7 @@ namespace FenraTo.DayToDay.General_Deductions
 								}
 								else
 								{
-									bool flag6 = OptionType == "brexpindfl2541";
-									if (flag6)
+									if (OptionType == "brexpindfl2541")
 									{
 										this.lcFieldHeader = "Client Code|Client Name|Terminal Code|Scrip Code|Scrip Name|Opening Qty.|Opening Amount|Bought Qty|Bought Amount|Sold Qty. I|Sold Qty. II|Total Sell Value|Net Qty.|Net Value|Branch Code|Family|Sub Family|Sub Code|Dealer Code|Introducer Code|Teamleader Code|Relationship Code|Odin Deposit|Ctcl Branchcode";
 										this.lcFieldName = "CCLIENTCODE|CCLIENTNAME|CTERMCODE|CSCRIPCODE|CSCRIPNAME|NPRIORQTY|NPRIORVALUE|NTODAYQTY|NTODAYAMOUNT|NCURSELLQTY|NENDSELLQTY|NTOTSELLVALUE|NNETQUANTITY|NNETVALUE|CBRCODE|CFAMILY|CSUBFAMILY|CSUBCODE|CDEALERCODE|CINTRODUCERCODE|CTEAMLEADER|CRELATIONSHIPCODE|NODINDEPOSIT|CCTCLBRANCHCODE";
@@ -293,8 +287,7 @@ namespace FenraTo.DayToDay.General_Deductions
 									}
 									else
 									{
-										bool flag7 = OptionType == "brSEBIQtrlyR2667";
-										if (flag7)
+										if (OptionType == "brSEBIQtrlyR2667")
 										{
 											this.lcFieldHeader = "Client Code|Client Name|Brank|Family|Sub Family|Sub Code|Termcode|Dealer Code|Indtroducer Code|Teamleader|Relationship|Funded Stk|MTF Ledger|Cash Coll|Var Margin|Today Receipts|Till Date Balance|New Funded Stk|New Cash Coll|Stock Release Amount";
 											this.lcFieldName = "CCLIENTCODE|CCLIENTNAME|CBRCODE|CFAMILY|CSUBFAMILY|CSUBCODE|CTERMCODE|CDEALERCODE|CINTRODUCERCODE|CTEAMLEADER|CRELATIONSHIPCODE|NFUNDEDSTOCKS|NMTFLEDGER|NCASHCOLL|NVARMARGIN|NTODAYRECEIPTS|NTILLDATEBALANCE|NNEWFUNDEDSTKS|NNEWCASHCOLL|NSTOCKTOREL";
@@ -313,8 +306,7 @@ namespace FenraTo.DayToDay.General_Deductions
 										}
 										else
 										{
-											bool flag8 = OptionType == "brSEBIQtrlyR2693";
-											if (flag8)
+											if (OptionType == "brSEBIQtrlyR2693")
 											{
 												this.lcFieldHeader = "Client Code|Client Name|Branch Code|Family|Sub Family|Sub Code|Term Code|Dealer Code|Introducer Code|Team Leader|Relationship Code|Scrip Code|Scrip name|BSE Code|NSE Symbol|NSE Series|Quantity";
 												this.lcFieldName = "CCLIENTCODE|CCLIENTNAME|CBRCODE|CFAMILY|CSUBFAMILY|CSUBCODE|CTERMCODE|CDEALERCODE|CINTRODUCERCODE|CTEAMLEADER|CRELATIONSHIPCODE|CSCRIPCODE|CSCRIPNAME|cBsecode|cNsesymbol|cNseseries|nQuantity";
@@ -330,13 +322,11 @@ namespace FenraTo.DayToDay.General_Deductions
 						}
 					}
 				}
-				bool flag9 = OptionType != "brexpindfl2541" && OptionType != "brSEBIQtrlyR2667";
-				if (flag9)
+				if (OptionType != "brexpindfl2541" && OptionType != "brSEBIQtrlyR2667")
 				{
 					searchBox.Generate(this.lcFieldHeader, this.lcFieldName, this.lcColumnVisible, this.lcColumnWidth, this.lcDataType, this.lcColumnSummary, this.grNBFCVal, "", false, "", "");
 				}
-				bool flag10 = OptionType == "brGeneralDed114";
-				if (flag10)
+				if (OptionType == "brGeneralDed114")
 				{
 					this.grNBFCVal.Columns["COPTIONTYPE"].DisplayTemplate = (base.Resources["OpnTypColumnTemplate2"] as System.Windows.Controls.ControlTemplate);
 				}

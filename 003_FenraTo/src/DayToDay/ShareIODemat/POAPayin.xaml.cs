@@ -78,13 +78,11 @@ namespace FenraTo.DayToDay.ShareIODemat
         {
             // Only the lost-focus pass validates; other update sources leave the date without a
             // check or a reload.
-            bool flag = e.UpdateSource == UpdateEditorSource.LostFocus;
-            if (flag)
+            if (e.UpdateSource == UpdateEditorSource.LostFocus)
             {
                 // Early payin must fall strictly before the transaction date, so an equal date is
                 // rejected as well.
-                bool flag2 = DateTime.Compare(dtpEarPaDate.DateTime.Date, dtpTranDate.DateTime.Date) >= 0;
-                if (flag2)
+                if (DateTime.Compare(dtpEarPaDate.DateTime.Date, dtpTranDate.DateTime.Date) >= 0)
                 {
                     MessageHelper.Show("Early payin Date cannot be greater than or equal to Transaction Date", "Earlypayin Date problem", dtpEarPaDate);
                 }
@@ -157,8 +155,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             {
                 // Only an NSDL result locks Transfer To to its first entry; any other result is
                 // treated as CDSL and leaves it free.
-                bool flag2 = e.Result == "NSDL";
-                if (flag2)
+                if (e.Result == "NSDL")
                 {
                     leReasons.ItemsSource = (from x in _listReasons
                                              where x.CDepository == "NSDL"
@@ -181,23 +178,19 @@ namespace FenraTo.DayToDay.ShareIODemat
         {
             // Only pickup edits that change the value are handled. The non-short-circuit '&'
             // evaluates both sides, so OldValue and Value must not be null.
-            bool flag = e.Column.FieldName == "NSTKPICKUP" & e.OldValue.ToString() != e.Value.ToString();
-            if (flag)
+            if (e.Column.FieldName == "NSTKPICKUP" & e.OldValue.ToString() != e.Value.ToString())
             {
                 // A zero entry is accepted without the finance, shortage or SMS steps.
-                bool flag2 = Convert.ToDouble(e.Value) == 0.0;
-                if (!flag2)
+                if (!(Convert.ToDouble(e.Value) == 0.0))
                 {
                     POAPayinGridEntity currentPOAGridEntity = grdAutoBen.CurrentItem as POAPayinGridEntity;
                     // Both criteria must be checked. The combo text joins the checked items, so
                     // they are matched by substring.
-                    bool flag3 = cboSelectionCriteria.Text.Contains("Offer for Buy") && cboSelectionCriteria.Text.Contains("Only Ledger Credit");
-                    if (flag3)
+                    if (cboSelectionCriteria.Text.Contains("Offer for Buy") && cboSelectionCriteria.Text.Contains("Only Ledger Credit"))
                     {
                         // With finance balance zero or below, pickup is forced back to 0. That
                         // write raises CellValueChanged again and stops at the zero check.
-                        bool flag4 = Convert.ToDouble(currentPOAGridEntity.NFINBALANCE) <= 0.0;
-                        if (flag4)
+                        if (Convert.ToDouble(currentPOAGridEntity.NFINBALANCE) <= 0.0)
                         {
                             MessageHelper.Show("Quantity cannot update as Finance balance is 0 or Less than 0 ");
                             int rowHandle = e.RowHandle;
@@ -280,8 +273,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
             // Once Offer for Buy has opened the scrip search, lOffBuy stays true, so later closes
             // don't open it again.
-            bool flag3 = !lOffBuy;
-            if (flag3)
+            if (!lOffBuy)
             {
                 if (cboSelectionCriteria.Text.Contains("Offer for Buy"))
                 {
@@ -301,8 +293,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     List<POAPayinGridEntity> list = grdAutoBen.ItemsSource as List<POAPayinGridEntity>;
                     // When a filter hides rows (visible count differs from the list), only visible
                     // rows are zeroed; otherwise every row is zeroed.
-                    bool flag7 = list != null && list.Count != grdAutoBen.VisibleRowCount;
-                    if (flag7)
+                    if (list != null && list.Count != grdAutoBen.VisibleRowCount)
                     {
                         for (int i = 0; i < grdAutoBen.VisibleRowCount; i++)
                         {
@@ -328,8 +319,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             }
             // Only Ledger Credit is refused unless Offer for Buy was taken earlier in this
             // session.
-            bool flag9 = cboSelectionCriteria.Text.Contains("Only Ledger Credit") && !lOffBuy;
-            if (flag9)
+            if (cboSelectionCriteria.Text.Contains("Only Ledger Credit") && !lOffBuy)
             {
                 MessageHelper.Show("Offer for Buy is not taken in selection criteria ", "Validation", cboSelectionCriteria);
                 cboSelectionCriteria.Text = cboSelectionCriteria.Text.Replace("Only Ledger Credit", "");
@@ -339,8 +329,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 // Saved settings marked DisableCtrl lock the criteria. RemStr drops Mark Quantity
                 // As Zero, Offer for Buy, Check Holding and the separators, so only those may
                 // still change.
-                bool flag11 = _lstSavedSett.DisableCtrl && RemStr(cboSelectionCriteria.Text) != RemStr(_lstSavedSett.ccboSelectionCriteria);
-                if (flag11)
+                if (_lstSavedSett.DisableCtrl && RemStr(cboSelectionCriteria.Text) != RemStr(_lstSavedSett.ccboSelectionCriteria))
                 {
                     MessageHelper.Show("You Can not able to change selection criteria");
                     cboSelectionCriteria.Text = _lstSavedSett.ccboSelectionCriteria;
@@ -443,8 +432,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             txt99Rea.Text = string.Empty;
             // Reason code 99 enables the free-text remarks. Any other reason leaves them cleared
             // and disabled.
-            bool flag = ((GetBeneficiaryToPool)leReasons.SelectedItem).NReasonCode.Equals(99);
-            if (flag)
+            if (((GetBeneficiaryToPool)leReasons.SelectedItem).NReasonCode.Equals(99))
             {
                 txt99Rea.IsEnabled = true;
                 txt99Rea.Focus();
@@ -875,8 +863,7 @@ namespace FenraTo.DayToDay.ShareIODemat
         private void objUploader_FileUploadCompleted_1(object sender, UploadItemEventArgs e)
         {
             // Success is detected from the state's text "Uploaded"; other states do nothing.
-            bool flag = e.ItemInfo.State.ToString() == "Uploaded";
-            if (flag)
+            if (e.ItemInfo.State.ToString() == "Uploaded")
             {
                 objUploader.FileUploadCompleted -= new EventHandler<UploadItemEventArgs>(objUploader_FileUploadCompleted);
                 _MISReportProxy = ServiceFactory.CreateMISReportsClient();
@@ -978,8 +965,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             openFileDialog.Multiselect = false;
             bool? flag2 = openFileDialog.ShowDialog();
             // Continues only when the dialog returned true.
-            bool flag3 = flag2.GetValueOrDefault() == true && flag2 != null;
-            if (flag3)
+            if (flag2.GetValueOrDefault() == true && flag2 != null)
             {
                 List<POAPayinGridEntity> list = (List<POAPayinGridEntity>)grdAutoBen.ItemsSource;
                 if (list != null && list.Count > 0)
@@ -1009,8 +995,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                             {
                                 // A quantity up to the absolute shortage is taken as given; a
                                 // larger one is replaced by the absolute shortage.
-                                bool flag6 = Convert.ToDouble(lcStr[5]) <= Math.Abs(item.NTOTALSHORTAGE);
-                                if (flag6)
+                                if (Convert.ToDouble(lcStr[5]) <= Math.Abs(item.NTOTALSHORTAGE))
                                 {
                                     item.NSTKPICKUP = Convert.ToDouble(lcStr[5]);
                                 }
@@ -1355,9 +1340,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                                        select x).ToList<getSettlementMaster>();
                     // Execution date must lie within the first ticked settlement's opening and
                     // payout dates, except for groups LB and SR.
-                    bool flag3 =
-                        lscls[0].GROUPCODE != "LB" && lscls[0].GROUPCODE != "SR" && (DateTime.Compare(dtpExec.DateTime.Date, lscls[0].OP_DATE) < 0 || DateTime.Compare(lscls[0].PAYOUT_DATE_S, dtpExec.DateTime.Date) < 0);
-                    if (flag3)
+                    if (lscls[0].GROUPCODE != "LB" && lscls[0].GROUPCODE != "SR" && (DateTime.Compare(dtpExec.DateTime.Date, lscls[0].OP_DATE) < 0 || DateTime.Compare(lscls[0].PAYOUT_DATE_S, dtpExec.DateTime.Date) < 0))
                     {
                         MessageHelper.Show("Execution Date should be between Opening Date and Payout Date", "Message Box", this.dtpExec);
                         result = false;
@@ -1385,8 +1368,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                             int nProDHoldPck = Helper.ComboSelectedItem(this.cboSelectionCriteria, "Product Holding Pickup");
                             string tcDepository = "CDSL";
                             // A DP ID starting with "IN" means NSDL; any other means CDSL.
-                            bool flag5 = !string.IsNullOrWhiteSpace(this.txtDPID.Text) && this.txtDPID.Text.Substring(0, 2) == "IN";
-                            if (flag5)
+                            if (!string.IsNullOrWhiteSpace(this.txtDPID.Text) && this.txtDPID.Text.Substring(0, 2) == "IN")
                             {
                                 tcDepository = "NSDL";
                             }
@@ -1401,8 +1383,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                             string ctxtFirmcode = string.Empty;
                             // Ignore NBFC is sent only when a firm is selected; otherwise it is
                             // also unticked on screen.
-                            bool flag6 = nchkIgNBFC == 1 && ccboFirm.SelectedIndex >= 0;
-                            if (flag6)
+                            if (nchkIgNBFC == 1 && ccboFirm.SelectedIndex >= 0)
                             {
                                 ctxtFirmcode = (ccboFirm.SelectedItem as GetFirmMaster).CUSERFIRMCODE;
                             }
@@ -1436,8 +1417,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                                 // Offer for Buy needs exactly one ticked settlement, in group TE,
                                 // DL or OU. Its values overwrite the out values from
                                 // ExchBookSettle.
-                                bool flag9 = lscls2.Count > 1;
-                                if (flag9)
+                                if (lscls2.Count > 1)
                                 {
                                     MessageHelper.Show("In Offer for buy you can able to select single Settlement", "Message Box", this.leExchBookType);
                                     result = false;
@@ -1498,8 +1478,7 @@ namespace FenraTo.DayToDay.ShareIODemat
             {
                 // With Market Hours Payin, Export stays off until an upload error or a failed
                 // export turns it back on.
-                bool flag = cboSelectionCriteria.Text.Contains("Market Hours Payin");
-                if (flag)
+                if (cboSelectionCriteria.Text.Contains("Market Hours Payin"))
                 {
                     crud.EnableButton(ButtonType.ExportButton, false);
                 }
@@ -1764,8 +1743,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 getSettlement(lstStlemntMstr, Convert.ToString(e.UserState));
                 // Saved settings come back at index 1 and are applied on a transaction-date
                 // reload, never on an early payin reload.
-                bool flag2 = Convert.ToString(e.UserState) != "dtpEarPaDate" && listItems[1].ListItem != null && listItems[1].ListItem.Length > 0;
-                if (flag2)
+                if (Convert.ToString(e.UserState) != "dtpEarPaDate" && listItems[1].ListItem != null && listItems[1].ListItem.Length > 0)
                 {
                     _lstSavedSett = (ServerSerialization.Client.Deserialize(listItems[1].ListItem) as GetSaveSecFirmPOAPayIn);
                     AssignSetting();
@@ -1872,8 +1850,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 string[] array = _lstSavedSett.DateSetting.Split(new char[]
                 {'|'});
                 // The date fields are restored only when the stored string has at least six parts.
-                bool flag15 = array.Count<string>() >= 6;
-                if (flag15)
+                if (array.Count<string>() >= 6)
                 {
                     Helper.DateAssign(dtpExec, array[1]);
                     Helper.DateAssign(dtpPOA, array[2]);
@@ -1938,8 +1915,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         {
                             // Output index 2 goes to the report preview service; the other indices
                             // go to the DayToDay print call.
-                            bool flag5 = this._PrintOptionsSC.OutputIndex != 2;
-                            if (flag5)
+                            if (this._PrintOptionsSC.OutputIndex != 2)
                             {
                                 _DayToDayProxy = ServiceFactory.CreateDayToDayClient();
                                 _DayToDayProxy.getDospoatomarketinstructionCompleted += new EventHandler<DayToDayProxy.getDospoatomarketinstructionCompletedEventArgs>(_DayToDayProxy_getDospoatomarketinstructionCompleted);
@@ -1982,8 +1958,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 }
                 // With a certificate subject set, the result files are signed and the download,
                 // encryption and JV steps are skipped.
-                bool flag3 = !string.IsNullOrWhiteSpace(_POAPayinEntity.txtCerSub);
-                if (flag3)
+                if (!string.IsNullOrWhiteSpace(_POAPayinEntity.txtCerSub))
                 {
                     new Verysign().VerysignFiles(e.Result);
                 }
@@ -1991,8 +1966,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 {
                     // With Direct API, the grid is refilled from the service result, and its
                     // Status column shows how each row went.
-                    bool flag4 = Helper.ComboSelectedItem(cboSelectionCriteria, "Direct API") == 1 && e.loGrid != null;
-                    if (flag4)
+                    if (Helper.ComboSelectedItem(cboSelectionCriteria, "Direct API") == 1 && e.loGrid != null)
                     {
                         List<POAPayinGridEntity> lscls = null;
                         DeCompressor.Execute<List<POAPayinGridEntity>>(e.loGrid, out lscls, true);
@@ -2006,8 +1980,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                         string text = PrintFactory.WriteTextFile(e.Result.ZipStream, e.Result.ZipName, true);
                         // Encryption runs only if Encrypt.exe is in the system directory. Files
                         // named CLNTEPI are skipped, and each other file waits up to 60 seconds.
-                        bool flag6 = File.Exists(Environment.SystemDirectory + "\\Encrypt.exe");
-                        if (flag6)
+                        if (File.Exists(Environment.SystemDirectory + "\\Encrypt.exe"))
                         {
                             string[] files = Directory.GetFiles(text.Replace(".zip", "\\"));
                             string[] array2 = files;
@@ -2059,8 +2032,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                     }
                     // After an Offer for Buy export in the 1458 variant, a JV for Block Finance
                     // tab opens with the grid rows.
-                    bool flag12 = OptionName == "brPowerofAtt1458" && Helper.ComboSelectedItem(cboSelectionCriteria, "Offer for Buy") == 1;
-                    if (flag12)
+                    if (OptionName == "brPowerofAtt1458" && Helper.ComboSelectedItem(cboSelectionCriteria, "Offer for Buy") == 1)
                     {
                         if (grdAutoBen.ItemsSource != null)
                         {
@@ -2140,8 +2112,7 @@ namespace FenraTo.DayToDay.ShareIODemat
                 {
                     // Index 0 prints in mode 1, index 1 in mode 2, index 3 in mode 4; any other
                     // index does nothing.
-                    bool flag3 = this._PrintOptionsSC.OutputIndex == 0;
-                    if (flag3)
+                    if (this._PrintOptionsSC.OutputIndex == 0)
                     {
                         PrintFactory.PrintData(e.Result.ZipName, e.Result.ZipStream, 1, null, true);
                     }
