@@ -54,14 +54,12 @@ namespace FenraTo.GeneralUtilities
 					// The SSO3 file columns follow the exchange code only under option
 					// "brImpindfile2407". Under any other option they keep whatever state an
 					// earlier row or Select All left them in.
-					bool flag2 = this.OptionName == "brImpindfile2407";
-					if (flag2)
+					if (this.OptionName == "brImpindfile2407")
 					{
 						// NCDX rows open all four SSO3 columns and move focus to the certificate
 						// column. Every other exchange locks them and jumps straight to the margin
 						// file column.
-						bool flag3 = exchSpanMarginSC.EXCHCODE == "NCDX";
-						if (flag3)
+						if (exchSpanMarginSC.EXCHCODE == "NCDX")
 						{
 							this.gcSSO3FileName.AllowEditing = DefaultBoolean.True;
 							this.gcDeliveryFileName.AllowEditing = DefaultBoolean.True;
@@ -507,8 +505,7 @@ namespace FenraTo.GeneralUtilities
 						completedWork = false;
 						// An empty account code means no real client was picked, so the row is
 						// left unchanged and the user is pointed at the client code column.
-						bool flag3 = modClientMTC.AccountCode == "";
-						if (flag3)
+						if (modClientMTC.AccountCode == "")
 						{
 							MessageHelper.Show("No record has been selected.", "Invalid Data", true, this.grdBasketBreakup, this.grdBasketBreakup.Columns["CCLIENTCODE"]);
 						}
@@ -556,8 +553,7 @@ namespace FenraTo.GeneralUtilities
 		{
 			// For "braddonpart22432" the grid is only cleared and the loading flag is set; no data
 			// is requested.
-			bool flag = this.OptionName == "braddonpart22432";
-			if (flag)
+			if (this.OptionName == "braddonpart22432")
 			{
 				base.IsLoading = true;
 				this.grdBasketBreakup.ItemsSource = null;
@@ -568,8 +564,7 @@ namespace FenraTo.GeneralUtilities
 				{
 					// The date is checked against the company year only for the three import
 					// options listed. Other options load without that check.
-					bool flag3 = !Helper.DateCheck(this.dtTransaction, this.dtTransaction, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true);
-					if (flag3)
+					if (!Helper.DateCheck(this.dtTransaction, this.dtTransaction, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true))
 					{
 						return;
 					}

@@ -338,8 +338,7 @@ namespace FenraTo.GeneralUtilities
                 }
             }
             // The method returns true on every path.
-            bool result = true;
-            return result;
+            return true;
         }
 
         /// <summary>
