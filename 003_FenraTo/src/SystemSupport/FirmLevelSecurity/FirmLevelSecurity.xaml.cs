@@ -344,7 +344,7 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
             List<Model.DBAUsers> dlist = (List<Model.DBAUsers>)dSource;
             List<Model.getFirmSecuritySC> slist = (List<Model.getFirmSecuritySC>)Src;
             // Trim lets "ADMIN " match "ADMIN".
-            var list = (from a in dlist join b in slist on a.AccountName.Trim() equals b.cOperator.Trim()
+            return (from a in dlist join b in slist on a.AccountName.Trim() equals b.cOperator.Trim()
                         select new Model.getFirmSecuritySC()
                         {
                             cOperator = b.cOperator,
@@ -353,7 +353,6 @@ namespace FenraTo.SystemSupport.FirmLevelSecurity
                             CFyear = b.CFyear,
                             cRestrict = b.cRestrict
                         }).ToList();
-            return list;
         }
         private void objUploader_FileUploadCompleted(object sender, DevExpress.Xpf.Controls.UploadItemEventArgs e)
         {
