@@ -261,7 +261,7 @@ namespace FenraTo.GeneralUtilities.Export
 			base.IsLoading = true;
 			// Formatting and reparsing today's date in en-GB drops the time part, leaving midnight
 			// of the current day.
-			this.dteTranDate.EditValue = (object)DateTime.ParseExact(DateTime.Now.ToString("dd/MM/yyyy"), "dd/MM/yyyy", (IFormatProvider)new System.Globalization.CultureInfo("en-GB"));
+			this.dteTranDate.EditValue = DateTime.ParseExact(DateTime.Now.ToString("dd/MM/yyyy"), "dd/MM/yyyy", (IFormatProvider)new System.Globalization.CultureInfo("en-GB"));
 			this.chkEntireClient.IsChecked = true;
 			this.mExportData = new List<ExportData>();
 			this.mVersion = new List<VersionControl>();
@@ -545,14 +545,14 @@ namespace FenraTo.GeneralUtilities.Export
 				if (this.Option == "brftmenu1126")
 				{
 					this.lyRBIRefDt.Visibility = Visibility.Visible;
-					this.dteRbiRefDate.EditValue = (object)DateTime.ParseExact(DateTime.Now.ToString("dd/MM/yyyy"), "dd/MM/yyyy", (IFormatProvider)new System.Globalization.CultureInfo("en-GB"));
+					this.dteRbiRefDate.EditValue = DateTime.ParseExact(DateTime.Now.ToString("dd/MM/yyyy"), "dd/MM/yyyy", (IFormatProvider)new System.Globalization.CultureInfo("en-GB"));
 				}
 			}
 			// Exchange, product and book type data arrive asynchronously. IsLoading stays true
 			// until webSrv_getExchangeDetailsCompleted runs.
 			this.proxy = ServiceFactory.CreateUtilityServiceClient();
 			this.proxy.getExchangeDetailsCompleted += new EventHandler<getExchangeDetailsCompletedEventArgs>(webSrv_getExchangeDetailsCompleted);
-			this.proxy.getExchangeDetailsAsync(this.Option, (object)null);
+			this.proxy.getExchangeDetailsAsync(this.Option, null);
 			// brftmenu2706 shows grMTFResult instead of the tab control, so no blank tabs are
 			// created for it.
 			if (this.Option != "brftmenu2706")
@@ -842,14 +842,14 @@ namespace FenraTo.GeneralUtilities.Export
 				this.lnUniqId = 2925;
 			}
 			this.mOptionHistory.OptionHistoryCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
-			this.mOptionHistory.OptionHistoryAsync("GeneralUtilities", this.lcMenuName, this.lnUniqId, (object)null);
+			this.mOptionHistory.OptionHistoryAsync("GeneralUtilities", this.lcMenuName, this.lnUniqId, null);
 			if (this.Option == "brAsianCERCF2684" || this.Option == "brOmnesys2690" || this.Option == "brftmenu2706")
 			{
 				FTPositionExportParam vParam = new FTPositionExportParam();
 				this.AssignParameters(ref vParam);
 				vParam.OptionName = this.Option;
 				this.proxy.SEBIMTFpositionCompleted += new EventHandler<SEBIMTFpositionCompletedEventArgs>(this.webSrv_SEBIMTFpositionCompleted);
-				this.proxy.SEBIMTFpositionAsync(vParam, (object)null);
+				this.proxy.SEBIMTFpositionAsync(vParam, null);
 				base.StartLoadingPanel("Exporting.. Please Wait");
 			}
 			else
@@ -857,7 +857,7 @@ namespace FenraTo.GeneralUtilities.Export
 				FTPositionExportParam vParam = new FTPositionExportParam();
 				this.AssignParameters(ref vParam);
 				this.proxy.FtderivativespositionCompleted += new EventHandler<FtderivativespositionCompletedEventArgs>(this.webSrv_FtderivativespositionCompleted);
-				this.proxy.FtderivativespositionAsync(vParam, (object)null);
+				this.proxy.FtderivativespositionAsync(vParam, null);
 				base.StartLoadingPanel("Exporting.. Please Wait");
 			}
 		}
@@ -906,7 +906,7 @@ namespace FenraTo.GeneralUtilities.Export
 				this.lnUniqId = 2451;
 			}
 			this.mOptionHistory.OptionHistoryCompleted += new EventHandler<System.ComponentModel.AsyncCompletedEventArgs>(mOptionHistory_OptionHistoryCompleted);
-			this.mOptionHistory.OptionHistoryAsync("GeneralUtilities", this.lcMenuName, this.lnUniqId, (object)null);
+			this.mOptionHistory.OptionHistoryAsync("GeneralUtilities", this.lcMenuName, this.lnUniqId, null);
 			if (this.Option == "brftmenu2706")
 			{
 				// Excel export for brftmenu2706 needs a prior Export, because grMTFResult is
