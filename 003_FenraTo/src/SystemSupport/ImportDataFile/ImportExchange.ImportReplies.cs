@@ -89,7 +89,7 @@ namespace FenraTo.SystemSupport.ImportDataFile
                             }
                             // Only entries with NSelect set go to the upload screen.
                             objAutoTrade = new AutoTransUpload("brImpindfile2328", objExchMast.Where(x=>x.NSelect).ToList(), null, null);
-                            AddTabItem((FrameworkElement)objAutoTrade, (object)"Auto Trade Upload");
+                            AddTabItem((FrameworkElement)objAutoTrade, "Auto Trade Upload");
                             // TabIndex is set to 1 right after the upload tab is added.
                             this.TabIndex = 1;
                             
