@@ -38,8 +38,7 @@ namespace FenraTo.GeneralUtilities
 		private void grdBasketBreakup_CurrentItemChanged(object sender, CurrentItemChangedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = e.NewItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC == null;
-			if (!flag)
+			if (!(exchSpanMarginSC == null))
 			{
 				bool nselect = exchSpanMarginSC.Nselect;
 				if (nselect)
@@ -55,14 +54,12 @@ namespace FenraTo.GeneralUtilities
 					// The SSO3 file columns follow the exchange code only under option
 					// "brImpindfile2407". Under any other option they keep whatever state an
 					// earlier row or Select All left them in.
-					bool flag2 = this.OptionName == "brImpindfile2407";
-					if (flag2)
+					if (this.OptionName == "brImpindfile2407")
 					{
 						// NCDX rows open all four SSO3 columns and move focus to the certificate
 						// column. Every other exchange locks them and jumps straight to the margin
 						// file column.
-						bool flag3 = exchSpanMarginSC.EXCHCODE == "NCDX";
-						if (flag3)
+						if (exchSpanMarginSC.EXCHCODE == "NCDX")
 						{
 							this.gcSSO3FileName.AllowEditing = DefaultBoolean.True;
 							this.gcDeliveryFileName.AllowEditing = DefaultBoolean.True;
@@ -109,8 +106,7 @@ namespace FenraTo.GeneralUtilities
 		private void chkSelectAll_checked(object sender, RoutedEventArgs e)
 		{
 			List<ExchSpanMarginSC> list = new List<ExchSpanMarginSC>();
-			bool flag = this.grdBasketBreakup.ItemsSource != null;
-			if (flag)
+			if (this.grdBasketBreakup.ItemsSource != null)
 			{
 				list = (List<ExchSpanMarginSC>)this.grdBasketBreakup.ItemsSource;
 				list.ForEach(delegate(ExchSpanMarginSC x)
@@ -160,14 +156,12 @@ namespace FenraTo.GeneralUtilities
 		{
 			try
 			{
-				bool flag = completedWork;
-				if (flag)
+				if (completedWork)
 				{
 					this.search.SearchDone -= this.search_SearchDone;
 					this.search.SearchDone += this.search_SearchDone;
 					getClientlisttable getClientlisttable = this.search.TableView.DataControl.SelectedItem as getClientlisttable;
-					bool flag2 = getClientlisttable != null;
-					if (flag2)
+					if (getClientlisttable != null)
 					{
 						this.grdBasketBreakup.SetCellValue(this.vwBasketBreakupPos.FocusedRowHandle, this.grdBasketBreakup.Columns["COOWNCODE"], getClientlisttable.OOWNCODE);
 						this.grdBasketBreakup.SetCellValue(this.grdBasketBreakup.View.FocusedRowHandle, this.grdBasketBreakup.Columns["FIBSACCT"], getClientlisttable.FIBSACCT);
@@ -204,11 +198,9 @@ namespace FenraTo.GeneralUtilities
 				// A new master client is created on every click, and the completed handler is
 				// attached to that instance only.
 				this.mClientDt = ServiceFactory.CreateMasterClient();
-				bool flag = text2 != "Refresh" && text2 != "Confirm";
-				if (flag)
+				if (text2 != "Refresh" && text2 != "Confirm")
 				{
-					bool flag2 = text2 == "All";
-					if (flag2)
+					if (text2 == "All")
 					{
 						text = string.Empty;
 					}
@@ -218,11 +210,9 @@ namespace FenraTo.GeneralUtilities
 					// mClientDt_GetInstitutionalClientCompleted.
 					this.search.GridControl.ShowLoadingPanel = true;
 				}
-				bool flag3 = text2 == "Refresh";
-				if (flag3)
+				if (text2 == "Refresh")
 				{
-					bool flag4 = text2 == "All";
-					if (flag4)
+					if (text2 == "All")
 					{
 						text = string.Empty;
 					}
@@ -296,28 +286,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtSSO3FileName_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) || !File.Exists(exchSpanMarginSC2.CCERTIFICATESUB);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) || !File.Exists(exchSpanMarginSC2.CCERTIFICATESUB))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) && File.Exists(exchSpanMarginSC2.CCERTIFICATESUB);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.CCERTIFICATESUB) && File.Exists(exchSpanMarginSC2.CCERTIFICATESUB))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.CCERTIFICATESUB;
 						}
@@ -345,24 +331,21 @@ namespace FenraTo.GeneralUtilities
 			if (this.mClient != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag = exchSpanMarginSC == null;
-				if (!flag)
+				if (!(exchSpanMarginSC == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag5 = false;
-					bool flag2 = string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) || !File.Exists(exchSpanMarginSC.CORDERBY);
-					if (flag2)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) || !File.Exists(exchSpanMarginSC.CORDERBY))
 					{
 						bool? flag3 = openFileDialog.ShowDialog();
 						flag5 = flag3 != true;
 					}
 					if (!flag5)
 					{
-						bool flag6 = !string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) && File.Exists(exchSpanMarginSC.CORDERBY);
-						if (flag6)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC.CORDERBY) && File.Exists(exchSpanMarginSC.CORDERBY))
 						{
 							openFileDialog.FileName = exchSpanMarginSC.CORDERBY;
 						}
@@ -380,28 +363,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtSSO3FileName2_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) || !File.Exists(exchSpanMarginSC2.CNINERESON);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) || !File.Exists(exchSpanMarginSC2.CNINERESON))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) && File.Exists(exchSpanMarginSC2.CNINERESON);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.CNINERESON) && File.Exists(exchSpanMarginSC2.CNINERESON))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.CNINERESON;
 						}
@@ -419,28 +398,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtSSO3FileName3_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) || !File.Exists(exchSpanMarginSC2.CDEPOSITORY);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) || !File.Exists(exchSpanMarginSC2.CDEPOSITORY))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) && File.Exists(exchSpanMarginSC2.CDEPOSITORY);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.CDEPOSITORY) && File.Exists(exchSpanMarginSC2.CDEPOSITORY))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.CDEPOSITORY;
 						}
@@ -458,28 +433,24 @@ namespace FenraTo.GeneralUtilities
 		private void ctxtDeliveryFileName_DefaultButtonClick(object sender, RoutedEventArgs e)
 		{
 			ExchSpanMarginSC exchSpanMarginSC = this.vwBasketBreakupPos.DataControl.SelectedItem as ExchSpanMarginSC;
-			bool flag = exchSpanMarginSC != null;
-			if (flag)
+			if (exchSpanMarginSC != null)
 			{
 				ExchSpanMarginSC exchSpanMarginSC2 = this.grdBasketBreakup.SelectedItem as ExchSpanMarginSC;
-				bool flag2 = exchSpanMarginSC2 == null;
-				if (!flag2)
+				if (!(exchSpanMarginSC2 == null))
 				{
 					Microsoft.Win32.OpenFileDialog openFileDialog = new Microsoft.Win32.OpenFileDialog();
 					UploadControl uploadControl = new UploadControl();
 					openFileDialog.Multiselect = false;
 					openFileDialog.Filter = "(*.*)|*.*";
 					bool flag6 = false;
-					bool flag3 = string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) || !File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE);
-					if (flag3)
+					if (string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) || !File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE))
 					{
 						bool? flag4 = openFileDialog.ShowDialog();
 						flag6 = flag4 != true;
 					}
 					if (!flag6)
 					{
-						bool flag7 = !string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) && File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE);
-						if (flag7)
+						if (!string.IsNullOrWhiteSpace(exchSpanMarginSC2.TCEXCHMARGINFILE) && File.Exists(exchSpanMarginSC2.TCEXCHMARGINFILE))
 						{
 							openFileDialog.FileName = exchSpanMarginSC2.TCEXCHMARGINFILE;
 						}
@@ -526,18 +497,15 @@ namespace FenraTo.GeneralUtilities
 			try
 			{
 				this.frmSearch.SearchDone -= this.frmSearch_SearchDone;
-				bool flag = completedWork;
-				if (flag)
+				if (completedWork)
 				{
 					ModClientMTC modClientMTC = this.frmSearch.GridControl.SelectedItem as ModClientMTC;
-					bool flag2 = modClientMTC != null;
-					if (flag2)
+					if (modClientMTC != null)
 					{
 						completedWork = false;
 						// An empty account code means no real client was picked, so the row is
 						// left unchanged and the user is pointed at the client code column.
-						bool flag3 = modClientMTC.AccountCode == "";
-						if (flag3)
+						if (modClientMTC.AccountCode == "")
 						{
 							MessageHelper.Show("No record has been selected.", "Invalid Data", true, this.grdBasketBreakup, this.grdBasketBreakup.Columns["CCLIENTCODE"]);
 						}
@@ -575,8 +543,7 @@ namespace FenraTo.GeneralUtilities
 		/// </summary>
 		private void vwBasketBreakupPos_KeyDown(object sender, KeyEventArgs e)
 		{
-			bool flag = e.Key == Key.Return;
-			if (flag)
+			if (e.Key == Key.Return)
 			{
 				this.vwBasketBreakupPos.CommitEditing();
 			}
@@ -586,21 +553,18 @@ namespace FenraTo.GeneralUtilities
 		{
 			// For "braddonpart22432" the grid is only cleared and the loading flag is set; no data
 			// is requested.
-			bool flag = this.OptionName == "braddonpart22432";
-			if (flag)
+			if (this.OptionName == "braddonpart22432")
 			{
 				base.IsLoading = true;
 				this.grdBasketBreakup.ItemsSource = null;
 			}
 			else
 			{
-				bool flag2 = this.OptionName == "brImpindfile2406" || this.OptionName == "brImpindfile2407" || this.OptionName == "brImpindfile2424";
-				if (flag2)
+				if (this.OptionName == "brImpindfile2406" || this.OptionName == "brImpindfile2407" || this.OptionName == "brImpindfile2424")
 				{
 					// The date is checked against the company year only for the three import
 					// options listed. Other options load without that check.
-					bool flag3 = !Helper.DateCheck(this.dtTransaction, this.dtTransaction, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true);
-					if (flag3)
+					if (!Helper.DateCheck(this.dtTransaction, this.dtTransaction, CurrentCompany.Startdate, CurrentCompany.Enddate, null, true))
 					{
 						return;
 					}
