@@ -56,12 +56,12 @@ namespace FenraTo.ClientMaster
         public List<BankDetailsSC> BankDetailContext
         {
             get { return (List<BankDetailsSC>)gridConBankDetails.ItemsSource; }
-            set { gridConBankDetails.ItemsSource = (List<BankDetailsSC>)value; }
+            set { gridConBankDetails.ItemsSource = value; }
         }
         public List<DPDetailsSC> DpDetailContext
         {
             get { return (List<DPDetailsSC>)gridConDpDetails.ItemsSource; }
-            set { gridConDpDetails.ItemsSource = (List<DPDetailsSC>)value; }
+            set { gridConDpDetails.ItemsSource = value; }
         }
         public BankandDpOtherDetailsSC BankDpDetailContext
         {
@@ -598,9 +598,9 @@ namespace FenraTo.ClientMaster
                                         {
                                             gridConDpDetails.SetFocusedRowCellValue("Cbenificiaryaccount", sellist.FirstOrDefault().cDescription);
                                             gridConDpDetails.SetFocusedRowCellValue("Cbenaccount", "Y");
-                                            ((DPDetailsSC)(object)gridConDpDetails.SelectedItem).Productname = sellist.FirstOrDefault().ProductDesc;
+                                            ((DPDetailsSC)gridConDpDetails.SelectedItem).Productname = sellist.FirstOrDefault().ProductDesc;
 
-                                            ((DPDetailsSC)(object)gridConDpDetails.SelectedItem).Productcode = (int)Convert.ToInt16(sellist.FirstOrDefault().NProductCode);
+                                            ((DPDetailsSC)gridConDpDetails.SelectedItem).Productcode = (int)Convert.ToInt16(sellist.FirstOrDefault().NProductCode);
                                             gridConDpDetails.SetFocusedRowCellValue("CDdpiflag", "N");
                                             gridConDpDetails.SetFocusedRowCellValue("Cpoagiven", "N");
                                             gridConDpDetails.SetFocusedRowCellValue("Crestrict", "N");
@@ -650,7 +650,7 @@ namespace FenraTo.ClientMaster
                                 // Margin benefit follows DDPI. When DDPI is Y, margin benefit is
                                 // forced to Y and locked. When DDPI is N, margin benefit is set to
                                 // N but stays editable.
-                                string lcDdpiflag = ((object)gridConDpDetails.GetFocusedRowCellValue("CDdpiflag")).ToString();
+                                string lcDdpiflag = (gridConDpDetails.GetFocusedRowCellValue("CDdpiflag")).ToString();
                                 gridConDpDetails.SetFocusedRowCellValue("Cmarginbenifit", lcDdpiflag);
                                 if (lcDdpiflag == "Y")
                                 {
@@ -675,9 +675,9 @@ namespace FenraTo.ClientMaster
                             }
                             else if (e.OldColumn.FieldName == "Crestrict")
                             {
-                                string lcBenAcc = ((object)gridConDpDetails.GetFocusedRowCellValue("Cbenaccount")).ToString();
+                                string lcBenAcc = (gridConDpDetails.GetFocusedRowCellValue("Cbenaccount")).ToString();
                                 bool lcDefaultSet = Convert.ToBoolean(gridConDpDetails.GetCellValue(grVWDpDetail.FocusedRowHandle, "Ndefault"));
-                                string lcRestrict = ((object)gridConDpDetails.GetFocusedRowCellValue("Crestrict")).ToString();
+                                string lcRestrict = (gridConDpDetails.GetFocusedRowCellValue("Crestrict")).ToString();
                                 if (lcRestrict == "Y")
                                 {
                                     // A beneficiary account or a default DP row may never be
@@ -1094,7 +1094,7 @@ namespace FenraTo.ClientMaster
                 }
                 else
                 {
-                    BankDetailsSC bs = (BankDetailsSC)(object)gridConBankDetails.SelectedItem;
+                    BankDetailsSC bs = (BankDetailsSC)gridConBankDetails.SelectedItem;
                     grVWBankDetail.DeleteRow(grVWBankDetail.FocusedRowHandle);
                     gridConBankDetails.RefreshRow(grVWBankDetail.FocusedRowHandle);
                     gridConBankDetails.RefreshData();
@@ -1143,7 +1143,7 @@ namespace FenraTo.ClientMaster
                     gridConDpDetails.Columns["Cdpcode"].EditSettings = teset;
                     if (delflag)
                     {
-                        DPDetailsSC dp = (DPDetailsSC)(object)gridConDpDetails.SelectedItem;
+                        DPDetailsSC dp = (DPDetailsSC)gridConDpDetails.SelectedItem;
                         // A row that was never saved, with transaction number 0, is removed from
                         // the list. A saved row is only marked for deletion.
                         if (dp.Ndptransno == 0)
@@ -1462,7 +1462,7 @@ namespace FenraTo.ClientMaster
                               gridConDpDetails.CurrentColumn.FieldName != "Cmarginbenifit" &
                               gridConDpDetails.CurrentColumn.FieldName != "CDdpiflag")
                             {
-                                if (string.IsNullOrWhiteSpace(((object)gridConDpDetails.GetCellValue(grVWDpDetail.FocusedRowHandle, "Cdpcode")).ToString()))
+                                if (string.IsNullOrWhiteSpace((gridConDpDetails.GetCellValue(grVWDpDetail.FocusedRowHandle, "Cdpcode")).ToString()))
                                 {
                                     MessageHelper.Show("DP Code cannot be left empty", "Message Box", true, gridConDpDetails, gridConDpDetails.Columns["Cdpcode"]);
                                     return;
@@ -1488,7 +1488,7 @@ namespace FenraTo.ClientMaster
                 ProductMasterDetailSC lcprodname = _getProductDetails.Where(i => i.Productname == _getProdName).FirstOrDefault();
                 if (lcprodname != null)
                 {
-                    ((DPDetailsSC)(object)gridConDpDetails.SelectedItem).Productcode = lcprodname.Productcode;
+                    ((DPDetailsSC)gridConDpDetails.SelectedItem).Productcode = lcprodname.Productcode;
                 }
             }
         }
@@ -1500,7 +1500,7 @@ namespace FenraTo.ClientMaster
                 ProductMasterDetailSC lcprodname = _getProductDetails.Where(i => i.Productname == _getProdName).FirstOrDefault();
                 if (lcprodname != null)
                 {
-                    ((BankDetailsSC)(object)gridConBankDetails.SelectedItem).Nproductcode = lcprodname.Productcode;
+                    ((BankDetailsSC)gridConBankDetails.SelectedItem).Nproductcode = lcprodname.Productcode;
                 }
             }
         }

@@ -167,14 +167,14 @@ namespace FenraTo.ClientMaster
         {
             // The row under the context menu is focused first so that SelectedItem and DeleteRow
             // act on the clicked row.
-            var view = ((TableView)grvwTurnover).GridMenu.MenuInfo as GridCellMenuInfo;
+            var view = (grvwTurnover).GridMenu.MenuInfo as GridCellMenuInfo;
 
 
             if (view != null)
             {
                 if (view.Row != null)
                 {
-                    ((TableView)grvwTurnover).FocusedRowHandle = view.Row.RowHandle.Value;
+                    (grvwTurnover).FocusedRowHandle = view.Row.RowHandle.Value;
 
 
                     TurnoverBrokSC tSelItem = grdTurnover.SelectedItem as TurnoverBrokSC;
@@ -197,14 +197,14 @@ namespace FenraTo.ClientMaster
         // To Delete a Row in CarryForward Grid ... ...
         void deleteRowItemCar_ItemClick(object sender, DevExpress.Xpf.Bars.ItemClickEventArgs e)
         {
-            var view = ((TableView)grvwCarryFwd).GridMenu.MenuInfo as GridCellMenuInfo;
+            var view = (grvwCarryFwd).GridMenu.MenuInfo as GridCellMenuInfo;
 
 
             if (view != null)
             {
                 if (view.Row != null)
                 {
-                    ((TableView)grvwCarryFwd).FocusedRowHandle = view.Row.RowHandle.Value;
+                    (grvwCarryFwd).FocusedRowHandle = view.Row.RowHandle.Value;
 
 
                 }
@@ -287,7 +287,7 @@ namespace FenraTo.ClientMaster
                     _BrokCode.DisplayMember = "BrokCode";
                     _BrokCode.ValueMember = "BrokCode";
                     _BrokCode.ItemsSource = CarryFBrokCodeList;
-                    ((DevExpress.Xpf.Grid.GridColumn)(grdCarryForward.Columns[2])).EditSettings = _BrokCode;
+                    ((grdCarryForward.Columns[2])).EditSettings = _BrokCode;
                     grdCarryForward.Columns[2].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
 
 
@@ -299,7 +299,7 @@ namespace FenraTo.ClientMaster
                     _BrokCode1.DisplayMember = "BrokCode";
                     _BrokCode1.ValueMember = "BrokCode";
                     _BrokCode1.ItemsSource = TurnBrokCodeList;
-                    ((DevExpress.Xpf.Grid.GridColumn)(grdTurnover.Columns[2])).EditSettings = _BrokCode1;
+                    ((grdTurnover.Columns[2])).EditSettings = _BrokCode1;
                     grdTurnover.Columns[2].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
 
                     // Empty date cells show 31/12/2999, the open-ended date used throughout.
@@ -394,7 +394,7 @@ namespace FenraTo.ClientMaster
         private void grvwTurnover_CellValueChanged(object sender, CellValueChangedEventArgs e)
         {
 
-            if (((DevExpress.Xpf.Grid.GridColumn)(e.Column)).FieldName == "Dtturnvalidupto" && (e.OldValue != e.Value))
+            if (((e.Column)).FieldName == "Dtturnvalidupto" && (e.OldValue != e.Value))
             {
                 List<TurnoverBrokSC> GridTurnList = TurnoverDetailContext;
                 loTurnBrok = GridTurnList;
@@ -483,7 +483,7 @@ namespace FenraTo.ClientMaster
                 }
 
             }
-            else if (((DevExpress.Xpf.Grid.GridColumn)(e.Column)).FieldName == "Cturnbrokcode" && (e.OldValue != e.Value))
+            else if (((e.Column)).FieldName == "Cturnbrokcode" && (e.OldValue != e.Value))
             {
                 // A new brokerage code re-arms the "Mark this to All?" prompt for the next code
                 // edit.
@@ -496,7 +496,7 @@ namespace FenraTo.ClientMaster
         // To Disable the Duplicate Records in CarryForward
         void grvwCarryFwd_CellValueChanged(object sender, CellValueChangedEventArgs e)
         {
-            if (((DevExpress.Xpf.Grid.GridColumn)(e.Column)).FieldName == "Dtbadlavalidupto" && (e.OldValue != e.Value))
+            if (((e.Column)).FieldName == "Dtbadlavalidupto" && (e.OldValue != e.Value))
             {
                 string srtvalue = e.Value.ToString();
                 List<CarryForwardBrokSC> GridCarryList = CarryfwdDetailContext;
@@ -571,7 +571,7 @@ namespace FenraTo.ClientMaster
                 }
 
             }
-            else if (((DevExpress.Xpf.Grid.GridColumn)(e.Column)).FieldName == "Cbadlabrokcode" && (e.OldValue != e.Value))
+            else if (((e.Column)).FieldName == "Cbadlabrokcode" && (e.OldValue != e.Value))
             {
                 // A new carry-forward code re-arms the "Mark this to All?" prompt for the next
                 // code edit.

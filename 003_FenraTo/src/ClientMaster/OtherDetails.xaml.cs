@@ -200,7 +200,7 @@ namespace FenraTo.ClientMaster
                 List<ListContainer> lstContainer;
                 if (DeCompressor.Execute<List<ListContainer>>(e.Result, out lstContainer))
                 {
-                    List<getRiskProfileMaster> cboObject = (List<getRiskProfileMaster>)DeCompressor.Execute<List<getRiskProfileMaster>>(lstContainer[0].ListItem);
+                    List<getRiskProfileMaster> cboObject = DeCompressor.Execute<List<getRiskProfileMaster>>(lstContainer[0].ListItem);
                     cbcRiskProfile.ItemsSource = cboObject;
                     cbcRiskProfile.DisplayMember = "RiskProfileCode";
                     cbcRiskProfile.ValueMember = "RiskProfileCode";
@@ -211,7 +211,7 @@ namespace FenraTo.ClientMaster
                     if (grdIncomeDetails.VisibleRowCount == 0)
                     {
                         CreateRow();
-                        Objignoreoffline = (List<OtherIncomeDetailsSC>)DeCompressor.Execute<List<OtherIncomeDetailsSC>>(lstContainer[1].ListItem);
+                        Objignoreoffline = DeCompressor.Execute<List<OtherIncomeDetailsSC>>(lstContainer[1].ListItem);
                         grdIncomeDetails.ItemsSource = Objignoreoffline;
                     }
                     List<OtherIncomeDetailsSC> Objnameflag = DeCompressor.Execute<List<OtherIncomeDetailsSC>>(lstContainer[2].ListItem);
