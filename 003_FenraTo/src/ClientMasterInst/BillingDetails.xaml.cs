@@ -127,7 +127,7 @@ namespace FenraTo.ClientMasterInst
                 {
                     // The POA categories are read from slot 6 of the returned container list, so
                     // the server must keep that order. A shorter list throws here.
-                    lePoacategory.ItemsSource = DeCompressor.Execute<List<Model.getPOACategorySC>>(((Model.ListContainer)objContainer[6]).ListItem,"");
+                    lePoacategory.ItemsSource = DeCompressor.Execute<List<Model.getPOACategorySC>>((objContainer[6]).ListItem,"");
                     lePoacategory.DisplayMember = "CPoacategoryname";
                     lePoacategory.ValueMember = "CPoacategorycode";
 

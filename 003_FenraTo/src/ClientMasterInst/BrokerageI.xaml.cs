@@ -372,7 +372,7 @@ namespace FenraTo.ClientMasterInst
                         // VisibleRowCount limits the copy to rows the view shows. For example,
                         // editing row 2 of 5 writes rows 2, 3 and 4.
                         for (int i = rowHandle; i <= grdDelivery.VisibleRowCount - 1; i++)
-                            grdDelivery.SetCellValue(i, "BrokCode", ((object)e.Value).ToString());
+                            grdDelivery.SetCellValue(i, "BrokCode", (e.Value).ToString());
                     }
                     else if (result == AppControls.ErrorWindow.Result.Cancel)
                         _CancelDelivery = true;
@@ -397,7 +397,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdJobbing.VisibleRowCount - 1; i++)
-                            grdJobbing.SetCellValue(i, "BrokCode", ((object)e.Value).ToString());
+                            grdJobbing.SetCellValue(i, "BrokCode", (e.Value).ToString());
                     }
                     else if (result == AppControls.ErrorWindow.Result.Cancel)
                         _CancelJobbing = true;
@@ -422,7 +422,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdTurnover.VisibleRowCount - 1; i++)
-                            grdTurnover.SetCellValue(i, "Cturnbrokcode", ((object)e.Value).ToString());
+                            grdTurnover.SetCellValue(i, "Cturnbrokcode", (e.Value).ToString());
                     }
                     else if (result == AppControls.ErrorWindow.Result.Cancel)
                         _CancelTurn = true;
@@ -446,7 +446,7 @@ namespace FenraTo.ClientMasterInst
                     {
                         int rowHandle = e.RowHandle;
                         for (int i = rowHandle; i <= grdExtraLevies.VisibleRowCount - 1; i++)
-                            grdExtraLevies.SetCellValue(i, "Clientextrabrokcode", ((object)e.Value).ToString());
+                            grdExtraLevies.SetCellValue(i, "Clientextrabrokcode", (e.Value).ToString());
                     }
                     else if (result == AppControls.ErrorWindow.Result.Cancel)
                         _CancelFlag = true;
@@ -498,8 +498,8 @@ namespace FenraTo.ClientMasterInst
                     MessageHelper.Show("Record Already Exist");
                     // On a duplicate, the code is written back and the date is set to the
                     // open-ended value, which undoes the date change.
-                    grdDelivery.SetCellValue(e.RowHandle, "BrokCode", (object)(lcBrokCode));
-                    grdDelivery.SetCellValue(e.RowHandle, "Dtdelvalidupto", (object)("31/12/2999"));
+                    grdDelivery.SetCellValue(e.RowHandle, "BrokCode", (lcBrokCode));
+                    grdDelivery.SetCellValue(e.RowHandle, "Dtdelvalidupto", ("31/12/2999"));
                     grdDelivery.RefreshRow(e.RowHandle);
                     grdDelivery.RefreshData();
                 }
@@ -551,7 +551,7 @@ namespace FenraTo.ClientMasterInst
         {
             if (e.Column.FieldName == "Dtjobvalidupto" && e.OldValue != e.Value)
             {
-                string lcNewValue = ((object)e.Value).ToString();
+                string lcNewValue = (e.Value).ToString();
                 JobbingBrokSC loMatchExist;
                 var GridBrokList = this.JobbingDetailContext;
                 lojobbrok = GridBrokList;
@@ -579,8 +579,8 @@ namespace FenraTo.ClientMasterInst
                 if (loMatchExist != null)
                 {
                     MessageHelper.Show("Record Already Exist");
-                    grdJobbing.SetCellValue(e.RowHandle, "BrokCode", (object)(lcBrokCode));
-                    grdJobbing.SetCellValue(e.RowHandle, "Dtjobvalidupto", (object)("31/12/2999"));
+                    grdJobbing.SetCellValue(e.RowHandle, "BrokCode", (lcBrokCode));
+                    grdJobbing.SetCellValue(e.RowHandle, "Dtjobvalidupto", ("31/12/2999"));
                     grdJobbing.RefreshRow(e.RowHandle);
                     grdJobbing.RefreshData();
                 }
@@ -651,8 +651,8 @@ namespace FenraTo.ClientMasterInst
                 if (loMatchExist != null)
                 {
                     MessageHelper.Show("Record Already Exist");
-                    grdTurnover.SetCellValue(e.RowHandle, "Cturnbrokcode", (object)(lcBrokCode));
-                    grdTurnover.SetCellValue(e.RowHandle, "Dtturnvalidupto", (object)("31/12/2999"));
+                    grdTurnover.SetCellValue(e.RowHandle, "Cturnbrokcode", (lcBrokCode));
+                    grdTurnover.SetCellValue(e.RowHandle, "Dtturnvalidupto", ("31/12/2999"));
                     grdTurnover.RefreshRow(e.RowHandle);
                     grdTurnover.RefreshData();
                 }
@@ -721,8 +721,8 @@ namespace FenraTo.ClientMasterInst
                 if (loMatchExist != null)
                 {
                     MessageHelper.Show("Record Already Exist");
-                    grdExtraLevies.SetCellValue(e.RowHandle, "Clientextrabrokcode", (object)(lcBrokCode));
-                    grdExtraLevies.SetCellValue(e.RowHandle, "Dtclientextravalidupto", (object)("31/12/2999"));
+                    grdExtraLevies.SetCellValue(e.RowHandle, "Clientextrabrokcode", (lcBrokCode));
+                    grdExtraLevies.SetCellValue(e.RowHandle, "Dtclientextravalidupto", ("31/12/2999"));
                     grdExtraLevies.RefreshRow(e.RowHandle);
                     grdExtraLevies.RefreshData();
                 }
@@ -862,18 +862,18 @@ namespace FenraTo.ClientMasterInst
         {
             // The zoom event is raised only when a row is focused and the current column is not
             // the code or the date. This leaves those two columns free for editing.
-            if (grdJobbing.GetFocusedRow() != (object)null && grVwJobbing.FocusedRowHandle > 0)
+            if (grdJobbing.GetFocusedRow() != null && grVwJobbing.FocusedRowHandle > 0)
             {
                 if (grdJobbing.CurrentColumn.FieldName != "BrokCode" && grdJobbing.CurrentColumn.FieldName != "Dtjobvalidupto")
-                    this.BrokIZoom((object)this, new EventArgs());
+                    this.BrokIZoom(this, new EventArgs());
             }
         }
         public void ShortCutBrokIIZoom()
         {
-            if (grdDelivery.GetFocusedRow() != (object)null && grVwDelivery.FocusedRowHandle > 0)
+            if (grdDelivery.GetFocusedRow() != null && grVwDelivery.FocusedRowHandle > 0)
             {
                 if (grdDelivery.CurrentColumn.FieldName != "BrokCode" && grdDelivery.CurrentColumn.FieldName != "Dtdelvalidupto")
-                    this.BrokIIZoom((object)this, new EventArgs());
+                    this.BrokIIZoom(this, new EventArgs());
             }
         }
         /// <summary>
@@ -884,10 +884,10 @@ namespace FenraTo.ClientMasterInst
         {
             try
             {
-                if (grdJobbing.GetFocusedRow() != (object)null)
+                if (grdJobbing.GetFocusedRow() != null)
                 {
                     if (grdJobbing.CurrentColumn.FieldName != "BrokCode" && grdJobbing.CurrentColumn.FieldName != "Dtjobvalidupto")
-                        this.BrokIZoom((object)this, new EventArgs());
+                        this.BrokIZoom(this, new EventArgs());
                 }
             }
             catch (Exception ex)
@@ -905,10 +905,10 @@ namespace FenraTo.ClientMasterInst
         {
             try
             {
-                if (grdDelivery.GetFocusedRow() != (object)null)
+                if (grdDelivery.GetFocusedRow() != null)
                 {
                     if (grdDelivery.CurrentColumn.FieldName != "BrokCode" && grdDelivery.CurrentColumn.FieldName != "Dtdelvalidupto")
-                        this.BrokIIZoom((object)this, new EventArgs());
+                        this.BrokIIZoom(this, new EventArgs());
                 }
             }
             catch (Exception ex)
@@ -925,7 +925,7 @@ namespace FenraTo.ClientMasterInst
                     // The excluded column here is "ExtraCode", while the grid's code column field
                     // is Clientextrabrokcode.
                     if (grdExtraLevies.CurrentColumn.FieldName != "ExtraCode" && grdExtraLevies.CurrentColumn.FieldName != "Dtclientextravalidupto")
-                        this.BrokIIIZoom((object)this, new EventArgs());
+                        this.BrokIIIZoom(this, new EventArgs());
                 }
 
             }
@@ -942,7 +942,7 @@ namespace FenraTo.ClientMasterInst
                 if (grdTurnover.GetFocusedRow() != null)
                 {
                     if (grdTurnover.CurrentColumn.FieldName != "Cturnbrokcode" && grdTurnover.CurrentColumn.FieldName != "Dtturnvalidupto")
-                        this.BrokITurnZoom((object)this, new EventArgs());
+                        this.BrokITurnZoom(this, new EventArgs());
                 }
 
             }

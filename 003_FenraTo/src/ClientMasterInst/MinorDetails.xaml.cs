@@ -373,7 +373,7 @@ namespace FenraTo.ClientMasterInst
             MinorGuardianContext = new MinorGuardianDetailsSC();
             // Only a definite true or false acts. A null (indeterminate) state leaves the guardian
             // section as it is.
-            if (((bool?)chkminor.IsChecked).GetValueOrDefault() && ((bool?)chkminor.IsChecked).HasValue)
+            if ((chkminor.IsChecked).GetValueOrDefault() && (chkminor.IsChecked).HasValue)
             {
                 MinorGuardianContext.IsReadOnly = false;
                 chkSameMinorPermanent.IsReadOnly = false;
@@ -383,7 +383,7 @@ namespace FenraTo.ClientMasterInst
                 // equal.
                 dtguardiandob.LostFocus += new RoutedEventHandler(dtguardiandob_LostFocus);
             }
-            else if (!((bool?)chkminor.IsChecked).GetValueOrDefault() && ((bool?)chkminor.IsChecked).HasValue)
+            else if (!(chkminor.IsChecked).GetValueOrDefault() && (chkminor.IsChecked).HasValue)
             {
                 MinorGuardianContext.IsReadOnly = true;
                 chkSameMinorPermanent.IsReadOnly = true;
@@ -421,9 +421,9 @@ namespace FenraTo.ClientMasterInst
             // state list to its first entry and overwrite the copied state. PerManentAddress and
             // CorresPondenceAddress set it back to false when they finish.
             _chkSelectedindex = true;
-            if (((bool?)chkSameNomPermanent.IsChecked).GetValueOrDefault() && ((bool?)chkSameNomPermanent.IsChecked).HasValue)
+            if ((chkSameNomPermanent.IsChecked).GetValueOrDefault() && (chkSameNomPermanent.IsChecked).HasValue)
             {
-                if (((bool?)chkCorrNomAddress.IsChecked).GetValueOrDefault() && ((bool?)chkCorrNomAddress.IsChecked).HasValue)
+                if ((chkCorrNomAddress.IsChecked).GetValueOrDefault() && (chkCorrNomAddress.IsChecked).HasValue)
                 {
                     _chkSelectedindex = true;
                     // The other box is unchecked before the copy on purpose. Unchecking it runs
@@ -436,7 +436,7 @@ namespace FenraTo.ClientMasterInst
                 // false.
                 this.PerManentAddress(true, "Nominee");
             }
-            else if (!((bool?)chkSameNomPermanent.IsChecked).GetValueOrDefault() && ((bool?)chkSameNomPermanent.IsChecked).HasValue)
+            else if (!(chkSameNomPermanent.IsChecked).GetValueOrDefault() && (chkSameNomPermanent.IsChecked).HasValue)
             {
                 this.PerManentAddress(false, "Nominee");
             }
@@ -447,9 +447,9 @@ namespace FenraTo.ClientMasterInst
             // Same guard as the nominee handler: the state and city lists must not refilter while
             // the guardian address is filled.
             _chkSelectedindex = true;
-            if (((bool?)chkSameMinorPermanent.IsChecked).GetValueOrDefault() && ((bool?)chkSameMinorPermanent.IsChecked).HasValue)
+            if ((chkSameMinorPermanent.IsChecked).GetValueOrDefault() && (chkSameMinorPermanent.IsChecked).HasValue)
             {
-                if (((bool?)chkCorrMinorAddress.IsChecked).GetValueOrDefault() && ((bool?)chkCorrMinorAddress.IsChecked).HasValue)
+                if ((chkCorrMinorAddress.IsChecked).GetValueOrDefault() && (chkCorrMinorAddress.IsChecked).HasValue)
                 {
                     _chkSelectedindex = true;
                     // The correspondence box is unchecked first, so its clearing handler runs
@@ -459,7 +459,7 @@ namespace FenraTo.ClientMasterInst
                 }
                 this.PerManentAddress(true, "Minor");
             }
-            else if (!((bool?)chkSameMinorPermanent.IsChecked).GetValueOrDefault() && ((bool?)chkSameMinorPermanent.IsChecked).HasValue)
+            else if (!(chkSameMinorPermanent.IsChecked).GetValueOrDefault() && (chkSameMinorPermanent.IsChecked).HasValue)
             {
                 this.PerManentAddress(false, "Minor");
             }
@@ -470,9 +470,9 @@ namespace FenraTo.ClientMasterInst
             // The flag suppresses the cascading combo handlers while the correspondence address is
             // copied.
             _chkSelectedindex = true;
-            if (((bool?)chkCorrMinorAddress.IsChecked).GetValueOrDefault() && ((bool?)chkCorrMinorAddress.IsChecked).HasValue)
+            if ((chkCorrMinorAddress.IsChecked).GetValueOrDefault() && (chkCorrMinorAddress.IsChecked).HasValue)
             {
-                if (((bool?)chkSameMinorPermanent.IsChecked).GetValueOrDefault() && ((bool?)chkSameMinorPermanent.IsChecked).HasValue)
+                if ((chkSameMinorPermanent.IsChecked).GetValueOrDefault() && (chkSameMinorPermanent.IsChecked).HasValue)
                 {
                     _chkSelectedindex = true;
                     // Unchecking the permanent box runs its clear first, and the correspondence
@@ -482,7 +482,7 @@ namespace FenraTo.ClientMasterInst
                 }
                 this.CorresPondenceAddress(true, "Minor");
             }
-            else if (!((bool?)chkCorrMinorAddress.IsChecked).GetValueOrDefault() && ((bool?)chkCorrMinorAddress.IsChecked).HasValue)
+            else if (!(chkCorrMinorAddress.IsChecked).GetValueOrDefault() && (chkCorrMinorAddress.IsChecked).HasValue)
             {
                 this.CorresPondenceAddress(false, "Minor");
             }
@@ -493,9 +493,9 @@ namespace FenraTo.ClientMasterInst
             // The flag suppresses the cascading combo handlers while the correspondence address is
             // copied.
             _chkSelectedindex = true;
-            if (((bool?)chkCorrNomAddress.IsChecked).GetValueOrDefault() && ((bool?)chkCorrNomAddress.IsChecked).HasValue)
+            if ((chkCorrNomAddress.IsChecked).GetValueOrDefault() && (chkCorrNomAddress.IsChecked).HasValue)
             {
-                if (((bool?)chkSameNomPermanent.IsChecked).GetValueOrDefault() && ((bool?)chkSameNomPermanent.IsChecked).HasValue)
+                if ((chkSameNomPermanent.IsChecked).GetValueOrDefault() && (chkSameNomPermanent.IsChecked).HasValue)
                 {
                     _chkSelectedindex = true;
                     // Unchecking the permanent box runs its clear first, and the correspondence
@@ -505,7 +505,7 @@ namespace FenraTo.ClientMasterInst
                 }
                 this.CorresPondenceAddress(true, "Nominee");
             }
-            else if (!((bool?)chkCorrNomAddress.IsChecked).GetValueOrDefault() && ((bool?)chkCorrNomAddress.IsChecked).HasValue)
+            else if (!(chkCorrNomAddress.IsChecked).GetValueOrDefault() && (chkCorrNomAddress.IsChecked).HasValue)
             {
                 this.CorresPondenceAddress(false, "Nominee");
             }
