@@ -423,7 +423,7 @@ namespace FenraTo.Master
                 icclientname = icAccountName,
                 icfirmbankaccounttype = icfirmbankaccounttype,
                 icgstnumber = icgstnumber,
-                inaccounttype = (((ComboBoxEdit)cbcGSTType).SelectedItem as ComboBoxDataEntity).NValueMember,
+                inaccounttype = ((cbcGSTType).SelectedItem as ComboBoxDataEntity).NValueMember,
                 icsourcebankcode = bankcode
             };
 

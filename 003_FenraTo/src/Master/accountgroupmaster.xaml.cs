@@ -247,8 +247,8 @@ namespace FenraTo.Master
                     // in step with this index.
                     if (e.UserState.ToString() == "Browse")
                     {
-                        ((GridColumn)(((((searchbox.GridControl)).Columns)[3]))).EditSettings = _loItemTypLookUp;
-                        ((GridColumn)(((((searchbox.GridControl)).Columns)[3]))).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        ((((((searchbox.GridControl)).Columns)[3]))).EditSettings = _loItemTypLookUp;
+                        ((((((searchbox.GridControl)).Columns)[3]))).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                         ((DataViewBase)(searchbox.GridView)).ShowFilterPanelMode = ShowFilterPanelMode.Never;
                         AddTabItem(searchbox.GridControl, string.Format("{0}-Browse Window", TitleHint));
 

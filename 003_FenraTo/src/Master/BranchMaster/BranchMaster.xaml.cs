@@ -315,13 +315,13 @@ namespace FenraTo.Master.BranchMaster
             // read them by those names. After the first rename, the lookup finds them under the
             // new name.
             if (grdFmlyMast.Columns["cAgrmntDate"] != null)
-            ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).FieldName = "AgrmntDate";
+            (grdFmlyMast.Columns["cAgrmntDate"]).FieldName = "AgrmntDate";
                 else
-            ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).FieldName = "AgrmntDate";
+            (grdFmlyMast.Columns["AgrmntDate"]).FieldName = "AgrmntDate";
             if (grdFmlyMast.Columns["cClsrDate"] != null)
-                ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).FieldName = "ClsrDate";
+                (grdFmlyMast.Columns["cClsrDate"]).FieldName = "ClsrDate";
             else
-                ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).FieldName = "ClsrDate"; 
+                (grdFmlyMast.Columns["ClsrDate"]).FieldName = "ClsrDate"; 
             // A new branch starts from the blank segment list the service returns.
             GetBlankFamilyActivation();
             lcNewDate1 = new DateEditSettings();
@@ -329,8 +329,8 @@ namespace FenraTo.Master.BranchMaster
             lcNewDate1.Mask = "dd/MM/yyyy";
             lcNewDate1.DisplayFormat = "dd/MM/yyyy";
             lcNewDate1.MaskUseAsDisplayFormat = true;
-            ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
-            ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings = lcNewDate1;
+            (grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
+            (grdFmlyMast.Columns[4]).EditSettings = lcNewDate1;
             // Lookup sources are reloaded for add. The completion handler then clears the form and
             // unlocks the editors because CurrCRUDState is "Inserted".
             mClient = ServiceFactory.CreateMasterClient();
@@ -364,51 +364,51 @@ namespace FenraTo.Master.BranchMaster
                 OpnTypeCombo.ItemsSource = lstOpnType;
                 if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
                 {
-                    ((GridColumn)grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
-                    ((GridColumn)grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                    ((GridColumn)grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                    ((GridColumn)grdFmlyMast.Columns["Flag"]).ReadOnly = false;
-                    ((GridColumn)grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
+                    (grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
+                    (grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    (grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                    (grdFmlyMast.Columns["Flag"]).ReadOnly = false;
+                    (grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
                     if (grdFmlyMast.Columns["cClsrDate"] != null)
                     {
-                        ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                        ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).ReadOnly = false;
-                        ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).EditSettings = OpnTypeDate;
+                        (grdFmlyMast.Columns["cClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        (grdFmlyMast.Columns["cClsrDate"]).ReadOnly = false;
+                        (grdFmlyMast.Columns["cClsrDate"]).EditSettings = OpnTypeDate;
                     }
                     else
                     {
-                        ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                        ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).ReadOnly = false;
-                        ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).EditSettings = OpnTypeDate;
+                        (grdFmlyMast.Columns["ClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        (grdFmlyMast.Columns["ClsrDate"]).ReadOnly = false;
+                        (grdFmlyMast.Columns["ClsrDate"]).EditSettings = OpnTypeDate;
                     }
                     if (grdFmlyMast.Columns["cAgrmntDate"] != null)
                     {
-                        ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                        ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).ReadOnly = false;
-                        ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).EditSettings = OpnTypeDate;
+                        (grdFmlyMast.Columns["cAgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        (grdFmlyMast.Columns["cAgrmntDate"]).ReadOnly = false;
+                        (grdFmlyMast.Columns["cAgrmntDate"]).EditSettings = OpnTypeDate;
                     }
                     else
                     {
-                        ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                        ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).ReadOnly = false;
-                        ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).EditSettings = OpnTypeDate;
+                        (grdFmlyMast.Columns["AgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        (grdFmlyMast.Columns["AgrmntDate"]).ReadOnly = false;
+                        (grdFmlyMast.Columns["AgrmntDate"]).EditSettings = OpnTypeDate;
                     }
                 }
                 if (grdFmlyMast.Columns["cAgrmntDate"] != null)
-                    ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).FieldName = "AgrmntDate";
+                    (grdFmlyMast.Columns["cAgrmntDate"]).FieldName = "AgrmntDate";
                 else
-                    ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).FieldName = "AgrmntDate";
+                    (grdFmlyMast.Columns["AgrmntDate"]).FieldName = "AgrmntDate";
                 if (grdFmlyMast.Columns["cClsrDate"] != null)
-                    ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).FieldName = "ClsrDate";
+                    (grdFmlyMast.Columns["cClsrDate"]).FieldName = "ClsrDate";
                 else
-                    ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).FieldName = "ClsrDate";
+                    (grdFmlyMast.Columns["ClsrDate"]).FieldName = "ClsrDate";
                 lcNewDate1 = new DateEditSettings();
                 lcNewDate1.MaskType = DevExpress.Xpf.Editors.MaskType.DateTimeAdvancingCaret;
                 lcNewDate1.Mask = "dd/MM/yyyy";
                 lcNewDate1.DisplayFormat = "dd/MM/yyyy";
                 lcNewDate1.MaskUseAsDisplayFormat = true;
-                ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
-                ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings = lcNewDate1;
+                (grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
+                (grdFmlyMast.Columns[4]).EditSettings = lcNewDate1;
                 mClient = ServiceFactory.CreateMasterClient();
                 mClient.GetBranchMasterDetailsCompleted += new EventHandler<MasterProxy.GetBranchMasterDetailsCompletedEventArgs>(mClient_GetBranchMasterDetailsCompleted);
                 // The reload completes in mClient_GetBranchMasterDetailsCompleted, which unlocks
@@ -1286,9 +1286,9 @@ namespace FenraTo.Master.BranchMaster
             {
                 MessageHelper.Show("Record " + CurrCRUDState + " Successfully", CurrCRUDState + " Successfully", MsgBoxBtnType.btnOk);
                 EnableDisableControls(true);
-                ((GridColumn)grdFmlyMast.Columns[2]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                ((GridColumn)grdFmlyMast.Columns[3]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                ((GridColumn)grdFmlyMast.Columns[4]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                (grdFmlyMast.Columns[2]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                (grdFmlyMast.Columns[3]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                (grdFmlyMast.Columns[4]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                 myPager.IsEnabled = true;
                 // Role button rights are reapplied after a save, because the transaction may have
                 // changed which buttons are enabled.
@@ -1319,8 +1319,8 @@ namespace FenraTo.Master.BranchMaster
                 {
                     IsLoading = false;
                     mSearchBox.GridControl.ItemsSource = loBranch;
-                    ((GridColumn)mSearchBox.GridControl.Columns[2]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                    ((GridColumn)mSearchBox.GridControl.Columns[4]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                    (mSearchBox.GridControl.Columns[2]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                    (mSearchBox.GridControl.Columns[4]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                     if (!ContainsTab(string.Format("{0}-Browse Window", (TitleHint))))
                         AddTabItem(mSearchBox.GridControl, string.Format("{0}-Browse Window", (TitleHint)));
                 }
@@ -1371,26 +1371,26 @@ namespace FenraTo.Master.BranchMaster
                         lcNewDate1.Mask = "dd/MM/yyyy";
                         lcNewDate1.DisplayFormat = "dd/MM/yyyy";
                         lcNewDate1.MaskUseAsDisplayFormat = true;
-                        ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
-                        ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings = new DateEditSettings();
-                        ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings.DisplayFormat = "dd/MM/yyyy";
-                        ((DateEditSettings)((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings).MaskType = DevExpress.Xpf.Editors.MaskType.DateTimeAdvancingCaret;
-                        ((DateEditSettings)((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings).MaskUseAsDisplayFormat = true;
-                        ((DateEditSettings)((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings).NullValue = DateTime.MinValue;
-                        ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings.NullText = String.Empty;
+                        (grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
+                        (grdFmlyMast.Columns[4]).EditSettings = new DateEditSettings();
+                        (grdFmlyMast.Columns[4]).EditSettings.DisplayFormat = "dd/MM/yyyy";
+                        ((DateEditSettings)(grdFmlyMast.Columns[4]).EditSettings).MaskType = DevExpress.Xpf.Editors.MaskType.DateTimeAdvancingCaret;
+                        ((DateEditSettings)(grdFmlyMast.Columns[4]).EditSettings).MaskUseAsDisplayFormat = true;
+                        ((DateEditSettings)(grdFmlyMast.Columns[4]).EditSettings).NullValue = DateTime.MinValue;
+                        (grdFmlyMast.Columns[4]).EditSettings.NullText = String.Empty;
 
                         // The Flag column stays editable only while adding or editing. In view
                         // mode Flag and both date columns are locked.
                         if (CurrCRUDState == "Inserted" | CurrCRUDState == "Updated")
                         {
-                            ((GridColumn)grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
-                            ((GridColumn)grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                            (grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
+                            (grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                         }
                         else
                         {
-                            ((GridColumn)grdFmlyMast.Columns[2]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                            ((GridColumn)grdFmlyMast.Columns[3]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                            ((GridColumn)grdFmlyMast.Columns[4]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                            (grdFmlyMast.Columns[2]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                            (grdFmlyMast.Columns[3]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                            (grdFmlyMast.Columns[4]).AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                         }                            
                     }
                 }
@@ -1461,42 +1461,42 @@ namespace FenraTo.Master.BranchMaster
                     OpnTypeCombo.ItemsSource = lstOpnType;
                     if (CurrCRUDState == "Inserted" || CurrCRUDState == "Updated")
                     {
-                        ((GridColumn)grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
-                        ((GridColumn)grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                        ((GridColumn)grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                        ((GridColumn)grdFmlyMast.Columns["Flag"]).ReadOnly = false;
-                        ((GridColumn)grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
+                        (grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
+                        (grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        (grdFmlyMast.Columns["Flag"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        (grdFmlyMast.Columns["Flag"]).ReadOnly = false;
+                        (grdFmlyMast.Columns["Flag"]).EditSettings = OpnTypeCombo;
                         if (grdFmlyMast.Columns["cClsrDate"] != null)
                         {
-                            ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                            ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).ReadOnly = false;
-                            ((GridColumn)grdFmlyMast.Columns["cClsrDate"]).EditSettings = OpnTypeDate;
+                            (grdFmlyMast.Columns["cClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                            (grdFmlyMast.Columns["cClsrDate"]).ReadOnly = false;
+                            (grdFmlyMast.Columns["cClsrDate"]).EditSettings = OpnTypeDate;
                         }
                         else
                         {
-                            ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                            ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).ReadOnly = false;
-                            ((GridColumn)grdFmlyMast.Columns["ClsrDate"]).EditSettings = OpnTypeDate;
+                            (grdFmlyMast.Columns["ClsrDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                            (grdFmlyMast.Columns["ClsrDate"]).ReadOnly = false;
+                            (grdFmlyMast.Columns["ClsrDate"]).EditSettings = OpnTypeDate;
                         }
                         if (grdFmlyMast.Columns["cAgrmntDate"] != null)
                         {
-                            ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                            ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).ReadOnly = false;
-                            ((GridColumn)grdFmlyMast.Columns["cAgrmntDate"]).EditSettings = OpnTypeDate;
+                            (grdFmlyMast.Columns["cAgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                            (grdFmlyMast.Columns["cAgrmntDate"]).ReadOnly = false;
+                            (grdFmlyMast.Columns["cAgrmntDate"]).EditSettings = OpnTypeDate;
                         }
                         else
                         {
-                            ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                            ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).ReadOnly = false;
-                            ((GridColumn)grdFmlyMast.Columns["AgrmntDate"]).EditSettings = OpnTypeDate;
+                            (grdFmlyMast.Columns["AgrmntDate"]).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                            (grdFmlyMast.Columns["AgrmntDate"]).ReadOnly = false;
+                            (grdFmlyMast.Columns["AgrmntDate"]).EditSettings = OpnTypeDate;
                         }
                         lcNewDate1 = new DateEditSettings();
                         lcNewDate1.MaskType = DevExpress.Xpf.Editors.MaskType.DateTimeAdvancingCaret;
                         lcNewDate1.Mask = "dd/MM/yyyy";
                         lcNewDate1.DisplayFormat = "dd/MM/yyyy";
                         lcNewDate1.MaskUseAsDisplayFormat = true;
-                        ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
-                        ((DevExpress.Xpf.Grid.GridColumn)grdFmlyMast.Columns[4]).EditSettings = lcNewDate1;
+                        (grdFmlyMast.Columns[3]).EditSettings = lcNewDate1;
+                        (grdFmlyMast.Columns[4]).EditSettings = lcNewDate1;
                     }
                 }
             }

@@ -1379,7 +1379,7 @@ namespace FenraTo.Master.BrokerageMaster
                     // An empty list is bound instead of null, so the bound editors show blanks
                     // while the DataContext-null checks in Edit, Delete, Find and Browse still
                     // pass.
-                    LayoutRoot.DataContext = (List<rmscatlookup>)new List<rmscatlookup>();
+                    LayoutRoot.DataContext = new List<rmscatlookup>();
                     lormscat.Clear();
                     lormscat.Add(new rmscatlookup() { STARTS = 0.0001, ENDRS = 0, Nincentiverate = 0.0001, Naccountopen = 0, Naccountopencross = 0 });
                     GrConDelvBrok.ItemsSource = lormscat;
@@ -1387,7 +1387,7 @@ namespace FenraTo.Master.BrokerageMaster
                     }
                 else
                     {
-                    LayoutRoot.DataContext = (List<GetDeliveryBrokerage>)new List<GetDeliveryBrokerage>();
+                    LayoutRoot.DataContext = new List<GetDeliveryBrokerage>();
                     loBrowse22.Clear();
                     loBrowse22.Add(new GetDeliveryBrokerageDetails() { STARTS = 0.01, ENDRS = 0, BROKRATE = 0, BROKRS = "Rs.", DSQUARE = 0, DSQRS = "Rs." });
                     if (lcOptionType != "intype")
@@ -1926,7 +1926,7 @@ namespace FenraTo.Master.BrokerageMaster
                         // columns to be left out of the workbook.
                         string strnotincludecolumn = "BROKNAME|BROKDEFAULT|";
                         string noDataHeaderImage = "Cyan|Yellow|";
-                        string lcstatus = TalteTra.ExportToExcel.ExportDataGrid((DevExpress.Xpf.Grid.GridControl)mSearchBox.GridControl, lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcTitle, CurrentCompany.Telnofen, strnotincludecolumn, noDataHeaderImage, FenraTo.AppResources.XLVersion, 0);
+                        string lcstatus = TalteTra.ExportToExcel.ExportDataGrid(mSearchBox.GridControl, lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcOptionType == "NORMAL" ? "DeliveryBrokerage" : "DeliveryDeviceBrokerage", lcTitle, CurrentCompany.Telnofen, strnotincludecolumn, noDataHeaderImage, FenraTo.AppResources.XLVersion, 0);
                         }
                     }
                 }

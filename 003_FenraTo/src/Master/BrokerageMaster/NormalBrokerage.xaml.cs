@@ -884,7 +884,7 @@ namespace FenraTo.Master.BrokerageMaster
             int tmpNoOfCopies = _PrintOptionsSC.OutputIndex == 0 || _PrintOptionsSC.OutputIndex == 1 ? Convert.ToInt32(_PrintOptionsSC.NoofCopies) : 1;
             mDos = ServiceFactory.CreateMyReportsClient();
             mDos.GetDosNormalBrokerageCompleted += new EventHandler<ReportDataProxy.GetDosNormalBrokerageCompletedEventArgs>(mDos_GetDosNormalBrokerageCompleted);
-            mDos.GetDosNormalBrokerageAsync(lcFilterCriteria, _PrintOptionsSC.cFileName, tmpNoOfCopies, (int)_PrintOptionsSC.OutputIndex, "", "", lcOptionType, _PrintOptionsSC.PrintOption);
+            mDos.GetDosNormalBrokerageAsync(lcFilterCriteria, _PrintOptionsSC.cFileName, tmpNoOfCopies, _PrintOptionsSC.OutputIndex, "", "", lcOptionType, _PrintOptionsSC.PrintOption);
         }
         private void btnExcel_Click(object sender, BasicButtonArgs e)
         {
@@ -1098,19 +1098,19 @@ namespace FenraTo.Master.BrokerageMaster
                         lcSettlesquarers = string.Empty;
                         lcOpenposition = string.Empty;
                         lcOpenpositionrs = string.Empty;
-                        lcStartrs = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[0])).ToString().Trim();
-                        lcEndrs = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[1])).ToString().Trim();
-                        lcBrokrate = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[2])).ToString().Trim();
-                        lcBrokrs = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[3])).ToString().Trim();
-                        lcDailysquareoff = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[4])).ToString().Trim();
-                        lcDailysquarers = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[5])).ToString().Trim();
-                        lcSettlesquareoff = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[6])).ToString().Trim();
-                        lcSettlesquarers = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[7])).ToString().Trim();
-                        lcOpenposition = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[8])).ToString().Trim();
-                        lcOpenpositionrs = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[9])).ToString().Trim();
+                        lcStartrs = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[0])).ToString().Trim();
+                        lcEndrs = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[1])).ToString().Trim();
+                        lcBrokrate = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[2])).ToString().Trim();
+                        lcBrokrs = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[3])).ToString().Trim();
+                        lcDailysquareoff = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[4])).ToString().Trim();
+                        lcDailysquarers = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[5])).ToString().Trim();
+                        lcSettlesquareoff = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[6])).ToString().Trim();
+                        lcSettlesquarers = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[7])).ToString().Trim();
+                        lcOpenposition = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[8])).ToString().Trim();
+                        lcOpenpositionrs = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[9])).ToString().Trim();
                         if (CurrCRUDState.ToString() == "Update")
                         {
-                            lcRowid = ((object)GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[10])).ToString().Trim();
+                            lcRowid = (GrConNormalBrok.GetCellValue(i, GrConNormalBrok.Columns[10])).ToString().Trim();
                         }
                         else
                         {
@@ -1420,7 +1420,7 @@ namespace FenraTo.Master.BrokerageMaster
                     {
                         // The committed cell value is re-read as text and parsed, so the number is
                         // taken after CommitEditing above.
-                        tmpENDRS = (double)(double.Parse(((object)GrConNormalBrok.GetFocusedRowCellValue("ENDRS")).ToString()));
+                        tmpENDRS = (double)(double.Parse((GrConNormalBrok.GetFocusedRowCellValue("ENDRS")).ToString()));
                         // When the edited end equals MAXLIMITRS, this slab becomes the final one.
                         // The rows that follow it are dropped and focus returns to the first row.
                         if (tmpENDRS == MAXLIMITRS)

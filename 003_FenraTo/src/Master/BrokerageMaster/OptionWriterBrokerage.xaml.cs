@@ -622,7 +622,7 @@ namespace FenraTo.Master.BrokerageMaster
                 _Report.Parameters["lcFilterString"].Value = lcFilters;
                 // The report is given the zip name without ".zip", which points it at the unzipped
                 // XML file.
-                _Report.Parameters["IMXMLFile"].Value = (string)e.Result.ZipName.Replace(".zip", "");
+                _Report.Parameters["IMXMLFile"].Value = e.Result.ZipName.Replace(".zip", "");
                 new ReportModel(_Report, this);
             }
             

@@ -796,7 +796,7 @@ namespace FenraTo.Master.BrokerageMaster
                 MessageHelper.Show("From/To Brokerage Code cannot be Empty.");
                 return;
             }
-            dxWindow.Content = (object)null;
+            dxWindow.Content = null;
             dxWindow.Close();
             // The output index maps 0 to Printer, 1 to File, 2 to Window Preview and 3 to Dos
             // Preview. Any other index gives an empty string.
@@ -1047,11 +1047,11 @@ namespace FenraTo.Master.BrokerageMaster
                 if (e.UserState.Equals("Browse"))
                 {
                     mSearchBox.GridControl.ShowLoadingPanel = false;
-                    mSearchBox.GridControl.ItemsSource = (List<GetTerminalBrokerage>)loTerminalBrok;
+                    mSearchBox.GridControl.ItemsSource = loTerminalBrok;
                 }
                 else if (e.UserState.Equals("Excel"))
                 {
-                    mSearchBox.GridControl.ItemsSource = (List<GetTerminalBrokerage>)loTerminalBrok;
+                    mSearchBox.GridControl.ItemsSource = loTerminalBrok;
                 }
                 else if (e.UserState.Equals("Search"))
                 {

@@ -110,7 +110,7 @@ namespace FenraTo.Master.ClientMaster
                 this.IsLoading = true;
                 if (mainList.Count > 0)
                 {
-                    this.LayoutRoot.DataContext = (modTurnOverBrokStartDt)mainList[nRecordNo];
+                    this.LayoutRoot.DataContext = mainList[nRecordNo];
                 }
                 this.IsLoading = false;
             }
@@ -493,7 +493,7 @@ namespace FenraTo.Master.ClientMaster
                     else
                     {
                         if (mainList != null && mainList.Count > 0)
-                            this.LayoutRoot.DataContext = (modTurnOverBrokStartDt)mainList[0];
+                            this.LayoutRoot.DataContext = mainList[0];
                     }
 
                 }

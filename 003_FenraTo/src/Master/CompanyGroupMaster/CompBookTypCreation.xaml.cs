@@ -909,7 +909,7 @@ namespace FenraTo.Master.CompanyGroupMaster
                         ctxtScripcode.Text = ctxtScripName.Text = string.Empty;
                         return;
                     }
-                    FetchingRecord((int)_ScripCode.FirstOrDefault().NROWNUMBER);
+                    FetchingRecord(_ScripCode.FirstOrDefault().NROWNUMBER);
                 }
             }
             search.GridControl.ShowLoadingPanel = IsLoading = false;
@@ -986,7 +986,7 @@ namespace FenraTo.Master.CompanyGroupMaster
                 {
                     var SelectedRow = search.GridControl.SelectedItem as ScripCodeSC;
                     if (SelectedRow == null) { return; }
-                    FetchingRecord((int)SelectedRow.NROWNUMBER);
+                    FetchingRecord(SelectedRow.NROWNUMBER);
                 }
                 else if (OptionName.Equals("brDayToDay1547"))
                 {

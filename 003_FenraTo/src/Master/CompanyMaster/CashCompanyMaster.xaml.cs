@@ -278,7 +278,7 @@ namespace FenraTo.Master.CompanyMaster
             usrReportCashCompanyMaster = new BillPrintOption(" ");
             usrReportCashCompanyMaster.Loaded += (Src, ex) =>
             {
-                usrReportCashCompanyMaster.ccboOutput.ItemsSource = (usrReportCashCompanyMaster.Resources["ComboFill"] as PrintComboSC).PrintOutputSC.Select(Y => Y).Where(Z => Z.CValueMember != ((PrintOutputSC)PrintOutputSC.ExportToPDF).ToString()).Where(Z => Z.CValueMember != ((PrintOutputSC)PrintOutputSC.Email).ToString()).ToList();
+                usrReportCashCompanyMaster.ccboOutput.ItemsSource = (usrReportCashCompanyMaster.Resources["ComboFill"] as PrintComboSC).PrintOutputSC.Select(Y => Y).Where(Z => Z.CValueMember != (PrintOutputSC.ExportToPDF).ToString()).Where(Z => Z.CValueMember != (PrintOutputSC.Email).ToString()).ToList();
             };
             usrReportCashCompanyMaster.UDSClickEvent += new EventHandler(usrReportCashCompanyMaster_UDSClickEvent);
             usrReportCashCompanyMaster.OkClickEvent += new System.EventHandler(usrReportCashCompanyMaster_OkClickEvent);
@@ -598,8 +598,8 @@ namespace FenraTo.Master.CompanyMaster
             {
                 if (GrConrCashCompany.GetFocusedRowCellValue("CODETYPE") != null)
                 {
-                    string tcCodeType = ((object)(GrConrCashCompany.GetFocusedRowCellValue("CODETYPE"))).ToString();
-                    string tcSegmentPermitted = ((object)(GrConrCashCompany.GetFocusedRowCellValue("SEGMENTPERMITTED"))).ToString();
+                    string tcCodeType = ((GrConrCashCompany.GetFocusedRowCellValue("CODETYPE"))).ToString();
+                    string tcSegmentPermitted = ((GrConrCashCompany.GetFocusedRowCellValue("SEGMENTPERMITTED"))).ToString();
                     if (e.Column.Name == this.colCode.Name && tcCodeType == "Singular" && tcSegmentPermitted == "C")
                     {
                         e.Cancel = false;

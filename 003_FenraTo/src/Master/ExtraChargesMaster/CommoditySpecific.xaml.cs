@@ -1570,7 +1570,7 @@ namespace FenraTo.Master.ExtraChargesMaster
 
                 if (!e.UserState.Equals("Search") || !e.UserState.Equals("Search1"))
                 {
-                    if (loCommSpecific.Count > 0) ln_MaxRecNo = (int)e.vCount;
+                    if (loCommSpecific.Count > 0) ln_MaxRecNo = e.vCount;
                     if (e.UserState.Equals("Normal")) myPager.InitializePager(ln_MaxRecNo);
                 }
 

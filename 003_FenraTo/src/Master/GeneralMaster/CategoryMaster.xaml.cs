@@ -1207,17 +1207,17 @@ namespace FenraTo.Master.GeneralMaster
             if (OptionTyp.Equals("brGeneralMas1934"))
             {
                 header = "Category Master";
-                ((DXTabItem)((DXTabControl)TabControl).Items[0]).Header = "Category Master - Main Window";
+                ((DXTabItem)(TabControl).Items[0]).Header = "Category Master - Main Window";
             }
             else if (OptionTyp.Equals("brGeneralMas2292"))
             {
                 header = "HO Approval Master";
-                ((DXTabItem)((DXTabControl)TabControl).Items[0]).Header = "HO Approval Master - Main Window";
+                ((DXTabItem)(TabControl).Items[0]).Header = "HO Approval Master - Main Window";
             }
             else if (OptionTyp.Equals("brGeneralMas2295"))
             {
                 header = "Cheque Return Status Master";
-                ((DXTabItem)((DXTabControl)TabControl).Items[0]).Header = "Cheque Return Status Master - Main Window";
+                ((DXTabItem)(TabControl).Items[0]).Header = "Cheque Return Status Master - Main Window";
             }
             #endregion
             return header;

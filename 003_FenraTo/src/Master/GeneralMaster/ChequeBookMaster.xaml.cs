@@ -870,7 +870,7 @@ namespace FenraTo.Master.GeneralMaster
                         {
                             browsebox.GridControl.ItemsSource = _listCHQ;
                             browsebox.GridView.ShowFilterPanelMode = ShowFilterPanelMode.Never;
-                            this.AddTabItem(browsebox.GridControl, (object)(TitleHint + " - Browse Window"));
+                            this.AddTabItem(browsebox.GridControl, (TitleHint + " - Browse Window"));
                         }
 
                     }

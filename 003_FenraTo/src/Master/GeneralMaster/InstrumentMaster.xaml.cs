@@ -748,7 +748,7 @@ namespace FenraTo.Master.GeneralMaster {
                 if (e.Result != null) {
                     if (DeCompressor.ErrorHandle(e.Error, "")) {
                         // Extracting File name from result of operation.
-                        String xmlFilename = (String)e.p_OutputType;
+                        String xmlFilename = e.p_OutputType;
                         DeCompressor.UnZipFile(e.Result, ".xml", false);
                         // instantiate the report object and set up values 
                         var report = new InstrumentMatReport();

@@ -167,7 +167,7 @@ namespace FenraTo.Master.GeneralMaster
             // single space as "empty" and stops, so the two checks must use the same sentinel. The
             // selected output name is passed twice: once as the action and once as the user state
             // that the completion handler branches on.
-            getInvestor(String.IsNullOrWhiteSpace(cboSlctOtput.TextFileName.ToString()) ? " " : cboSlctOtput.TextFileName.ToString(), Convert.ToInt32(spnNosCopy.SelectedValue), CurrentCompany.Telnofen.ToString(), ((Object)cboSlctOtput.SelectedItem).ToString(), ((Object)cboSlctOtput.SelectedItem).ToString());
+            getInvestor(String.IsNullOrWhiteSpace(cboSlctOtput.TextFileName.ToString()) ? " " : cboSlctOtput.TextFileName.ToString(), Convert.ToInt32(spnNosCopy.SelectedValue), CurrentCompany.Telnofen.ToString(), (cboSlctOtput.SelectedItem).ToString(), (cboSlctOtput.SelectedItem).ToString());
 
         }
 

@@ -376,7 +376,7 @@ namespace FenraTo.Master.GeneralMaster
                     MessageHelper.Show("Client Code does not exist in the Client Master", "Client Code Problem", ctxtClientcode);
                     return;
                 }
-                var NBFCpoaMatch = _NBFCslipbook.Where(NBFCpoaMatch => (decimal)NBFCpoaMatch.BOOKNUMBER == ntxtBooknumber.Value).ToList();
+                var NBFCpoaMatch = _NBFCslipbook.Where(NBFCpoaMatch => NBFCpoaMatch.BOOKNUMBER == ntxtBooknumber.Value).ToList();
                 if (NBFCpoaMatch.Count > 0)
                 {
                     btnBasic.CancelTransaction();

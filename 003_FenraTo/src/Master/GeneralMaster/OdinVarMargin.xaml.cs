@@ -357,7 +357,7 @@ namespace FenraTo.Master.GeneralMaster
                     // previous DataContext in place.
                     crud.CommitTransaction();
                     if (stocklist.Count > 0)
-                        LayoutRoot.DataContext = (modOdionVarMargin)stocklist[0];
+                        LayoutRoot.DataContext = stocklist[0];
                 }
             };
             // "View" with AllRecords false asks for the single record at nRecordNo.
@@ -514,7 +514,7 @@ namespace FenraTo.Master.GeneralMaster
                             else
                                 i = 0;
 
-                            LayoutRoot.DataContext = (modOdionVarMargin)stocklist[i];
+                            LayoutRoot.DataContext = stocklist[i];
                             
                             // UserState carries the same text that FillViewData passed as
                             // cCalledFor. Each branch therefore matches one caller: "Browse",

@@ -668,7 +668,7 @@ namespace FenraTo.Master.GeneralMaster
             filename = string.Format("{0}{1}", RandomNumber.Next(1, 1000000), Convert.ToString(DateTime.UtcNow.TimeOfDay).Replace(":", "").Replace(".", "")) + ".dat";
             // The text is serialized and then compressed before upload. The receiving side must
             // undo both steps in reverse order.
-            byte[] strArray = ServerSerialization.Client.Serialize((object)lcExportfile);
+            byte[] strArray = ServerSerialization.Client.Serialize(lcExportfile);
             byte[] compressedByteArray = DeCompressor.GetCompressedByteArray(strArray);
 
             objUploader = new Uploader(filename, compressedByteArray);

@@ -1755,7 +1755,7 @@ namespace FenraTo.Master.General_Master
                 if (_modCMSBank.Count > 0)
                 {
                     MaxRecordNumber = e.vCount;
-                    myPager.InitializePager((int)MaxRecordNumber);
+                    myPager.InitializePager(MaxRecordNumber);
                     myPager._CurrRec = Convert.ToInt16(_modCMSBank.FirstOrDefault().nRownumber);
                     myPager.TxtTop.Text = Convert.ToString(_modCMSBank.FirstOrDefault().nRownumber);
                     lcResearchId = _modCMSBank[0].CRESEARCHID;

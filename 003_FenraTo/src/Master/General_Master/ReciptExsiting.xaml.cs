@@ -329,7 +329,7 @@ namespace FenraTo.Master.General_Master
             // Only the upper bound is checked, so a negative index is not caught here.
             if (nRecordNo < _ReciptExsiting.Count)
             {
-                LayoutRoot.DataContext = (Model.ReciptExsitingSC)_ReciptExsiting[nRecordNo];
+                LayoutRoot.DataContext = _ReciptExsiting[nRecordNo];
                 // Only the value 1 counts as checked; any other stored number shows unchecked.
                 chkReProcess.IsChecked = _ReciptExsiting[nRecordNo].NREPROCESS == 1 ? true : false;
                 chkHOReProcess.IsChecked = _ReciptExsiting[nRecordNo].NHOREPROCESS == 1 ? true : false;
@@ -486,7 +486,7 @@ namespace FenraTo.Master.General_Master
                     // An empty list clears the form instead of indexing element 0.
                     if (_ReciptExsiting != null && _ReciptExsiting.Count > 0)
                     {
-                        LayoutRoot.DataContext = (Model.ReciptExsitingSC)this._ReciptExsiting.FirstOrDefault();
+                        LayoutRoot.DataContext = this._ReciptExsiting.FirstOrDefault();
                         chkReProcess.IsChecked = _ReciptExsiting[0].NREPROCESS == 1 ? true : false;
                         chkHOReProcess.IsChecked = _ReciptExsiting[0].NHOREPROCESS == 1 ? true : false;
                     }

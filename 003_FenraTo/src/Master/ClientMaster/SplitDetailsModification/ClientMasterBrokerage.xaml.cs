@@ -1385,7 +1385,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (grConJobBrok.IsValidRowHandle(grVwjobbingbrok.FocusedRowHandle))
                 {
-                    string VALIDUPJOBBROK = ((object)grConJobBrok.GetFocusedRowCellValue("VALIDUPJOBBROK")).ToString();
+                    string VALIDUPJOBBROK = (grConJobBrok.GetFocusedRowCellValue("VALIDUPJOBBROK")).ToString();
                     if (VALIDUPJOBBROK.Contains("31/12/2999"))
                     {
                         MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConJobBrok, grConJobBrok.Columns["BOOKJOBBROK"]); return;
@@ -1832,7 +1832,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             int Rowid = grVwjobbingbrok.FocusedRowHandle;
             if (Rowid < 0) return;
             string fieldName = e.OldColumn != null ? e.OldColumn.FieldName : "";
-            string cbrokContent = ((object)grConJobBrok.GetCellValue(Rowid, "BROKCDJOBBROK")).ToString();
+            string cbrokContent = (grConJobBrok.GetCellValue(Rowid, "BROKCDJOBBROK")).ToString();
             if (fieldName == "BROKCDJOBBROK")
             {
                 if (!_CancelJob)
@@ -1855,7 +1855,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             int Rowid = grVwBrokII.FocusedRowHandle;
             if (Rowid < 0) return;
             string fieldName = e.OldColumn != null ? e.OldColumn.FieldName : "";
-            string cbrokContent = ((object)grConBrokII.GetCellValue(Rowid, "BROKCDBROKII")).ToString();
+            string cbrokContent = (grConBrokII.GetCellValue(Rowid, "BROKCDBROKII")).ToString();
             if (fieldName == "BROKCDBROKII")
             {
                 if (!_CancelExtra)
@@ -1878,7 +1878,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             int Rowid = grVwDelbrok.FocusedRowHandle;
             if (Rowid < 0) return;
             string fieldName = e.OldColumn != null ? e.OldColumn.FieldName : "";
-            string cbrokContent = ((object)grConDelBrok.GetCellValue(Rowid, "BROKCDDELBROK")).ToString();
+            string cbrokContent = (grConDelBrok.GetCellValue(Rowid, "BROKCDDELBROK")).ToString();
             if (fieldName == "BROKCDDELBROK")
             {
                 if (!_CancelDelivery)
@@ -1901,7 +1901,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             int Rowid = grVwTurnbrok.FocusedRowHandle;
             if (Rowid < 0) return;
             string fieldName = e.OldColumn != null ? e.OldColumn.FieldName : "";
-            string cbrokContent = ((object)grConTurnBrok.GetCellValue(Rowid, "BROKCDTURNBROK")).ToString();
+            string cbrokContent = (grConTurnBrok.GetCellValue(Rowid, "BROKCDTURNBROK")).ToString();
             if (fieldName == "BROKCDTURNBROK")
             {
                 if (!_CancelTurn)
@@ -1922,7 +1922,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (grConJobBrok.IsValidRowHandle(grVwjobbingbrok.FocusedRowHandle))
             {
-                string VALIDUPJOBBROK = ((object)grConJobBrok.GetFocusedRowCellValue("VALIDUPJOBBROK")).ToString();
+                string VALIDUPJOBBROK = (grConJobBrok.GetFocusedRowCellValue("VALIDUPJOBBROK")).ToString();
                 if (VALIDUPJOBBROK.Contains("31/12/2999"))
                 {
                     MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConJobBrok, grConJobBrok.Columns["BOOKJOBBROK"]);
@@ -1939,7 +1939,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (grConTurnBrok.IsValidRowHandle(grVwTurnbrok.FocusedRowHandle))
             {
-                string VALIDUPTURNBROK = ((object)grConTurnBrok.GetFocusedRowCellValue("VALIDUPTURNBROK")).ToString();
+                string VALIDUPTURNBROK = (grConTurnBrok.GetFocusedRowCellValue("VALIDUPTURNBROK")).ToString();
                 if (VALIDUPTURNBROK.Contains("31/12/2999"))
                 {
                     MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConTurnBrok, grConTurnBrok.Columns["BOOKTURNBROK"]);
@@ -1956,7 +1956,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (grConDelBrok.IsValidRowHandle(grVwDelbrok.FocusedRowHandle))
             {
-                string VALIDUPDELBROK = ((object)grConDelBrok.GetFocusedRowCellValue("VALIDUPDELBROK")).ToString();
+                string VALIDUPDELBROK = (grConDelBrok.GetFocusedRowCellValue("VALIDUPDELBROK")).ToString();
                 if (VALIDUPDELBROK.Contains("31/12/2999"))
                 {
                     MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConDelBrok, grConDelBrok.Columns["BOOKDELBROK"]);
@@ -1974,7 +1974,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (grConCarryBrok.IsValidRowHandle(grVwCarryBrok.FocusedRowHandle))
             {
-                string VALIDUPCARRYBROK = ((object)grConCarryBrok.GetFocusedRowCellValue("VALIDUPCARRYBROK")).ToString();
+                string VALIDUPCARRYBROK = (grConCarryBrok.GetFocusedRowCellValue("VALIDUPCARRYBROK")).ToString();
                 if (VALIDUPCARRYBROK.Contains("31/12/2999"))
                 {
                     MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConCarryBrok, grConCarryBrok.Columns["BOOKCARRYBROK"]);
@@ -1991,7 +1991,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         {
             if (grConBrokII.IsValidRowHandle(grVwBrokII.FocusedRowHandle))
             {
-                string VALIDUPBROKII = ((object)grConBrokII.GetFocusedRowCellValue("VALIDUPBROKII")).ToString();
+                string VALIDUPBROKII = (grConBrokII.GetFocusedRowCellValue("VALIDUPBROKII")).ToString();
                 if (VALIDUPBROKII.Contains("31/12/2999"))
                 {
                     MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConBrokII, grConBrokII.Columns["BOOKBROKII"]);
@@ -2015,7 +2015,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (grConBrokII.IsValidRowHandle(grVwBrokII.FocusedRowHandle))
                 {
-                    string VALIDUPBROKII = ((object)grConBrokII.GetFocusedRowCellValue("VALIDUPBROKII")).ToString();
+                    string VALIDUPBROKII = (grConBrokII.GetFocusedRowCellValue("VALIDUPBROKII")).ToString();
                     if (VALIDUPBROKII.Contains("31/12/2999"))
                     {
                         MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConBrokII, grConBrokII.Columns["BOOKBROKII"]);
@@ -2039,7 +2039,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (grConCarryBrok.IsValidRowHandle(grVwCarryBrok.FocusedRowHandle))
                 {
-                    string VALIDUPCARRYBROK = ((object)grConCarryBrok.GetFocusedRowCellValue("VALIDUPCARRYBROK")).ToString();
+                    string VALIDUPCARRYBROK = (grConCarryBrok.GetFocusedRowCellValue("VALIDUPCARRYBROK")).ToString();
                     if (VALIDUPCARRYBROK.Contains("31/12/2999"))
                     {
                         MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConCarryBrok, grConCarryBrok.Columns["BOOKCARRYBROK"]);
@@ -2057,7 +2057,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (grConDelBrok.IsValidRowHandle(grVwDelbrok.FocusedRowHandle))
                 {
-                    string VALIDUPDELBROK = ((object)grConDelBrok.GetFocusedRowCellValue("VALIDUPDELBROK")).ToString();
+                    string VALIDUPDELBROK = (grConDelBrok.GetFocusedRowCellValue("VALIDUPDELBROK")).ToString();
                     if (VALIDUPDELBROK.Contains("31/12/2999"))
                     {
                         MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConDelBrok, grConDelBrok.Columns["BOOKDELBROK"]);
@@ -2075,7 +2075,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
             {
                 if (grConTurnBrok.IsValidRowHandle(grVwTurnbrok.FocusedRowHandle))
                 {
-                    string VALIDUPTURNBROK = ((object)grConTurnBrok.GetFocusedRowCellValue("VALIDUPTURNBROK")).ToString();
+                    string VALIDUPTURNBROK = (grConTurnBrok.GetFocusedRowCellValue("VALIDUPTURNBROK")).ToString();
                     if (VALIDUPTURNBROK.Contains("31/12/2999"))
                     {
                         MessageHelper.Show("Default date cannot be delete", "Message Box", true, grConTurnBrok, grConTurnBrok.Columns["BOOKTURNBROK"]);

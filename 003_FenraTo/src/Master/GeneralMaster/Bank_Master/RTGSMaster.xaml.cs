@@ -736,7 +736,7 @@ namespace FenraTo.Master.GeneralMaster.Bank_Master
                 {
                         getRTGSBankMaster NroRowData = null;
                         NroRowData = (getRTGSBankMaster)browsebox.GridControl.GetFocusedRow();
-                        SelectedRecordNo = (int)NroRowData.NROWNUMBER;
+                        SelectedRecordNo = NroRowData.NROWNUMBER;
                         myPager._CurrRec = SelectedRecordNo;
                         myPager.TxtTop.Text = Convert.ToString(NroRowData.NROWNUMBER);
                         ln_RecNo = myPager._CurrRec;
