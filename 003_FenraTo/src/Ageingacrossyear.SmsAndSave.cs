@@ -509,7 +509,7 @@ namespace FenraTo
                         return true;
                     }
                 }
-                else if (lnMsgResult == (AppControls.ErrorWindow.Result)AppControls.ErrorWindow.Result.Cancel)
+                else if (lnMsgResult == AppControls.ErrorWindow.Result.Cancel)
                 {
                     // Cancel removes the stored default for this option instead of closing
                     // silently.

@@ -416,7 +416,7 @@ namespace FenraTo
                             // This is always false, because this branch runs only when the output
                             // is not PDF.
                             loRpt.Parameters["pIsPdf"].Value = ((ccboSendOutput.SelectedItem as tblld).Str1 == "PDF" ? 1 : 0) == 1;
-                            loRpt.Parameters["pDataFilePath"].Value = (string)dataFilePath;
+                            loRpt.Parameters["pDataFilePath"].Value = dataFilePath;
                             loRpt.Parameters["WhatsAppCall"].Value = (WhatsAppCall == true ? 1 : 0) == 1;
                             // Previews always draw one client per data file, so the single-PDF
                             // flag is forced off.

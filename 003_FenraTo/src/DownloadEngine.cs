@@ -181,7 +181,7 @@ namespace FenraTo
             // A service error is rethrown from the completion callback with only its message kept.
             if (e.Error == null)
             {
-                byte[] FileContent = (byte[])e.Result;
+                byte[] FileContent = e.Result;
                 DownloadContent(FileContent, "Web");
             }
             else
@@ -195,7 +195,7 @@ namespace FenraTo
         {
             if (e.Error == null)
             {
-                byte[] FileContent = (byte[])e.Result;
+                byte[] FileContent = e.Result;
                 DownloadContent(FileContent, "Report");
 
             }

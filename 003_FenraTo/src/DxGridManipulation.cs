@@ -50,7 +50,7 @@ namespace FenraTo
             if (e.MenuType != GridMenuType.Column) return;
             // Remembered so the delete entry acts on the column whose header was right-clicked,
             // not whichever was clicked last elsewhere.
-            lo_SlctClmn = (GridColumn)e.MenuInfo.Column;
+            lo_SlctClmn = e.MenuInfo.Column;
             BarButtonItem UnBndColItm = new BarButtonItem();
             BarButtonItem DeleteUnBndColItm = new BarButtonItem();
             BarButtonItem HideShowTotalPanel = new BarButtonItem();

@@ -73,7 +73,7 @@ namespace FenraTo
                 // The cast throws if ItemsSource is null or not a List<SMSSEND>; the catch below
                 // only logs it, and the busy indicator has not been set yet.
                 var loData = ((List<SMSSEND>)grdSMSDetails.ItemsSource).Where(x => x.NSelect).ToList();
-                var lChkDelete = (GridColumn)grdSMSDetails.Columns.GetColumnByFieldName("NSelect");
+                var lChkDelete = grdSMSDetails.Columns.GetColumnByFieldName("NSelect");
 
                 if (nReportCode > 0)
                 {

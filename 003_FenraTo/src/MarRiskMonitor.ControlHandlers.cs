@@ -351,7 +351,7 @@ namespace FenraTo
                         {
                             // The selection is cast to ObservableCollection<object>; each item
                             // must be a GetFirmMaster.
-                            IlstCboFirm = (ObservableCollection<object>)ccboFirmnumber.SelectedItems;
+                            IlstCboFirm = ccboFirmnumber.SelectedItems;
                             for (int i = 0; i <= IlstCboFirm.Count - 1; i++)
                             {
                                 GetFirmMaster loGetFirm = ((GetFirmMaster)IlstCboFirm[i]);
@@ -380,7 +380,7 @@ namespace FenraTo
                             }
                             else
                             {
-                                IList LIstcboExchange = (ObservableCollection<object>)ccboExchange.SelectedItems;
+                                IList LIstcboExchange = ccboExchange.SelectedItems;
                                 for (int i = 0; i <= LIstcboExchange.Count - 1; i++)
                                 {
                                     ExchangeMaster loExchange = ((ExchangeMaster)LIstcboExchange[i]);
@@ -393,7 +393,7 @@ namespace FenraTo
                         {
                             // When checked, the filter is still built from whatever exchanges are
                             // selected; an empty selection gives an empty filter.
-                            IList LIstcboExchange = (ObservableCollection<object>)ccboExchange.SelectedItems;
+                            IList LIstcboExchange = ccboExchange.SelectedItems;
                             for (int i = 0; i <= LIstcboExchange.Count - 1; i++)
                             {
                                 ExchangeMaster loExchange = ((ExchangeMaster)LIstcboExchange[i]);

@@ -375,7 +375,7 @@ namespace FenraTo
             ntxtProfitpercentage.Text = Convert.ToString(_param.tnProfitpercentage);
             // The cast to decimal throws on NaN or infinite values and on values outside the
             // decimal range.
-            spinage.Value = (decimal)_param.tnspinage;
+            spinage.Value = _param.tnspinage;
             ntxtOssalesper.Text = _param.ntxtOssalesper;
 
             if (nchkEntireExchange != null)

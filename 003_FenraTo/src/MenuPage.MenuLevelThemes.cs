@@ -200,7 +200,7 @@ namespace FenraTo {
             try {
                 string Btn_Name = ThemeManager.ApplicationThemeName;
                 if (e != null)
-                    Btn_Name = ((BarItem)e.Item).Name;
+                    Btn_Name = (e.Item).Name;
                 // This below code is based on Button  Click Event
                 switch (Btn_Name) {
                     case "btThmBtnDpBlue":

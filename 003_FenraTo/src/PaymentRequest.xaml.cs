@@ -659,11 +659,11 @@ namespace FenraTo
             string fromdate = ((App)Application.Current).gcFinancialYear;
 
             ProcessReq = false;
-            for (int v = 0; (v <= ((ObservableCollection<object>)cboClientFilter.SelectedItems).Count - 1); v++)
+            for (int v = 0; (v <= (cboClientFilter.SelectedItems).Count - 1); v++)
             {
-                if (((ComboBoxData)((ObservableCollection<object>)cboClientFilter.SelectedItems)[v]).CValueMember != "Requested-Record")
-                    lcFilter = lcFilter + ((ComboBoxData)((ObservableCollection<object>)cboClientFilter.SelectedItems)[v]).CValueMember + ",";
-                else if (((ComboBoxData)((ObservableCollection<object>)cboClientFilter.SelectedItems)[v]).CValueMember == "Requested-Record")
+                if (((ComboBoxData)(cboClientFilter.SelectedItems)[v]).CValueMember != "Requested-Record")
+                    lcFilter = lcFilter + ((ComboBoxData)(cboClientFilter.SelectedItems)[v]).CValueMember + ",";
+                else if (((ComboBoxData)(cboClientFilter.SelectedItems)[v]).CValueMember == "Requested-Record")
                     ProcessReq = true;
             }
 
@@ -685,7 +685,7 @@ namespace FenraTo
                 {
                     MessageHelper.Show("Please Select Product to Retrieve Data"); return;
                 }
-                if (((ObservableCollection<object>)cboClientFilter.SelectedItems).Count == 0)
+                if ((cboClientFilter.SelectedItems).Count == 0)
                 {
                     MessageHelper.Show("Please Select Client Filter to Retrieve Data"); return;
                 }
@@ -704,14 +704,14 @@ namespace FenraTo
                 EnableDisable(false);
                 BtnEnableDisable(true, false, false, false);
                 string lcChkBook1 = cboClientFilter.Text.Contains("NBFC") ? "Y" : ""; ;
-                if (((ObservableCollection<object>)cboClientFilter.SelectedItems).Count == 1)
+                if ((cboClientFilter.SelectedItems).Count == 1)
                 {
                     if (lcChkBook1 == "Y")
                     {
                         lcFilter = "";
                     }
                 }
-                if (((ObservableCollection<object>)cboClientFilter.SelectedItems).Count >= 3)
+                if ((cboClientFilter.SelectedItems).Count >= 3)
                 {
                     if (lcChkBook1 == "Y")
                     {
@@ -1196,7 +1196,7 @@ namespace FenraTo
                         int Product = 0;
                         //To Login User Specification
                         string User_Loc = CurrentUser.OleClass ? "Branch" : "H.O.";
-                        if (((ObservableCollection<object>)cboProduct.SelectedItems).Count == 1)
+                        if ((cboProduct.SelectedItems).Count == 1)
                             Product = Convert.ToInt32((cboProduct.SelectedItem as tblld).Str2);
 
 

@@ -21,7 +21,7 @@ namespace FenraTo
             // Convert.ToInt16 rounds to the nearest whole number, so an Opacity of 0.52 becomes 1
             // and 1.0 becomes 1.
             if (Convert.ToInt16(((DevExpress.Xpf.LayoutControl.Tile)sender).Opacity) == 100)
-                myTileClick((object)sender, e);
+                myTileClick(sender, e);
         }
         #endregion
         /// <summary>

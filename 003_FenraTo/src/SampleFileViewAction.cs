@@ -19,7 +19,7 @@ namespace FenraTo
         public static readonly DependencyProperty DataRowInfoProperty = DependencyProperty.Register("DataRowInfo", typeof(object), typeof(SampleFileViewAction), new PropertyMetadata(false));
         public object DataRowInfo
         {
-            get { return (object)GetValue(DataRowInfoProperty); }
+            get { return GetValue(DataRowInfoProperty); }
             set { SetValue(DataRowInfoProperty, value); }
         }
         #endregion

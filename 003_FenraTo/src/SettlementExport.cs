@@ -469,7 +469,7 @@ namespace FenraTo
                                 {
                                     // The Data element is left empty; Excel computes the value
                                     // from ss:Formula when the file is opened.
-                                    swFile.WriteLine(string.Concat((string)("<Cell ss:StyleID='s79' ss:Formula=\""
+                                    swFile.WriteLine(string.Concat(("<Cell ss:StyleID='s79' ss:Formula=\""
                                                     + (tcCellLine[y] + ("\"><Data ss:Type=\"Number\"></Data></Cell>")))));
                                 }
                                 else

@@ -143,10 +143,10 @@ namespace FenraTo {
         /// Compared with MAX_BROK_INIT (2.4), the allowed maximum is 0.1 higher. The Nigeria
         /// variant has its own, lower cap of 1.35.
         /// </summary>
-        public const double MAX_BROK_ALLOW = (double)2.5;
-        public const double MAX_BROK_NIGERIA_ALLOW = (double)1.35;
+        public const double MAX_BROK_ALLOW = 2.5;
+        public const double MAX_BROK_NIGERIA_ALLOW = 1.35;
 
-        public const double MAX_BROK_INIT  = (double)2.4; 
+        public const double MAX_BROK_INIT  = 2.4; 
 
         public const double MAXCONTBROKERAGE = (double)100;
 

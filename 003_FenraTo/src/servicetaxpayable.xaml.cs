@@ -1061,19 +1061,19 @@ namespace FenraTo
                             strBuilder.AppendLine(@"<Row ss:Height=""18""><Cell ss:StyleID='s70'><Data ss:Type=""String""> </Data></Cell></Row>");
 
                             strBuilder.AppendLine("<Row ss:Height=\"28\">");
-                            strBuilder.AppendLine(string.Join("\r\n", (String[])lstFields.ToArray()));
+                            strBuilder.AppendLine(string.Join("\r\n", lstFields.ToArray()));
                             strBuilder.AppendLine("</Row>");
                         }
                         else
                         {
 
                             strBuilder.AppendLine("<Row ss:Height=\"18\">");
-                            strBuilder.AppendLine(string.Join("\r\n", (String[])lstFields.ToArray()));
+                            strBuilder.AppendLine(string.Join("\r\n", lstFields.ToArray()));
                             strBuilder.AppendLine("</Row>");
                         }
                         break;
                     case "CSV":
-                        strBuilder.AppendLine(string.Join(",", (String[])lstFields.ToArray()));
+                        strBuilder.AppendLine(string.Join(",", lstFields.ToArray()));
                         break;
                     default:
                         break;
