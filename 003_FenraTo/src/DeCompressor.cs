@@ -331,8 +331,7 @@ namespace FenraTo
             if (unzipped == null)
                 return null;
             MemoryStream ms = new MemoryStream(unzipped);
-            StreamReader reader = new StreamReader(ms);
-            return reader;
+            return new StreamReader(ms);
         }
 
         private static string ServiceError(Exception exception)

@@ -606,8 +606,7 @@ namespace FenraTo
 
         public static byte[] ImageToByteArrayFromFilePath(string imagefilePath)
         {
-            byte[] ImageDataAsBytes = File.ReadAllBytes(imagefilePath);
-            return ImageDataAsBytes;
+            return File.ReadAllBytes(imagefilePath);
         }
 
         /// <summary>
@@ -680,8 +679,7 @@ namespace FenraTo
             {
                 throw new Exception("Error in ByteToImageConversion :" + exc);
             }
-            ImageSource x = image;
-            return x;
+            return image;
         }
 
         void mySettingPage_ApplySetting_Click(object sender, MySettingPage.ApplyButtonArgs e)

@@ -178,8 +178,7 @@ namespace FenraTo.CustomControl
         {
             var PGV = PagedCollectionView;
             if (PGV == null) return null;
-            var item = PGV.FirstOrDefault() as T;
-            return item;
+            return PGV.FirstOrDefault() as T;
         }
         public void CommitEdit()
         {

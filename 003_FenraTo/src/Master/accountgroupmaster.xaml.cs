@@ -371,8 +371,7 @@ namespace FenraTo.Master
             // icuact is the first letter of the CRUD state, for example "Inserted" gives "I",
             // "Updated" gives "U" and "Deleted" gives "D". Substring(0,1) throws when
             // CurrCRUDState is empty, so a CRUD action must have set the state before this runs.
-            getAccountGroup _loGrplist = new getAccountGroup { ActGroupCode = lcActGroupCode, ActGroupName = lcActGroupName, MainLevelGroupType = lcType, lnLevelno = lcLevelNo, icuact = Convert.ToString(CurrCRUDState).Substring(0,1) };
-            return _loGrplist;
+            return new getAccountGroup { ActGroupCode = lcActGroupCode, ActGroupName = lcActGroupName, MainLevelGroupType = lcType, lnLevelno = lcLevelNo, icuact = Convert.ToString(CurrCRUDState).Substring(0,1) };
         }
         public void EnableDisable(bool status)
         {

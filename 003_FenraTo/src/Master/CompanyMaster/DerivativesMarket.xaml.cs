@@ -668,8 +668,7 @@ namespace FenraTo.Master.CompanyMaster
 
         private bool SendBool()
         {
-            bool Value = ccboInstrument.Text.Equals("FUTCOM") || ccboInstrument.Text.Equals("FWDCOM") || ccboInstrument.Text.Equals("FUTCUR") || ccboInstrument.Text.Equals("SPTCOM") || ccboInstrument.Text.Equals("COMSPT") || ccboInstrument.Text.Equals("USDFUT") || ccboInstrument.Text.Equals("OPTCOM") || ccboInstrument.Text.Equals("OPTFUT") || ccboInstrument.Text.Equals("FUTIRC") || ccboInstrument.Text.Equals("FUTIRF");
-            return Value;
+            return ccboInstrument.Text.Equals("FUTCOM") || ccboInstrument.Text.Equals("FWDCOM") || ccboInstrument.Text.Equals("FUTCUR") || ccboInstrument.Text.Equals("SPTCOM") || ccboInstrument.Text.Equals("COMSPT") || ccboInstrument.Text.Equals("USDFUT") || ccboInstrument.Text.Equals("OPTCOM") || ccboInstrument.Text.Equals("OPTFUT") || ccboInstrument.Text.Equals("FUTIRC") || ccboInstrument.Text.Equals("FUTIRF");
         }
 
         private void browsebox_GridDoubleClickHandler(int SelectedRecordNo)

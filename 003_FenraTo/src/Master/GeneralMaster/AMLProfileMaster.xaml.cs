@@ -749,8 +749,7 @@ namespace FenraTo.Master.GeneralMaster
         }
         private bool Validations()
         {
-            bool status = true;
-            return status;
+            return true;
         }
         public void FillRecords(string cCalledFor)
         {

@@ -272,8 +272,7 @@ namespace FenraTo.Master.GeneralMaster
             if (OptionTyp.Equals("brGeneralMas2739"))
             {
                 // The start and end dates must fall inside the current company's financial year.
-                bool flag = Helper.DateCheck(dtStart, dtEnd, CurrentCompany.FinStartdate, CurrentCompany.FinEnddate, dtStart);
-                if (!flag) return false;
+                if (!Helper.DateCheck(dtStart, dtEnd, CurrentCompany.FinStartdate, CurrentCompany.FinEnddate, dtStart)) return false;
 
                 // Each range is either both ends blank or both ends filled. Exactly one filled end
                 // is rejected, and the empty end gets the focus.

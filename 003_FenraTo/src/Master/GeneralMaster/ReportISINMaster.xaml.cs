@@ -65,8 +65,7 @@ namespace FenraTo.Master.GeneralMaster
             }
             public int GetHashCode(GetListISINMaster obj1)
             {
-                int s = obj1.OOWNCODE.GetHashCode();
-                return s;
+                return obj1.OOWNCODE.GetHashCode();
             }
         }
         #region generaloption
