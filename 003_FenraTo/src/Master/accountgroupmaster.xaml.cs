@@ -247,8 +247,8 @@ namespace FenraTo.Master
                     // in step with this index.
                     if (e.UserState.ToString() == "Browse")
                     {
-                        ((GridColumn)(((((searchbox.GridControl)).Columns)[3]))).EditSettings = _loItemTypLookUp;
-                        ((GridColumn)(((((searchbox.GridControl)).Columns)[3]))).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        ((((((searchbox.GridControl)).Columns)[3]))).EditSettings = _loItemTypLookUp;
+                        ((((((searchbox.GridControl)).Columns)[3]))).AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                         ((DataViewBase)(searchbox.GridView)).ShowFilterPanelMode = ShowFilterPanelMode.Never;
                         AddTabItem(searchbox.GridControl, string.Format("{0}-Browse Window", TitleHint));
 
@@ -371,8 +371,7 @@ namespace FenraTo.Master
             // icuact is the first letter of the CRUD state, for example "Inserted" gives "I",
             // "Updated" gives "U" and "Deleted" gives "D". Substring(0,1) throws when
             // CurrCRUDState is empty, so a CRUD action must have set the state before this runs.
-            getAccountGroup _loGrplist = new getAccountGroup { ActGroupCode = lcActGroupCode, ActGroupName = lcActGroupName, MainLevelGroupType = lcType, lnLevelno = lcLevelNo, icuact = Convert.ToString(CurrCRUDState).Substring(0,1) };
-            return _loGrplist;
+            return new getAccountGroup { ActGroupCode = lcActGroupCode, ActGroupName = lcActGroupName, MainLevelGroupType = lcType, lnLevelno = lcLevelNo, icuact = Convert.ToString(CurrCRUDState).Substring(0,1) };
         }
         public void EnableDisable(bool status)
         {
