@@ -404,7 +404,7 @@ namespace FenraTo
         }
 
         /// <summary>
-        /// Written from its caller above (not in the first commit): the loading state stands for
+        /// Written from its caller above (not in the source): the loading state stands for
         /// the progress indicator.
         /// </summary>
         private void ShowProgressIndicator(bool show)
@@ -413,7 +413,7 @@ namespace FenraTo
         }
 
         /// <summary>
-        /// Written from its caller above (not in the first commit): writes the bytes the server sent
+        /// Written from its caller above (not in the source): writes the bytes the server sent
         /// unchanged into the file chosen in objSFD, as the other screens save a clsZipFile.
         /// </summary>
         private void SaveFile(SebiblocknewpurchaseCompletedEventArgs e)

@@ -1,4 +1,4 @@
-// The source of this screen is not in the first commit: only the menu names it (Menupage-Process.cs, brPersonalAd2029, brHRTBlockDe2584),
+// The source of this screen is missing: only the menu names it (Menupage-Process.cs, brPersonalAd2029, brHRTBlockDe2584),
 // and its layout and code are nowhere in the repository (service operations or data contracts of the same name
 // in the proxies and Model show no screen). It is written as the plainest screen of the
 // kind its neighbours are (a BaseControl); the menu item opens it empty and does not work.

@@ -1,4 +1,4 @@
-// The source of this screen is not in the first commit: the menu opens it with an export type (Menupage-Process.cs,
+// The source of this screen is missing: the menu opens it with an export type (Menupage-Process.cs,
 // brValteToFro2179, brOmnesys2176 and 13 more ids: 2 ValteTo, 3 AsianCITC, 5 FT, 6, 7 NOW, 8 exrupee, 9 Equate, 11 to
 // 18 ...), and MISReports/ValtetoScheduler hosts it in a window for its "Dp Holding" job and reads cboVersionControl,
 // spinage, txtBankPOAHrCut, cboExchange (a tblld row) and cboSelectionCriteria. How each export type is made, and

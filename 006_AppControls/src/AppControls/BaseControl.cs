@@ -428,7 +428,7 @@ namespace AppControls
 
         /// <summary>
         /// Applies a screen's saved "DisableCtrl" setting (written from its callers: the source is not
-        /// in the first commit). When disable is true, every named editor of the screen is disabled
+        /// in the repository). When disable is true, every named editor of the screen is disabled
         /// except those listed, comma-separated, in exceptNames (the day's inputs such as the
         /// transaction date); with false nothing changes. menuId names the screen; it is not used here.
         /// </summary>

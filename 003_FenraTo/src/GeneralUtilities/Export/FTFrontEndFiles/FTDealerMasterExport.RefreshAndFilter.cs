@@ -553,7 +553,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
 
         /// <summary>
         /// Saves the export's zip to the file the user picks, as the class's other download paths
-        /// do with objSFD. No piece of the first commit holds this member.
+        /// do with objSFD. No file of the source holds this member.
         /// </summary>
         private void SaveFileDialogToSaveFileStream(byte[] lcZipStream, string lcFileName)
         {

@@ -512,7 +512,7 @@ namespace FenraTo.Master.ClientMaster.SplitDetailsModification
         }
 
         /// <summary>
-        /// Loads the client's remissier record. No piece of the first commit holds this fetch; it
+        /// Loads the client's remissier record. No file of the source holds this fetch; it
         /// reads the reply as the client master's remissier tabs read the same operation: the
         /// sub-broker rows in the first container, the exchange rows in the second and the
         /// detail row in the third. The record is shown read-only unless the screen is editing.
