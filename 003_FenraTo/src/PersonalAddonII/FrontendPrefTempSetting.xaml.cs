@@ -10,7 +10,7 @@ using System.Collections.Generic;
 
 using AppControls;
 using FenraTo.AddonProxy;
-using EvnoNia = FenraTo.LDErrorWriter.LDErrorWriter;
+using LDErrWriter = FenraTo.LDErrorWriter.LDErrorWriter;
 using MasterServiceClient = FenraTo.MasterProxy.MasterServiceClient;
 using AddonServiceClient = FenraTo.AddonProxy.AddonServiceClient;
 using FenraTo.Master.ClientMaster.FrontEndLimits;
@@ -469,7 +469,7 @@ namespace FenraTo.PersonalAddonII
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         void _mProxy_GetFrontendTempDataCompleted(object sender, GetFrontendTempDataCompletedEventArgs e)
@@ -511,7 +511,7 @@ namespace FenraTo.PersonalAddonII
             }
             catch (Exception ex)
             {
-                EvnoNia.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
+                LDErrWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
             }
         }
         #endregion
