@@ -366,7 +366,6 @@ namespace FenraTo.GeneralUtilities
                 }
             }
 
-
             return true;
         }
 

@@ -602,7 +602,6 @@ namespace FenraTo.Import
             string modified = chkImpTZScrip.IsChecked == true ? "Y" : "N";
             // The directory and response file name are fixed values. The modified flag mirrors the
             // checkbox as "Y" or "N".
-
             return new Model.getEKYCImport() { icxmlfilename = xmlfilename, icxmldirectory = xmldirectory, icreponsefilename = xmlresponsefilename, iccalledfromld = "Y", icmodified = modified};
         }
         void loWebSrv_getImportEKYCCompleted(object sender, getImportEKYCCompletedEventArgs e)
