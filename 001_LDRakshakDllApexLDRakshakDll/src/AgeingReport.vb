@@ -274,6 +274,7 @@ Partial Public Class AgeingReport
             End If
 
             MarginFlag = IntConstants.c2beea8683b7506330609188e68d03f42(752) <> 0
+            ExtraFilter = IntConstants.c2beea8683b7506330609188e68d03f42(792) <> 0
             If SettingsTable.Rows.Count > 0 Then
                 If SettingsTable.Rows(IntConstants.c2beea8683b7506330609188e68d03f42(760))(StringTable.c3c41aec23cbec8c911f71ffa3a241027(854)) = IntConstants.c2beea8683b7506330609188e68d03f42(764) Then
                     MarginFlag = IntConstants.c2beea8683b7506330609188e68d03f42(772) <> 0
@@ -282,7 +283,6 @@ Partial Public Class AgeingReport
                     ExtraFilter = IntConstants.c2beea8683b7506330609188e68d03f42(788) <> 0
                 End If
             End If
-            ExtraFilter = IntConstants.c2beea8683b7506330609188e68d03f42(792) <> 0
 
             ServerFilter = ServerAddress.Replace(StringTable.c3c41aec23cbec8c911f71ffa3a241027(942), StringTable.c3c41aec23cbec8c911f71ffa3a241027(967))
 
