@@ -384,7 +384,7 @@ Public NotInheritable Class Clientturnover
             strSQL &= ",Nvl(Sum("
             strSQL &= "Case When AIL.Modifier > 0 Then "
             strSQL &= "ABS(" & TurnOverCriteria & ")"
-            strSQL &= " Else " & TurnOverCriteria & " End), 0) As NetTurnOver "
+            strSQL &= " Else -" & TurnOverCriteria & " End), 0) As NetTurnOver "
 
             strSQL &= " FROM AT_TRN, AI_Ledger AIL"
             strSQL &= ",AI_Symbol AIS"
@@ -408,7 +408,7 @@ Public NotInheritable Class Clientturnover
             If String.IsNullOrEmpty(Exchange) = False Then
                 strSQL &= " And AIS.ExchangeId = '" & Exchange.Replace("'", "''") & "' "
             End If
-            strSQL &= ServerAddress
+            strSQL &= ServerAddress.Replace("@Transaction", "AT_TRN.YTransaction")
             strSQL &= ClientId.Replace("@Client", "AT_TRN.ClientId")
 
             If ClientStatus = "A" Then
