@@ -111,7 +111,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummary
             End If
 
         Catch ex As Exception
-            BranchWiseSummaryError = String.Concat("Job : ", ex.StackTrace)
+            BranchWiseSummaryError = String.Concat("Job : ", ex.Message, " ", ex.StackTrace)
             Return Nothing
         End Try
 
