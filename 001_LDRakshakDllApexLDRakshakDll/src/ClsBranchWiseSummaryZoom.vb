@@ -84,6 +84,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             Dim ThreadSummary2 As New System.Threading.Thread(AddressOf BuildBranchWiseSummary2)
             Dim ThreadSummary As New System.Threading.Thread(AddressOf BuildBranchWiseSummary)
             Dim ThreadSummary3 As New System.Threading.Thread(AddressOf BuildBranchWiseSummary3)
+            _lastError = ""
             If _reportType = "<REPORT_TYPE_1>" Then
                 ThreadSummary2.Start()
             ElseIf _reportType = "<REPORT_TYPE_2>" Then
@@ -102,8 +103,9 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             ThreadSummary2.Abort()
             ThreadSummary3.Abort()
             ThreadSummary.Abort()
-            _lastError = ""
-            _lastError = SpanErrorMessage + _lastError
+            Dim WorkerError As String = _lastError
+            If WorkerError = Support.StringTable.GetString(679) Then WorkerError = ""
+            _lastError = SpanErrorMessage + WorkerError
 
             If _lastError.ToUpper <> "" Then
                 _lastError = "FileOutPutAutomation :: " + _lastError
