@@ -39,6 +39,7 @@ Public NotInheritable Class ClsCapitalMarketDashBoard
                 Return Nothing
             End If
             NetFutOptRunnerMap()
+            If lastResult Is Nothing Then Return Nothing
             If CalledFrom = "CC" Then lastResult.Columns("CLIENT_CODE").Caption = "Client Code"
             Return lastResult
         Catch ex As Exception
@@ -207,10 +208,11 @@ Public NotInheritable Class ClsCapitalMarketDashBoard
             If FilterRows.Length > 0 Then
                 lastResult = FilterRows.CopyToDataTable()
             Else
-                lastResult = dt.Copy()
+                lastResult = dt.Clone()
             End If
         Catch ex As Exception
             CapitalMarketDashBoardErrorMessage = "Error Comes In " & ex.Message
+            lastResult = Nothing
         End Try
     End Sub
 
