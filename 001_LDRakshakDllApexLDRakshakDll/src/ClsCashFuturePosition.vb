@@ -82,6 +82,7 @@ Public NotInheritable Class ClsCashFuturePosition
             Dim MakingLoop As New Thread(AddressOf ReadPositionData)
             ProgressLoop.Name = StringTable.GetString(136219)
             MakingLoop.Name = StringTable.GetString(239689)
+            LastError2 = ""
             MakingLoop.Start()
             ProgressLoop.Start(SqlQuery)
 
@@ -108,6 +109,7 @@ Public NotInheritable Class ClsCashFuturePosition
                 Return Nothing
             End If
 
+            SpanApplyError = String.Empty
             ApplySpanValues()
 
             If Trim(SpanApplyError) <> "" Then
