@@ -22,7 +22,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
 
     ''' <summary>
     ''' Returns Nothing if sign-in fails, with the error copied from the base class. An exception
-    ''' also returns Nothing but leaves the error field as it was.
+    ''' also returns Nothing and sets the error field to its message.
     ''' </summary>
     Public Function CashFuturePosition(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As DateTime, ByVal ClientcCode As String, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
 
@@ -48,6 +48,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
             CashPosition()
             Return lastResult
         Catch Ex As Exception
+            CashPlusFuturesPositionZoomError = "Error while processing Cash Plus Futures Position Zoom " & Ex.Message & " Function Call -  ClsCashFuturePositionZoom.CashFuturePosition()" & CStr(DateTime.Now)
             Return Nothing
         End Try
     End Function
@@ -82,7 +83,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
             ' Debits count positive and credits negative. For example, 10 bought and 4 sold gives
             ' 6.
             LsQuery = LsQuery + " sum(case when left(ledger.DRCR,1)='D' then ledger.quantity else  ledger.quantity*-1  end) as ""Total Qty"","
-            LsQuery = LsQuery + " sum(case when left(ledger.DRCR,1)='D'then ledger.amount else  ledger.amount*-1  end)/sum(case when left(ledger.DRCR,1)='D' then ledger.quantity else  ledger.quantity*-1  end) as ""Avg Rate"","
+            LsQuery = LsQuery + " sum(case when left(ledger.DRCR,1)='D'then ledger.amount else  ledger.amount*-1  end)/NULLIF(sum(case when left(ledger.DRCR,1)='D' then ledger.quantity else  ledger.quantity*-1  end), 0) as ""Avg Rate"","
             LsQuery = LsQuery + " ledger.marketrate as ""Close"","
             ' A ZOIG debit is valued at close × quantity, rounded to 2 places, instead of its
             ' booked amount. Credits subtract their amount.
@@ -104,7 +105,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
             LsQuery = LsQuery + " AND settlcode.segment = 'CM&F&O' and ledger.instrumenttype = settlcode.instrumenttype and length(accinfo.sebitotaluniqueclientcode)>3"
             LsQuery = LsQuery + " AND ledger.exchangecode = settlcode.exchangecode "
             LsQuery = LsQuery + " AND ledger.instrumenttype = 'FO'"
-            LsQuery = LsQuery + " And ledger.transactiondate <= '" & m_Date & "'"
+            LsQuery = LsQuery + " And ledger.transactiondate <= '" & m_Date.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
             LsQuery = LsQuery + " AND accinfo.customeracccode = ledger.clientcode "
             ' Every non-aggregated column must appear here. Because marketrate is grouped, each
             ' distinct close price gives its own row.
@@ -142,7 +143,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
             LsQuery = LsQuery + " ledger.strikeprice as ""Strike"","
             LsQuery = LsQuery + " ledger.optiontype as ""Type"","
             LsQuery = LsQuery + " sum(case when left(ledger.DRCR,1)='D' then ledger.quantity else  ledger.quantity*-1  end) as ""Total Qty"","
-            LsQuery = LsQuery + " sum(case when left(ledger.DRCR,1)='D'then ledger.amount else  ledger.amount*-1  end)/sum(case when left(ledger.DRCR,1)='D' then ledger.quantity else  ledger.quantity*-1  end) as ""Avg Rate"","
+            LsQuery = LsQuery + " sum(case when left(ledger.DRCR,1)='D'then ledger.amount else  ledger.amount*-1  end)/NULLIF(sum(case when left(ledger.DRCR,1)='D' then ledger.quantity else  ledger.quantity*-1  end), 0) as ""Avg Rate"","
             LsQuery = LsQuery + " ledger.marketrate as ""Close"","
             LsQuery = LsQuery + " Sum(Case When left(ledger.DRCR,1)='D' Then Case When terminalcode='ZOIG' Then Round(ledger.marketrate*ledger.quantity, 2) Else ledger.amount End  Else ledger.amount*-1 End) ""Buy Amt"","
             LsQuery = LsQuery + " Sum(Case When left(ledger.DRCR,1)='C' Then Case When terminalcode='ZOIG' Then Round(ledger.marketrate*ledger.quantity, 2) Else ledger.amount End  Else ledger.amount*-1 End) ""Sell Amt"","
@@ -156,7 +157,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
             LsQuery = LsQuery + " AND settlcode.segment = 'CM&F&O' and ledger.instrumenttype = settlcode.instrumenttype and length(accinfo.sebitotaluniqueclientcode)>3 "
             LsQuery = LsQuery + " AND ledger.exchangecode = settlcode.exchangecode "
             LsQuery = LsQuery + " AND ledger.instrumenttype = 'NO'"
-            LsQuery = LsQuery + " And ledger.transactiondate <= '" & m_Date & "'"
+            LsQuery = LsQuery + " And ledger.transactiondate <= '" & m_Date.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
             LsQuery = LsQuery + " AND accinfo.customeracccode = ledger.clientcode"
             LsQuery = LsQuery + " Group By "
             LsQuery = LsQuery + " accinfo.customeracccode,"
