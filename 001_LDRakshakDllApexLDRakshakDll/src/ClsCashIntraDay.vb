@@ -23,6 +23,7 @@ Public NotInheritable Class ClsCashIntraDay
 
     Public Function CashInTraDay(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal Exchange As String, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
         Try
+            CashIntraErrorMessage = String.Empty
             cashIntraLogId = LoginId
             cashIntraPassword = Password
             ' Splitting on CR and LF separately leaves an empty entry between each CRLF pair, so
@@ -68,7 +69,8 @@ Public NotInheritable Class ClsCashIntraDay
             End If
 
         Catch ex As Exception
-            ' This path returns an empty table and leaves CashIntraErrorMessage as it was.
+            ' This path returns an empty table and records the exception text in CashIntraErrorMessage.
+            CashIntraErrorMessage = String.Concat("Intra Day Cash : ", ex.Message)
             CashInTraDay = New DataTable
         End Try
     End Function
