@@ -102,7 +102,7 @@ Public Class ClsCircuitLimit
                                            CircuitLimitSrReport
                                            )
 
-      If ((CircuitLimitSrReport.IndexOf("SUCCESS", 0, StringComparison.OrdinalIgnoreCase)) <> -1) Then
+      If ((CircuitLimitSrReport.IndexOf("SUCCESS", 0, StringComparison.OrdinalIgnoreCase)) = -1) Then
         CircuitLimitErrorMessage = CircuitLimitSrReport
         Return ErrorCodes.GenerateErrorStructure()
       End If
