@@ -35,6 +35,7 @@ Public Class ClsClientPureRiskNonTrade
             Me.IsExceptionClient = If(LDRakshakDll.Apex.LDRakshak.Dll.ApexClass.GetSystemInformation(Me.LoginId, StaffNumber:=0, ThirdPartyId:=0) = Apex.ApexEnumerations.EnumLoginType.ExceptionClient, True, False)
             Dim thrSaveClientPureRiskNonTrade As New Threading.Thread(AddressOf SaveClientPureRiskNonTrade)
             thrSaveClientPureRiskNonTrade.Name = "Client Pure Risk NonTrade Data"
+            Me.LastError2 = String.Empty
             thrSaveClientPureRiskNonTrade.Start()
             ' Polls every 10 ms while the worker is running or blocked. A non-empty LastError2
             ' ends the wait early, so the worker's failure message stops the loop without waiting
@@ -76,8 +77,7 @@ Public Class ClsClientPureRiskNonTrade
             _ClientPureRiskNonTradeQuery = ""
             ' Groups balances per customer, account, name and region. Each row sums fund and
             ' security balances and the cash and security cover columns.
-            _ClientPureRiskNonTradeQuery = _ClientPureRiskNonTradeQuery & "CREATE TEMPORARY TABLE ClientBalanceDataNSETOD AS"
-            _ClientPureRiskNonTradeQuery = _ClientPureRiskNonTradeQuery & " (SELECT B.CUST_ID,B.ACCT_ID,B.ACCT_NAME,B.DIBA_REGION_CODE,SUM(B.FUND_BAL) AS FUND_BAL,SUM(B.SEC_TOTAL) AS SEC_TOTAL"
+            _ClientPureRiskNonTradeQuery = _ClientPureRiskNonTradeQuery & "SELECT B.CUST_ID,B.ACCT_ID,B.ACCT_NAME,B.DIBA_REGION_CODE,SUM(B.FUND_BAL) AS FUND_BAL,SUM(B.SEC_TOTAL) AS SEC_TOTAL"
             _ClientPureRiskNonTradeQuery = _ClientPureRiskNonTradeQuery & " ,SUM(B.ACCT_COLL_AGAINST_TR_LMT+B.ACCT_COLL_AGAINST_TR_BMSF_COV) AS CASH_RMS_COV "
             _ClientPureRiskNonTradeQuery = _ClientPureRiskNonTradeQuery & " ,SUM(B.SUR_MBL_TV_LMT+B.SEC_AGNST_FR_CASH_TR_LMT+B.SEC_AGNST_TR_BMSF_COV) AS SEC_RMS_COV "
             _ClientPureRiskNonTradeQuery = _ClientPureRiskNonTradeQuery & " FROM " & ClientBalanceDataNSETOD_.TableName & " B"
