@@ -127,8 +127,8 @@ Partial Public NotInheritable Class ClsClientSnapShot
             T7.Start()
 
             ' Exits once all eight threads are seen as Running or WaitSleepJoin in the same
-            ' pass, or as soon as any error field is set. Either way the Joins below still
-            ' wait for every thread to finish.
+            ' pass, as soon as any thread has stopped, or as soon as any error field is set.
+            ' Either way the Joins below still wait for every thread to finish.
             While True
                 If (T2.ThreadState = Threading.ThreadState.Running Or T2.ThreadState = Threading.ThreadState.WaitSleepJoin) And (T3.ThreadState = Threading.ThreadState.Running Or T3.ThreadState = Threading.ThreadState.WaitSleepJoin) And _
                     (t4.ThreadState = Threading.ThreadState.Running Or t4.ThreadState = Threading.ThreadState.WaitSleepJoin) And (T8.ThreadState = Threading.ThreadState.Running Or T8.ThreadState = Threading.ThreadState.WaitSleepJoin) And _
@@ -157,6 +157,10 @@ Partial Public NotInheritable Class ClsClientSnapShot
                 If _reportTitle <> "" Then
                     Exit While
                 End If
+                If T1.ThreadState = Threading.ThreadState.Stopped Or T2.ThreadState = Threading.ThreadState.Stopped Or T3.ThreadState = Threading.ThreadState.Stopped Or t4.ThreadState = Threading.ThreadState.Stopped Or _
+                    T5.ThreadState = Threading.ThreadState.Stopped Or T6.ThreadState = Threading.ThreadState.Stopped Or T7.ThreadState = Threading.ThreadState.Stopped Or T8.ThreadState = Threading.ThreadState.Stopped Then
+                    Exit While
+                End If
                 Thread.Sleep(250)
             End While
             ' Every thread is joined before the error fields are read, so no thread can still
@@ -173,7 +177,7 @@ Partial Public NotInheritable Class ClsClientSnapShot
             Dim ThreadErrorMessage As String
             ' The error fields from all the threads are joined into one message. If any of
             ' them is non-empty, the call returns Nothing instead of a partial data set.
-            ThreadErrorMessage = String.Format("{0}{1}{2}{3}{4}{5}{6}{7}", SpanErrorMessage, MtmForSquareOffWErrorMessage, FirstError, CachedKey, _reportName, _reportTitle, SecondError, _errorMessage2)
+            ThreadErrorMessage = String.Format("{0}{1}{2}{3}{4}{5}{6}{7}{8}", SpanErrorMessage, MtmForSquareOffWErrorMessage, FirstError, CachedKey, _reportName, _reportTitle, SecondError, _errorMessage2, FinancialErrorMessage)
             If ThreadErrorMessage <> "" Then
                 ClientSnapShotErrorMessage = "Error : " & ThreadErrorMessage
                 Return Nothing
