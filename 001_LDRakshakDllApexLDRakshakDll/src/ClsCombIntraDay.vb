@@ -25,6 +25,7 @@ Public NotInheritable Class ClsCombIntraDay
                          ByVal TransactionDate As Date, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
         Try
             Me.UserName = LoginId
+            CombIntraErrorMessage = String.Empty
             Me.Password = Password
             ' Keeps the text before the first Chr(170) and appends "Ps=Log". For example "A" &
             ' Chr(170) & "B" becomes "A" & Chr(170) & "Ps=Log". With no Chr(170), the whole string
@@ -80,7 +81,7 @@ Public NotInheritable Class ClsCombIntraDay
             ' Gives at most 9 pieces; any extra separators stay inside the last piece.
             args = Split(ApexOutput, ChrW(240), 9, CompareMethod.Text)
             sResponse = ""
-            lastResult = ConvertToDataTableTHR(args(1), Me.UserName, Me.Password, Me.DataString, sResponse)
+            lastResult = ConvertToDataTableTHR(args(3), Me.UserName, Me.Password, Me.DataString, sResponse)
             ' Both the normal end message and an empty response count as success.
             If sResponse <> ApexNormalEndMessage And sResponse <> "" Then
                 CombIntraErrorMessage = sResponse
