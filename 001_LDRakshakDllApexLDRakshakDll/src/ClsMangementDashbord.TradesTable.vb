@@ -41,7 +41,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
             DailyStrTkt = DailyStrTkt & $",CAST(RightVOl.Right_PE_StrikeP As decimal(18,0)) AS [Right_PUT_StrikeP] , CAST(LeftVOl.Left_PE_StrikeP As decimal(18,0)) AS [Left_PUT_StrikeP]"
             DailyStrTkt = DailyStrTkt & " ,CAST(LeftVOl.Left_CE_Premium - RightVOl.Right_CE_Premium As decimal(18,0)) as [Left_CE_Premium_Volume] , CAST(RightVOl.Right_CE_Premium - LeftVOl.Left_CE_Premium As decimal(18,0)) as [Right_CE_Premium_volume]"
             DailyStrTkt = DailyStrTkt & $",CAST(RightVOl.Right_CE_StrikeP As decimal(18,0)) AS [Right_CALL_StrikeP] , CAST(LeftVOl.Left_CE_StrikeP As decimal(18,0)) AS [Left_CALL_StrikeP] , "
-            DailyStrTkt = DailyStrTkt & $",CAST((LeftVOl.Left_CALLVol - RightVOl.Right_CALLVol) As Decimal(18,0)) as [CALL_VOLUME] "
+            DailyStrTkt = DailyStrTkt & $"CAST((LeftVOl.Left_CALLVol - RightVOl.Right_CALLVol) As Decimal(18,0)) as [CALL_VOLUME] , "
 
             DailyStrTkt = DailyStrTkt & $" CAST(RightVOl.Right_PE_Premium As decimal(18,0)) AS [Right_PUT_Premium] , CAST(LeftVOl.Left_PE_Premium As decimal(18,0)) AS [Left_PUT_Premium]"
             DailyStrTkt = DailyStrTkt & $",CAST(RightVOl.Right_CE_Premium As decimal(18,0)) AS [Right_CALL_Premium] , CAST(LeftVOl.Left_CE_Premium As decimal(18,0)) AS [Left_CALL_Premium]"
