@@ -73,7 +73,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
             Dim lStrErrors As String = String.Empty
             lStrErrors = ErrorMessage2 & "; " & ErrorMessage3 & "; " & StatusMessage
 
-            If (Trim(lStrErrors) <> "") = True Then
+            If (Trim(ErrorMessage2 & ErrorMessage3 & StatusMessage) <> "") = True Then
                 TextField24 = "Error: " & lStrErrors
                 Return Nothing
             End If
