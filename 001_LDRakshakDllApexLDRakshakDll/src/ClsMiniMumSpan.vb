@@ -85,7 +85,7 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
             End If
 
             Dim i As Integer
-            If ExchCode <> "X" Then
+            If Trim(ExchCode) <> "X" Then
                 If EntireExpiry Then
                     StrTranxId = ""
                     ' Rows before index 7 never become positions. With fewer than eight rows
@@ -176,16 +176,16 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                         MinimumSpanErrorMessage = "E010," + StrErrorMessage
                         Return Nothing
                     End If
-                    MinimumSpanErrorMessage = "E010,015"
+                    GetNetOpenValue()
                     If Mid(MinimumSpanErrorMessage, 1, 8) <> "E010,015" Then
                         Return Nothing
                     End If
                     MinimumSpanErrorMessage = "E010,015"
-                    GetNetOpenValue()
                     Return lastResult
                 Else
                     StrTranxId = ""
                     StrTranxId += ControlChars.CrLf + "<PosData>"
+                    StrTranxId += ControlChars.CrLf + "<Pos>"
                     StrTranxId += ControlChars.CrLf + "<ExchInstrmt>"
                     StrTranxId += ControlChars.CrLf + "<InstrmtDesc>"
                     Select Case Trim(ExchCode)
@@ -264,7 +264,6 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                     Case Else
                         StrTranxId += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
                 End Select
-                StrTranxId += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
                 Select Case Trim(ExchCode)
                     ' Unlike the other branches, C is grouped with B here and gets series 03,
                     ' 01 and 02.
@@ -343,7 +342,7 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
         Dim DtRequest As New DataTable
         Dim ds As DataSet, DsNetOpen As DataSet, DsNetOpen2 As DataSet
         Try
-            If _ExchCode <> "X" Then
+            If Trim(_ExchCode) <> "X" Then
                 If _EntireExpiry = True Then
                     ds = ListResFiles(True, True, True)
                     DtRequest = ds.Tables("NetOpen")
