@@ -87,12 +87,12 @@ Public Class ClsModifiedTradePL
 
             Dim Result As String = String.Empty
             lastResult = ImportExcelData(Me, Query, Me.LoginId, Me.Password, Me.DataString, Result)
-            If Mid(Result, 1, 28) <> "Error in executing procedure" Then
+            If Result <> "" Then
                 Me.ModifiedTradePLErrorMessage = Result
                 Return Nothing
             End If
 
-            Me.ModifiedTradePLErrorMessage = "Error in executing procedure"
+            Me.ModifiedTradePLErrorMessage = String.Empty
             Return lastResult
 
         Catch ex As Exception
