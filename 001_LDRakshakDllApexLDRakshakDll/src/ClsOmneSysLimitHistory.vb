@@ -19,11 +19,12 @@ Public Class ClsOmneSysLimitHistory
     ''' <summary>
     ''' Checks the caller, then runs the web-service request on a worker thread and polls it.
     ''' Returns lastResult on success, or Nothing with OmniSysLImitHistErrorMessage set. Any
-    ''' exception here returns Nothing and leaves that message as it was.
+    ''' exception here returns Nothing and puts its message in that field.
     ''' </summary>
     Public Function OmniSysLImitHistory(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable 'Getting MsgID
         Try
             Me.LoginId = LoginId
+            OmniSysLImitHistErrorMessage = String.Empty
             Me.Password = Password
             Me.ServiceUrl = GetOmniSysWebServiceUrl()
             Me.TransactionDate = TransactionDate
@@ -49,7 +50,7 @@ Public Class ClsOmneSysLimitHistory
             Thread.Name = ""
             Thread.Start(ThreadResult)
             ' Polls once a second. Setting an error message ends the wait early.
-            Do Until Thread.ThreadState = 8 Or Thread.ThreadState = 68
+            Do Until Thread.ThreadState = 8 Or Thread.ThreadState = 68 Or Not Thread.IsAlive
                 If (Trim(OmniSysLImitHistErrorMessage) <> "") = True Then Exit Do
                 Thread.Sleep(1000)
             Loop
@@ -62,6 +63,7 @@ Public Class ClsOmneSysLimitHistory
                 Return lastResult
             End If
         Catch ex As Exception
+            OmniSysLImitHistErrorMessage = "" & ex.Message
             Return Nothing
         End Try
     End Function
