@@ -36,6 +36,8 @@ Partial Public Class ClsScripClientCircuitInformation
                                   _ClientCode, "'"}
 
         FinalstrSQL = String.Concat(StrSql)
+        ClientWiseSpanDataTable = New DataTable
+        ScripClientCircuitInformationErrorMessage = String.Empty
 
         Dim newthread As Thread = New Thread(New ParameterizedThreadStart(AddressOf ScripClientCircuitInformationThread))
         Dim newthreadClientWiseSPAN As Thread = New Thread(New ParameterizedThreadStart(AddressOf ClientWiseSpanThread))
@@ -44,7 +46,7 @@ Partial Public Class ClsScripClientCircuitInformation
         newthread.Start(Check)
         newthreadClientWiseSPAN.Start(FinalstrSQL)
         While True
-            If (newthreadClientWiseSPAN.ThreadState = ThreadState.Stopped Or newthreadClientWiseSPAN.ThreadState = ThreadState.WaitSleepJoin) And (newthread.ThreadState = ThreadState.Stopped Or newthread.ThreadState = ThreadState.WaitSleepJoin) Then
+            If newthreadClientWiseSPAN.ThreadState = ThreadState.Stopped And newthread.ThreadState = ThreadState.Stopped Then
                 Exit While
             ElseIf Trim(ScripClientCircuitInformationErrorMessage) <> "" Then
                 Exit While
