@@ -75,9 +75,10 @@ Public NotInheritable Class ClsStackReport : Inherits ApexClass
             Return lastResult
         Catch ex As Exception
 
-            ' Only LastError2 records the exception; StackReportError keeps whatever value it
-            ' had.
+            ' The exception is recorded in LastError2 and reported through StackReportError.
             LastError2 = construct(constDBException, LineNumber(ex))
+
+            StackReportError = LastError2
 
             Return Nothing
         End Try
@@ -109,8 +110,8 @@ Public NotInheritable Class ClsStackReport : Inherits ApexClass
             cmdsqlbuilder.Append(", @UserLoginID NVARCHAR(MAX)")
             cmdsqlbuilder.Append(", @Errorsource  NVARCHAR(MAX)")
             cmdsqlbuilder.Append(", @Errormessage1 NVARCHAR(MAX)")
-            ' The fragments carry no separators, and T-SQL needs none between these
-            ' statements, so the batch still parses.
+            ' T-SQL needs no separator after a closing quote, so most fragments carry none; the
+            ' select below starts with a space so that it does not run into the last OUTPUT.
             cmdsqlbuilder.Append(" ")
             cmdsqlbuilder.Append("SET @XMLRoot = 'Request'")
             ' The "s" format is culture-invariant (yyyy-MM-ddTHH:mm:ss), so SQL Server reads
@@ -119,7 +120,7 @@ Public NotInheritable Class ClsStackReport : Inherits ApexClass
             cmdsqlbuilder.Append("EXEC USP_LPRPT_STKRPT @TransactionDate, @output = @OutputXML OUTPUT,@ERROR_CODE =@ErrorCode OUTPUT,@ERROR_DESC=@ErrorDescription OUTPUT, @Warning =@Warning OUTPUT, @FileName=@FileName OUTPUT, @ColumnHeaders=@ColumnHeaders OUTPUT, @ColumnHide=@ColumnHide OUTPUT, @Condition =@Condition OUTPUT, @CurrentConnectiontype=@CurrentConnectionType OUTPUT")
             ' Returns the procedure's output variables as a single row; that row is the table
             ' StackReport hands back.
-            cmdsqlbuilder.Append("select @OutPutXML ,@Warning Warning,@ErrorDescription ErrorDescription,@ErrorCode ErrorCode,@FileName FileName,@ColumnHeaders ColumnHeaders,@ColumnHide ColumnHide,@Condition Condition,@CurrentConnectionType CurrentConnectionType")
+            cmdsqlbuilder.Append(" select @OutPutXML ,@Warning Warning,@ErrorDescription ErrorDescription,@ErrorCode ErrorCode,@FileName FileName,@ColumnHeaders ColumnHeaders,@ColumnHide ColumnHide,@Condition Condition,@CurrentConnectionType CurrentConnectionType")
 
             ResultMessage = String.Empty
             lastResult = ExecuteQueryTable(Me, cmdsqlbuilder.ToString(), Me.LoginId, Me.Password, Me.DesEncryptedXMLData, ResultMessage)
