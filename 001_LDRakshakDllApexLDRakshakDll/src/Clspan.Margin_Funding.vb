@@ -26,8 +26,8 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
     ''' <summary>
     ''' Stores the arguments in fields, logs in through TryImportRecords, checks for a session, then
     ''' runs the query. Any failure returns Nothing with MarginFundingErrorMessage set. Errors
-    ''' raised inside MarginFundingImport are kept in LastError2 instead, so this method still
-    ''' reports SUCCESS in that case.
+    ''' raised inside MarginFundingImport are kept in LastError2 and are passed on here in the
+    ''' same way.
     ''' </summary>
     Public Function MarginFunding(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal ClientCode As String, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String, ByVal ClientStatus As String, ByVal OnlyTraded As Boolean, ByVal IsCapitalMarket As Boolean, ByVal IsCommodityMarket As Boolean) As DataTable
         Try
@@ -57,6 +57,10 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
             End If
 
             MarginFundingImport()
+            If LastError2 <> "" Then
+                MarginFundingErrorMessage = LastError2
+                Return Nothing
+            End If
 
             MarginFundingErrorMessage = "SUCCESS"
             Return lastResult
@@ -74,7 +78,7 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
 
     ''' <summary>
     ''' Builds the query from the stored flags and filters, fills lastResult, and then appends
-    ''' decimal columns. Exceptions are caught here and never reach MarginFunding.
+    ''' decimal columns. Exceptions are caught here and reach MarginFunding only as LastError2.
     ''' </summary>
     Private Sub MarginFundingImport()
         Dim strField As String
