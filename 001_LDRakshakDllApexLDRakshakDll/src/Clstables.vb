@@ -34,7 +34,7 @@ Public NotInheritable Class ClsDailyHitReport
             End If
             rQueryStr = rQueryStr & "select DailyHittype,ScripName,Instrument,expiry, CustomerCode, clientnm,contrCTR,contrval,Rate,premval, vdate from HitData where "
             ' The # marks date literals in the Access SQL dialect, and both dates are inclusive.
-            rQueryStr = rQueryStr & "VDate>= #" & Me.FromDate & "# and VDate<=#" & Me.ToDate & "#"
+            rQueryStr = rQueryStr & "VDate>= #" & Me.FromDate.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# and VDate<=#" & Me.ToDate.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#"
             ' "ALL" in any case skips this filter. Single quotes are doubled so the value stays
             ' inside the literal.
             If Not UCase(UserCode) = "ALL" Then rQueryStr = rQueryStr & " and CustomerCode='" & Replace(UserCode, "'", "''") & "'"
