@@ -24,6 +24,8 @@ Public NotInheritable Class EquityUtilization
         Dim strValue As String
         Dim strValueSplit() As String
         Try
+            EquityUtilizationErrorMessage = String.Empty
+            EquityUtilizationZoom.Clear()
             Me.userLoginId = LoginId
             Me.userPassword = Password
             Me.userDataString = CStr(DataString.Split(New Char() {"|"c}).GetValue(0))
