@@ -102,7 +102,7 @@ Public NotInheritable Class IllequidScripTransactions
                 FnString = String.Concat(FnString, " INSERT INTO #TBL" & vbCrLf)
                 ' STUFF(..., 1, 1, '') removes the leading '~'. For two groups, "~x|y|~p|q|"
                 ' becomes "x|y|~p|q|", so '~' separates groups and '|' ends each field.
-                FnString = String.Concat(FnString, " SELECT a.BrokerCode BRANCHCODE, STUFF( (" & vbCrLf)
+                FnString = String.Concat(FnString, " SELECT ob.BrokerCode BRANCHCODE, STUFF( (" & vbCrLf)
                 FnString = String.Concat(FnString, " SELECT '~' +" & vbCrLf)
                 ' CONVERT to VARCHAR with no length keeps at most 30 characters per field.
                 FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(C.TradeDate,'')) + '|' +" & vbCrLf)
@@ -144,7 +144,7 @@ Public NotInheritable Class IllequidScripTransactions
                 End If
 
                 FnString = String.Concat(FnString, ")" & vbCrLf)
-                FnString = String.Concat(FnString, " AND a.BrokerCode = b.BrokerCode" & vbCrLf)
+                FnString = String.Concat(FnString, " AND ob.BrokerCode = b.BrokerCode" & vbCrLf)
                 FnString = String.Concat(FnString, " AND b.TEXTTranDate = ", _TrnxDate.ToString("yyyyMMdd"), vbCrLf)
 
                 ' In the summary, ServerAddress lands before the GROUP BY, inside the subquery.
@@ -152,7 +152,7 @@ Public NotInheritable Class IllequidScripTransactions
                 FnString = String.Concat(FnString, "GROUP BY a.BrokerCode, c.Cl_Code, d.Long_Name, e.Channel_Cat, f.OrderNo, f.market_type, c.TradeDate, scrip.isin, icode.Exchange, c.scripCode, SCRIP.ELMARK FOR XML PATH('')" & vbCrLf)
                 FnString = String.Concat(FnString, "), 1, 1, '') Details" & vbCrLf)
                 ' The outer query gives one row per BrokerCode in TodaysBillPosition.
-                FnString = String.Concat(FnString, " FROM fmslowner.TodaysBillPosition a GROUP BY a.BrokerCode" & vbCrLf)
+                FnString = String.Concat(FnString, " FROM fmslowner.TodaysBillPosition ob GROUP BY ob.BrokerCode" & vbCrLf)
                 FnString = String.Concat(FnString, " SELECT BRANCHCODE, DETAILS FROM #TBL" & vbCrLf)
             End If
 
