@@ -69,7 +69,7 @@ Public NotInheritable Class MarginCalculator
             End If
         Catch ex As Exception
             Dim st As New StackTrace(ex, True)
-            Dim LineNumber As Integer = st.GetFrame(st.FrameCount - 2).GetFileLineNumber()
+            Dim LineNumber As Integer = st.GetFrame(Math.Max(st.FrameCount - 2, 0)).GetFileLineNumber()
             MarginCalculatorErrorMessage = Constants.CrLf1Tab & "Exception: " & Constants.CrLf2Tab & ex.Message & " at : " & MethodBase.GetCurrentMethod().Name & " line : " & LineNumber
             Return Nothing
         End Try
