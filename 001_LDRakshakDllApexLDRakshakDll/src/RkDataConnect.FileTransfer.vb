@@ -28,22 +28,22 @@ Partial Public Class RkDataConnect
 
         ' This read sits outside the Try, so a missing or unreadable file raises to the caller
         ' instead of setting errDesc.
-        Dim fileReader As System.IO.StreamReader _
-            = New System.IO.StreamReader(String.Format("{0}\{1}", uploadingPayLoadFileNPath, remoteFileName))
-        Dim fileContents() As Byte = System.Text.Encoding.UTF8.GetBytes(fileReader.ReadToEnd())
-        fileReader.Close()
+        Dim fileContents() As Byte _
+            = System.IO.File.ReadAllBytes(String.Format("{0}\{1}", uploadingPayLoadFileNPath, remoteFileName))
         Try
             ftpFileUploadURI = ComposeFTPUploadFilePath(ftpFileUploadURI, remoteFileName)
             Dim uploadRequest As System.Net.FtpWebRequest = _
                 CType(System.Net.WebRequest.Create(ftpFileUploadURI), Net.FtpWebRequest)
             uploadRequest.Credentials = New Net.NetworkCredential(ftpUserId, ftpPass)
             uploadRequest.Method = System.Net.WebRequestMethods.Ftp.UploadFile
-            ' Must equal the UTF-8 byte count written below, not the text's character count.
+            ' Must equal the byte count written below.
             uploadRequest.ContentLength = fileContents.Length
 
-            Dim requestStream As System.IO.Stream = uploadRequest.GetRequestStream
-            requestStream.Write(fileContents, 0, fileContents.Length)
-            requestStream.Close()
+            Using requestStream As System.IO.Stream = uploadRequest.GetRequestStream
+                requestStream.Write(fileContents, 0, fileContents.Length)
+            End Using
+            Using uploadResponse As System.Net.FtpWebResponse = CType(uploadRequest.GetResponse(), System.Net.FtpWebResponse)
+            End Using
             DownloadFtpFile = True
 
         Catch e As Exception
