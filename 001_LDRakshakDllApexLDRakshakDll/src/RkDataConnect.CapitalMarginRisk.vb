@@ -105,6 +105,9 @@ Partial Public Class RkDataConnect
             ' or to execute, ends here with False. Only the exception message is passed on.
             p_ErrorMessage = "Error while saving capital margin risk : " & ex.Message
             Return False
+        Finally
+            If v_cmd IsNot Nothing Then v_cmd.Dispose()
+            If v_Connection IsNot Nothing Then v_Connection.Dispose()
         End Try
     End Function
 End Class
