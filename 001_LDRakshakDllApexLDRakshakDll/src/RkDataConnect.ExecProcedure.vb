@@ -34,6 +34,7 @@ Partial Public Class RkDataConnect
         Dim IsClosed As Boolean
         Dim OutList As String
 
+        Try
         ' A blank or whitespace-only p_SourceFile skips the file step entirely.
         If String.IsNullOrEmpty(Trim(p_SourceFile)) = False Then
             FtpHost = String.Empty
@@ -107,6 +108,10 @@ Partial Public Class RkDataConnect
                 Next
             End If
         End If
+        Catch
+            Conn.Close()
+            Throw
+        End Try
 
         ' The transaction begins only after every file is in place, so a failed copy or
         ' download never reaches it.
@@ -165,6 +170,11 @@ Partial Public Class RkDataConnect
 
             If p_CalledFrom = 2 Then
                 If OutIndex Is Nothing Then
+                    Trans.Commit()
+                    Return ""
+                End If
+
+                If OutIndex.Length = 1 Then
                     If CStr(Cmd.Parameters.Item(OutIndex(0)).Value).Substring(0, 1) = "" _
                         Or CStr(Cmd.Parameters.Item(OutIndex(0)).Value).Substring(0, 1) = "" _
                         Or CStr(Cmd.Parameters.Item(OutIndex(0)).Value).Substring(0, 1) = "" _
@@ -251,7 +261,7 @@ Partial Public Class RkDataConnect
 
         Catch Ex As Exception
             ' Errors are returned to the caller as formatted text rather than rethrown.
-            Trans.Rollback()
+            If Trans.Connection IsNot Nothing Then Trans.Rollback()
             Return String.Format("", Ex.Message, "", Err.Number, ErrLineNo)
 
         Finally
