@@ -55,7 +55,7 @@ Partial Public Class RkDataConnect
             Else
                 ' A same-name layout is deactivated, not overwritten, so the insert below
                 ' becomes the active copy. Default flags on the user's other layouts are
-                ' cleared only on this branch.
+                ' cleared whenever the new layout is saved as default.
                 If l_dtMaxLayout.Rows.Count > 0 Then
                     l_SQLStr = ""
                     l_SQLStr = l_SQLStr & "UPDATE LD_RAKSHAK_REPORT_LAYOUT SET ACTIVE_STATUS=0 "
@@ -63,13 +63,13 @@ Partial Public Class RkDataConnect
                     l_SQLStr = l_SQLStr & " and LOGIN_NAME='" & Replace(Trim(p_UserName), "'", "''")
                     l_SQLStr = l_SQLStr & "' and LAYOUT_NAME='" & Replace(Trim(Trim(p_LayoutName)), "'", "''") & "'"
                     L_QRYSTR = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
-                    If p_IsDefault = True Then
-                        l_SQLStr = ""
-                        l_SQLStr = l_SQLStr & "UPDATE LD_RAKSHAK_REPORT_LAYOUT SET IS_DEFAULT=0 "
-                        l_SQLStr = l_SQLStr & "WHERE REPORT_ID=" & p_ReportId
-                        l_SQLStr = l_SQLStr & " and LOGIN_NAME='" & Replace(Trim(p_UserName), "'", "''") & "'"
-                        L_QRYSTR = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
-                    End If
+                End If
+                If p_IsDefault = True Then
+                    l_SQLStr = ""
+                    l_SQLStr = l_SQLStr & "UPDATE LD_RAKSHAK_REPORT_LAYOUT SET IS_DEFAULT=0 "
+                    l_SQLStr = l_SQLStr & "WHERE REPORT_ID=" & p_ReportId
+                    l_SQLStr = l_SQLStr & " and LOGIN_NAME='" & Replace(Trim(p_UserName), "'", "''") & "'"
+                    L_QRYSTR = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
                 End If
                 l_SQLStr = ""
                 l_SQLStr = l_SQLStr & "INSERT INTO LD_RAKSHAK_REPORT_LAYOUT "
@@ -84,15 +84,19 @@ Partial Public Class RkDataConnect
                 End If
                 l_ConnStr = String.Format("Provider=SQLOLEDB;User ID={0};Password={1};Data Source={2}", p_UserName, p_Password, p_DataString)
                 l_Conn = New OleDbConnection(l_ConnStr)
-                l_Conn.Open()
-                l_Cmd = l_Conn.CreateCommand()
-                l_Cmd.CommandText = l_SQLStr
-                l_Cmd.Parameters.Add("@REPORT_ID", [Enum].Parse(GetType(OleDbType), "Integer")).Value = p_ReportId
-                l_Cmd.Parameters.Add("@LOGIN_NAME", [Enum].Parse(GetType(OleDbType), "VarChar")).Value = p_UserName
-                l_Cmd.Parameters.Add("@LAYOUT_NAME", [Enum].Parse(GetType(OleDbType), "VarChar")).Value = Trim(Trim(p_LayoutName))
-                l_Cmd.Parameters.Add("@LAYOUT_DATA", [Enum].Parse(GetType(OleDbType), "VarBinary")).Value = l_Buffer
-                l_Cmd.ExecuteNonQuery()
-                l_Conn.Close()
+                Try
+                    l_Conn.Open()
+                    l_Cmd = l_Conn.CreateCommand()
+                    l_Cmd.CommandText = l_SQLStr
+                    l_Cmd.Parameters.Add("@REPORT_ID", [Enum].Parse(GetType(OleDbType), "Integer")).Value = p_ReportId
+                    l_Cmd.Parameters.Add("@LOGIN_NAME", [Enum].Parse(GetType(OleDbType), "VarChar")).Value = p_UserName
+                    l_Cmd.Parameters.Add("@LAYOUT_NAME", [Enum].Parse(GetType(OleDbType), "VarChar")).Value = Trim(Trim(p_LayoutName))
+                    l_Cmd.Parameters.Add("@LAYOUT_DATA", [Enum].Parse(GetType(OleDbType), "VarBinary")).Value = l_Buffer
+                    l_Cmd.ExecuteNonQuery()
+                Finally
+                    l_Conn.Close()
+                    l_Conn.Dispose()
+                End Try
 
                 ' This is reached only after the insert succeeds. An exception above leaves
                 ' the file in place.
