@@ -15,6 +15,7 @@ Partial Public Class RkDataConnect
     ''' <param name="ParaName">Parameters to be passed to the SP depending on the UI. Ex. EmployeeName</param>
     ''' <returns>Gets Error Message if there is failure</returns>
     Public Function RKDLL_LD_SaveDataTable(ByVal UserName As String, ByVal Password As String, ByVal DataString As String, ByVal SQL As String, ByVal Table As DataTable, ByRef ErrorMessage As String, ByVal ParamArray ParaName As String()) As Boolean
+        Dim TmpCon As Object = Nothing
         Try
             ' Batches above 400 rows are refused before any connection is opened, and ErrorMessage
             ' is left unchanged on this path.
@@ -23,7 +24,7 @@ Partial Public Class RkDataConnect
             Else
                 ' The connection is late-bound as Object, so its members are resolved only at run
                 ' time.
-                Dim TmpCon As Object = GetOracleConnection(String.Format("Data Source={0};User Id={1};Password={2};", DataString, UserName, Password))
+                TmpCon = GetOracleConnection(String.Format("Data Source={0};User Id={1};Password={2};", DataString, UserName, Password))
                 TmpCon.Open()
                 Dim TmpTrans As Object = TmpCon.BeginTransaction
                 Dim TmpCmd As Object = TmpCon.CreateCommand
@@ -47,9 +48,9 @@ Partial Public Class RkDataConnect
                         Case "Int16"
                             TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Int16"), (From dr As DataRow In Table Select dr.Field(Of Short)(i)).ToArray, ParameterDirection.Input)
                         Case "Int32"
-                            TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Int64"), (From dr As DataRow In Table Select dr.Field(Of Int32)(i)).ToArray, ParameterDirection.Input)
+                            TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Int32"), (From dr As DataRow In Table Select dr.Field(Of Int32)(i)).ToArray, ParameterDirection.Input)
                         Case "Int64"
-                            TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Int32"), (From dr As DataRow In Table Select dr.Field(Of Int64)(i)).ToArray, ParameterDirection.Input)
+                            TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Int64"), (From dr As DataRow In Table Select dr.Field(Of Int64)(i)).ToArray, ParameterDirection.Input)
                         Case "Single"
                             TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Single"), (From dr As DataRow In Table Select dr.Field(Of Single)(i)).ToArray, ParameterDirection.Input)
                         Case "DateTime"
@@ -58,9 +59,11 @@ Partial Public Class RkDataConnect
                             TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Varchar2"), (From dr As DataRow In Table Select dr.Field(Of String)(i).ToString.Trim).ToArray, ParameterDirection.Input)
                         Case "Byte[]"
                             TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), "Blob"), (From dr As DataRow In Table Select dr.Field(Of Byte())(i)).ToArray, ParameterDirection.Input)
-                        Case "Decimal", "Double"
+                        Case "Decimal"
                             ' The enum member is taken straight from the column type name.
                             TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), Table.Columns(i).DataType.Name), (From dr As DataRow In Table Select dr.Field(Of Decimal)(i)).ToArray, ParameterDirection.Input)
+                        Case "Double"
+                            TmpCmd.Parameters.Add(PN, [Enum].Parse(CType(GetOracleDbType(), Type), Table.Columns(i).DataType.Name), (From dr As DataRow In Table Select dr.Field(Of Double)(i)).ToArray, ParameterDirection.Input)
                     End Select
                     i = i + 1
                 Next
@@ -73,6 +76,7 @@ Partial Public Class RkDataConnect
                     Console.WriteLine(CStr(RowsAffected))
                 Catch ex As Exception
                     TmpTrans.Rollback()
+                    TmpCon.Close()
                     ErrorMessage = "Error : " & ex.Message
                     Return False
                 End Try
@@ -85,6 +89,7 @@ Partial Public Class RkDataConnect
         Catch ex As Exception
             ' Failures before execution end here, such as a DBNull read through Field or too many
             ' names for the columns.
+            If TmpCon IsNot Nothing Then TmpCon.Close()
             ErrorMessage = "Error : " & ex.Message
             Return False
         End Try
