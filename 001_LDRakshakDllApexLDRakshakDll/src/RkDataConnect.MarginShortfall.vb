@@ -13,12 +13,13 @@ Partial Public Class RkDataConnect
         ' Every step sits inside this Try, so a failure in authentication, opening, parameter
         ' building or the insert reaches the caller as a False return with a message rather than
         ' as an exception.
+        Dim l_Result As Object = Nothing
         Try
             Dim l_errorPath As String = String.Empty
             Dim l_Stage As Integer = 50199
 
             'Authorize the user.
-            Dim l_Result As Object = AuthenticateUserCapital(String.Format("", p_DataString, p_UserName, p_Password))
+            l_Result = AuthenticateUserCapital(String.Format("", p_DataString, p_UserName, p_Password))
             ' The command text is built up in pieces here. Its placeholders must match the
             ' parameter names added below, because binding is by name.
             l_errorPath = ""
@@ -97,6 +98,7 @@ Partial Public Class RkDataConnect
             ' ex.ToString() puts the exception type and stack trace into the message as well as
             ' its text.
             p_ErrorMessage = "Failed to save Margin Shortfall <" & ex.ToString() & ">"
+            If l_Result IsNot Nothing Then l_Result.Close()
             Return False
         End Try
 
