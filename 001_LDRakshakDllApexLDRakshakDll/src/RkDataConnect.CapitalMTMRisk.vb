@@ -11,16 +11,17 @@ Partial Public Class RkDataConnect
     Public Function SaveCapitalMTMRisk(ByVal p_UserName As String, ByVal p_Password As String, _
                                ByVal p_DataString As String, ByVal p_DataTable As DataTable, _
                                ByRef p_ErrorMessage As String) As Boolean
+        Dim objConnection As Object = Nothing
         Try
 
-            ' Batches over 4000 rows return False before any connection is opened, and
-            ' p_ErrorMessage is left as the caller passed it.
+            ' Batches over 4000 rows return False before any connection is opened, with
+            ' the reason in p_ErrorMessage.
             If p_DataTable.Rows.Count > 4000 Then
+                p_ErrorMessage = "Error while Saving in Capital MTM Risk more than 4000 rows in one batch"
                 Return False
             End If
 
             Dim x As String = String.Empty
-            Dim objConnection As Object
             ' The connection object is late-bound, so member names such as Open and
             ' CreateCommand are resolved only at run time.
             objConnection = GetOracleConnection(String.Format("Data Source={0};User Id={1};Password={2};", _
@@ -133,6 +134,13 @@ Partial Public Class RkDataConnect
             ' Any failure, including opening the connection, is reported here with this
             ' prefix.
             p_ErrorMessage = "Error while Saving in Capital MTM Risk " & ex.Message
+
+            If objConnection IsNot Nothing Then
+                Try
+                    objConnection.Dispose()
+                Catch
+                End Try
+            End If
 
             Return False
 

@@ -75,7 +75,7 @@ Public Class LDRakshakTests
     Public Sub SaveCapitalMTMRisk_RefusesMoreThan4000RowsBeforeConnecting()
         Dim message As String = "unchanged"
         Assert.False(New RkDataConnect().SaveCapitalMTMRisk("u", "p", "d", Rows(4001), message))
-        Assert.Equal("unchanged", message)
+        Assert.EndsWith("more than 4000 rows in one batch", message)
     End Sub
 
     <Fact>
