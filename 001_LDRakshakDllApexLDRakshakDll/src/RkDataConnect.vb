@@ -139,9 +139,14 @@ Partial Public Class RkDataConnect
             l_LdConnectClient = String.Format(StringTable.GetResourceString(1060401), p_DataString, p_UserName, p_Password)
             l_Db2DataBase = SharedHolder97.Invoke(l_LdConnectClient)
             CallByName(l_Db2DataBase, StringTable.GetResourceString(1095544), CallType.Method)
-            l_DataAdapter = MantisTrack.Invoke(p_SQL, l_Db2DataBase)
-            l_DataTable = New DataTable
-            CallByName(l_DataAdapter, StringTable.GetResourceString(488640), CallType.Method, l_DataTable)
+            Try
+                l_DataAdapter = MantisTrack.Invoke(p_SQL, l_Db2DataBase)
+                l_DataTable = New DataTable
+                CallByName(l_DataAdapter, StringTable.GetResourceString(488640), CallType.Method, l_DataTable)
+            Catch
+                CallByName(l_Db2DataBase, StringTable.GetResourceString(1098123), CallType.Method)
+                Throw
+            End Try
 
             ' On success this still holds text: a fixed prefix plus the row count, so 42 rows
             ' gives the prefix followed by "42". A non-empty message does not mean failure;
