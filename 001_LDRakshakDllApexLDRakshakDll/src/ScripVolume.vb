@@ -288,6 +288,7 @@ Public NotInheritable Class ScripVolume
             Dim secondColumn As DataColumn = currentDataTable.Columns.Add(StringTable.GetString(1046065), GetType(Decimal), StringTable.GetString(1046078))
 
         Catch currentException As Exception
+            ScripVolumeErrorMessage = currentException.Message
         End Try
         ' A table is returned even after an exception, so check ScripVolumeErrorMessage as well as
         ' the row count.
