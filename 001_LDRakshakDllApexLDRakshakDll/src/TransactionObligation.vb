@@ -185,9 +185,10 @@ Public NotInheritable Class TransactionObligation
             TransactionObligtionSql = TransactionObligtionSql + " SETT_INST.DISPLAY_ORDER AS MTF_CODE, "
             TransactionObligtionSql = TransactionObligtionSql + " TRADERS.LOGIN_NAME AS SENDERNAME, "
             TransactionObligtionSql = TransactionObligtionSql + " TRADERS.LOGIN_NAME AS REGISTEREDENTITY, "
+            TransactionObligtionSql = TransactionObligtionSql + " ' ' AS DEALINGENTITY, "
             ' Only 'PUT' is rewritten, to 'PFUT'. 'FUT' and every other value pass through
             ' unchanged.
-            TransactionObligtionSql = TransactionObligtionSql + " DECODE(CALL_PUT.CALL_PUT, 'PUT','PFUT', 'FUT', CALL_PUT.CALL_PUT)AS PUTCALL, "
+            TransactionObligtionSql = TransactionObligtionSql + " DECODE(CALL_PUT.CALL_PUT, 'PUT','PFUT', 'FUT', CALL_PUT.CALL_PUT, CALL_PUT.CALL_PUT)AS PUTCALL, "
             TransactionObligtionSql = TransactionObligtionSql + " COMMMODITYS.COMMODITY_CODE AS PRODUCTSECTOR, "
             TransactionObligtionSql = TransactionObligtionSql + " BUY_SELL.BUY_SELL AS BUYSELL "
             TransactionObligtionSql = TransactionObligtionSql + " FROM "
@@ -197,10 +198,9 @@ Public NotInheritable Class TransactionObligation
             TransactionObligtionSql = TransactionObligtionSql + ReportingCommon.MainCurrencyFilter
             TransactionObligtionSql = TransactionObligtionSql + " AND TRANSACTIONS.UNDERLYING_PRICE > '0' "
             TransactionObligtionSql = TransactionObligtionSql + " AND " + ReportingCommon.INPUT_FILE_EXPIRY_DATE_FORMAT + "( SETT_INST_EXPIRY.EXPIRY_DATE, '" + SqlCalledFrom
-            ' MMM takes its month abbreviation from the current thread culture. TO_DATE reads
-            ' it with the session's date language, so the two must agree or the conversion
-            ' fails.
-            TransactionObligtionSql = TransactionObligtionSql + "' ) = TO_DATE( '" + UCase(Trim(privateTransactionDate.ToString("dd-MMM-yyyy"))) + "', 'dd-Mon-yyyy' )"
+            ' The report date is written with a numeric month, so neither the thread culture
+            ' nor the session's date language affects the conversion.
+            TransactionObligtionSql = TransactionObligtionSql + "' ) = TO_DATE( '" + UCase(Trim(privateTransactionDate.ToString("dd-MM-yyyy", System.Globalization.CultureInfo.InvariantCulture))) + "', 'dd-mm-yyyy' )"
 
             'IF CONFIGURATION
 
@@ -244,7 +244,8 @@ Public NotInheritable Class TransactionObligation
             TransactionObligtionSql = TransactionObligtionSql + " SETT_INST.DISPLAY_ORDER AS MTF_CODE, "
             TransactionObligtionSql = TransactionObligtionSql + " TRADERS.LOGIN_NAME AS SENDERNAME, "
             TransactionObligtionSql = TransactionObligtionSql + " TRADERS.LOGIN_NAME AS REGISTEREDENTITY, "
-            TransactionObligtionSql = TransactionObligtionSql + " DECODE(CALL_PUT.CALL_PUT, 'PUT','PFUT', 'FUT', CALL_PUT.CALL_PUT) AS PUTCALL,"
+            TransactionObligtionSql = TransactionObligtionSql + " ' ' AS DEALINGENTITY, "
+            TransactionObligtionSql = TransactionObligtionSql + " DECODE(CALL_PUT.CALL_PUT, 'PUT','PFUT', 'FUT', CALL_PUT.CALL_PUT, CALL_PUT.CALL_PUT) AS PUTCALL,"
             TransactionObligtionSql = TransactionObligtionSql + " COMMMODITYS.COMMODITY_CODE AS PRODUCTSECTOR, "
             TransactionObligtionSql = TransactionObligtionSql + " BUY_SELL.BUY_SELL AS BUYSELL "
             TransactionObligtionSql = TransactionObligtionSql + " FROM "
