@@ -68,7 +68,7 @@ Partial Public NotInheritable Class clsClientFollowup
             ' fail string.
             _resultTable.PrimaryKey = New DataColumn() {_resultTable.Columns("GroupId")}
 
-            _resultTable.Columns.Add("DPHoldingWoHC", GetType(Short))
+            _resultTable.Columns.Add("DPHoldingWoHC", GetType(Decimal))
             _resultTable.Columns.Add("NetByDebit", GetType(Decimal))
             _resultTable.Columns.Add("SponsorPlus10", GetType(Decimal))
             _resultTable.Columns.Add("MarginPlusSpan", GetType(Decimal))
@@ -115,7 +115,7 @@ Partial Public NotInheritable Class clsClientFollowup
             _resultTable.Columns("SponsorPlus10").Expression = "Span*1.1"
             _resultTable.Columns("MarginPlusSpan").Expression = "TotalMargin+Span"
             _resultTable.Columns("NoHaircut").Expression = "TotalMargin-CashMargin"
-            ' Holding less a 15 percent haircut, e.g. 1000 becomes 850, stored in a Short column.
+            ' Holding less a 15 percent haircut, e.g. 1000 becomes 850, stored in a Decimal column.
             _resultTable.Columns("DPHoldingWoHC").Expression = "DPholding-(DPholding*15/100)"
             _resultTable.Columns("NetWDebitCash").Expression = "CashMargin-CreditAmount"
 
