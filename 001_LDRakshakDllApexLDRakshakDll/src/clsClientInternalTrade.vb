@@ -83,7 +83,7 @@ Public NotInheritable Class clsClientInternalTrade
             sSQLString = sSQLString & " '" & Format(sAsOnDate, "yyyy-MMM-dd") & "' As 'Party_Payin_PayOut_Date',"
             sSQLString = sSQLString & " '" & Format(sAsOnDate, "yyyy-MMM-dd") & "' As 'Party_Payin_PayOut_Date',"
             sSQLString = sSQLString & " '" & Format(sAsOnDate, "yyyy-MMM-dd") & "' As 'Bank_Transaction_Date',"
-            sSQLString = sSQLString & " '" & Format(sAsOnDate, "yyyy-MMM-dd") & "' As 'Actual_TransactionDate',"
+            sSQLString = sSQLString & " '" & Format(sAsOnDate, "yyyy-MMM-dd") & "' As 'Actual_TransactionDate'"
             sSQLString = sSQLString & ", '' As 'Product'"
             sSQLString = sSQLString & ", '' As 'Auction'"
             sSQLString = sSQLString & ", '' As 'Exchange_Code'"
@@ -111,20 +111,20 @@ Public NotInheritable Class clsClientInternalTrade
             ' filtered on AsOnDate itself. All three branches call it with the same day, and they
             ' must stay aligned.
             If UCase(sExchange) = UCase("CM") Then
-                sSQLString = sSQLString & " " & CommonFunctions.GetDailyDataDatabaseToUse(sAsOnDate.AddDays(-1))
+                sSQLString = sSQLString & " From " & CommonFunctions.GetDailyDataDatabaseToUse(sAsOnDate.AddDays(-1))
                 sSQLString = sSQLString & " .dbo.Actual_Scrip_Prices_CM p1"
             Else
-                sSQLString = sSQLString & " " & CommonFunctions.GetDailyDataDatabaseToUse(sAsOnDate.AddDays(-1))
+                sSQLString = sSQLString & " From " & CommonFunctions.GetDailyDataDatabaseToUse(sAsOnDate.AddDays(-1))
                 sSQLString = sSQLString & " .dbo.Actual_Scrip_Prices p1, "
                 sSQLString = sSQLString & " " & CommonFunctions.GetDailyDataDatabaseToUse(sAsOnDate.AddDays(-1))
                 sSQLString = sSQLString & " .dbo.Actual_Scrip_Prices_CM p2"
             End If
 
 
-            ' The CD segment filters only on date and exchange. Other segments are narrowed to
+            ' The CD and CM segments filter only on date and exchange. Other segments are narrowed to
             ' index futures (FUTIDX linked to INDEX) with 0 to 8 days to expiry, positive volume
             ' and a non-empty lot and CM link code.
-            If UCase(sExchange) = UCase("CD") Then
+            If UCase(sExchange) = UCase("CD") Or UCase(sExchange) = UCase("CM") Then
                 sSQLString = sSQLString & " Where p1.Trade_Date = '" & Format(sAsOnDate, "yyyy-MMM-dd") & "'"
                 sSQLString = sSQLString & " and p1.Exchange_Code = '" & sExchangeValue & "'"
             Else
@@ -169,7 +169,7 @@ Public NotInheritable Class clsClientInternalTrade
             sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Party_Payin_PayOut_Date',"
             sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Party_Payin_PayOut_Date',"
             sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Bank_Transaction_Date',"
-            sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Actual_TransactionDate',"
+            sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Actual_TransactionDate'"
             sSQLString = sSQLString & ", '' As 'Product'"
             sSQLString = sSQLString & ", '' As 'Auction'"
             sSQLString = sSQLString & ", '' As 'Exchange_Code'"
@@ -245,7 +245,7 @@ Public NotInheritable Class clsClientInternalTrade
             sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Party_Payin_PayOut_Date',"
             sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Party_Payin_PayOut_Date',"
             sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Bank_Transaction_Date',"
-            sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Actual_TransactionDate',"
+            sSQLString = sSQLString & " axisdb.AddWorkingDays('" & Format(sAsOnDate, "yyyy-MMM-dd") & "',Settlement_Days) As 'Actual_TransactionDate'"
             sSQLString = sSQLString & ", '' As 'Product'"
             sSQLString = sSQLString & ", '' As 'Auction'"
             sSQLString = sSQLString & ", '' As 'Exchange_Code'"
