@@ -128,7 +128,7 @@ Public NotInheritable Class clsClientNetPosition
             CommandText = CommandText + "(BuyTrades) NetBuyTrades," + vbCrLf
             CommandText = CommandText + "(TotalBuyPassiveTrades + TotalSellAggressiveTrades)NetBuyPassiveTrades ," + vbCrLf
             CommandText = CommandText + "(TotalBuyAggressiveTrades - TotalSellPassiveTrades)NetBuyAggressiveTrades," + vbCrLf
-            CommandText = CommandText + "(TotalBuyAggressiveTrades -TotalBuyPassiveQty)NetBuyPendingTrades," + vbCrLf
+            CommandText = CommandText + "(TotalBuyAggressiveTrades -TotalBuyPassiveTrades)NetBuyPendingTrades," + vbCrLf
             CommandText = CommandText + "(TotalSellPassiveTrades + TotalBuyAggressiveTrades )NetSellPassiveTrades," + vbCrLf
             CommandText = CommandText + "(TotalSellAggressiveTrades - TotalBuyPassiveTrades)NetSellAggressiveTrades," + vbCrLf
             CommandText = CommandText + "(TotalSellAggressiveTrades - TotalSellPassiveTrades)NetSellPendingTrades," + vbCrLf
@@ -159,7 +159,7 @@ Public NotInheritable Class clsClientNetPosition
             CommandText = CommandText + "WHERE" + vbCrLf
             ' The date is written into the SQL as a literal, and its time part is dropped. Both
             ' branches must use the same date format so that they select the same day.
-            CommandText = CommandText + "OPENDate='" + mTransactionDate.ToString("yyyy/MM/dd") + "'" + vbCrLf
+            CommandText = CommandText + "OPENDate='" + mTransactionDate.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture) + "'" + vbCrLf
             ' Single quotes are doubled so that the exchange value stays inside the string
             ' literal. Only this branch filters by exchange.
             CommandText = CommandText + "AND EXCHANGE='" + Replace(Exchange, "'", "''") + "'" + vbCrLf
@@ -174,8 +174,8 @@ Public NotInheritable Class clsClientNetPosition
             CommandText = CommandText + "'V' Strategy," + vbCrLf
             ' Worked example: pre-open 30 plus AMO 10 minus open 15 gives 25.
             CommandText = CommandText + "TotalNetPreOpenQty + TotalNetPreOpenAMOQty - TotalNetOpenQty NetTransQty," + vbCrLf
-            CommandText = CommandText + "(-TotalNetPreOpenPassiveTrades + 0) NetPassiveQty," + vbCrLf
-            CommandText = CommandText + "(TotalNetPreOpenAggressiveTrades + TotalNetPreOpenAggressiveTradesAMO)NetAggressiveQty," + vbCrLf
+            CommandText = CommandText + "(-TotalNetPreOpenPassiveQty + 0) NetPassiveQty," + vbCrLf
+            CommandText = CommandText + "(TotalNetPreOpenAggressiveQty + TotalNetPreOpenAMOAggressiveQty)NetAggressiveQty," + vbCrLf
             CommandText = CommandText + "TotalNetPreOpenQty + TotalNetPreOpenAMOQty - TotalNetOpenQty NetOpenQty," + vbCrLf
             CommandText = CommandText + "0 NetPendingQty," + vbCrLf
             CommandText = CommandText + "TotalNetPreOpenTrades + TotalNetPreOpenTradesAMO + TotalNetPreOpenAggressiveTrades" + vbCrLf
@@ -226,7 +226,7 @@ Public NotInheritable Class clsClientNetPosition
             CommandText = CommandText + "WHERE" + vbCrLf
             ' This branch is filtered by date only, so its rows are included whatever the Exchange
             ' argument is.
-            CommandText = CommandText + "ClientNetPostionSummaryDate='" + mTransactionDate.ToString("yyyy/MM/dd") + "'" + vbCrLf
+            CommandText = CommandText + "ClientNetPostionSummaryDate='" + mTransactionDate.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture) + "'" + vbCrLf
             CommandText = CommandText + ")NRI" + vbCrLf
             ' Rows sharing a Strategy_ID but with different Strategy text produce separate output
             ' rows.
