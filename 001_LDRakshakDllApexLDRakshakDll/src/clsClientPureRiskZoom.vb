@@ -36,6 +36,10 @@ Public NotInheritable Class clsClientPureRiskZoom
         Try
             strLoginId = LoginId
             strPassword = Password
+            LastError2 = String.Empty
+            strBOErrorMessage = String.Empty
+            strSnapshotError = String.Empty
+            strErrorMessage = String.Empty
             ' Only the part before the first "|" is used for the data queries, while
             ' TryImportRecords below receives the whole DataString.
             strDatatString = CStr(DataString.Split(New Char() {"|"c}).GetValue(0))
@@ -82,9 +86,9 @@ Public NotInheritable Class clsClientPureRiskZoom
             thSummaryReport.Join()
             thWeeklyReport.Join()
 
-            ' A non-empty exception text from the dsBO load is appended here, so that failure also
-            ' aborts the call.
-            LastError2 = String.Format("{0}{1}", LastError2, strBOErrorMessage)
+            ' Non-empty error texts from the dsBO load and the snapshot load are appended here, so
+            ' those failures also abort the call.
+            LastError2 = String.Format("{0}{1}{2}", LastError2, strBOErrorMessage, If(strSnapshotError, ""))
 
             If LastError2.Trim <> "" Then
                 ClientPureRiskZoomErrorMessage = "Clent Risk Calculate  : " & LastError2
@@ -445,6 +449,7 @@ Public NotInheritable Class clsClientPureRiskZoom
                 End If
             Next
         Catch ex As Exception
+            strErrorMessage = "Cannot Update BO Margins:" & ex.Message
         End Try
     End Sub
 End Class
