@@ -116,7 +116,7 @@ Public NotInheritable Class clsClientWiseMarketLlimit
             strSql = strSql & "(Case When cl_inst_name in ('FUTSTK','FUTIDX','OPTIDX','OPTSTK') Then bu_qty  Else Abs(bu_qty) End) * -1 bu_qty,"
 
             strSql = strSql & "cl_symbol scrip_code,bu_order_id order_id,bu_inst_name sc_code,cl_expirydate ex_date,"
-            strSql = strSql & "bu_optiontype ot,'" & ServerAddress.PreventSQLInjection() & "' sr_price,bu_disc_qty disc_qty,"
+            strSql = strSql & "bu_optiontype ot,bu_strikeprice sr_price,bu_disc_qty disc_qty,"
             strSql = strSql & "IsNull(bu_disc_qty,0) * bu_price total_amount,bu_entry_dt as trade_dt,cl_close rate"
             strSql = strSql & " from fnClientWiseMarketLlimit('" & BranchCode.PreventSQLInjection() & "','" & CalledFrom.PreventSQLInjection() & "') where cl_inst_name in ('FUTSTK','FUTIDX','OPTIDX','OPTSTK') And bu_settelment <> '0' And cl_settelment = '0' AND bu_entry_dt between '" & oTransactionDate.ToString("yyyyMMdd") & " 0:00' And '" & oTransactionDate.ToString("yyyyMMdd") & " 23:59'"
             If IsNearMonthScripOnly = True Then
