@@ -33,8 +33,8 @@ Partial Public NotInheritable Class clsCommodityDashBoard_New
 
             Dim sSQRY00 As String = String.Empty
             Dim sSQRY As String = String.Empty
-            sSQRY00 = String.Format("select top 1 *  from  crdetaSerialNo where ClienTId='{0}' and Segment='{1}' and FinYear='{2}' And DeleTestamp Is Null And convert(datetime,convert(varchar,effectivedatetime,106))<= '{3}' and ClientCode='{4}' order by effectivedatetime desc", FilterValue, FilterSecondary, FilterTertiary, _reportDate, _clientCode)
-            sSQRY = String.Format("select top 1 *  from  crdetaSerialNo_Archive where ClienTId='{0}' and Segment='{1}' and FinYear='{2}' And DeleTestamp Is Null And convert(datetime,convert(varchar,effectivedatetime,106))<= '{3}' and ClientCode='{4}' order by effectivedatetime desc", FilterValue, FilterSecondary, FilterTertiary, LastCheckedAt, _clientCode)
+            sSQRY00 = String.Format("select top 1 *  from  crdetaSerialNo where ClienTId='{0}' and Segment='{1}' and FinYear='{2}' And DeleTestamp Is Null And convert(datetime,convert(varchar,effectivedatetime,106))<= '{3}' and ClientCode='{4}' order by effectivedatetime desc", Strings.Replace(FilterValue, "'", "''"), Strings.Replace(FilterSecondary, "'", "''"), Strings.Replace(FilterTertiary, "'", "''"), _reportDate, Strings.Replace(_clientCode, "'", "''"))
+            sSQRY = String.Format("select top 1 *  from  crdetaSerialNo_Archive where ClienTId='{0}' and Segment='{1}' and FinYear='{2}' And DeleTestamp Is Null And convert(datetime,convert(varchar,effectivedatetime,106))<= '{3}' and ClientCode='{4}' order by effectivedatetime desc", Strings.Replace(FilterValue, "'", "''"), Strings.Replace(FilterSecondary, "'", "''"), Strings.Replace(FilterTertiary, "'", "''"), _reportDate, Strings.Replace(_clientCode, "'", "''"))
 
             Dim hiloadAudit As New Thread(AddressOf ApplyFirstBinding)
             Dim hiloadZoom As New Thread(AddressOf ApplySecondBinding)
