@@ -42,7 +42,7 @@ Public NotInheritable Class clsFOBannedScrip
             strSql = strSql & "Convert(Decimal(9,2),a.APP_OPEN_INTEREST_MARKET_WIDE) OPENINTEREST, "
             strSql = strSql & "Convert(Decimal(9,2),a.APP_OPEN_INTEREST_MARKET_WIDE_MINIMUM) MINLIMIT, "
             strSql = strSql & "Convert(Decimal(9,2), a.APP_OPEN_INTEREST_MARKET_WIDE_MAXIMUM) MAXLIMIT, "
-            strSql = strSql & "Convert(Decimal(9,2), 0 ) REMARKS, "
+            strSql = strSql & "'' REMARKS, "
             strSql = strSql & "Convert(Decimal(9,2), 0 ) NOOFCONTRACTS, "
             strSql = strSql & "a.APP_NUM_CONTRACTS TOTALCONTRACTS, "
             strSql = strSql & "0 UNDERLYINGPRICE, "
