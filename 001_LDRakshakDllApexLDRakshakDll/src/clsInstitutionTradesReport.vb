@@ -69,7 +69,7 @@ Public NotInheritable Class clsInstitutionTradesReport
             ' A blank or whitespace-only exchange adds nothing, so the query is not limited to one
             ' exchange.
             If Trim(Exchange) <> "" Then
-                forw_cmd = forw_cmd & "<exchange />" & Trim(Exchange)
+                forw_cmd = forw_cmd & "<exchange>" & Trim(Exchange) & "</exchange> "
             End If
             forw_cmd = forw_cmd & "</query> "
             forw_cmd = forw_cmd & "</service> "
