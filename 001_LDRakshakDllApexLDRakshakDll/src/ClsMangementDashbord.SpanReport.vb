@@ -92,7 +92,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
                     rowJv2 = IntConstants.GetInt32(25784)
                     rowJv2 = DataTable036.Rows.IndexOf(drrowFound(IntConstants.GetInt32(25788)))
                     firstValue = IntConstants.GetDouble(25792)
-                    firstValue = Val(DataTable176.Rows(RowIndex)(StringTable.GetString(642)))
+                    If Val(DataTable176.Rows(RowIndex)(StringTable.GetString(642))) > IntConstants.GetDouble(25808) Then firstValue = Val(DataTable176.Rows(RowIndex)(StringTable.GetString(642)))
                     secondValue = Val(DataTable176.Rows(RowIndex)(StringTable.GetString(651)))
                     DataTable036.Rows(rowJv2)(StringTable.GetString(642)) += firstValue
                     DataTable036.Rows(rowJv2)(StringTable.GetString(651)) += secondValue
@@ -116,7 +116,7 @@ Partial Public NotInheritable Class ClsMangementDashbord
                     rowJv3 = IntConstants.GetInt32(25884)
                     rowJv3 = DataTable035.Rows.IndexOf(drrowAgent(IntConstants.GetInt32(25888)))
                     firstValue = IntConstants.GetDouble(25892)
-                    firstValue = Val(DataTable033.Rows(RowIndexAgent)(StringTable.GetString(642)))
+                    If Val(DataTable033.Rows(RowIndexAgent)(StringTable.GetString(642))) > IntConstants.GetDouble(25908) Then firstValue = Val(DataTable033.Rows(RowIndexAgent)(StringTable.GetString(642)))
                     secondValue = Val(DataTable033.Rows(RowIndexAgent)(StringTable.GetString(651)))
                     DataTable035.Rows(rowJv3)(StringTable.GetString(642)) += firstValue
                     DataTable035.Rows(rowJv3)(StringTable.GetString(651)) += secondValue
