@@ -162,7 +162,9 @@ Public Class clsMarginShortfallComm
                 LastError2 = outputValue
             Else
                 lastResult = dtReleaseFile
-                lastResult.PrimaryKey = New DataColumn() {lastResult.Columns("Security ID")}
+                If lastResult.DefaultView.ToTable(True, "Security ID").Rows.Count = lastResult.Rows.Count Then
+                    lastResult.PrimaryKey = New DataColumn() {lastResult.Columns("Security ID")}
+                End If
             End If
         Catch ex As Exception
             LastError2 = String.Concat("Error. ReadMarginShortfallComm: ", ex.Message, Environment.NewLine)
