@@ -112,7 +112,7 @@ Public NotInheritable Class clsMarketwatchStatistics
             Dim CriteriaUpdateString As String
 
             CriteriaUpdateString = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover, marketwatch_date FROM "
             CriteriaUpdateString = CriteriaUpdateString & ServerAddress
             CriteriaUpdateString = CriteriaUpdateString & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
             CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
@@ -121,7 +121,7 @@ Public NotInheritable Class clsMarketwatchStatistics
                 CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
             End If
             CriteriaUpdateString = CriteriaUpdateString & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover, marketwatch_date FROM "
             CriteriaUpdateString = CriteriaUpdateString & ServerAddress
             CriteriaUpdateString = CriteriaUpdateString & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
             CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
