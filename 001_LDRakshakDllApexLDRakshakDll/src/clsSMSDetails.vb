@@ -69,7 +69,7 @@ Public NotInheritable Class clsSMSDetails
                 dtSMSDetails = clsApexMiddleware.LoadData(Me, XMLStringtoPass, _LoginId, _Password, _WebServiceString, Errormessage)
                 ' Only a message starting with "Erro" counts as a failed lookup; any other text
                 ' still returns the table.
-                If Errormessage.Substring(0, 4).Equals("Erro") Then
+                If Errormessage.StartsWith("Erro", StringComparison.Ordinal) Then
                     SMSDetailsErrorMessage = Errormessage
                     Return Nothing
                 Else
