@@ -79,7 +79,7 @@ Public NotInheritable Class clsScripWiseMarketLimit
             SqlStr = SqlStr & "SELECT '12345678911' AS ScripCode, 'DUMMY' AS ScripName, 0 AS NetOpenQty, 0 AS NetOpenValue, "
             SqlStr = SqlStr & "CAST(0 as DECIMAL(14,2)) AS ExecutedQuantity, CAST(0 as DECIMAL(14,2)) AS ExecutedValue "
             If IsNearMonthScripOnly Then
-                SqlStr = SqlStr & "AND datename(month,convert(datetime,Expirydate,111)) = datename(month,'" & _TransactionDate & "') "
+                SqlStr = SqlStr & "AND datename(month,convert(datetime,Expirydate,111)) = datename(month,'" & Format(_TransactionDate, "yyyyMMdd") & "') "
             Else
                 SqlStr = SqlStr & "AND 'a' <> 'a' "
             End If
@@ -93,9 +93,9 @@ Public NotInheritable Class clsScripWiseMarketLimit
             SqlStr = SqlStr & "WHERE tradedate = '" & Format(_TransactionDate, "yyyyMMdd") & "' "
             SqlStr = SqlStr & "AND Clcode = '" & _LoginId.Replace("'", "''") & "' "
             SqlStr = SqlStr & "AND BuySell = 'S' "
-            SqlStr = SqlStr & "AND Exchange = '" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "' "
-            ' With the equality above, futures and options trades appear only when Exchange is
-            ' exactly NFO or BFO.
+            SqlStr = SqlStr & "AND CHARINDEX('|' + Exchange + '|', '|" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "|') > 0 "
+            ' With the exchange filter above, futures and options trades appear only when the
+            ' Exchange list names NFO or BFO.
             SqlStr = SqlStr & "AND Exchange IN ('NFO', 'BFO') "
             SqlStr = SqlStr & "UNION ALL "
             ' Every equity sell row is booked under the first dummy code, so all of them fold into
@@ -108,15 +108,15 @@ Public NotInheritable Class clsScripWiseMarketLimit
             SqlStr = SqlStr & "WHERE Tradedate = '" & Format(_TransactionDate, "yyyyMMdd") & "' "
             SqlStr = SqlStr & "AND Clcode = '" & _LoginId.Replace("'", "''") & "' "
             SqlStr = SqlStr & "AND BuySell = 'S' "
-            SqlStr = SqlStr & "AND Exchange = '" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "' "
-            ' With the equality above, equity trades appear only when Exchange is exactly NSE or
-            ' BSE.
+            SqlStr = SqlStr & "AND CHARINDEX('|' + Exchange + '|', '|" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "|') + CHARINDEX(CASE Exchange WHEN 'NSE' THEN '|NFO|' ELSE '|BFO|' END, '|" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "|') > 0 "
+            ' With the exchange filter above, equity trades appear when the Exchange list names NSE
+            ' or BSE, or NFO or BFO, the F&O exchange of the same market.
             SqlStr = SqlStr & "AND Exchange IN ('NSE','BSE') "
             SqlStr = SqlStr & ") AS A "
             SqlStr = SqlStr & "GROUP BY ScripCode, ScripName "
             ' The first sort key starts at character 5, just past a three-letter exchange code and
             ' its space, so such rows order by symbol first.
-            SqlStr = SqlStr & "ORDER BY SUBSTRING(ScripName, 5, 10), convert(int,substring(ScripName,16,LEN(substring(ScripName,15,LEN(substring(ScripName,14,LEN(ScripName)))))))"
+            SqlStr = SqlStr & "ORDER BY SUBSTRING(ScripName, 5, 10), CASE WHEN substring(ScripName,16,LEN(substring(ScripName,15,LEN(substring(ScripName,14,LEN(ScripName)))))) NOT LIKE '%[^0-9]%' THEN convert(int,substring(ScripName,16,LEN(substring(ScripName,15,LEN(substring(ScripName,14,LEN(ScripName))))))) ELSE 0 END"
             Dim ErrorMessage As String = String.Empty
             DsResult = ExecuteCIDashboardDataTable(SqlStr, _LoginId, _Password, _DataString, ErrorMessage)
             ' Any non-empty error text counts as failure.
