@@ -43,12 +43,12 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             If _entireExchange Then
                 'as on comparison date
                 Result = String.Format(My.Resources.ScripwiseSpanCalculate, _loginId, _password, _processedData, ComparisonDate)
-                ResultFilePath = ResultFilePath & " UNION "
+                ResultFilePath = ResultFilePath & " UNION " & Result
 
             Else
                 Dim QryExchange As String = My.Resources.ScripwiseSpanExchange
                 Result = String.Format(QryExchange, _loginId, _password, _processedData, ComparisonDate, Exchange)
-                ResultFilePath = ResultFilePath & Exchange & " UNION "
+                ResultFilePath = ResultFilePath & Exchange & " UNION " & Result
             End If
 
             ResultFilePath &= vbCrLf & "    ORDER BY Scriptname ,exchange,instType,Symbol	 "
