@@ -47,6 +47,9 @@ Public NotInheritable Class clsShortSalesStatistics
             mintNoOfRow = NoOfRow
             mstrLocalOutPutDirectory = LocalOutPutDirectory
             mblnTodaysShortSales = TodaysShortSales
+            mstrOutPutColumnNames = String.Empty
+            mstrDBFileNameToReturn = String.Empty
+            mstrExcelFileNameToReturn = String.Empty
 
             ' Access is checked before any query starts. On failure the base class message is
             ' copied and Nothing is returned.
