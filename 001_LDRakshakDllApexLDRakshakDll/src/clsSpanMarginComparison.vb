@@ -97,9 +97,9 @@ Public NotInheritable Class clsSpanMarginComparison
             strQueryString = strQueryString & "Max(Case When Trim(A.Type)='IMARGIN' And B.Series='' then B.TOTALMARGIN End) AS TOTALMARGIN  "
             strQueryString = strQueryString & "From SpanSummary A Left Join SpanChild B On A.oid= B.speardref  "
             strQueryString = strQueryString & "Where  A.UID='" & SqlLiteral(mstrUID) & "' AND  "
-            ' The '/' in this format is the current culture's date separator, so the literal sent
-            ' depends on the thread culture.
-            strQueryString = strQueryString & "reportdate='" & mdtCurrentDate.ToString("MM/dd/yyyy") & "' "
+            ' The invariant culture keeps '/' as the date separator, so the literal sent does not
+            ' depend on the thread culture.
+            strQueryString = strQueryString & "reportdate='" & mdtCurrentDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' "
             ' Series is part of the grouping, so each series gets its own row. The portfolio
             ' columns filtered on an empty Series are non-null only on that series' row.
             strQueryString = strQueryString & "GROUP BY A.Oid, A.Remarks, B.Series, A.ReportDate,A.LoadedOn  "
@@ -400,7 +400,7 @@ Public NotInheritable Class clsSpanMarginComparison
             Next
 
         Catch ex As Exception
-
+            SpanMarginComparisonErrorMessage = "Error in LoadDateWiseCurrentData in VB File " & ex.Message
         End Try
     End Sub
 
@@ -408,8 +408,8 @@ Public NotInheritable Class clsSpanMarginComparison
                                          ByVal DataString As String, ByVal ClientCode As String, _
                                          ByVal Method As String, ByVal EntireExchange As Boolean, _
                                          ByVal Exchange As String, ByRef ErrorMessage As String) As DataTable
-        ' Validation and import failures return this empty table. Only an exception returns
-        ' Nothing.
+        ' Validation and import failures return this empty table. A worker error or an exception
+        ' returns Nothing.
         Dim dtSpanMarginComparison As New DataTable
 
         Try
@@ -445,6 +445,11 @@ Public NotInheritable Class clsSpanMarginComparison
             threadSpanMarginComparison = New Thread(AddressOf SpanMarginComparison)
             threadSpanMarginComparisonComparisonDate = New Thread(AddressOf SpanMarginComparisonComparisonDate)
 
+            SpanMarginComparisonErrorMessage = String.Empty
+            SpanErrorMessage = String.Empty
+            mstrErrorMessage_9930 = String.Empty
+            mstrErrorMessage_COMP = String.Empty
+
             threadSpanMarginComparison.Start()
             threadSpanMarginComparisonComparisonDate.Start()
 
@@ -471,6 +476,13 @@ Public NotInheritable Class clsSpanMarginComparison
             ' This runs only after both threads have ended or been aborted, because it reads
             ' mdtSpanDataForDate__9931.
             LoadDateWiseCurrentData()
+
+            SpanMarginComparisonErrorMessage = SpanMarginComparisonErrorMessage & SpanErrorMessage & mstrErrorMessage_9930 & mstrErrorMessage_COMP
+
+            If SpanMarginComparisonErrorMessage <> "" Then
+                ErrorMessage = SpanMarginComparisonErrorMessage
+                Return Nothing
+            End If
 
             SpanMarginComparisonErrorMessage = String.Empty
 
@@ -512,11 +524,12 @@ Public NotInheritable Class clsSpanMarginComparison
             strQueryString = strQueryString & "Max(Case When Trim(A.Type)='IMARGIN' And B.Series='' then B.TOTALMARGIN End) AS TOTALMARGIN  "
             strQueryString = strQueryString & "From SpanSummary A Left Join SpanChild B On A.oid= B.SPEARDREF  "
             strQueryString = strQueryString & "Where  A.UID='" & SqlLiteral(mstrUID) & "' AND  "
-            strQueryString = strQueryString & "reportdate='" & mdtCurrentDate.ToString("MM/dd/yyyy") & "' "
+            strQueryString = strQueryString & "reportdate='" & mdtCurrentDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' "
             strQueryString = strQueryString & "GROUP BY A.Oid, A.Remarks, B.Series, A.ReportDate,A.LoadedOn  "
 
-            ' The error slot here is mstrAnalysis, which no shown wait loop checks.
-            mdtSpanDataComparison = UploadSpanMarginComparison(strQueryString, mstrLoginId, mstrPassword, mstrUID, mstrAnalysis)
+            ' The error slot here is mstrErrorMessage_9930, which SpanMarginComparisonZoom checks
+            ' after the wait.
+            mdtSpanDataComparison = UploadSpanMarginComparison(strQueryString, mstrLoginId, mstrPassword, mstrUID, mstrErrorMessage_9930)
 
         Catch wx As Exception
             SpanMarginComparisonErrorMessage = "Error in SpanMarginComparison in VB File " & wx.Message
@@ -540,9 +553,11 @@ Public NotInheritable Class clsSpanMarginComparison
             strQueryStringCompDate = strQueryStringCompDate & "B.Series, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When A.Type='BSX' then B.FOMTM End) AS FOMTMFOBSE, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When A.Type='NCX' then B.FOMTM End) AS FOMTMFONSE, "
+            strQueryStringCompDate = strQueryStringCompDate & "Max(Case When A.Type='NCD' then B.FOMTM End) AS FOMTMFONSEF, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When A.Type='CALTATRA' then B.FOMTM End) AS FOMTMFOMCX, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When A.Type='NCX' then B.CMMTM End) AS CMMTMCMNSE, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When A.Type='BSX' then B.CMMTM End) AS CMMTMCMBSE, "
+            strQueryStringCompDate = strQueryStringCompDate & "Max(Case When A.Type='MCD' then B.CMMTM End) AS CMMTMCMCD, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When Trim(A.Type)='POLIO' And B.Series=''  then B.POLIO-B.NETPREMIUM End) AS POLIOOP, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When Trim(A.Type)='NETPREMIUM' And B.Series=''  then B.NETPREMIUM End) AS NETPREMIUM, "
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When Trim(A.Type)='POLIO' then B.POLIO End) AS POLIO,  "
@@ -551,7 +566,7 @@ Public NotInheritable Class clsSpanMarginComparison
             strQueryStringCompDate = strQueryStringCompDate & "Max(Case When Trim(A.Type)='IMARGIN' AND B.Series=''  then B.TOTALMARGIN End) AS TOTALMARGIN "
             strQueryStringCompDate = strQueryStringCompDate & "From SpanSummary A Left Join SpanChild B On A.oid= B.SPEARDREF "
             strQueryStringCompDate = strQueryStringCompDate & "Where A.UID='" & SqlLiteral(mstrUID) & "' AND "
-            strQueryStringCompDate = strQueryStringCompDate & "reportdate='" & mdtComparetDate.ToString("MM/dd/yyyy") & "' "
+            strQueryStringCompDate = strQueryStringCompDate & "reportdate='" & mdtComparetDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "' "
             strQueryStringCompDate = strQueryStringCompDate & "GROUP BY A.Oid, A.Remarks, B.Series, A.ReportDate,A.LoadedOn "
 
             ' The error slot here is SpanErrorMessage, the same one the polling loop in
