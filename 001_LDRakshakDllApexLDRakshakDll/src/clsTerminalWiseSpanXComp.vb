@@ -87,14 +87,18 @@ Public NotInheritable Class clsTerminalWiseSpanXComp
             CtcTerrminalWiseSpanCompErrorMessage = CtcTerrminalWiseSpanCompErrorMessage & SpanErrorMessage
             CtcTerrminalWiseSpanCompErrorMessage = CtcTerrminalWiseSpanCompErrorMessage & vbNewLine & MtmForSquareOffWErrorMessage
             CtcTerrminalWiseSpanCompErrorMessage = CtcTerrminalWiseSpanCompErrorMessage & vbNewLine & PreviousSpanErrorMessage
-            If Trim(CtcTerrminalWiseSpanCompErrorMessage) <> "" Then
+            If Trim(CtcTerrminalWiseSpanCompErrorMessage.Replace(vbNewLine, "")) <> "" Then
                 Return Nothing
             Else
 
                 ' The rates are fetched only after the workers finish, and CreateMtm reads them.
                 BhavCutofDT = GetBhavcopyRate(False, False, False)
 
+                CtcTerrminalWiseSpanCompErrorMessage = ""
                 CreateMtm()
+                If CtcTerrminalWiseSpanCompErrorMessage <> "" Then
+                    Return Nothing
+                End If
 
                 CtcTerrminalWiseSpanCompErrorMessage = "Success!"
                 Return lastResult
