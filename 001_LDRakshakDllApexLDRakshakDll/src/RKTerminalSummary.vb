@@ -78,11 +78,10 @@ Public NotInheritable Class RKTerminalSummary
             Query &= " From OLIOrdDetails LEFT JOIN TerminalDetails ON OLIOrdDetails.TerminalID = TerminalDetails.TerminalID"
 
             ' This branch takes unmodified new entries (ActivityType 0, no limit mods) or
-            ' ActivityType 5 rows that have limit mods. The date is written with Visual Basic's
-            ' default Date-to-String conversion, while the later branches use
-            ' clsUtility.Date2StringFormat.
+            ' ActivityType 5 rows that have limit mods. The date is written month-first in the
+            ' invariant culture, while the later branches use clsUtility.Date2StringFormat.
             Query &= " WHERE (((OLIOrdDetails.NoOfLimitMods = 0 AND OLIOrdDetails.ActivityType = 0) OR (OLIOrdDetails.ActivityType = 5 AND OLIOrdDetails.NoOfLimitMods > 0)) " & _
-                     "AND ((OLIOrdDetails.BuySell) Like 'B') AND ((OLIOrdDetails.ExchangeConfirmation) Like 'NEW') AND (OLIOrdDetails.ValidityDate = #" & TransactionDate & "#))"
+                     "AND ((OLIOrdDetails.BuySell) Like 'B') AND ((OLIOrdDetails.ExchangeConfirmation) Like 'NEW') AND (OLIOrdDetails.ValidityDate = #" & TransactionDate.ToString("MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "#))"
 
             Query &= " GROUP BY OLIOrdDetails.TerminalID, OLIOrdDetails.ClientCode, OLIOrdDetails.OrderNo, OLIOrdDetails.TransactionCode"
 
