@@ -102,8 +102,9 @@ Partial Public Class RkDataConnect
     ''' False with the reason in p_ErrorMessage.
     ''' </summary>
     Private Shared Function RKDLL_ORA_LocalConnect(ByVal owner As RkDataConnect, ByVal p_SPName As String, ByVal p_UserName As String, ByVal p_Password As String, ByVal p_DataString As String, ByRef p_ErrorMessage As String) As Object
+        Dim l_Conn As Object = Nothing
         Try
-            Dim l_Conn As Object = GetOracleConnection(String.Format("Data Source={0};User Id={1};Password={2};", p_DataString, p_UserName, p_Password))
+            l_Conn = GetOracleConnection(String.Format("Data Source={0};User Id={1};Password={2};", p_DataString, p_UserName, p_Password))
             l_Conn.Open()
             Dim l_Cmd As Object = l_Conn.CreateCommand()
             l_Cmd.CommandText = p_SPName
@@ -114,6 +115,7 @@ Partial Public Class RkDataConnect
             Return True
         Catch ex As Exception
             p_ErrorMessage = ex.Message
+            If l_Conn IsNot Nothing Then l_Conn.Close()
             Return False
         End Try
     End Function
