@@ -28,6 +28,8 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             _entireExchange = EntireExchange
             _exchange = Exchange
             _localOutputDirectory = LocalOutPutDirectory
+            ScripWiseSpanComparisionErrorMessage = String.Empty
+            _pendingErrorMessage = String.Empty
 
             If Not TryImportRecords(_loginId, _password, DataString, _localOutputDirectory, CalledFrom, BranchCode, ComputerName) Then
                 ScripWiseSpanComparisionErrorMessage = ErrorMessage
