@@ -39,6 +39,10 @@ Partial Public Class ClsRiskMonitoringDetails_New
             Me._clientCode = Clientcode
             Me._outputDirectory = LocalOutPutDirectory
             Me.StatusText = ClientStatus
+            Me.SpanErrorMessage = String.Empty
+            Me._accountType = String.Empty
+            Me._reportName = String.Empty
+            Me.ErrorMessage5 = String.Empty
             If TryImportRecords(Me.UserName, Me.Password, DataString, Me._outputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.RiskMonitoringErrorMessage = Me.ErrorMessage
                 Return Nothing
