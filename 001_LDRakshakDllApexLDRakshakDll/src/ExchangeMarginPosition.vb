@@ -35,6 +35,9 @@ Public NotInheritable Class ExchangeMarginPosition
             iUCC = Decrypt(DataString.Split(vbNullChar)(36))
             iTransactionDate = TransactionDate
             iOutPutDirectory = LocalOutPutDirectory
+            ExchangeMarginPositionErrorMessage = String.Empty
+            iFOExchangeMgnPosErr = String.Empty
+            iExchMgnPosErr = String.Empty
 
             If TryImportRecords(iLoginId, iPassword, DataString, iOutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 ExchangeMarginPositionErrorMessage = SpanErrorMessage
