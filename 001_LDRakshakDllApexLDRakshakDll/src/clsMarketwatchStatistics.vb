@@ -38,6 +38,10 @@ Public NotInheritable Class clsMarketwatchStatistics
 
             Me.Exchange = Exchange
 
+            FileData2 = String.Empty
+            FileData3 = String.Empty
+            FileData4 = String.Empty
+
             If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDirector, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.MarketwatchStatisticsErrorMessage = Me.ErrorMessage
                 Return Nothing
