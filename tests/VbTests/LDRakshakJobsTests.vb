@@ -95,4 +95,39 @@ Public Class LDRakshakJobsTests
         Assert.Equal("A,ReportId", insert.Invoke(Nothing, {"A", "ReportId"}))
     End Sub
 
+    ' The intra-day cash job reports a too-short data string as an error, not as an empty result.
+    <Fact>
+    Public Sub CashInTraDay_ReportsAShortDataStringAsAnError()
+        Dim job = CType(FormatterServices.GetUninitializedObject(GetType(ClsCashIntraDay)), ClsCashIntraDay)
+        Dim table = job.CashInTraDay("u", "p", "one line", Date.Today, "BSE", "", "WS", "", "")
+        Assert.Equal(0, table.Rows.Count)
+        Assert.StartsWith("Intra Day Cash : ", job.CashIntraErrorMessage)
+    End Sub
+
+    ' Each equity-utilization call starts with an empty zoom table, so rows of an earlier call
+    ' are not merged in again.
+    <Fact>
+    Public Sub FetchEquityUtilization_StartsWithAnEmptyZoomTable()
+        Dim job = CType(FormatterServices.GetUninitializedObject(GetType(EquityUtilization)), EquityUtilization)
+        job.EquityUtilizationZoom = New DataTable
+        job.EquityUtilizationZoom.Columns.Add("SCRIP")
+        job.EquityUtilizationZoom.Rows.Add("earlier call")
+        job.FetchEquityUtilization("u", "p", "d|x", Date.Today, "", "Normal", "HO", "PC1", "C1")
+        Assert.Equal(0, job.EquityUtilizationZoom.Rows.Count)
+    End Sub
+
+    ' The pure-risk zoom reports a failed margin merge, e.g. when the snapshot table is missing.
+    <Fact>
+    Public Sub PureRiskZoomUpdateBOMargins_ReportsAFailedMerge()
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim job = FormatterServices.GetUninitializedObject(GetType(clsClientPureRiskZoom))
+        Dim bo As New DataTable
+        bo.Columns.Add("SCR_NAME")
+        bo.Columns.Add("SPANMARGIN", GetType(Decimal))
+        bo.Columns.Add("EXPOSUREMARGIN", GetType(Decimal))
+        bo.Rows.Add("NSF", 500D, 200D)
+        GetType(clsClientPureRiskZoom).GetField("dsBO", flags).SetValue(job, bo)
+        GetType(clsClientPureRiskZoom).GetMethod("fnUpdateBOMargins", flags).Invoke(job, Nothing)
+        Assert.StartsWith("Cannot Update BO Margins:", CStr(GetType(clsClientPureRiskZoom).GetField("strErrorMessage", flags).GetValue(job)))
+    End Sub
 End Class
