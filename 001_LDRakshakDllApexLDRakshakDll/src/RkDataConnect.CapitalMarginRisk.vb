@@ -20,9 +20,10 @@ Partial Public Class RkDataConnect
         Dim v_cmd As Object
         Dim v_Connection As Object
         Try
-            ' A batch over the limit returns False without touching p_ErrorMessage, so the
-            ' caller sees whatever value it passed in. An empty table passes this check.
+            ' A batch over the limit returns False with the reason in p_ErrorMessage. An empty
+            ' table passes this check.
             If p_DataTable.Rows.Count > Constants._Macro_MaxRiskDPLimit_1200 Then
+                p_ErrorMessage = "Error while saving capital margin risk : more than " & Constants._Macro_MaxRiskDPLimit_1200 & " rows in one batch"
                 Return False
             End If
 

@@ -82,7 +82,7 @@ Public Class LDRakshakTests
     Public Sub SaveCapitalMarginRisk_RefusesMoreThan1200Rows()
         Dim message As String = "unchanged"
         Assert.False(New RkDataConnect().SaveCapitalMarginRisk("u", "p", "d", Rows(1201), message))
-        Assert.Equal("unchanged", message)
+        Assert.EndsWith("more than 1200 rows in one batch", message)
     End Sub
 
     <Fact>
