@@ -17,9 +17,10 @@ Partial Public Class RkDataConnect
     Public Function RKDLL_LD_SaveDataTable(ByVal UserName As String, ByVal Password As String, ByVal DataString As String, ByVal SQL As String, ByVal Table As DataTable, ByRef ErrorMessage As String, ByVal ParamArray ParaName As String()) As Boolean
         Dim TmpCon As Object = Nothing
         Try
-            ' Batches above 400 rows are refused before any connection is opened, and ErrorMessage
-            ' is left unchanged on this path.
+            ' Batches above 400 rows are refused before any connection is opened, with the reason
+            ' in ErrorMessage.
             If Table.Rows.Count > 400 Then
+                ErrorMessage = "Error : more than 400 rows in one batch"
                 Return False
             Else
                 ' The connection is late-bound as Object, so its members are resolved only at run

@@ -89,7 +89,7 @@ Public Class LDRakshakTests
     Public Sub SaveDataTable_RefusesMoreThan400Rows()
         Dim message As String = "unchanged"
         Assert.False(New RkDataConnect().RKDLL_LD_SaveDataTable("u", "p", "d", "PROC", Rows(401), message, "p_value"))
-        Assert.Equal("unchanged", message)
+        Assert.EndsWith("more than 400 rows in one batch", message)
     End Sub
 
     ' Without an Oracle client the save reports the failure as text instead of throwing.
