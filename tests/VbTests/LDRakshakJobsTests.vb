@@ -4,7 +4,7 @@ Imports System.Runtime.Serialization
 Imports LDRakshakDll.Apex.LDRakshak.Dll
 Imports Xunit
 
-' Rules of the job helpers written from their callers (001, second pass). None of them reaches
+' Rules of the job helpers written from their callers. None of them reaches
 ' the hidden table or a database server: the failing queries stop at their connection string.
 Public Class LDRakshakJobsTests
 
