@@ -448,13 +448,13 @@ namespace FenraTo.DayToDay.General_Deductions
                 mSearchBox.GridControl.ShowLoadingPanel = true;
 
                 string tcExchangeSqlOption = PrepareExchangeOption("Sauda");
-                string sAuFoAccTotals = PrepareExchangeOption("fosauda");
+                string tcFOExchangeSqlOption = PrepareExchangeOption("fosauda");
                 int nAccountType = 3;
 
                 // The extra condition is appended only to filters that are not empty, so an
                 // exchange with no filter is not given a clause that starts with "and".
                 if (!string.IsNullOrWhiteSpace(tcExchangeSqlOption)) tcExchangeSqlOption += nText;
-                if (!string.IsNullOrWhiteSpace(sAuFoAccTotals)) sAuFoAccTotals += nText;
+                if (!string.IsNullOrWhiteSpace(tcFOExchangeSqlOption)) tcFOExchangeSqlOption += nText;
 
                 // A fresh client is made for each lookup and its completion handler is attached
                 // just before the call, because the handler removes itself when it runs.
@@ -462,7 +462,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 objQuanevo.getClientListCompleted += new EventHandler<FenraTo.QueryDataProxy.getClientListCompletedEventArgs>(objQuanevo_getClientListCompleted);
                 // The null user state sends the reply into the search-window branch of the
                 // completion handler.
-                objQuanevo.getClientListAsync(nAccountType, "FIBSACCT", tcExchangeSqlOption, sAuFoAccTotals, string.Empty, string.Empty, string.Empty, string.Empty, string.Empty, 0, 0, 0, default(DateTime), null);
+                objQuanevo.getClientListAsync(nAccountType, "FIBSACCT", tcExchangeSqlOption, tcFOExchangeSqlOption, string.Empty, string.Empty, string.Empty, string.Empty, string.Empty, 0, 0, 0, default(DateTime), null);
             }
         }
 
