@@ -432,18 +432,18 @@ namespace FenraTo.DayToDay.General_Deductions
         /// </param>
         private void mSearchBox_RadioButtonChecked(object sender, EventArgs e)
         {
-            string nText = string.Empty;
+            string tcAlphabetFilter = string.Empty;
             string xX = ((System.Windows.Controls.RadioButton)sender).Content.ToString();
             // Refresh and Confirm are also radio buttons on the window, but they must not start a
             // new lookup.
             if (xX != "Refresh" && xX != "Confirm")
             {
                 if (xX == "All")
-                    nText = string.Empty;
+                    tcAlphabetFilter = string.Empty;
                 else if (xX == "0-9")
-                    nText = " and (ascii(Substr(fibsacct, 1,1)) < 65 or ascii(Substr(fibsacct, 1,1)) > 90)";
+                    tcAlphabetFilter = " and (ascii(Substr(fibsacct, 1,1)) < 65 or ascii(Substr(fibsacct, 1,1)) > 90)";
                 else
-                    nText = " and Company.fibsacct like '" + xX.Replace("'", "''") + "%' ";
+                    tcAlphabetFilter = " and Company.fibsacct like '" + xX.Replace("'", "''") + "%' ";
 
                 mSearchBox.GridControl.ShowLoadingPanel = true;
 
@@ -453,8 +453,8 @@ namespace FenraTo.DayToDay.General_Deductions
 
                 // The extra condition is appended only to filters that are not empty, so an
                 // exchange with no filter is not given a clause that starts with "and".
-                if (!string.IsNullOrWhiteSpace(tcExchangeSqlOption)) tcExchangeSqlOption += nText;
-                if (!string.IsNullOrWhiteSpace(tcFOExchangeSqlOption)) tcFOExchangeSqlOption += nText;
+                if (!string.IsNullOrWhiteSpace(tcExchangeSqlOption)) tcExchangeSqlOption += tcAlphabetFilter;
+                if (!string.IsNullOrWhiteSpace(tcFOExchangeSqlOption)) tcFOExchangeSqlOption += tcAlphabetFilter;
 
                 // A fresh client is made for each lookup and its completion handler is attached
                 // just before the call, because the handler removes itself when it runs.
