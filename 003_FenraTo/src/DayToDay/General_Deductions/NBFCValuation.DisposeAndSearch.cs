@@ -433,17 +433,17 @@ namespace FenraTo.DayToDay.General_Deductions
         private void mSearchBox_RadioButtonChecked(object sender, EventArgs e)
         {
             string tcAlphabetFilter = string.Empty;
-            string xX = ((System.Windows.Controls.RadioButton)sender).Content.ToString();
+            string tcAlphabet = ((System.Windows.Controls.RadioButton)sender).Content.ToString();
             // Refresh and Confirm are also radio buttons on the window, but they must not start a
             // new lookup.
-            if (xX != "Refresh" && xX != "Confirm")
+            if (tcAlphabet != "Refresh" && tcAlphabet != "Confirm")
             {
-                if (xX == "All")
+                if (tcAlphabet == "All")
                     tcAlphabetFilter = string.Empty;
-                else if (xX == "0-9")
+                else if (tcAlphabet == "0-9")
                     tcAlphabetFilter = " and (ascii(Substr(fibsacct, 1,1)) < 65 or ascii(Substr(fibsacct, 1,1)) > 90)";
                 else
-                    tcAlphabetFilter = " and Company.fibsacct like '" + xX.Replace("'", "''") + "%' ";
+                    tcAlphabetFilter = " and Company.fibsacct like '" + tcAlphabet.Replace("'", "''") + "%' ";
 
                 mSearchBox.GridControl.ShowLoadingPanel = true;
 
