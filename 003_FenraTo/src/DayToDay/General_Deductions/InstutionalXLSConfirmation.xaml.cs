@@ -112,8 +112,8 @@ namespace FenraTo.DayToDay.General_Deductions
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
-            string abc1, abc2;
-            SettlementFilters(out abc1, out abc2);
+            string lcCashSettlementFilter, abc2;
+            SettlementFilters(out lcCashSettlementFilter, out abc2);
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
@@ -129,7 +129,7 @@ namespace FenraTo.DayToDay.General_Deductions
 
             mDayToDay = ServiceFactory.CreateDayToDayClient();
             mDayToDay.InstXLSGetClientCompleted += new EventHandler<InstXLSGetClientCompletedEventArgs>(mDayToDay_InstXLSGetClientCompleted);
-            mDayToDay.InstXLSGetClientAsync(lcclientCode, dtTxnDt.DateTime, lnReportType, lcbranchcode, abc1, abc2, "InstXLSGetClient");
+            mDayToDay.InstXLSGetClientAsync(lcclientCode, dtTxnDt.DateTime, lnReportType, lcbranchcode, lcCashSettlementFilter, abc2, "InstXLSGetClient");
 
         }
 
@@ -137,11 +137,11 @@ namespace FenraTo.DayToDay.General_Deductions
         /// Builds the cash (Sauda) and F&amp;O (FoSauda) settlement clauses from the ticked
         /// settlements; a side with none ticked gets an empty clause.
         /// </summary>
-        void SettlementFilters(out string abc1, out string abc2)
+        void SettlementFilters(out string lcCashSettlementFilter, out string abc2)
         {
             loExchSettDtl = leExchBookType.ItemsSource as List<getSettlementMaster> ?? new List<getSettlementMaster>();
 
-            abc1 = " and ( ";
+            lcCashSettlementFilter = " and ( ";
             abc2 = " and ( ";
 
             foreach (getSettlementMaster loExchSetDtl in loExchSettDtl)
@@ -150,7 +150,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 {
                     if (loExchSetDtl.SEGMENTPERMITTED == "C")
                     {
-                        abc1 = abc1 + "( Sauda.Exchcode='" + loExchSetDtl.EXCHCODE + "' and Sauda.Egroup='" + loExchSetDtl.GROUPCODE + "' and Sauda.Vallan=" + loExchSetDtl.VALLAN + ") Or ";
+                        lcCashSettlementFilter = lcCashSettlementFilter + "( Sauda.Exchcode='" + loExchSetDtl.EXCHCODE + "' and Sauda.Egroup='" + loExchSetDtl.GROUPCODE + "' and Sauda.Vallan=" + loExchSetDtl.VALLAN + ") Or ";
                     }
                     else
                     {
@@ -159,13 +159,13 @@ namespace FenraTo.DayToDay.General_Deductions
                 }
             }
 
-            if (abc1 != " and ( " && abc1.Substring(abc1.Length - 4, 4) == " Or ")
+            if (lcCashSettlementFilter != " and ( " && lcCashSettlementFilter.Substring(lcCashSettlementFilter.Length - 4, 4) == " Or ")
             {
-                abc1 = abc1.Substring(0, abc1.Length - 4) + ")";
+                lcCashSettlementFilter = lcCashSettlementFilter.Substring(0, lcCashSettlementFilter.Length - 4) + ")";
             }
             else
             {
-                abc1 = "";
+                lcCashSettlementFilter = "";
             }
             if (abc2 != " and ( " && abc2.Substring(abc2.Length - 4, 4) == " Or ")
             {
@@ -211,8 +211,8 @@ namespace FenraTo.DayToDay.General_Deductions
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
-            string abc1, abc2;
-            SettlementFilters(out abc1, out abc2);
+            string lcCashSettlementFilter, abc2;
+            SettlementFilters(out lcCashSettlementFilter, out abc2);
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
@@ -242,7 +242,7 @@ namespace FenraTo.DayToDay.General_Deductions
 
             mDayToDay = ServiceFactory.CreateDayToDayClient();
             mDayToDay.InstexcelreportCompleted += new EventHandler<InstexcelreportCompletedEventArgs>(mDayToDay_InstexcelreportCompleted);
-            mDayToDay.InstexcelreportAsync(objnew, dtTxnDt.DateTime, lnReportType, lcSegmentCode, string.Empty, abc1, abc2, txtSenderAddress.Text, txtMailSubject.Text, txtMailBody.Text, loSendEmail, chkClubExl.IsChecked.Value, lcsenderaddr);
+            mDayToDay.InstexcelreportAsync(objnew, dtTxnDt.DateTime, lnReportType, lcSegmentCode, string.Empty, lcCashSettlementFilter, abc2, txtSenderAddress.Text, txtMailSubject.Text, txtMailBody.Text, loSendEmail, chkClubExl.IsChecked.Value, lcsenderaddr);
 
         }
 
