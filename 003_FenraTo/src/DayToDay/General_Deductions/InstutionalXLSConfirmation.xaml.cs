@@ -112,8 +112,8 @@ namespace FenraTo.DayToDay.General_Deductions
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
-            string lcCashSettlementFilter, abc2;
-            SettlementFilters(out lcCashSettlementFilter, out abc2);
+            string lcCashSettlementFilter, lcFoSettlementFilter;
+            SettlementFilters(out lcCashSettlementFilter, out lcFoSettlementFilter);
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
@@ -129,7 +129,7 @@ namespace FenraTo.DayToDay.General_Deductions
 
             mDayToDay = ServiceFactory.CreateDayToDayClient();
             mDayToDay.InstXLSGetClientCompleted += new EventHandler<InstXLSGetClientCompletedEventArgs>(mDayToDay_InstXLSGetClientCompleted);
-            mDayToDay.InstXLSGetClientAsync(lcclientCode, dtTxnDt.DateTime, lnReportType, lcbranchcode, lcCashSettlementFilter, abc2, "InstXLSGetClient");
+            mDayToDay.InstXLSGetClientAsync(lcclientCode, dtTxnDt.DateTime, lnReportType, lcbranchcode, lcCashSettlementFilter, lcFoSettlementFilter, "InstXLSGetClient");
 
         }
 
@@ -137,12 +137,12 @@ namespace FenraTo.DayToDay.General_Deductions
         /// Builds the cash (Sauda) and F&amp;O (FoSauda) settlement clauses from the ticked
         /// settlements; a side with none ticked gets an empty clause.
         /// </summary>
-        void SettlementFilters(out string lcCashSettlementFilter, out string abc2)
+        void SettlementFilters(out string lcCashSettlementFilter, out string lcFoSettlementFilter)
         {
             loExchSettDtl = leExchBookType.ItemsSource as List<getSettlementMaster> ?? new List<getSettlementMaster>();
 
             lcCashSettlementFilter = " and ( ";
-            abc2 = " and ( ";
+            lcFoSettlementFilter = " and ( ";
 
             foreach (getSettlementMaster loExchSetDtl in loExchSettDtl)
             {
@@ -154,7 +154,7 @@ namespace FenraTo.DayToDay.General_Deductions
                     }
                     else
                     {
-                        abc2 = abc2 + "( FoSauda.Exchcode='" + loExchSetDtl.EXCHCODE + "' and FoSauda.Egroup='" + loExchSetDtl.GROUPCODE + "' and FoSauda.Vallan=" + loExchSetDtl.VALLAN + ") Or ";
+                        lcFoSettlementFilter = lcFoSettlementFilter + "( FoSauda.Exchcode='" + loExchSetDtl.EXCHCODE + "' and FoSauda.Egroup='" + loExchSetDtl.GROUPCODE + "' and FoSauda.Vallan=" + loExchSetDtl.VALLAN + ") Or ";
                     }
                 }
             }
@@ -167,13 +167,13 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 lcCashSettlementFilter = "";
             }
-            if (abc2 != " and ( " && abc2.Substring(abc2.Length - 4, 4) == " Or ")
+            if (lcFoSettlementFilter != " and ( " && lcFoSettlementFilter.Substring(lcFoSettlementFilter.Length - 4, 4) == " Or ")
             {
-                abc2 = abc2.Substring(0, abc2.Length - 4) + ")";
+                lcFoSettlementFilter = lcFoSettlementFilter.Substring(0, lcFoSettlementFilter.Length - 4) + ")";
             }
             else
             {
-                abc2 = "";
+                lcFoSettlementFilter = "";
             }
         }
 
@@ -211,8 +211,8 @@ namespace FenraTo.DayToDay.General_Deductions
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
-            string lcCashSettlementFilter, abc2;
-            SettlementFilters(out lcCashSettlementFilter, out abc2);
+            string lcCashSettlementFilter, lcFoSettlementFilter;
+            SettlementFilters(out lcCashSettlementFilter, out lcFoSettlementFilter);
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
@@ -242,7 +242,7 @@ namespace FenraTo.DayToDay.General_Deductions
 
             mDayToDay = ServiceFactory.CreateDayToDayClient();
             mDayToDay.InstexcelreportCompleted += new EventHandler<InstexcelreportCompletedEventArgs>(mDayToDay_InstexcelreportCompleted);
-            mDayToDay.InstexcelreportAsync(objnew, dtTxnDt.DateTime, lnReportType, lcSegmentCode, string.Empty, lcCashSettlementFilter, abc2, txtSenderAddress.Text, txtMailSubject.Text, txtMailBody.Text, loSendEmail, chkClubExl.IsChecked.Value, lcsenderaddr);
+            mDayToDay.InstexcelreportAsync(objnew, dtTxnDt.DateTime, lnReportType, lcSegmentCode, string.Empty, lcCashSettlementFilter, lcFoSettlementFilter, txtSenderAddress.Text, txtMailSubject.Text, txtMailBody.Text, loSendEmail, chkClubExl.IsChecked.Value, lcsenderaddr);
 
         }
 
