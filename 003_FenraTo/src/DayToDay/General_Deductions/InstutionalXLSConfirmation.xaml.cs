@@ -108,7 +108,7 @@ namespace FenraTo.DayToDay.General_Deductions
         void RefreshClick()
         {
             int lnReportType = 1;
-            string lcclientCode = string.Empty;
+            string lcClientFilter = string.Empty;
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
@@ -117,19 +117,19 @@ namespace FenraTo.DayToDay.General_Deductions
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
-                lcclientCode = " and Ldfibs.Oowncode='" + ctxtClientCode.Text.Replace("'", "''") + "' ";
+                lcClientFilter = " and Ldfibs.Oowncode='" + ctxtClientCode.Text.Replace("'", "''") + "' ";
             }
 
             if (ctxtFamilyCode.Text.Trim() != string.Empty)
             {
-                lcclientCode = " and Ldfibs.Family='" + ctxtFamilyCode.Text.Replace("'", "''") + "' ";
+                lcClientFilter = " and Ldfibs.Family='" + ctxtFamilyCode.Text.Replace("'", "''") + "' ";
             }
 
             gcClientDetail.ShowLoadingPanel = true;
 
             mDayToDay = ServiceFactory.CreateDayToDayClient();
             mDayToDay.InstXLSGetClientCompleted += new EventHandler<InstXLSGetClientCompletedEventArgs>(mDayToDay_InstXLSGetClientCompleted);
-            mDayToDay.InstXLSGetClientAsync(lcclientCode, dtTxnDt.DateTime, lnReportType, lcbranchcode, lcCashSettlementFilter, lcFoSettlementFilter, "InstXLSGetClient");
+            mDayToDay.InstXLSGetClientAsync(lcClientFilter, dtTxnDt.DateTime, lnReportType, lcbranchcode, lcCashSettlementFilter, lcFoSettlementFilter, "InstXLSGetClient");
 
         }
 
@@ -207,7 +207,7 @@ namespace FenraTo.DayToDay.General_Deductions
             }
 
             int lnReportType = 1;
-            string lcclientCode = string.Empty;
+            string lcClientFilter = string.Empty;
             string lcSegmentCode = string.Empty;
             string lcbranchcode = string.Empty;
 
@@ -216,12 +216,12 @@ namespace FenraTo.DayToDay.General_Deductions
 
             if (ctxtClientCode.Text.Trim() != string.Empty)
             {
-                lcclientCode = " and Ldfibs.Oowncode='" + ctxtClientCode.Text.Replace("'", "''") + "' ";
+                lcClientFilter = " and Ldfibs.Oowncode='" + ctxtClientCode.Text.Replace("'", "''") + "' ";
             }
 
             if (ctxtFamilyCode.Text.Trim() != string.Empty)
             {
-                lcclientCode = " and Ldfibs.Family='" + ctxtFamilyCode.Text.Replace("'", "''") + "' ";
+                lcClientFilter = " and Ldfibs.Family='" + ctxtFamilyCode.Text.Replace("'", "''") + "' ";
             }
 
             string lcsenderaddr = txtToAddress.Text;
