@@ -1104,7 +1104,7 @@ namespace FenraTo.DayToDay.General_Deductions
                 exch = string.Empty;
                 exchsubsegment = string.Empty;
                 Alphabet = string.Empty;
-                string alias = string.Empty;
+                string UDSFilter = string.Empty;
                 string test = string.Empty;
                 int settlement = 0;
 
@@ -1113,18 +1113,18 @@ namespace FenraTo.DayToDay.General_Deductions
                 if (Alphabet != "Refresh" && Alphabet != "Confirm")
                 {
                     if (Alphabet == "All")
-                        alias = string.Empty;                    
+                        UDSFilter = string.Empty;                    
                     else if (Alphabet == "0-9")
-                        alias = " and (ascii(Substr(fibsacct, 1,1)) < 65 or ascii(Substr(fibsacct, 1,1)) > 90)";
+                        UDSFilter = " and (ascii(Substr(fibsacct, 1,1)) < 65 or ascii(Substr(fibsacct, 1,1)) > 90)";
                     else
-                        alias = " and Company.fibsacct like '" + Alphabet.Replace("'", "''") + "%' ";
+                        UDSFilter = " and Company.fibsacct like '" + Alphabet.Replace("'", "''") + "%' ";
 
                     if (exch != string.Empty || exchsubsegment != string.Empty)
                     {
                         mScripUDSSearchBox.GridControl.ShowLoadingPanel = true;
                         _proxyday = ServiceFactory.CreateDayToDayClient();
                         _proxyday.GetCllistTableCompleted += new EventHandler<GetCllistTableCompletedEventArgs>(_proxyday_GetCllistTableCompleted);
-                        _proxyday.GetCllistTableAsync(exch, exchsubsegment, "ScripCall", alias, "ScripCall");
+                        _proxyday.GetCllistTableAsync(exch, exchsubsegment, "ScripCall", UDSFilter, "ScripCall");
                     }
                 }
 
