@@ -1133,18 +1133,18 @@ namespace FenraTo.DayToDay.General_Deductions
             {
                 mClient = ServiceFactory.CreateMasterClient();
                 string _tnstrSecPathcode = string.Empty;
-                string _tcRecordType = string.Empty;
+                string UDSFilter = string.Empty;
 
 
                 Alphabet = ((ContentControl)sender).Content.ToString();
                 if (Alphabet != "Refresh" && Alphabet != "Confirm")
                 {
                     if (Alphabet == "All")
-                        _tcRecordType = string.Empty;
+                        UDSFilter = string.Empty;
                     else if (Alphabet == "0-9")
-                        _tcRecordType = " where (ascii(Substr(ctelnofen, 1,1)) < 65 or ascii(Substr(ctelnofen, 1,1)) > 90)";
+                        UDSFilter = " where (ascii(Substr(ctelnofen, 1,1)) < 65 or ascii(Substr(ctelnofen, 1,1)) > 90)";
                     else
-                        _tcRecordType = " where ctelnofen like '" + Alphabet.Replace("'", "''") + "%' ";
+                        UDSFilter = " where ctelnofen like '" + Alphabet.Replace("'", "''") + "%' ";
                    
 
                     mScripUDSSearchBox.GridControl.ShowLoadingPanel = true;
@@ -1152,7 +1152,7 @@ namespace FenraTo.DayToDay.General_Deductions
                         _tnstrSecPathcode = "NRITRADES";
 
                     mClient.SearchCashCompanyMasterCompleted += mClient_SearchCashCompanyMasterCompleted;
-                    mClient.SearchCashCompanyMasterAsync(_tnstrSecPathcode, _tcRecordType, "Button");
+                    mClient.SearchCashCompanyMasterAsync(_tnstrSecPathcode, UDSFilter, "Button");
                 }
             }
         }
