@@ -892,7 +892,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 //declaring local variables
                 string lcHeadingtext = string.Empty;
                 string lcHeadingbind = string.Empty;
-                string tmp = string.Empty;
+                string lcColumnWidth = string.Empty;
                 string tmp2 = string.Empty;
                 //assigns values to variables based on the selected radio button
                 if (radRange.IsChecked == true)
@@ -900,7 +900,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     gcUds.Title = "Range Window";
                     lcHeadingtext = "Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Sub Code";
                     lcHeadingbind = "OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|SUBFAMILY|FAMILY|SUBCODE";
-                    tmp = "100|250|100|100|100|100|100|100";
+                    lcColumnWidth = "100|250|100|100|100|100|100|100";
                     tmp2 = "C|C|C|C|C|C|C|C";
                 }
                 else
@@ -908,14 +908,14 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     gcUds.Title = "UDS Window";
                     lcHeadingtext = "Select|Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Sub Code";
                     lcHeadingbind = "NSelect|OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|SUBFAMILY|FAMILY|SUBCODE";
-                    tmp = "50|100|250|100|100|100|100|100|100";
+                    lcColumnWidth = "50|100|250|100|100|100|100|100|100";
                     tmp2 = "K|C|C|C|C|C|C|C|C";
                 }
 
                 string tmp4 = "Y|Y|Y|Y|Y|Y|Y|Y";
                 string tmp5 = "N|N|N|N|N|N|N|N";
                 //calling function Generate()
-                loSearch.Generate(lcHeadingtext, lcHeadingbind, tmp4, tmp, tmp2, tmp5, gcUds.GridControl, "", false, "", "");
+                loSearch.Generate(lcHeadingtext, lcHeadingbind, tmp4, lcColumnWidth, tmp2, tmp5, gcUds.GridControl, "", false, "", "");
             }
             catch (Exception ex)
             {
