@@ -893,7 +893,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 string lcHeadingtext = string.Empty;
                 string lcHeadingbind = string.Empty;
                 string lcColumnWidth = string.Empty;
-                string tmp2 = string.Empty;
+                string lcDataType = string.Empty;
                 //assigns values to variables based on the selected radio button
                 if (radRange.IsChecked == true)
                 {
@@ -901,7 +901,7 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     lcHeadingtext = "Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Sub Code";
                     lcHeadingbind = "OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|SUBFAMILY|FAMILY|SUBCODE";
                     lcColumnWidth = "100|250|100|100|100|100|100|100";
-                    tmp2 = "C|C|C|C|C|C|C|C";
+                    lcDataType = "C|C|C|C|C|C|C|C";
                 }
                 else
                 {
@@ -909,13 +909,13 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     lcHeadingtext = "Select|Client Code|Client Name|Branch Code|Terminal Code|Sub Family|Family|Sub Code";
                     lcHeadingbind = "NSelect|OOWNCODE|FIBSACCT|BRCODE|CTERMCODE|SUBFAMILY|FAMILY|SUBCODE";
                     lcColumnWidth = "50|100|250|100|100|100|100|100|100";
-                    tmp2 = "K|C|C|C|C|C|C|C|C";
+                    lcDataType = "K|C|C|C|C|C|C|C|C";
                 }
 
                 string tmp4 = "Y|Y|Y|Y|Y|Y|Y|Y";
                 string tmp5 = "N|N|N|N|N|N|N|N";
                 //calling function Generate()
-                loSearch.Generate(lcHeadingtext, lcHeadingbind, tmp4, lcColumnWidth, tmp2, tmp5, gcUds.GridControl, "", false, "", "");
+                loSearch.Generate(lcHeadingtext, lcHeadingbind, tmp4, lcColumnWidth, lcDataType, tmp5, gcUds.GridControl, "", false, "", "");
             }
             catch (Exception ex)
             {
