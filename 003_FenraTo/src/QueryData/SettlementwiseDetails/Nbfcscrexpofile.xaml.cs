@@ -912,10 +912,10 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                     lcDataType = "K|C|C|C|C|C|C|C|C";
                 }
 
-                string tmp4 = "Y|Y|Y|Y|Y|Y|Y|Y";
+                string lcColumnVisible = "Y|Y|Y|Y|Y|Y|Y|Y";
                 string tmp5 = "N|N|N|N|N|N|N|N";
                 //calling function Generate()
-                loSearch.Generate(lcHeadingtext, lcHeadingbind, tmp4, lcColumnWidth, lcDataType, tmp5, gcUds.GridControl, "", false, "", "");
+                loSearch.Generate(lcHeadingtext, lcHeadingbind, lcColumnVisible, lcColumnWidth, lcDataType, tmp5, gcUds.GridControl, "", false, "", "");
             }
             catch (Exception ex)
             {
