@@ -913,9 +913,9 @@ namespace FenraTo.QueryData.SettlementwiseDetails
                 }
 
                 string lcColumnVisible = "Y|Y|Y|Y|Y|Y|Y|Y";
-                string tmp5 = "N|N|N|N|N|N|N|N";
+                string lcColumnSummary = "N|N|N|N|N|N|N|N";
                 //calling function Generate()
-                loSearch.Generate(lcHeadingtext, lcHeadingbind, lcColumnVisible, lcColumnWidth, lcDataType, tmp5, gcUds.GridControl, "", false, "", "");
+                loSearch.Generate(lcHeadingtext, lcHeadingbind, lcColumnVisible, lcColumnWidth, lcDataType, lcColumnSummary, gcUds.GridControl, "", false, "", "");
             }
             catch (Exception ex)
             {
