@@ -389,8 +389,8 @@ namespace FenraTo.DayToDay.CBReceipt
                                 var BankCol = aBankDet[ctrL].Split(new string[] { "~" }, StringSplitOptions.None);
                                 // Banks already present are skipped, so repeated validations do
                                 // not add duplicates.
-                                var abc = BankNameSC.Where(x => x.ValMember == BankCol[0].Trim() + BankCol[2].Trim()).FirstOrDefault();
-                                if (abc == null)
+                                var ExistingBank = BankNameSC.Where(x => x.ValMember == BankCol[0].Trim() + BankCol[2].Trim()).FirstOrDefault();
+                                if (ExistingBank == null)
                                     BankNameSC.Add(new BankDetails() { ClientCode = loBrowse22[lnRowId].AcCode.Trim(), Bankcode = BankCol[0].Trim(),
                                         BankName = BankCol[1].Trim(), Account = BankCol[2].Trim(),
                                         ValMember = BankCol[0].Trim() + BankCol[2].Trim()
