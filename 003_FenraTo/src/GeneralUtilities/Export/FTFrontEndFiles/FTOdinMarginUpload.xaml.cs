@@ -73,7 +73,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
         string fileName = String.Empty;
         private BaseDXWindow objWindowOpen = null;//Used to store the LDNavigationWindow instance in which this Control is hosted
         List<List<string>> gridFileName;
-        string abcd = string.Empty;//used to store the option name of which delay parameter pressed
+        string lcDelayOption = string.Empty;//used to store the option name of which delay parameter pressed
         private string selectedFirm = string.Empty;
         #endregion
 
@@ -1857,7 +1857,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
             OdinMarginUpload odin = layGrpSelectionCriteria.DataContext as OdinMarginUpload;
             // The sender is cast to string, so this handler expects the charges window to raise
             // OkClickRaised with a string sender.
-            abcd = (string)sender;
+            lcDelayOption = (string)sender;
 
             // The dates are accepted only when start is not after end. Otherwise the window stays
             // open.
