@@ -16,12 +16,12 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateMarginAllowed(double order, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             if (System.Convert.ToDouble(order) > 1)
                 MessageHelper.Show("Margin Allowed Should have value 0 or 1", "Message", txt);
             else
-                validavariable_Name = true;
-            return validavariable_Name;
+                isValid = true;
+            return isValid;
         }
 
         /// <summary>
@@ -31,12 +31,12 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         public bool ValidateDeliveryAllowed(double order, System.Windows.Controls.Control txt = null)
         {
             // The flag starts false, and the else branch is the only place that sets it true.
-            bool validavariable_Name = false;
+            bool isValid = false;
             if (System.Convert.ToDouble(order) > 1)
                 MessageHelper.Show("Delivery Allowed Should have value 0 or 1", "Message", txt);
             else
-                validavariable_Name = true;
-            return validavariable_Name;
+                isValid = true;
+            return isValid;
         }
 
         /// <summary>
@@ -45,12 +45,12 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidatTZTAllowed(double order, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             if (System.Convert.ToDouble(order) > 1)
                 MessageHelper.Show("Allowed Should have value 0 or 1", "Message", txt);
             else
-                validavariable_Name = true;
-            return validavariable_Name;
+                isValid = true;
+            return isValid;
         }
         /// <summary>
         /// The accepted set depends on periodicity. Periodicities 1 and 6 need zero or above.
@@ -59,7 +59,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateGrossMultiplier(int periodicity, double geMultiplier, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             // A periodicity with no case, such as 0, 20 or a negative number, leaves the flag
             // false. The value is then reported invalid without any message being shown, and the
             // caller sees only the false result.
@@ -71,7 +71,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (geMultiplier < 0)
                         MessageHelper.Show("Gross Multiplier should be greater than Zero for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
@@ -81,7 +81,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (geMultiplier < 0 && geMultiplier != -1)
                         MessageHelper.Show("Gross Multiplier should be greater than Zero or Equal to -1 for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
@@ -91,28 +91,28 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
                     if (geMultiplier < 0)
                         MessageHelper.Show("Gross Multiplier should be greater than Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
@@ -121,86 +121,86 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (geMultiplier == 0)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (geMultiplier == 0)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (geMultiplier == 0)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (geMultiplier == 0)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
                     if (geMultiplier == 0)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 12:                    
                     if (geMultiplier < 0 && geMultiplier != -1)
                         MessageHelper.Show("Gross Multiplier should be greater than Zero or Equal to -1 for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     if (geMultiplier == 0)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (geMultiplier == 0 || geMultiplier < -1)
                         MessageHelper.Show("Gross Multiplier cannot be Equal to Zero or less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
-            return validavariable_Name;
+            return isValid;
 
         }
 
@@ -211,7 +211,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateNetExposer(int periodicity, double NEMultiplier, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             // A periodicity outside 1 to 19 has no case label in this switch. It falls through with
             // the flag still false, so the call returns false and no message is shown.
             switch (periodicity)
@@ -222,14 +222,14 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Less than -1 for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
                     if (NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Less than -1 for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
@@ -238,21 +238,21 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;               
 
                 case 5:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
@@ -260,14 +260,14 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NEMultiplier < 0)
                         MessageHelper.Show("Net Exposure Multiplier should be greater than Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
                     if (NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Less than -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
@@ -275,81 +275,81 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NEMultiplier == 0)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (NEMultiplier == 0)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (NEMultiplier == 0)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
                     if (NEMultiplier == 0)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 12:                 
                     if (NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Less than -1 for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     if (NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Less than -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (NEMultiplier == 0 || NEMultiplier < -1)
                         MessageHelper.Show("Net Exposure Multiplier cannot be Equal to Zero or less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
             // Remains false when no case matched.
-            return validavariable_Name;
+            return isValid;
         }
 
         /// <summary>
@@ -360,7 +360,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateNetSell(int periodicity, double NSMultiplier, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             switch (periodicity)
             {
                 case 1:
@@ -369,14 +369,14 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NSMultiplier < 0 && NSMultiplier != -1)
                         MessageHelper.Show("Net Sales Multiplier should be greater than Zero or Equal to -1 for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
                     if (NSMultiplier < 0 && NSMultiplier != -1)
                         MessageHelper.Show("Net Sales Multiplier should be greater than Zero or Equal to -1 for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
@@ -386,21 +386,21 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
@@ -408,7 +408,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NSMultiplier < 0)
                         MessageHelper.Show("Net Sales Multiplier should be greater than Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
@@ -416,86 +416,86 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NSMultiplier == 0)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (NSMultiplier == 0)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (NSMultiplier == 0)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (NSMultiplier == 0)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
                     if (NSMultiplier == 0)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 12:                
                     if (NSMultiplier < 0 && NSMultiplier != -1)
                         MessageHelper.Show("Net Sales Multiplier should be greater than Zero or Equal to -1 for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     if (NSMultiplier == 0)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (NSMultiplier == 0 | NSMultiplier < -1)
                         MessageHelper.Show("Net Sales Multiplier cannot be Equal to Zero or less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
-            return validavariable_Name;
+            return isValid;
         }
 
         /// <summary>
@@ -505,7 +505,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateTurnOver(int periodicity, double TurnOverMultiplier, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             switch (periodicity)
             {
                 case 1:
@@ -513,14 +513,14 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Less than -1 for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
                     if (TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Less than -1 for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
@@ -528,115 +528,115 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
                     if (TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Less than -1 for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 12:
                     if (TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Less than -1 for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or less than -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (TurnOverMultiplier == 0 | TurnOverMultiplier < -1)
                         MessageHelper.Show("Turnover Multiplier cannot be Equal to Zero or less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
-            return validavariable_Name;
+            return isValid;
         }
 
         /// <summary>
@@ -647,7 +647,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidatePendingOrder(int periodicity, double POrderMultiplier, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             switch (periodicity)
             {
                 case 1:
@@ -655,35 +655,35 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (POrderMultiplier < 0 && POrderMultiplier != -1)
                         MessageHelper.Show("Pending Order Multiplier should be greater than Zero or Equal to -1 for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
                     if (POrderMultiplier < 0 && POrderMultiplier != -1)
                         MessageHelper.Show("Pending Order Multiplier should be greater than Zero or Equal to -1 for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or Less than -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
@@ -691,7 +691,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (POrderMultiplier < 0)
                         MessageHelper.Show("Pending Order Multiplier should be greater than Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
@@ -699,86 +699,86 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (POrderMultiplier == 0)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (POrderMultiplier == 0)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (POrderMultiplier == 0)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (POrderMultiplier == 0)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
                     if (POrderMultiplier == 0)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 12:                
                     if (POrderMultiplier < 0 && POrderMultiplier != -1)
                         MessageHelper.Show("Pending Order Multiplier should be greater than Zero or Equal to -1 for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     if (POrderMultiplier == 0)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (POrderMultiplier == 0 | POrderMultiplier < -1)
                         MessageHelper.Show("Pending Order Multiplier cannot be Equal to Zero or less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
-            return validavariable_Name;
+            return isValid;
         }
 
         /// <summary>
@@ -789,7 +789,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateNetQuantity(int periodicity, double NQLimit, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             switch (periodicity)
             {
                 case 1:
@@ -798,14 +798,14 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NQLimit <= 0)
                         MessageHelper.Show("Net Quantity Limit should be greater than Zero for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
                     if (NQLimit <= 0)
                         MessageHelper.Show("Net Quantity Limit should be greater than Zero for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
@@ -814,7 +814,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
@@ -824,108 +824,108 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (NQLimit != -1)
                         MessageHelper.Show("Net Quantity Limit should be equal to -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (NQLimit != -1)
                         MessageHelper.Show("Net Quantity Limit should be equal to -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
                     if (NQLimit <= 0)
                         MessageHelper.Show("Net Quantity Limit should be greater than Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (NQLimit != -1)
                         MessageHelper.Show("Net Quantity Limit should be equal to -1 for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (NQLimit <= 0)
                         MessageHelper.Show("Net Quantity Limit should be greater than Zero for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (NQLimit <= 0)
                         MessageHelper.Show("Net Quantity Limit should be greater than Zero for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 12:                
                     if (NQLimit <= 0)
                         MessageHelper.Show("Net Quantity Limit should be greater than Zero for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (NQLimit == 0 || NQLimit < -1)
                         MessageHelper.Show("Net Quantity Limit cannot be Equal to Zero or Less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
             // Remains false for any periodicity outside 1 to 19.
-            return validavariable_Name;
+            return isValid;
         }
 
         /// <summary>
@@ -955,7 +955,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateSingleLimit(int periodicity, double SingleTrnLimit, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             switch (periodicity)
             {
                 case 1:
@@ -963,21 +963,21 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
@@ -986,49 +986,49 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnLimit != -1)
                         MessageHelper.Show("Single Transaction Limit should be equal to -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (SingleTrnLimit != -1)
                         MessageHelper.Show("Single Transaction Limit should be equal to -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (SingleTrnLimit != -1)
                         MessageHelper.Show("Single Transaction Limit should be equal to -1 for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
@@ -1037,19 +1037,19 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnLimit == 0 | SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit cannot be Equal to Zero or Less than -1 for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 12:
                     if (SingleTrnLimit <= 0)
                         MessageHelper.Show("Single Transaction Limit should be greater than Zero for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (SingleTrnLimit == 0 | SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit cannot be Equal to Zero or Less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     // Only values below -1 are rejected, so 0, -1 and any positive amount pass.
@@ -1057,40 +1057,40 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit should be greater or Equal to -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (SingleTrnLimit == 0 | SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit cannot be Equal to Zero or Less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (SingleTrnLimit == 0 | SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit cannot be Equal to Zero or Less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (SingleTrnLimit == 0 | SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit cannot be Equal to Zero or Less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (SingleTrnLimit == 0 | SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit cannot be Equal to Zero or Less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (SingleTrnLimit == 0 | SingleTrnLimit < -1)
                         MessageHelper.Show("Single Transaction Limit cannot be Equal to Zero or Less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
-            return validavariable_Name;
+            return isValid;
         }
 
         /// <summary>
@@ -1099,7 +1099,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateSingleQuantity(int periodicity, double SingleTrnQty, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             switch (periodicity)
             {
                 case 1:
@@ -1107,21 +1107,21 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
@@ -1130,49 +1130,49 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnQty != -1)
                         MessageHelper.Show("Single Transaction Quantity should be equal to -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (SingleTrnQty != -1)
                         MessageHelper.Show("Single Transaction Quantity should be equal to -1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (SingleTrnQty != -1)
                         MessageHelper.Show("Single Transaction Quantity should be equal to -1 for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
@@ -1180,19 +1180,19 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnQty == 0 | SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity cannot be Equal to Zero or Less than -1 for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 12:                
                     if (SingleTrnQty <= 0)
                         MessageHelper.Show("Single Transaction Quantity should be greater than Zero for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (SingleTrnQty == 0 | SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity cannot be Equal to Zero or Less than -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     // Only values below -1 are rejected, so 0, -1 and any positive quantity pass.
@@ -1200,41 +1200,41 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity should be greater or Equal to -1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (SingleTrnQty == 0 | SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity cannot be Equal to Zero or Less than -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (SingleTrnQty == 0 | SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity cannot be Equal to Zero or Less than -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (SingleTrnQty == 0 | SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity cannot be Equal to Zero or Less than -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (SingleTrnQty == 0 | SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity cannot be Equal to Zero or Less than -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (SingleTrnQty == 0 | SingleTrnQty < -1)
                         MessageHelper.Show("Single Transaction Quantity cannot be Equal to Zero or Less than -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
             // Remains false for any periodicity without a case.
-            return validavariable_Name;
+            return isValid;
         }
 
         /// <summary>
@@ -1263,7 +1263,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
         /// </summary>
         public bool ValidateIncludeMTMP(int periodicity, double IncludeMTMP, System.Windows.Controls.Control txt = null)
         {
-            bool validavariable_Name = false;
+            bool isValid = false;
             switch (periodicity)
             {
                 case 1:
@@ -1273,7 +1273,7 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 1", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 2:
@@ -1283,14 +1283,14 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (IncludeMTMP != -1)
                         MessageHelper.Show("Include MTMP should be equal to -1 for Periodicity 2", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 3:
                     if (IncludeMTMP != -1)
                         MessageHelper.Show("Include MTMP should be equal to -1 for Periodicity 3", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 4:
@@ -1300,108 +1300,108 @@ namespace FenraTo.Master.ClientMaster.FrontEndLimits
                     if (IncludeMTMP > 1 | IncludeMTMP < -1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 or -1 for Periodicity 4", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 5:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 5", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 6:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 7:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 8:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 8", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 9:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 9", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 10:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 15", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
 
                 case 11:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 6", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 12:
                     if (IncludeMTMP != -1)
                         MessageHelper.Show("Include MTMP should be either -1 for Periodicity 12", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 13:
                     if (IncludeMTMP != -1)
                         MessageHelper.Show("Include MTMP should be either -1 for Periodicity 13", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 14:
                     if (IncludeMTMP != 0 && IncludeMTMP != 1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 for Periodicity 7", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 15:
                     if (IncludeMTMP > 1 | IncludeMTMP < -1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 or -1 for Periodicity 11", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 16:
                     if (IncludeMTMP > 1 | IncludeMTMP < -1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 or -1 for Periodicity 19", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 17:
                     if (IncludeMTMP > 1 | IncludeMTMP < -1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 or -1 for Periodicity 24", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 18:
                     if (IncludeMTMP > 1 | IncludeMTMP < -1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 or -1 for Periodicity 22", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
                 case 19:
                     if (IncludeMTMP > 1 | IncludeMTMP < -1)
                         MessageHelper.Show("Include MTMP should be either 0 or 1 or -1 for Periodicity 25", "Message", txt);
                     else
-                        validavariable_Name = true;
+                        isValid = true;
                     break;
             }
 
-            return validavariable_Name;
+            return isValid;
         }
 
     }
