@@ -1021,10 +1021,10 @@ namespace FenraTo.ClientMaster
                     // The shown text is first passed through year4Dig and then parsed strictly as
                     // dd/MM/yyyy with en-GB rules. If the editor shows any other layout,
                     // ParseExact throws rather than returning false.
-                    DateTime DateTimeString = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdeclaration.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    DateTime DeclarationDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdeclaration.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
                     // Today is midnight, so >= rejects today as well as any later date. Yesterday
                     // passes and today does not.
-                    if (DateTimeString >= DateTime.Today)
+                    if (DeclarationDate >= DateTime.Today)
                     {
                         // The editor is cleared before the message is shown, so the rejected date
                         // is not left in the field when focus returns.
@@ -1043,8 +1043,8 @@ namespace FenraTo.ClientMaster
                 {
                     // Same rule as the main declaration date: the text is normalised to a
                     // four-digit year, parsed as dd/MM/yyyy, and today or later is rejected.
-                    DateTime DateTimeString = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdeclarationSH.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                    if (DateTimeString >= DateTime.Today)
+                    DateTime DeclarationDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdeclarationSH.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    if (DeclarationDate >= DateTime.Today)
                     {
                         dtdeclarationSH.Text = "";
                         MessageHelper.Show("Second Holder Declaration Date cannot be Future date or Current Date ", "Message Box", dtdeclarationSH);
@@ -1062,8 +1062,8 @@ namespace FenraTo.ClientMaster
                 {
                     // Same rule for the first holder: today or any later date is cleared and
                     // reported.
-                    DateTime DateTimeString = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdeclarationFH.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
-                    if (DateTimeString >= DateTime.Today)
+                    DateTime DeclarationDate = DateTime.ParseExact(FenraTo.Helper.year4Dig(dtdeclarationFH.DisplayText), "dd/MM/yyyy", new CultureInfo("en-GB"));
+                    if (DeclarationDate >= DateTime.Today)
                     {
                         dtdeclarationFH.Text = "";
                         MessageHelper.Show("First Holder Declaration Date cannot be Future date or Current Date ", "Message Box", dtdeclarationFH);
