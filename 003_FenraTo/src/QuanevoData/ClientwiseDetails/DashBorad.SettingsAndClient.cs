@@ -279,7 +279,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         private void GetClientDeails(string vClientCode = "", string vUserState = " ")
         {
             string lClientCode = string.Empty;
-            string lClientName = string.Empty;
+            string lClientFilter = string.Empty;
             string lClientOption = string.Empty;
             int _page = 1;
 
@@ -289,12 +289,12 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 _FinancialGridContext.SortingBy = "FIBSACCT";
                 if (!string.IsNullOrWhiteSpace(vClientCode))
                 {
-                    lClientName = string.Format(" and Ldfibs.OOWNCODE = '{0}' ", vClientCode.Replace("'", "''"));
+                    lClientFilter = string.Format(" and Ldfibs.OOWNCODE = '{0}' ", vClientCode.Replace("'", "''"));
                     _page = 2;
                 }
                 this.IsLoading = true;
                 _QuanevoProxy.GetDashBoradClientListTableCompleted += new EventHandler<GetDashBoradClientListTableCompletedEventArgs>(_QuanevoProxy_GetDashBoradClientListTableCompleted);
-                _QuanevoProxy.GetDashBoradClientListTableAsync(_page, _FinancialGridContext.SortingBy, lClientName, lClientOption, vUserState);
+                _QuanevoProxy.GetDashBoradClientListTableAsync(_page, _FinancialGridContext.SortingBy, lClientFilter, lClientOption, vUserState);
 
             }
             catch (Exception _err)
