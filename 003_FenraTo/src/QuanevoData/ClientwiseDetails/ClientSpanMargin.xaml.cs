@@ -1414,18 +1414,18 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
         {
             try
             {
-                string Character = string.Empty;
+                string FilterString = string.Empty;
                 string radiobtnText = ((ContentControl)sender).Content.ToString();
                 if (!(radiobtnText == "Refresh" || radiobtnText == "Confirm"))
                 {
                     if (radiobtnText == "All")
-                        Character = string.Empty;
+                        FilterString = string.Empty;
                     else if (radiobtnText == "0-9")
-                        Character = "And (ascii(substr(fibsacct, 1,1)) < 65 or ascii(substr(fibsacct, 1,1)) > 90)";
+                        FilterString = "And (ascii(substr(fibsacct, 1,1)) < 65 or ascii(substr(fibsacct, 1,1)) > 90)";
                     else
-                        Character = "And Ldfibs.Fibsacct like '" + radiobtnText.Replace("'", "''") + "%' ";
+                        FilterString = "And Ldfibs.Fibsacct like '" + radiobtnText.Replace("'", "''") + "%' ";
 
-                    getClientDet("", OnlyLedgerBalance, "ClientSearch", Character);
+                    getClientDet("", OnlyLedgerBalance, "ClientSearch", FilterString);
                 }
             }
             catch (Exception ex)
