@@ -1570,22 +1570,22 @@ namespace FenraTo.MainReport.DematReconcilation
 
                 string uds_Name;
                 uds_Name = ((ContentControl)(sender)).Content.ToString();
-                string Contnoispeinteval = string.Empty;
+                string uds_Filter = string.Empty;
                 if (uds_Name != "Refresh" && uds_Name != "Confirm")
                 {
-                    if (uds_Name == "All") Contnoispeinteval = "";
-                    else if (uds_Name == "0-9") Contnoispeinteval = " And (ascii(substr(fibsacct, 1,1)) < 65 or ascii(substr(fibsacct, 1,1)) > 90) ";
-                    else Contnoispeinteval = Contnoispeinteval + " And fibsacct like '" + uds_Name + "%' ";
+                    if (uds_Name == "All") uds_Filter = "";
+                    else if (uds_Name == "0-9") uds_Filter = " And (ascii(substr(fibsacct, 1,1)) < 65 or ascii(substr(fibsacct, 1,1)) > 90) ";
+                    else uds_Filter = uds_Filter + " And fibsacct like '" + uds_Name + "%' ";
 
                     loData = ServiceFactory.CreateQuanevoDataClient();
                     loData.getDematClientLstCompleted += new EventHandler<getDematClientLstCompletedEventArgs>(loData_getDematClientLstCompleted);
-                    loData.getDematClientLstAsync(3, "", Contnoispeinteval, string.Empty, "ClientCall");
+                    loData.getDematClientLstAsync(3, "", uds_Filter, string.Empty, "ClientCall");
                 }
                 if (uds_Name == "Refresh")
                 {
                     loData = ServiceFactory.CreateQuanevoDataClient();
                     loData.getDematClientLstCompleted += new EventHandler<getDematClientLstCompletedEventArgs>(loData_getDematClientLstCompleted);
-                    loData.getDematClientLstAsync(3, "", Contnoispeinteval, string.Empty, "ClientCall");
+                    loData.getDematClientLstAsync(3, "", uds_Filter, string.Empty, "ClientCall");
                 }
 
             }
