@@ -2,7 +2,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
     Inherits SpanCalculate
 
     ' RiskMonitoringDetails_New joins its workers' messages in thread order (SpanErrorMessage,
-    ' _accountType, _reportName, ErrorMessage5). What the workers and the later steps query and
+    ' ErrorMessage3, _reportName, ErrorMessage5). What the workers and the later steps query and
     ' compute is not in the source, so the workers report that in their fields and the steps
     ' throw it.
 
@@ -11,7 +11,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
     End Sub
 
     Private Sub ForwardToWarningLog(ByVal TransactionDate As Object)
-        _accountType = LogicNotInSource("ClsRiskMonitoringDetails_New.ForwardToWarningLog").Message
+        ErrorMessage3 = LogicNotInSource("ClsRiskMonitoringDetails_New.ForwardToWarningLog").Message
     End Sub
 
     Private Sub LoadRiskDetails()

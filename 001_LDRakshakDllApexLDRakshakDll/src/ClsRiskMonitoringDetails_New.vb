@@ -20,7 +20,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
     Dim ErrorMessage5 As String = String.Empty
     Dim _clientCode As String
     Dim StatusText As String = String.Empty
-    Dim _accountType As String = String.Empty
+    Dim ErrorMessage3 As String = String.Empty
     Dim _reportName As String = String.Empty
     Dim _fallbackTable As New DataTable
 
@@ -40,7 +40,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
             Me._outputDirectory = LocalOutPutDirectory
             Me.StatusText = ClientStatus
             Me.SpanErrorMessage = String.Empty
-            Me._accountType = String.Empty
+            Me.ErrorMessage3 = String.Empty
             Me._reportName = String.Empty
             Me.ErrorMessage5 = String.Empty
             If TryImportRecords(Me.UserName, Me.Password, DataString, Me._outputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
@@ -86,7 +86,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
                 If Me._reportName.Trim() <> "" Then
                     Exit Do
                 End If
-                If Me._accountType.Trim() <> "" Then
+                If Me.ErrorMessage3.Trim() <> "" Then
                     Exit Do
                 End If
                 If Me.ErrorMessage5.Trim() <> "" Then
@@ -99,7 +99,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
             ThreadFutureRiskMonitoringRecon.Abort()
             ThreadFutureRiskMonitorinSPANFileData.Abort()
             ProcedureName = StringTable.GetString(832841)
-            temp = {Me.SpanErrorMessage, Me._accountType, Me._reportName, Me.ErrorMessage5}
+            temp = {Me.SpanErrorMessage, Me.ErrorMessage3, Me._reportName, Me.ErrorMessage5}
             MySpanFileDataQuery = String.Format(ProcedureName, temp)
 
             If MySpanFileDataQuery.Trim() <> "" Then
