@@ -2,7 +2,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
     Inherits SpanCalculate
 
     ' RiskMonitoringDetails_New joins its workers' messages in thread order (SpanErrorMessage,
-    ' ErrorMessage3, _reportName, ErrorMessage5). What the workers and the later steps query and
+    ' ErrorMessage3, ErrorMessage4, ErrorMessage5). What the workers and the later steps query and
     ' compute is not in the source, so the workers report that in their fields and the steps
     ' throw it.
 
@@ -15,7 +15,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
     End Sub
 
     Private Sub LoadRiskDetails()
-        _reportName = LogicNotInSource("ClsRiskMonitoringDetails_New.LoadRiskDetails").Message
+        ErrorMessage4 = LogicNotInSource("ClsRiskMonitoringDetails_New.LoadRiskDetails").Message
     End Sub
 
     Private Sub ForwardToErrorLog()

@@ -21,7 +21,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
     Dim _clientCode As String
     Dim StatusText As String = String.Empty
     Dim ErrorMessage3 As String = String.Empty
-    Dim _reportName As String = String.Empty
+    Dim ErrorMessage4 As String = String.Empty
     Dim _fallbackTable As New DataTable
 
     Public Function RiskMonitoringDetails_New(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal PreviousDate As Date, ByVal Clientcode As String, _
@@ -41,7 +41,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
             Me.StatusText = ClientStatus
             Me.SpanErrorMessage = String.Empty
             Me.ErrorMessage3 = String.Empty
-            Me._reportName = String.Empty
+            Me.ErrorMessage4 = String.Empty
             Me.ErrorMessage5 = String.Empty
             If TryImportRecords(Me.UserName, Me.Password, DataString, Me._outputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.RiskMonitoringErrorMessage = Me.ErrorMessage
@@ -83,7 +83,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
                 If Me.SpanErrorMessage.Trim() <> "" Then
                     Exit Do
                 End If
-                If Me._reportName.Trim() <> "" Then
+                If Me.ErrorMessage4.Trim() <> "" Then
                     Exit Do
                 End If
                 If Me.ErrorMessage3.Trim() <> "" Then
@@ -99,7 +99,7 @@ Partial Public Class ClsRiskMonitoringDetails_New
             ThreadFutureRiskMonitoringRecon.Abort()
             ThreadFutureRiskMonitorinSPANFileData.Abort()
             ProcedureName = StringTable.GetString(832841)
-            temp = {Me.SpanErrorMessage, Me.ErrorMessage3, Me._reportName, Me.ErrorMessage5}
+            temp = {Me.SpanErrorMessage, Me.ErrorMessage3, Me.ErrorMessage4, Me.ErrorMessage5}
             MySpanFileDataQuery = String.Format(ProcedureName, temp)
 
             If MySpanFileDataQuery.Trim() <> "" Then
