@@ -13,7 +13,7 @@ Public NotInheritable Class clsMarketwatchStatistics
 
     Private lastResult As DataTable = New DataTable
 
-    Private FileData2 As String = String.Empty
+    Private ErrorMessage2 As String = String.Empty
     Private FileData3 As String = String.Empty
     Private FileData4 As String = String.Empty
 
@@ -38,7 +38,7 @@ Public NotInheritable Class clsMarketwatchStatistics
 
             Me.Exchange = Exchange
 
-            FileData2 = String.Empty
+            ErrorMessage2 = String.Empty
             FileData3 = String.Empty
             FileData4 = String.Empty
 
@@ -66,7 +66,7 @@ Public NotInheritable Class clsMarketwatchStatistics
 
                         Exit Do
                     End If
-                    If Trim(FileData2) <> "" Then
+                    If Trim(ErrorMessage2) <> "" Then
                         Exit Do
                     End If
                     If Trim(FileData3) <> "" Then
@@ -84,7 +84,7 @@ Public NotInheritable Class clsMarketwatchStatistics
                 DataPart3Thread.Abort()
 
                 Dim FilePath As String = String.Empty
-                FilePath = FileData2 & " " & FileData3 & " " & FileData4
+                FilePath = ErrorMessage2 & " " & FileData3 & " " & FileData4
                 If Trim(FilePath) <> "" Then
                     Me.MarketwatchStatisticsErrorMessage = "Error:" & FilePath
                     Return Nothing
@@ -138,13 +138,13 @@ Public NotInheritable Class clsMarketwatchStatistics
 
             _dtFilteredData2 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
             If Mid(Output, 1, 9) <> "No Error!" Then
-                FileData2 = Mid(Output, 1)
+                ErrorMessage2 = Mid(Output, 1)
                 Exit Sub
             End If
 
         Catch ex As Exception
             If ex.StackTrace.Contains(":line") Then If Val(ex.StackTrace.LastIndexOf(":line")) > 0 Then LineNumber = CInt(LineNumber & Mid(ex.StackTrace, ex.StackTrace.LastIndexOf(":line") + 7))
-            FileData2 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
+            ErrorMessage2 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
 
         End Try
     End Sub
