@@ -14,7 +14,7 @@ Public NotInheritable Class clsMarketwatchStatistics
     Private lastResult As DataTable = New DataTable
 
     Private ErrorMessage2 As String = String.Empty
-    Private FileData3 As String = String.Empty
+    Private ErrorMessage3 As String = String.Empty
     Private FileData4 As String = String.Empty
 
     Private _dtFilteredData2 As DataTable
@@ -39,7 +39,7 @@ Public NotInheritable Class clsMarketwatchStatistics
             Me.Exchange = Exchange
 
             ErrorMessage2 = String.Empty
-            FileData3 = String.Empty
+            ErrorMessage3 = String.Empty
             FileData4 = String.Empty
 
             If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDirector, CalledFrom, BranchCode, ComputerName) = False Then
@@ -69,7 +69,7 @@ Public NotInheritable Class clsMarketwatchStatistics
                     If Trim(ErrorMessage2) <> "" Then
                         Exit Do
                     End If
-                    If Trim(FileData3) <> "" Then
+                    If Trim(ErrorMessage3) <> "" Then
                         Exit Do
                     End If
                     If Trim(FileData4) <> "" Then
@@ -84,7 +84,7 @@ Public NotInheritable Class clsMarketwatchStatistics
                 DataPart3Thread.Abort()
 
                 Dim FilePath As String = String.Empty
-                FilePath = ErrorMessage2 & " " & FileData3 & " " & FileData4
+                FilePath = ErrorMessage2 & " " & ErrorMessage3 & " " & FileData4
                 If Trim(FilePath) <> "" Then
                     Me.MarketwatchStatisticsErrorMessage = "Error:" & FilePath
                     Return Nothing
@@ -179,13 +179,13 @@ Public NotInheritable Class clsMarketwatchStatistics
 
             _dtFilteredData3 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
             If Mid(Output, 1, 9) <> "No Error!" Then
-                FileData3 = Mid(Output, 1)
+                ErrorMessage3 = Mid(Output, 1)
                 Exit Sub
             End If
 
         Catch ex As Exception
             If ex.StackTrace.Contains(":line") Then If Val(ex.StackTrace.LastIndexOf(":line")) > 0 Then LineNumber = CInt(LineNumber & Mid(ex.StackTrace, ex.StackTrace.LastIndexOf(":line") + 7))
-            FileData3 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
+            ErrorMessage3 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
 
         End Try
     End Sub
