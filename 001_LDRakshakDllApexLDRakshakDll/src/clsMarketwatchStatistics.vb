@@ -15,7 +15,7 @@ Public NotInheritable Class clsMarketwatchStatistics
 
     Private ErrorMessage2 As String = String.Empty
     Private ErrorMessage3 As String = String.Empty
-    Private FileData4 As String = String.Empty
+    Private ErrorMessage4 As String = String.Empty
 
     Private _dtFilteredData2 As DataTable
     Private _dtFilteredData3 As DataTable
@@ -40,7 +40,7 @@ Public NotInheritable Class clsMarketwatchStatistics
 
             ErrorMessage2 = String.Empty
             ErrorMessage3 = String.Empty
-            FileData4 = String.Empty
+            ErrorMessage4 = String.Empty
 
             If TryImportRecords(Me.LoginId, Me.Password, DataString, LocalOutPutDirector, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.MarketwatchStatisticsErrorMessage = Me.ErrorMessage
@@ -72,7 +72,7 @@ Public NotInheritable Class clsMarketwatchStatistics
                     If Trim(ErrorMessage3) <> "" Then
                         Exit Do
                     End If
-                    If Trim(FileData4) <> "" Then
+                    If Trim(ErrorMessage4) <> "" Then
                         Exit Do
                     End If
 
@@ -84,7 +84,7 @@ Public NotInheritable Class clsMarketwatchStatistics
                 DataPart3Thread.Abort()
 
                 Dim FilePath As String = String.Empty
-                FilePath = ErrorMessage2 & " " & ErrorMessage3 & " " & FileData4
+                FilePath = ErrorMessage2 & " " & ErrorMessage3 & " " & ErrorMessage4
                 If Trim(FilePath) <> "" Then
                     Me.MarketwatchStatisticsErrorMessage = "Error:" & FilePath
                     Return Nothing
@@ -219,13 +219,13 @@ Public NotInheritable Class clsMarketwatchStatistics
 
             _dtFilteredData4 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
             If Mid(Output, 1, 9) <> "No Error!" Then
-                FileData4 = Mid(Output, 1)
+                ErrorMessage4 = Mid(Output, 1)
                 Exit Sub
             End If
 
         Catch ex As Exception
             If ex.StackTrace.Contains(":line") Then If Val(ex.StackTrace.LastIndexOf(":line")) > 0 Then LineNumber = CInt(LineNumber & Mid(ex.StackTrace, ex.StackTrace.LastIndexOf(":line") + 7))
-            FileData4 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
+            ErrorMessage4 = "Error: " & ex.Message & " in " & System.Reflection.MethodBase.GetCurrentMethod().Name & " at line " & LineNumber
 
         End Try
     End Sub
