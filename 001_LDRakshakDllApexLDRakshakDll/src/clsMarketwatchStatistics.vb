@@ -83,10 +83,10 @@ Public NotInheritable Class clsMarketwatchStatistics
                 DataPart2Thread.Abort()
                 DataPart3Thread.Abort()
 
-                Dim FilePath As String = String.Empty
-                FilePath = ErrorMessage2 & " " & ErrorMessage3 & " " & ErrorMessage4
-                If Trim(FilePath) <> "" Then
-                    Me.MarketwatchStatisticsErrorMessage = "Error:" & FilePath
+                Dim CombinedErrorMessage As String = String.Empty
+                CombinedErrorMessage = ErrorMessage2 & " " & ErrorMessage3 & " " & ErrorMessage4
+                If Trim(CombinedErrorMessage) <> "" Then
+                    Me.MarketwatchStatisticsErrorMessage = "Error:" & CombinedErrorMessage
                     Return Nothing
                 End If
 
