@@ -113,30 +113,30 @@ Public NotInheritable Class clsMarketwatchStatistics
 
         Try
 
-            Dim CriteriaUpdateString As String
+            Dim Sql As String
 
-            CriteriaUpdateString = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover, marketwatch_date FROM "
-            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
-            CriteriaUpdateString = CriteriaUpdateString & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
-            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
-            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            Sql = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            Sql = Sql & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover, marketwatch_date FROM "
+            Sql = Sql & ServerAddress
+            Sql = Sql & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
+            Sql = Sql & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            Sql = Replace(Sql, "[Exchange]", Replace(Exchange, "'", "''"))
             If Trim(ClientId) <> "" Then
-                CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+                Sql = Sql & Replace(ClientId, "[Column]", "marketwatch_client_id")
             End If
-            CriteriaUpdateString = CriteriaUpdateString & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover, marketwatch_date FROM "
-            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
-            CriteriaUpdateString = CriteriaUpdateString & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
-            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
-            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
-            If Trim(ClientId) <> "" Then CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
-            CriteriaUpdateString = CriteriaUpdateString & " ORDER BY marketwatch_date DESC"
-            CriteriaUpdateString = CriteriaUpdateString & " LIMIT " & CStr(Me.NoOfRow) & " "
+            Sql = Sql & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            Sql = Sql & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover, marketwatch_date FROM "
+            Sql = Sql & ServerAddress
+            Sql = Sql & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
+            Sql = Sql & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            Sql = Replace(Sql, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then Sql = Sql & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            Sql = Sql & " ORDER BY marketwatch_date DESC"
+            Sql = Sql & " LIMIT " & CStr(Me.NoOfRow) & " "
 
             Dim Output As String = String.Empty
 
-            _dtFilteredData2 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
+            _dtFilteredData2 = getTableInfo(Sql, LoginId, Password, UpdateString, Output)
             If Mid(Output, 1, 9) <> "No Error!" Then
                 ErrorMessage2 = Mid(Output, 1)
                 Exit Sub
@@ -154,30 +154,30 @@ Public NotInheritable Class clsMarketwatchStatistics
 
         Try
 
-            Dim CriteriaUpdateString As String
+            Dim Sql As String
 
-            CriteriaUpdateString = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
-            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
-            CriteriaUpdateString = CriteriaUpdateString & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
-            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
-            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            Sql = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            Sql = Sql & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            Sql = Sql & ServerAddress
+            Sql = Sql & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
+            Sql = Sql & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            Sql = Replace(Sql, "[Exchange]", Replace(Exchange, "'", "''"))
             If Trim(ClientId) <> "" Then
-                CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+                Sql = Sql & Replace(ClientId, "[Column]", "marketwatch_client_id")
             End If
-            CriteriaUpdateString = CriteriaUpdateString & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
-            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
-            CriteriaUpdateString = CriteriaUpdateString & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
-            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
-            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
-            If Trim(ClientId) <> "" Then CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
-            CriteriaUpdateString = CriteriaUpdateString & " ORDER BY marketwatch_scrip_name DESC"
-            CriteriaUpdateString = CriteriaUpdateString & " LIMIT " & CStr(Me.NoOfRow) & " "
+            Sql = Sql & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            Sql = Sql & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            Sql = Sql & ServerAddress
+            Sql = Sql & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
+            Sql = Sql & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            Sql = Replace(Sql, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then Sql = Sql & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            Sql = Sql & " ORDER BY marketwatch_scrip_name DESC"
+            Sql = Sql & " LIMIT " & CStr(Me.NoOfRow) & " "
 
             Dim Output As String = String.Empty
 
-            _dtFilteredData3 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
+            _dtFilteredData3 = getTableInfo(Sql, LoginId, Password, UpdateString, Output)
             If Mid(Output, 1, 9) <> "No Error!" Then
                 ErrorMessage3 = Mid(Output, 1)
                 Exit Sub
@@ -194,30 +194,30 @@ Public NotInheritable Class clsMarketwatchStatistics
 
         Try
 
-            Dim CriteriaUpdateString As String = ""
+            Dim Sql As String = ""
 
-            CriteriaUpdateString = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
-            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
-            CriteriaUpdateString = CriteriaUpdateString & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
-            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
-            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
+            Sql = "SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            Sql = Sql & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            Sql = Sql & ServerAddress
+            Sql = Sql & "marketwatch WHERE marketwatch_exchange = '[Exchange]'"
+            Sql = Sql & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            Sql = Replace(Sql, "[Exchange]", Replace(Exchange, "'", "''"))
             If Trim(ClientId) <> "" Then
-                CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
+                Sql = Sql & Replace(ClientId, "[Column]", "marketwatch_client_id")
             End If
-            CriteriaUpdateString = CriteriaUpdateString & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
-            CriteriaUpdateString = CriteriaUpdateString & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
-            CriteriaUpdateString = CriteriaUpdateString & ServerAddress
-            CriteriaUpdateString = CriteriaUpdateString & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
-            CriteriaUpdateString = CriteriaUpdateString & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
-            CriteriaUpdateString = Replace(CriteriaUpdateString, "[Exchange]", Replace(Exchange, "'", "''"))
-            If Trim(ClientId) <> "" Then CriteriaUpdateString = CriteriaUpdateString & Replace(ClientId, "[Column]", "marketwatch_client_id")
-            CriteriaUpdateString = CriteriaUpdateString & " ORDER BY marketwatch_scrip_name ASC"
-            CriteriaUpdateString = CriteriaUpdateString & " LIMIT " & CStr(Me.NoOfRow) & ""
+            Sql = Sql & " UNION ALL SELECT marketwatch_scrip_name, marketwatch_instrument_name, marketwatch_expiry_date, marketwatch_strike_price"
+            Sql = Sql & ", marketwatch_last_traded_price, marketwatch_traded_qty, marketwatch_turnover FROM "
+            Sql = Sql & ServerAddress
+            Sql = Sql & "marketwatch_history WHERE marketwatch_exchange = '[Exchange]'"
+            Sql = Sql & " AND marketwatch_date >= '" & TradeDate.ToString("yyyy-MM-dd") & "'"
+            Sql = Replace(Sql, "[Exchange]", Replace(Exchange, "'", "''"))
+            If Trim(ClientId) <> "" Then Sql = Sql & Replace(ClientId, "[Column]", "marketwatch_client_id")
+            Sql = Sql & " ORDER BY marketwatch_scrip_name ASC"
+            Sql = Sql & " LIMIT " & CStr(Me.NoOfRow) & ""
 
             Dim Output As String = String.Empty
 
-            _dtFilteredData4 = getTableInfo(CriteriaUpdateString, LoginId, Password, UpdateString, Output)
+            _dtFilteredData4 = getTableInfo(Sql, LoginId, Password, UpdateString, Output)
             If Mid(Output, 1, 9) <> "No Error!" Then
                 ErrorMessage4 = Mid(Output, 1)
                 Exit Sub
