@@ -44,7 +44,7 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                 MinimumSpanErrorMessage = "E010," + SpanErrorMessage
                 Return Nothing
             End If
-            Dim StrTranxId As String = String.Empty
+            Dim StrPositionsXml As String = String.Empty
             Dim DtOutput As New DataTable
             Dim StrHeader2 As String = String.Empty
             ' "X" selects the CD segment, whose business date is written as dd-MMM-yyyy. The
@@ -87,7 +87,7 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
             Dim i As Integer
             If Trim(ExchCode) <> "X" Then
                 If EntireExpiry Then
-                    StrTranxId = ""
+                    StrPositionsXml = ""
                     ' Rows before index 7 never become positions. With fewer than eight rows
                     ' the request holds only the closing </Positions> tag. PfID is replaced by
                     ' each row's own portfolio id.
@@ -95,62 +95,62 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                         PfID = CStr(DtOutput.Rows(i).Item("PortFolioId"))
                         ' "~" goes before every entry except the first, so entries are
                         ' separated without a leading or trailing mark.
-                        If i > 7 Then StrTranxId += "~"
+                        If i > 7 Then StrPositionsXml += "~"
                         ' The security id is the row index padded to three digits: row 7 gives
                         ' "007" and row 12 gives "012". Index 1000 and above gives four
                         ' digits.
-                        StrTranxId += String.Format(ControlChars.CrLf + "<SctyId>{0}</SctyId>", i.ToString.PadLeft(3, "0"c))
-                        StrTranxId += ControlChars.CrLf + "<Pos>"
-                        StrTranxId += ControlChars.CrLf + "<ExchInstrmt>"
-                        StrTranxId += ControlChars.CrLf + "<InstrmtDesc>"
+                        StrPositionsXml += String.Format(ControlChars.CrLf + "<SctyId>{0}</SctyId>", i.ToString.PadLeft(3, "0"c))
+                        StrPositionsXml += ControlChars.CrLf + "<Pos>"
+                        StrPositionsXml += ControlChars.CrLf + "<ExchInstrmt>"
+                        StrPositionsXml += ControlChars.CrLf + "<InstrmtDesc>"
                         Select Case Trim(ExchCode)
                             ' M, MX and C are sent as futures and every other code as options.
                             ' The Series code for M, MX and C is 10 here, 11 in the
                             ' single-request branch and 12 in the X branch.
                             Case "M", "MX", "C"
-                                StrTranxId += ControlChars.CrLf + "<ProdTyp>FUT</ProdTyp>"
+                                StrPositionsXml += ControlChars.CrLf + "<ProdTyp>FUT</ProdTyp>"
                             Case Else
-                                StrTranxId += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
+                                StrPositionsXml += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
                         End Select
                         Select Case Trim(ExchCode)
                             Case "B"
-                                StrTranxId += "<Series>03 </Series>"
-                                StrTranxId += "<Series>01 </Series>"
-                                StrTranxId += "<Series>02 </Series>"
+                                StrPositionsXml += "<Series>03 </Series>"
+                                StrPositionsXml += "<Series>01 </Series>"
+                                StrPositionsXml += "<Series>02 </Series>"
                             Case "N"
-                                StrTranxId += ControlChars.CrLf + "<UndrlygSymb />"
-                                StrTranxId += ControlChars.CrLf + "<XpryDt />"
-                                StrTranxId += ControlChars.CrLf + "<StrkPric />"
-                                StrTranxId += ControlChars.CrLf + "<OptTyp />"
-                                StrTranxId += ControlChars.CrLf + "<MMY />"
-                                StrTranxId += ControlChars.CrLf + "<CFI />"
+                                StrPositionsXml += ControlChars.CrLf + "<UndrlygSymb />"
+                                StrPositionsXml += ControlChars.CrLf + "<XpryDt />"
+                                StrPositionsXml += ControlChars.CrLf + "<StrkPric />"
+                                StrPositionsXml += ControlChars.CrLf + "<OptTyp />"
+                                StrPositionsXml += ControlChars.CrLf + "<MMY />"
+                                StrPositionsXml += ControlChars.CrLf + "<CFI />"
                             Case "M", "MX", "C"
-                                StrTranxId += "<Series>10 </Series>"
+                                StrPositionsXml += "<Series>10 </Series>"
                             Case Else
-                                StrTranxId += "<Series>00 </Series>"
+                                StrPositionsXml += "<Series>00 </Series>"
                         End Select
-                        StrTranxId += ControlChars.CrLf + "</InstrmtDesc>"
-                        StrTranxId += ControlChars.CrLf + "</ExchInstrmt>"
-                        StrTranxId += ControlChars.CrLf + "<AN5064>"
-                        StrTranxId += ControlChars.CrLf + "<AnExRateAttrbt>"
-                        StrTranxId += ControlChars.CrLf + "<Fld4005>WGTTY</Fld4005>"
-                        StrTranxId += ControlChars.CrLf + "<Fld4006>WGTTY</Fld4006>"
-                        StrTranxId += ControlChars.CrLf + "</AnExRateAttrbt>"
-                        StrTranxId += ControlChars.CrLf + "</AN5064>"
-                        StrTranxId += ControlChars.CrLf + "<MinNetOpnPos>"
-                        StrTranxId += ControlChars.CrLf + "</MinNetOpnPos>"
+                        StrPositionsXml += ControlChars.CrLf + "</InstrmtDesc>"
+                        StrPositionsXml += ControlChars.CrLf + "</ExchInstrmt>"
+                        StrPositionsXml += ControlChars.CrLf + "<AN5064>"
+                        StrPositionsXml += ControlChars.CrLf + "<AnExRateAttrbt>"
+                        StrPositionsXml += ControlChars.CrLf + "<Fld4005>WGTTY</Fld4005>"
+                        StrPositionsXml += ControlChars.CrLf + "<Fld4006>WGTTY</Fld4006>"
+                        StrPositionsXml += ControlChars.CrLf + "</AnExRateAttrbt>"
+                        StrPositionsXml += ControlChars.CrLf + "</AN5064>"
+                        StrPositionsXml += ControlChars.CrLf + "<MinNetOpnPos>"
+                        StrPositionsXml += ControlChars.CrLf + "</MinNetOpnPos>"
                         ' The entire-expiry request tags the portfolio as PrtflId, while the
                         ' other two requests use Prtfl.
-                        StrTranxId += String.Format(ControlChars.CrLf + "<PrtflId>{0}</PrtflId>", PfID)
-                        StrTranxId += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
-                        StrTranxId += ControlChars.CrLf + "</Pos>"
+                        StrPositionsXml += String.Format(ControlChars.CrLf + "<PrtflId>{0}</PrtflId>", PfID)
+                        StrPositionsXml += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
+                        StrPositionsXml += ControlChars.CrLf + "</Pos>"
                     Next
-                    StrTranxId += ControlChars.CrLf + "</Positions>"
+                    StrPositionsXml += ControlChars.CrLf + "</Positions>"
                     Dim StrFrPath As String = String.Empty
                     ' The worker receives one pipe-delimited string in this order: login,
                     ' password, data string, date as yyyyMMdd, exchange code, then the XML
                     ' fragment.
-                    StrFrPath = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrTranxId)
+                    StrFrPath = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
 
                     ' The wait ends when the worker stops, when it is aborted, or as soon as
                     ' it posts an error. Sleep(0) only yields the time slice, so the loop
@@ -183,50 +183,50 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                     MinimumSpanErrorMessage = "E010,015"
                     Return lastResult
                 Else
-                    StrTranxId = ""
-                    StrTranxId += ControlChars.CrLf + "<PosData>"
-                    StrTranxId += ControlChars.CrLf + "<Pos>"
-                    StrTranxId += ControlChars.CrLf + "<ExchInstrmt>"
-                    StrTranxId += ControlChars.CrLf + "<InstrmtDesc>"
+                    StrPositionsXml = ""
+                    StrPositionsXml += ControlChars.CrLf + "<PosData>"
+                    StrPositionsXml += ControlChars.CrLf + "<Pos>"
+                    StrPositionsXml += ControlChars.CrLf + "<ExchInstrmt>"
+                    StrPositionsXml += ControlChars.CrLf + "<InstrmtDesc>"
                     Select Case Trim(ExchCode)
                         Case "M", "MX", "C"
-                            StrTranxId += ControlChars.CrLf + "<ProdTyp>FUT</ProdTyp>"
+                            StrPositionsXml += ControlChars.CrLf + "<ProdTyp>FUT</ProdTyp>"
                         Case Else
-                            StrTranxId += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
+                            StrPositionsXml += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
                     End Select
                     Select Case Trim(ExchCode)
                         Case "B"
-                            StrTranxId += "<Series>03 </Series>"
-                            StrTranxId += "<Series>01 </Series>"
-                            StrTranxId += "<Series>02 </Series>"
+                            StrPositionsXml += "<Series>03 </Series>"
+                            StrPositionsXml += "<Series>01 </Series>"
+                            StrPositionsXml += "<Series>02 </Series>"
                         Case "N"
-                            StrTranxId += ControlChars.CrLf + "<UndrlygSymb />"
-                            StrTranxId += ControlChars.CrLf + "<XpryDt />"
-                            StrTranxId += ControlChars.CrLf + "<StrkPric />"
-                            StrTranxId += ControlChars.CrLf + "<OptTyp />"
-                            StrTranxId += ControlChars.CrLf + "<MMY />"
-                            StrTranxId += ControlChars.CrLf + "<CFI />"
+                            StrPositionsXml += ControlChars.CrLf + "<UndrlygSymb />"
+                            StrPositionsXml += ControlChars.CrLf + "<XpryDt />"
+                            StrPositionsXml += ControlChars.CrLf + "<StrkPric />"
+                            StrPositionsXml += ControlChars.CrLf + "<OptTyp />"
+                            StrPositionsXml += ControlChars.CrLf + "<MMY />"
+                            StrPositionsXml += ControlChars.CrLf + "<CFI />"
                         Case "M", "MX", "C"
-                            StrTranxId += "<Series>11 </Series>"
+                            StrPositionsXml += "<Series>11 </Series>"
                         Case Else
-                            StrTranxId += "<Series>00 </Series>"
+                            StrPositionsXml += "<Series>00 </Series>"
                     End Select
-                    StrTranxId += ControlChars.CrLf + "</InstrmtDesc>"
-                    StrTranxId += ControlChars.CrLf + "</ExchInstrmt>"
-                    StrTranxId += ControlChars.CrLf + "<AN5064>"
-                    StrTranxId += ControlChars.CrLf + "<AnExRateAttrbt>"
-                    StrTranxId += ControlChars.CrLf + "<Fld4005>WGTTY</Fld4005>"
-                    StrTranxId += ControlChars.CrLf + "<Fld4006>WGTTY</Fld4006>"
-                    StrTranxId += ControlChars.CrLf + "</AnExRateAttrbt>"
-                    StrTranxId += ControlChars.CrLf + "</AN5064>"
-                    StrTranxId += ControlChars.CrLf + "<MinNetOpnPos>"
-                    StrTranxId += ControlChars.CrLf + "</MinNetOpnPos>"
-                    StrTranxId += String.Format(ControlChars.CrLf + "<Prtfl>{0}</Prtfl>", PfID)
-                    StrTranxId += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
-                    StrTranxId += ControlChars.CrLf + "</Pos>"
-                    StrTranxId += ControlChars.CrLf + "</PosData>"
+                    StrPositionsXml += ControlChars.CrLf + "</InstrmtDesc>"
+                    StrPositionsXml += ControlChars.CrLf + "</ExchInstrmt>"
+                    StrPositionsXml += ControlChars.CrLf + "<AN5064>"
+                    StrPositionsXml += ControlChars.CrLf + "<AnExRateAttrbt>"
+                    StrPositionsXml += ControlChars.CrLf + "<Fld4005>WGTTY</Fld4005>"
+                    StrPositionsXml += ControlChars.CrLf + "<Fld4006>WGTTY</Fld4006>"
+                    StrPositionsXml += ControlChars.CrLf + "</AnExRateAttrbt>"
+                    StrPositionsXml += ControlChars.CrLf + "</AN5064>"
+                    StrPositionsXml += ControlChars.CrLf + "<MinNetOpnPos>"
+                    StrPositionsXml += ControlChars.CrLf + "</MinNetOpnPos>"
+                    StrPositionsXml += String.Format(ControlChars.CrLf + "<Prtfl>{0}</Prtfl>", PfID)
+                    StrPositionsXml += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
+                    StrPositionsXml += ControlChars.CrLf + "</Pos>"
+                    StrPositionsXml += ControlChars.CrLf + "</PosData>"
                     Dim StrFrPath2 As String = String.Empty
-                    StrFrPath2 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrTranxId)
+                    StrFrPath2 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
 
                     Dim th2 As New System.Threading.Thread(AddressOf SpanRiskFiles) With {.Name = "MinimumSpan"}
                     th2.Start(StrFrPath2)
@@ -253,51 +253,51 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                     Return lastResult
                 End If
             Else
-                StrTranxId = ""
-                StrTranxId += ControlChars.CrLf + "<PosData>"
-                StrTranxId += ControlChars.CrLf + "<ExchInstrmt>"
-                StrTranxId += ControlChars.CrLf + "<InstrmtDesc>"
+                StrPositionsXml = ""
+                StrPositionsXml += ControlChars.CrLf + "<PosData>"
+                StrPositionsXml += ControlChars.CrLf + "<ExchInstrmt>"
+                StrPositionsXml += ControlChars.CrLf + "<InstrmtDesc>"
                 Select Case Trim(ExchCode)
                     ' In the X branch M and MX are sent as currency products.
                     Case "M", "MX"
-                        StrTranxId += ControlChars.CrLf + "<ProdTyp>CUR</ProdTyp>"
+                        StrPositionsXml += ControlChars.CrLf + "<ProdTyp>CUR</ProdTyp>"
                     Case Else
-                        StrTranxId += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
+                        StrPositionsXml += ControlChars.CrLf + "<ProdTyp>OPT</ProdTyp>"
                 End Select
                 Select Case Trim(ExchCode)
                     ' Unlike the other branches, C is grouped with B here and gets series 03,
                     ' 01 and 02.
                     Case "B", "C"
-                        StrTranxId += "<Series>03 </Series>"
-                        StrTranxId += "<Series>01 </Series>"
-                        StrTranxId += "<Series>02 </Series>"
+                        StrPositionsXml += "<Series>03 </Series>"
+                        StrPositionsXml += "<Series>01 </Series>"
+                        StrPositionsXml += "<Series>02 </Series>"
                     Case "N"
-                        StrTranxId += ControlChars.CrLf + "<UndrlygSymb />"
-                        StrTranxId += ControlChars.CrLf + "<XpryDt />"
-                        StrTranxId += ControlChars.CrLf + "<StrkPric />"
-                        StrTranxId += ControlChars.CrLf + "<OptTyp />"
-                        StrTranxId += ControlChars.CrLf + "<MMY />"
-                        StrTranxId += ControlChars.CrLf + "<CFI />"
+                        StrPositionsXml += ControlChars.CrLf + "<UndrlygSymb />"
+                        StrPositionsXml += ControlChars.CrLf + "<XpryDt />"
+                        StrPositionsXml += ControlChars.CrLf + "<StrkPric />"
+                        StrPositionsXml += ControlChars.CrLf + "<OptTyp />"
+                        StrPositionsXml += ControlChars.CrLf + "<MMY />"
+                        StrPositionsXml += ControlChars.CrLf + "<CFI />"
                     Case "M", "MX"
-                        StrTranxId += "<Series>12 </Series>"
+                        StrPositionsXml += "<Series>12 </Series>"
                     Case Else
-                        StrTranxId += "<Series>00 </Series>"
+                        StrPositionsXml += "<Series>00 </Series>"
                 End Select
-                StrTranxId += ControlChars.CrLf + "</InstrmtDesc>"
-                StrTranxId += ControlChars.CrLf + "</ExchInstrmt>"
-                StrTranxId += ControlChars.CrLf + "<AN5064>"
-                StrTranxId += ControlChars.CrLf + "<AnExRateAttrbt>"
-                StrTranxId += ControlChars.CrLf + "<Fld4005>WGTTY</Fld4005>"
-                StrTranxId += ControlChars.CrLf + "<Fld4006>WGTTY</Fld4006>"
-                StrTranxId += ControlChars.CrLf + "</AnExRateAttrbt>"
-                StrTranxId += ControlChars.CrLf + "</AN5064>"
-                StrTranxId += ControlChars.CrLf + "<MinNetOpnPos>"
-                StrTranxId += ControlChars.CrLf + "</MinNetOpnPos>"
-                StrTranxId += String.Format(ControlChars.CrLf + "<Prtfl>{0}</Prtfl>", PfID)
-                StrTranxId += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
-                StrTranxId += ControlChars.CrLf + "</PosData>"
+                StrPositionsXml += ControlChars.CrLf + "</InstrmtDesc>"
+                StrPositionsXml += ControlChars.CrLf + "</ExchInstrmt>"
+                StrPositionsXml += ControlChars.CrLf + "<AN5064>"
+                StrPositionsXml += ControlChars.CrLf + "<AnExRateAttrbt>"
+                StrPositionsXml += ControlChars.CrLf + "<Fld4005>WGTTY</Fld4005>"
+                StrPositionsXml += ControlChars.CrLf + "<Fld4006>WGTTY</Fld4006>"
+                StrPositionsXml += ControlChars.CrLf + "</AnExRateAttrbt>"
+                StrPositionsXml += ControlChars.CrLf + "</AN5064>"
+                StrPositionsXml += ControlChars.CrLf + "<MinNetOpnPos>"
+                StrPositionsXml += ControlChars.CrLf + "</MinNetOpnPos>"
+                StrPositionsXml += String.Format(ControlChars.CrLf + "<Prtfl>{0}</Prtfl>", PfID)
+                StrPositionsXml += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
+                StrPositionsXml += ControlChars.CrLf + "</PosData>"
                 Dim StrFrPath3 As String = String.Empty
-                StrFrPath3 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrTranxId)
+                StrFrPath3 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
 
                 Dim th3 As New System.Threading.Thread(AddressOf SpanRiskFiles) With {.Name = "MinimumSpan"}
                 th3.Start(StrFrPath3)
