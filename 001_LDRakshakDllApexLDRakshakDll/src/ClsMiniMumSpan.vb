@@ -146,17 +146,17 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                         StrPositionsXml += ControlChars.CrLf + "</Pos>"
                     Next
                     StrPositionsXml += ControlChars.CrLf + "</Positions>"
-                    Dim StrFrPath As String = String.Empty
+                    Dim StrParameterString As String = String.Empty
                     ' The worker receives one pipe-delimited string in this order: login,
                     ' password, data string, date as yyyyMMdd, exchange code, then the XML
                     ' fragment.
-                    StrFrPath = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
+                    StrParameterString = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
 
                     ' The wait ends when the worker stops, when it is aborted, or as soon as
                     ' it posts an error. Sleep(0) only yields the time slice, so the loop
                     ' polls without a fixed delay.
                     Dim th As New System.Threading.Thread(AddressOf SpanRiskFiles) With {.Name = "MinimumSpan"}
-                    th.Start(StrFrPath)
+                    th.Start(StrParameterString)
                     Do Until (th.ThreadState = Threading.ThreadState.Stopped) Or (th.ThreadState = Threading.ThreadState.Aborted)
                         ' An error posted by the worker ends the wait even while the worker is
                         ' still running.
