@@ -225,11 +225,11 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                     StrPositionsXml += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
                     StrPositionsXml += ControlChars.CrLf + "</Pos>"
                     StrPositionsXml += ControlChars.CrLf + "</PosData>"
-                    Dim StrFrPath2 As String = String.Empty
-                    StrFrPath2 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
+                    Dim StrParameterString2 As String = String.Empty
+                    StrParameterString2 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
 
                     Dim th2 As New System.Threading.Thread(AddressOf SpanRiskFiles) With {.Name = "MinimumSpan"}
-                    th2.Start(StrFrPath2)
+                    th2.Start(StrParameterString2)
                     Do Until (th2.ThreadState = Threading.ThreadState.Stopped) Or (th2.ThreadState = Threading.ThreadState.Aborted)
                         If Trim(SpanErrorMessage) <> "" Then
                             Exit Do
