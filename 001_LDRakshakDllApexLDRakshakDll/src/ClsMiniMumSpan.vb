@@ -296,11 +296,11 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
                 StrPositionsXml += String.Format(ControlChars.CrLf + "<Prtfl>{0}</Prtfl>", PfID)
                 StrPositionsXml += String.Format(ControlChars.CrLf + "<Exch>{0}</Exch>", Trim(ExchCode))
                 StrPositionsXml += ControlChars.CrLf + "</PosData>"
-                Dim StrFrPath3 As String = String.Empty
-                StrFrPath3 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
+                Dim StrParameterString3 As String = String.Empty
+                StrParameterString3 = String.Format("{0}|{1}|{2}|{3:yyyyMMdd}|{4}|{5}", _LoginId, _Password, _DataString, _TransactionDate, ExchCode, StrPositionsXml)
 
                 Dim th3 As New System.Threading.Thread(AddressOf SpanRiskFiles) With {.Name = "MinimumSpan"}
-                th3.Start(StrFrPath3)
+                th3.Start(StrParameterString3)
                 Do Until (th3.ThreadState = Threading.ThreadState.Stopped) Or (th3.ThreadState = Threading.ThreadState.Aborted)
                     If Trim(SpanErrorMessage) <> "" Then
                         Exit Do
