@@ -339,20 +339,20 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
     ''' to ListResFiles depend on the exchange code and on the entire-expiry choice.
     ''' </summary>
     Private Sub GetNetOpenValue()
-        Dim DtRequest As New DataTable
+        Dim DtNetOpen As New DataTable
         Dim ds As DataSet, DsNetOpen As DataSet, DsNetOpen2 As DataSet
         Try
             If Trim(_ExchCode) <> "X" Then
                 If _EntireExpiry = True Then
                     ds = ListResFiles(True, True, True)
-                    DtRequest = ds.Tables("NetOpen")
+                    DtNetOpen = ds.Tables("NetOpen")
                 Else
                     DsNetOpen = ListResFiles(True, True, False)
-                    DtRequest = DsNetOpen.Tables("NetOpen")
+                    DtNetOpen = DsNetOpen.Tables("NetOpen")
                 End If
             Else
                 DsNetOpen2 = ListResFiles(False, False, True)
-                DtRequest = DsNetOpen2.Tables("NetOpen")
+                DtNetOpen = DsNetOpen2.Tables("NetOpen")
             End If
 
             ' A fresh table is created so that columns and rows from an earlier call do not
@@ -375,7 +375,7 @@ Public NotInheritable Class ClsMiniMumSpan : Inherits SpanCalculate
             ' Expressions are set only after Merge. They name columns such as NetQty and
             ' LotSize that exist only once the merged table brings them in. A column that
             ' already has an expression cannot take merged values.
-            lastResult.Merge(DtRequest)
+            lastResult.Merge(DtNetOpen)
             ' Every row reports INR whatever the source holds.
             lastResult.Columns("CCY").Expression = "'INR'"
             lastResult.Columns("Expiry2").Expression = "IsNull(NetQty2, 0)"
