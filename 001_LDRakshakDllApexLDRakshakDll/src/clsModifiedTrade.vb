@@ -19,7 +19,7 @@ Public NotInheritable Class clsModifiedTrade
 #End Region
 
     Function ModifiedTrade(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As DateTime, ByVal Exchange As String, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
-        Dim sColumn As String = String.Empty
+        Dim sQuery As String = String.Empty
         Try
             msLoginID = LoginId
             msPassword = Password
@@ -37,55 +37,55 @@ Public NotInheritable Class clsModifiedTrade
             End If
             ' The request is built by appending fields in a fixed order, so reordering these lines
             ' changes the request sent.
-            sColumn = ""
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Action_Flag_H)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Auth_Status_H)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Tran_Id_H)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Tran_Id_Type_H)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.IDTAG)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.IDREF)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Id_Ref_Type)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Dp_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Dpc_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Client_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Nse_Mem_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Clientbo_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Secb_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Ref_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Dis_Qty)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Con_Fir_Ref1)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Scheme_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Pmt_Mode)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Pmt_Bankcode)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Pmt_Drawnon)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Pmt_Date)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Pmt_Refno)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Tran_Id_D)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Cm_Id_Branch)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Sys_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Prg_Dt)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Prg_Id)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Oth_1)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Oth_2)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Oth_3)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Oth_4)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Oth_5)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Oth_6)
-            sColumn = String.Concat(sColumn, MasterBseModifiedTradeColunm.Filler)
-            sColumn = String.Concat(sColumn, "")
-            sColumn = String.Concat(sColumn, "")
-            sColumn = String.Concat(sColumn, "")
-            sColumn = String.Concat(sColumn, "")
-            sColumn = String.Concat(sColumn, "", String.Format("{0:" & Util.GetDateFormatString & "}", mxd_TransactionDate), "")
-            sColumn = String.Concat(sColumn, ServerAddress)
+            sQuery = ""
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Action_Flag_H)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Auth_Status_H)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Tran_Id_H)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Tran_Id_Type_H)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.IDTAG)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.IDREF)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Id_Ref_Type)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Dp_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Dpc_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Client_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Nse_Mem_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Clientbo_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Secb_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Ref_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Dis_Qty)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Con_Fir_Ref1)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Scheme_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Pmt_Mode)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Pmt_Bankcode)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Pmt_Drawnon)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Pmt_Date)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Pmt_Refno)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Tran_Id_D)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Cm_Id_Branch)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Sys_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Prg_Dt)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Prg_Id)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Oth_1)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Oth_2)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Oth_3)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Oth_4)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Oth_5)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Oth_6)
+            sQuery = String.Concat(sQuery, MasterBseModifiedTradeColunm.Filler)
+            sQuery = String.Concat(sQuery, "")
+            sQuery = String.Concat(sQuery, "")
+            sQuery = String.Concat(sQuery, "")
+            sQuery = String.Concat(sQuery, "")
+            sQuery = String.Concat(sQuery, "", String.Format("{0:" & Util.GetDateFormatString & "}", mxd_TransactionDate), "")
+            sQuery = String.Concat(sQuery, ServerAddress)
             ' Client id and exchange are appended only when non-blank; blank values leave their
             ' part out entirely.
-            If Trim(ClientId) <> "" Then sColumn = String.Concat(sColumn, Replace(ClientId, "", ""))
-            If Trim(Exchange) <> "" Then sColumn = String.Concat(sColumn, "", Trim(Exchange), "")
-            sColumn = String.Concat(sColumn, Replace(AccessToken, "", ""))
+            If Trim(ClientId) <> "" Then sQuery = String.Concat(sQuery, Replace(ClientId, "", ""))
+            If Trim(Exchange) <> "" Then sQuery = String.Concat(sQuery, "", Trim(Exchange), "")
+            sQuery = String.Concat(sQuery, Replace(AccessToken, "", ""))
             Dim sFileName As String = String.Empty
 
-            Me.mdtBSEModifiedTrade = ModifiedTradeData(Me, sColumn, msLoginID, msPassword, Me.msMasterBSECode, sFileName)
+            Me.mdtBSEModifiedTrade = ModifiedTradeData(Me, sQuery, msLoginID, msPassword, Me.msMasterBSECode, sFileName)
             ' A non-empty sFileName after the call marks a failure. Its text from the second
             ' character on becomes the message.
             If Mid(sFileName, 1, 1) <> "" Then
