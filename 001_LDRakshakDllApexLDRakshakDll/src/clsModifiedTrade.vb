@@ -83,13 +83,13 @@ Public NotInheritable Class clsModifiedTrade
             If Trim(ClientId) <> "" Then sQuery = String.Concat(sQuery, Replace(ClientId, "", ""))
             If Trim(Exchange) <> "" Then sQuery = String.Concat(sQuery, "", Trim(Exchange), "")
             sQuery = String.Concat(sQuery, Replace(AccessToken, "", ""))
-            Dim sFileName As String = String.Empty
+            Dim sErrorMessage As String = String.Empty
 
-            Me.mdtBSEModifiedTrade = ModifiedTradeData(Me, sQuery, msLoginID, msPassword, Me.msMasterBSECode, sFileName)
-            ' A non-empty sFileName after the call marks a failure. Its text from the second
+            Me.mdtBSEModifiedTrade = ModifiedTradeData(Me, sQuery, msLoginID, msPassword, Me.msMasterBSECode, sErrorMessage)
+            ' A non-empty sErrorMessage after the call marks a failure. Its text from the second
             ' character on becomes the message.
-            If Mid(sFileName, 1, 1) <> "" Then
-                ModifiedTradeErrorMessage = String.Concat("", Mid(sFileName, 2))
+            If Mid(sErrorMessage, 1, 1) <> "" Then
+                ModifiedTradeErrorMessage = String.Concat("", Mid(sErrorMessage, 2))
                 Return New DataTable
             End If
 
