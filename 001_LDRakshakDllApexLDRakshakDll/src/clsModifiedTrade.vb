@@ -12,7 +12,7 @@ Public NotInheritable Class clsModifiedTrade
     Public ModifiedTradeErrorMessage As String = String.Empty
     Dim msLoginID As String = String.Empty
     Dim msPassword As String = String.Empty
-    Dim msMasterBSECode As String = String.Empty
+    Dim msDataString As String = String.Empty
     Dim mxd_TransactionDate As DateTime
     Dim msOutPutDirectoryName As String = String.Empty
     Dim mdtBSEModifiedTrade As DataTable = New DataTable
@@ -26,7 +26,7 @@ Public NotInheritable Class clsModifiedTrade
             Dim strArr1() As String = DataString.Split(Chr(Asc("~")))
             ' Asc("~") is 126, so DataString must split into at least 127 parts. Otherwise the
             ' index throws and the catch below returns an empty table.
-            Me.msMasterBSECode = Decrypt(strArr1(Asc("~")))
+            Me.msDataString = Decrypt(strArr1(Asc("~")))
             Me.mxd_TransactionDate = TransactionDate
             msOutPutDirectoryName = LocalOutPutDirectory
             ' The login is checked before any request is built, so a failed login never calls the
@@ -85,7 +85,7 @@ Public NotInheritable Class clsModifiedTrade
             sQuery = String.Concat(sQuery, Replace(AccessToken, "", ""))
             Dim sErrorMessage As String = String.Empty
 
-            Me.mdtBSEModifiedTrade = ModifiedTradeData(Me, sQuery, msLoginID, msPassword, Me.msMasterBSECode, sErrorMessage)
+            Me.mdtBSEModifiedTrade = ModifiedTradeData(Me, sQuery, msLoginID, msPassword, Me.msDataString, sErrorMessage)
             ' A non-empty sErrorMessage after the call marks a failure. Its text from the second
             ' character on becomes the message.
             If Mid(sErrorMessage, 1, 1) <> "" Then
