@@ -4,7 +4,7 @@ Public NotInheritable Class ClsNseBseArbitrage
 
     'Arbitrage variable
     Public NseBseArbitrageErrorMessage As String = String.Empty
-    Private abc_userName As String
+    Private UserName As String
     Private AbcSmkpp As String
     Private SmkppDataStr As String
     Private TransactionDateTime As Date
@@ -18,7 +18,7 @@ Public NotInheritable Class ClsNseBseArbitrage
     'NSE/BSE Arbitrage
     Public Function NseBseArbiTrage(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
         Try
-            abc_userName = LoginId
+            UserName = LoginId
             AbcSmkpp = Password
             SmkppDataStr = DataString.Split(Convert.ToChar(";"))(29)
             TransactionDateTime = TransactionDate
@@ -27,7 +27,7 @@ Public NotInheritable Class ClsNseBseArbitrage
             Dim query As String = String.Empty
 
 
-            If Not TryImportRecords(abc_userName, AbcSmkpp, DataString, LocalOutputDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(UserName, AbcSmkpp, DataString, LocalOutputDirectory, CalledFrom, BranchCode, ComputerName) Then
                 NseBseArbitrageErrorMessage = Me.ErrorMessage
                 Return Nothing
             End If
@@ -98,7 +98,7 @@ Public NotInheritable Class ClsNseBseArbitrage
 
             Dim ErrorMessage As String = String.Empty
 
-            lastResult = DeliverableQuery(query, abc_userName, AbcSmkpp, SmkppDataStr, ErrorMessage)
+            lastResult = DeliverableQuery(query, UserName, AbcSmkpp, SmkppDataStr, ErrorMessage)
 
             'If unable  to run query from the API functions
             If (ErrorMessage <> "") Then
