@@ -5,7 +5,7 @@ Public NotInheritable Class ClsNseBseArbitrage
     'Arbitrage variable
     Public NseBseArbitrageErrorMessage As String = String.Empty
     Private UserName As String
-    Private AbcSmkpp As String
+    Private UserPassword As String
     Private SmkppDataStr As String
     Private TransactionDateTime As Date
 
@@ -19,7 +19,7 @@ Public NotInheritable Class ClsNseBseArbitrage
     Public Function NseBseArbiTrage(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
         Try
             UserName = LoginId
-            AbcSmkpp = Password
+            UserPassword = Password
             SmkppDataStr = DataString.Split(Convert.ToChar(";"))(29)
             TransactionDateTime = TransactionDate
             LocalOutputDirectory = LocalOutPutDirectory
@@ -27,7 +27,7 @@ Public NotInheritable Class ClsNseBseArbitrage
             Dim query As String = String.Empty
 
 
-            If Not TryImportRecords(UserName, AbcSmkpp, DataString, LocalOutputDirectory, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(UserName, UserPassword, DataString, LocalOutputDirectory, CalledFrom, BranchCode, ComputerName) Then
                 NseBseArbitrageErrorMessage = Me.ErrorMessage
                 Return Nothing
             End If
@@ -98,7 +98,7 @@ Public NotInheritable Class ClsNseBseArbitrage
 
             Dim ErrorMessage As String = String.Empty
 
-            lastResult = DeliverableQuery(query, UserName, AbcSmkpp, SmkppDataStr, ErrorMessage)
+            lastResult = DeliverableQuery(query, UserName, UserPassword, SmkppDataStr, ErrorMessage)
 
             'If unable  to run query from the API functions
             If (ErrorMessage <> "") Then
