@@ -35,7 +35,7 @@ Public Class ClsOmneSysLimitHistory
                 OmniSysLImitHistErrorMessage = ErrorMessage
                 Return Nothing
             End If
-            Dim ThreadResult = String.Empty
+            Dim ThreadParameter = String.Empty
             Dim str As String = ""
             ' ParameterizedThreadStart passes a single object, so the values are packed into
             ' one string.
@@ -44,11 +44,11 @@ Public Class ClsOmneSysLimitHistory
             parameters(1) = Me.Password
             parameters(2) = ServiceUrl
             parameters(3) = CDate(Me.TransactionDate)
-            ThreadResult = String.Format(str, parameters)
+            ThreadParameter = String.Format(str, parameters)
             Dim ThreadVar As ParameterizedThreadStart = New ParameterizedThreadStart(AddressOf GetOmneSysLimitHistDetails)
             Dim Thread As Thread = New Thread(ThreadVar)
             Thread.Name = ""
-            Thread.Start(ThreadResult)
+            Thread.Start(ThreadParameter)
             ' Polls once a second. Setting an error message ends the wait early.
             Do Until Thread.ThreadState = 8 Or Thread.ThreadState = 68 Or Not Thread.IsAlive
                 If (Trim(OmniSysLImitHistErrorMessage) <> "") = True Then Exit Do
