@@ -71,9 +71,9 @@ Public Class ClsOmneSysLimitHistory
     ''' Runs on the worker thread. It reports back only through lastResult and
     ''' OmniSysLImitHistErrorMessage.
     ''' </summary>
-    Private Sub GetOmneSysLimitHistDetails(ByVal [Object] As String)
+    Private Sub GetOmneSysLimitHistDetails(ByVal ParameterString As String)
         Try
-            Dim strArrSplitString() As String = Split([Object], "")
+            Dim strArrSplitString() As String = Split(ParameterString, "")
             Dim strSoapXMLString As String = String.Empty
             strSoapXMLString = ""
             strSoapXMLString = strSoapXMLString & ""
