@@ -43,7 +43,7 @@ Public Class ClsOmneSysLimitHistory
             parameters(0) = Me.LoginId
             parameters(1) = Me.Password
             parameters(2) = ServiceUrl
-            parameters(3) = CDate(Me.TransactionDate)
+            parameters(3) = Me.TransactionDate
             ThreadParameter = String.Format(str, parameters)
             Dim ThreadVar As ParameterizedThreadStart = New ParameterizedThreadStart(AddressOf GetOmneSysLimitHistDetails)
             Dim Thread As Thread = New Thread(ThreadVar)
