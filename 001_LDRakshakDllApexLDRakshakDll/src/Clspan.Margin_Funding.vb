@@ -81,9 +81,9 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
     ''' decimal columns. Exceptions are caught here and reach MarginFunding only as LastError2.
     ''' </summary>
     Private Sub MarginFundingImport()
-        Dim strField As String
+        Dim strQuery As String
         Dim strCommand As String = String.Empty
-        strField = String.Empty
+        strQuery = String.Empty
         LastError2 = ""
         Dim daImport As Object
         Dim dcColumn As DataColumn
@@ -93,232 +93,232 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
             ' one.
             lastResult = New DataTable
             strCommand = String.Format("iudjb|hRus>>$Stu$uwKbbba*", DB_NAME, LoginId, Password)
-            daImport = New SqlDataAdapter(strField, strCommand)
-            strField = ""
-            strField = strField & " SELECT "
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
+            daImport = New SqlDataAdapter(strQuery, strCommand)
+            strQuery = ""
+            strQuery = strQuery & " SELECT "
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
 
             ' Every segment If block below uses the same order: both flags, then capital only,
             ' then everything else. Commodity-only and neither-flag runs both take the last
             ' branch. Keep all the blocks in step when changing one.
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & " WHERE$0$=$0$AND$LTRIM$(RTRIM$(ISNULL$(B.SEGMENT_INDICATOR,$''))){$MATCH_LIKE$'C'$}*"
+                strQuery = strQuery & " WHERE$0$=$0$AND$LTRIM$(RTRIM$(ISNULL$(B.SEGMENT_INDICATOR,$''))){$MATCH_LIKE$'C'$}*"
             ElseIf IsCapitalMarket = True Then
-                strField = strField & " WHERE$0$=$0$AND$LTRIM$(RTRIM$(ISNULL$(B.SEGMENT_INDICATOR,$''))){$IN$$DecryptData('y5f5a5~28f85f8f155a4kdjb8')$*("
+                strQuery = strQuery & " WHERE$0$=$0$AND$LTRIM$(RTRIM$(ISNULL$(B.SEGMENT_INDICATOR,$''))){$IN$$DecryptData('y5f5a5~28f85f8f155a4kdjb8')$*("
             Else
-                strField = strField & " WHERE$0$=$0$AND$LTRIM$(RTRIM$(ISNULL$(B.SEGMENT_INDICATOR,$''))){$MATCH_LIKE$'@'$}*"
+                strQuery = strQuery & " WHERE$0$=$0$AND$LTRIM$(RTRIM$(ISNULL$(B.SEGMENT_INDICATOR,$''))){$MATCH_LIKE$'@'$}*"
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
-            strField = strField & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
-            strField = strField & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
             If (IsCapitalMarket = True And IsCommodityMarket = True) Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             ElseIf IsCapitalMarket = True Then
-                strField = strField & ""
+                strQuery = strQuery & ""
             Else
-                strField = strField & ""
+                strQuery = strQuery & ""
             End If
 
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & String.Format("", ResponseData)
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & String.Format("", ResponseData)
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & String.Format("", ResponseData)
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & String.Format("", ResponseData)
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & Replace(ClientId, "", "")
-            strField = strField & ""
-            strField = strField & ""
-            strField = strField & Replace(ServerAddress, "", "")
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & String.Format("", ResponseData)
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & String.Format("", ResponseData)
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & String.Format("", ResponseData)
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & String.Format("", ResponseData)
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & Replace(ClientId, "", "")
+            strQuery = strQuery & ""
+            strQuery = strQuery & ""
+            strQuery = strQuery & Replace(ServerAddress, "", "")
             ' This clause is appended only when OnlyTraded was passed as True. It follows the
             ' server-address text appended just above.
-            If IsOnlyTraded = True Then strField = strField & " WHERE$LTRIM$(RTRIM$(ISNULL$(B.ACCOUNT_CODE$,$''))){$MATCH_LIKE$''$}*"
+            If IsOnlyTraded = True Then strQuery = strQuery & " WHERE$LTRIM$(RTRIM$(ISNULL$(B.ACCOUNT_CODE$,$''))){$MATCH_LIKE$''$}*"
 
             ' A blank status adds no filter. Only "ACTIVE" and "INACTIVE" (any letter case) add a
             ' clause, and any other value adds nothing. The inner comparisons do not trim, so "
@@ -326,16 +326,16 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
             ' throws here and ends up in LastError2.
             If Not ClientStatus.Trim.ToUpper = "" Then
                 If ClientStatus.ToUpper = "ACTIVE" Then
-                    strField = strField & " AND$0$<>$0"
+                    strQuery = strQuery & " AND$0$<>$0"
                 ElseIf ClientStatus.ToUpper = "INACTIVE" Then
-                    strField = strField & " AND$0$<>$0"
+                    strQuery = strQuery & " AND$0$<>$0"
                 End If
             End If
 
             ' daImport is declared as Object, so Fill is late-bound. The adapter is built from a
             ' command text and a connection string, so it creates its own connection. Fill opens
             ' that connection and closes it again.
-            daImport = New SqlDataAdapter(strField, strCommand)
+            daImport = New SqlDataAdapter(strQuery, strCommand)
             daImport.Fill(lastResult)
 
             ' Columns added after Fill do not come from the query. Every row gets 0 unless it is
@@ -345,8 +345,8 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
 
             ' This second result goes into its own table and is not merged into lastResult.
             dtImportData = New DataTable
-            strField = ""
-            daImport = New SqlDataAdapter(strField, strCommand)
+            strQuery = ""
+            daImport = New SqlDataAdapter(strQuery, strCommand)
             daImport.Fill(dtImportData)
 
             ' The decimal columns are appended in this order. Code that reads them by position
