@@ -82,7 +82,7 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
     ''' </summary>
     Private Sub MarginFundingImport()
         Dim strQuery As String
-        Dim strCommand As String = String.Empty
+        Dim strConnection As String = String.Empty
         strQuery = String.Empty
         LastError2 = ""
         Dim daImport As Object
@@ -92,8 +92,8 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
             ' A fresh table on every call keeps rows from an earlier run from mixing into this
             ' one.
             lastResult = New DataTable
-            strCommand = String.Format("iudjb|hRus>>$Stu$uwKbbba*", DB_NAME, LoginId, Password)
-            daImport = New SqlDataAdapter(strQuery, strCommand)
+            strConnection = String.Format("iudjb|hRus>>$Stu$uwKbbba*", DB_NAME, LoginId, Password)
+            daImport = New SqlDataAdapter(strQuery, strConnection)
             strQuery = ""
             strQuery = strQuery & " SELECT "
             strQuery = strQuery & ""
@@ -335,7 +335,7 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
             ' daImport is declared as Object, so Fill is late-bound. The adapter is built from a
             ' command text and a connection string, so it creates its own connection. Fill opens
             ' that connection and closes it again.
-            daImport = New SqlDataAdapter(strQuery, strCommand)
+            daImport = New SqlDataAdapter(strQuery, strConnection)
             daImport.Fill(lastResult)
 
             ' Columns added after Fill do not come from the query. Every row gets 0 unless it is
@@ -346,7 +346,7 @@ Public NotInheritable Class ClsMarginFundingRiskMonitoring
             ' This second result goes into its own table and is not merged into lastResult.
             dtImportData = New DataTable
             strQuery = ""
-            daImport = New SqlDataAdapter(strQuery, strCommand)
+            daImport = New SqlDataAdapter(strQuery, strConnection)
             daImport.Fill(dtImportData)
 
             ' The decimal columns are appended in this order. Code that reads them by position
