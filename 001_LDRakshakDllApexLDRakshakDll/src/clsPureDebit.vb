@@ -6,7 +6,7 @@ Public NotInheritable Class clsPureDebit
     Private Password As String
     Private DTS As String
     Private TDT As Date
-    Dim cpd As String = String.Empty
+    Dim OutputDirectory As String = String.Empty
     Private dtp As New DataTable
 
 
@@ -16,10 +16,10 @@ Public NotInheritable Class clsPureDebit
             Me.Password = Password
             Me.DTS = DataString.Decrypt(ApplicationSpecificSymmetricKey)
             Me.TDT = TransactionDate
-            cpd = LocalOutPutDirectory
+            OutputDirectory = LocalOutPutDirectory
             Dim sql As String = String.Empty
 
-            If Not TryImportRecords(LID, Password, DataString, cpd, CalledFrom, BranchCode, ComputerName) Then
+            If Not TryImportRecords(LID, Password, DataString, OutputDirectory, CalledFrom, BranchCode, ComputerName) Then
                 PureDebitErrorMessage = Me.GetStringProperty
                 Return DataTable_Empty
             End If
