@@ -7,7 +7,7 @@ Public NotInheritable Class clsPureDebit
     Private DTS As String
     Private TDT As Date
     Dim OutputDirectory As String = String.Empty
-    Private dtp As New DataTable
+    Private lastResult As New DataTable
 
 
     Public Function Puredebit(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String) As DataTable
@@ -67,13 +67,13 @@ Public NotInheritable Class clsPureDebit
             sql = sql + "SELECT * from Session  " + ControlChars.CrLf
             sql = sql + "Select * from Acknowledgement Where AckDate BETWEEN '" + TransactionDate.ToString(DateTimeFormat) + " 00:00:00' AND '" + TransactionDate.ToString(DateTimeFormat) + " 23:59:59' AND BranchCode='" + safeBranchCode + "' " + ControlChars.CrLf
             Dim strValue As String = String.Empty
-            dtp = GetCustomData(sql, Me.LID, Me.Password, DTS, strValue)
+            lastResult = GetCustomData(sql, Me.LID, Me.Password, DTS, strValue)
             If Not strValue.xSplit(",", 0).ToBoolean Then
                 PureDebitErrorMessage = strValue.xSplit(",", 1)
                 Return DataTable_Empty
             End If
             PureDebitErrorMessage = String.Empty
-            Return dtp
+            Return lastResult
         Catch ex As Exception
             PureDebitErrorMessage = ex.xMessage(Me)
             Return DataTable_Empty
