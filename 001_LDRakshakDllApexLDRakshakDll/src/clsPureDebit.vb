@@ -66,10 +66,10 @@ Public NotInheritable Class clsPureDebit
             sql = sql + "Select * from CashBox  " + ControlChars.CrLf
             sql = sql + "SELECT * from Session  " + ControlChars.CrLf
             sql = sql + "Select * from Acknowledgement Where AckDate BETWEEN '" + TransactionDate.ToString(DateTimeFormat) + " 00:00:00' AND '" + TransactionDate.ToString(DateTimeFormat) + " 23:59:59' AND BranchCode='" + safeBranchCode + "' " + ControlChars.CrLf
-            Dim strValue As String = String.Empty
-            lastResult = GetCustomData(sql, Me.LID, Me.Password, DTS, strValue)
-            If Not strValue.xSplit(",", 0).ToBoolean Then
-                PureDebitErrorMessage = strValue.xSplit(",", 1)
+            Dim QueryStatus As String = String.Empty
+            lastResult = GetCustomData(sql, Me.LID, Me.Password, DTS, QueryStatus)
+            If Not QueryStatus.xSplit(",", 0).ToBoolean Then
+                PureDebitErrorMessage = QueryStatus.xSplit(",", 1)
                 Return DataTable_Empty
             End If
             PureDebitErrorMessage = String.Empty
