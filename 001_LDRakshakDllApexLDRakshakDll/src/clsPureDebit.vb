@@ -20,7 +20,7 @@ Public NotInheritable Class clsPureDebit
             Dim sql As String = String.Empty
 
             If Not TryImportRecords(LID, Password, DataString, OutputDirectory, CalledFrom, BranchCode, ComputerName) Then
-                PureDebitErrorMessage = Me.GetStringProperty
+                PureDebitErrorMessage = Me.ImportErrorMessage
                 Return DataTable_Empty
             End If
             Dim safeLoginId As String = Replace(LID, "'", "''")
@@ -81,7 +81,7 @@ Public NotInheritable Class clsPureDebit
     End Function
 
     ''' <summary>The message the import step left (its ErrorMessage).</summary>
-    Private Function GetStringProperty() As String
+    Private Function ImportErrorMessage() As String
         Return ErrorMessage
     End Function
 
