@@ -43,13 +43,13 @@ Partial Public NotInheritable Class clsRiskMonitoringSummary
 
             RiskMonitoringZoom = New DataTable
             Dim Query As String = String.Empty
-            Dim Query1 As String = String.Empty
+            Dim Dates As String = String.Empty
 
             ' Here the dates use default Date-to-string conversion, unlike the fixed dd-MMM-yyyy
-            ' format in Query1.
+            ' format in Dates.
             Query = _loginId & "|" & _password & "|" & _decryptedData & "|" & _transactionDate & "|" & _clientCode & ";"
-            Query1 = ""
-            Query1 = _transactionDate.ToString("dd-MMM-yyyy") & "|" & _previousDate.ToString("dd-MMM-yyyy")
+            Dates = ""
+            Dates = _transactionDate.ToString("dd-MMM-yyyy") & "|" & _previousDate.ToString("dd-MMM-yyyy")
 
             Dim XSpanSetTmp As New Thread(AddressOf ApplyRiskLevel)
             Dim SpanSetTmp As New Thread(AddressOf ApplyRiskScore)
@@ -60,7 +60,7 @@ Partial Public NotInheritable Class clsRiskMonitoringSummary
             SpanSetTmpW.Name = "SpanSetTmpW"
 
             XSpanSetTmp.Start(Query)
-            SpanSetTmp.Start(Query1)
+            SpanSetTmp.Start(Dates)
             SpanSetTmpW.Start(String.Format("{0}|{1}|{2}|{3}", _loginId, _password, _decryptedData, _transactionDate))
 
             While True
