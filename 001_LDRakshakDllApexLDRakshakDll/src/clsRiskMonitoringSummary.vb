@@ -42,12 +42,12 @@ Partial Public NotInheritable Class clsRiskMonitoringSummary
             End If
 
             RiskMonitoringZoom = New DataTable
-            Dim Query As String = String.Empty
+            Dim ParameterString As String = String.Empty
             Dim Dates As String = String.Empty
 
             ' Here the dates use default Date-to-string conversion, unlike the fixed dd-MMM-yyyy
             ' format in Dates.
-            Query = _loginId & "|" & _password & "|" & _decryptedData & "|" & _transactionDate & "|" & _clientCode & ";"
+            ParameterString = _loginId & "|" & _password & "|" & _decryptedData & "|" & _transactionDate & "|" & _clientCode & ";"
             Dates = ""
             Dates = _transactionDate.ToString("dd-MMM-yyyy") & "|" & _previousDate.ToString("dd-MMM-yyyy")
 
@@ -59,7 +59,7 @@ Partial Public NotInheritable Class clsRiskMonitoringSummary
             SpanSetTmp.Name = "SpanSetTmp"
             SpanSetTmpW.Name = "SpanSetTmpW"
 
-            XSpanSetTmp.Start(Query)
+            XSpanSetTmp.Start(ParameterString)
             SpanSetTmp.Start(Dates)
             SpanSetTmpW.Start(String.Format("{0}|{1}|{2}|{3}", _loginId, _password, _decryptedData, _transactionDate))
 
