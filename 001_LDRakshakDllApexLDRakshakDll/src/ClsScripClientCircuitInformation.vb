@@ -132,10 +132,10 @@ Partial Public Class ClsScripClientCircuitInformation
             If Check Then
                 StrSql = String.Concat(StrSql, "AND CM.NUM_DATA34 IS NULL ")
             End If
-            Dim FileDirectoryPath As String = String.Empty
-            lastResult = GetDataTable(StrSql, LoginId, Password, _DataString, FileDirectoryPath)
-            If Mid(FileDirectoryPath, 1, 2) <> SOK Then
-                ScripClientCircuitInformationErrorMessage = FileDirectoryPath
+            Dim QueryErrorMessage As String = String.Empty
+            lastResult = GetDataTable(StrSql, LoginId, Password, _DataString, QueryErrorMessage)
+            If Mid(QueryErrorMessage, 1, 2) <> SOK Then
+                ScripClientCircuitInformationErrorMessage = QueryErrorMessage
                 Exit Sub
             End If
         Catch ex As Exception
