@@ -30,12 +30,12 @@ Partial Public Class ClsScripClientCircuitInformation
             ScripClientCircuitInformationErrorMessage = SpanErrorMessage
             Return Nothing
         End If
-        Dim FinalstrSQL As String = String.Empty
+        Dim ParameterString As String = String.Empty
         Dim StrSql As String() = {Me.LoginId, "', '", Me.Password, "', '", _DataString, "', '",
                                   CStr(_TransactionDate), "', '",
                                   _ClientCode, "'"}
 
-        FinalstrSQL = String.Concat(StrSql)
+        ParameterString = String.Concat(StrSql)
         ClientWiseSpanDataTable = New DataTable
         ScripClientCircuitInformationErrorMessage = String.Empty
 
@@ -44,7 +44,7 @@ Partial Public Class ClsScripClientCircuitInformation
         newthread.Name = "ScripClientCircuitInformationThread"
         newthreadClientWiseSPAN.Name = "ClientWiseSpanThread"
         newthread.Start(Check)
-        newthreadClientWiseSPAN.Start(FinalstrSQL)
+        newthreadClientWiseSPAN.Start(ParameterString)
         While True
             If newthreadClientWiseSPAN.ThreadState = ThreadState.Stopped And newthread.ThreadState = ThreadState.Stopped Then
                 Exit While
