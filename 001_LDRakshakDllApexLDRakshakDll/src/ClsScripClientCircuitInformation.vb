@@ -31,11 +31,11 @@ Partial Public Class ClsScripClientCircuitInformation
             Return Nothing
         End If
         Dim ParameterString As String = String.Empty
-        Dim StrSql As String() = {Me.LoginId, "', '", Me.Password, "', '", _DataString, "', '",
+        Dim ParameterParts As String() = {Me.LoginId, "', '", Me.Password, "', '", _DataString, "', '",
                                   CStr(_TransactionDate), "', '",
                                   _ClientCode, "'"}
 
-        ParameterString = String.Concat(StrSql)
+        ParameterString = String.Concat(ParameterParts)
         ClientWiseSpanDataTable = New DataTable
         ScripClientCircuitInformationErrorMessage = String.Empty
 
