@@ -62,8 +62,7 @@ Partial Public Class ClsScripClientCircuitInformation
             Return Nothing
         Else
             Dim Parameter1 As String = ClientId.Replace("<x1>", "").Replace("<x2>", "").Replace("<x3>", "<x4>")
-            Dim MainKey As String = Parameter1
-            Dim StrArryScripClientCircuitInputDataString() As String = MainKey.Split(ChrW(253))
+            Dim StrArryScripClientCircuitInputDataString() As String = Parameter1.Split(ChrW(253))
             For Ctr As Integer = 0 To StrArryScripClientCircuitInputDataString.Length - 1
 
                 Dim CurrString As String = Trim(StrArryScripClientCircuitInputDataString(Ctr))
