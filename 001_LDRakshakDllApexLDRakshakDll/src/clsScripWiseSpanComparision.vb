@@ -41,24 +41,24 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             Dim ZoomTable As New DataTable
 
             'as on current date 
-            Dim ResultFilePath As String = String.Format(QryNormal, _loginId, _password, _processedData, _currentDate)
+            Dim QryAsOnSpan As String = String.Format(QryNormal, _loginId, _password, _processedData, _currentDate)
             If _entireExchange Then
                 'as on comparison date
                 Result = String.Format(My.Resources.ScripwiseSpanCalculate, _loginId, _password, _processedData, ComparisonDate)
-                ResultFilePath = ResultFilePath & " UNION " & Result
+                QryAsOnSpan = QryAsOnSpan & " UNION " & Result
 
             Else
                 Dim QryExchange As String = My.Resources.ScripwiseSpanExchange
                 Result = String.Format(QryExchange, _loginId, _password, _processedData, ComparisonDate, Exchange)
-                ResultFilePath = ResultFilePath & Exchange & " UNION " & Result
+                QryAsOnSpan = QryAsOnSpan & Exchange & " UNION " & Result
             End If
 
-            ResultFilePath &= vbCrLf & "    ORDER BY Scriptname ,exchange,instType,Symbol	 "
+            QryAsOnSpan &= vbCrLf & "    ORDER BY Scriptname ,exchange,instType,Symbol	 "
 
             Dim StockSearchThread As Thread = New Thread(AddressOf AsOnSpan)
             StockSearchThread.Name = "ThreadAsOnSpan"
             Dim ResultLocal = CType(StockSearchThread, Thread)
-            ResultLocal.Start(ResultFilePath)
+            ResultLocal.Start(QryAsOnSpan)
 
 
             Dim StockSearchThreadComp As Thread = New Thread(AddressOf NextSpan)
