@@ -37,20 +37,20 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             End If
 
             Dim QryNormal As String = My.Resources.ScripwiseSpanCalculate
-            Dim Result As String = String.Empty
+            Dim QryComparison As String = String.Empty
             Dim ZoomTable As New DataTable
 
             'as on current date 
             Dim QryAsOnSpan As String = String.Format(QryNormal, _loginId, _password, _processedData, _currentDate)
             If _entireExchange Then
                 'as on comparison date
-                Result = String.Format(My.Resources.ScripwiseSpanCalculate, _loginId, _password, _processedData, ComparisonDate)
-                QryAsOnSpan = QryAsOnSpan & " UNION " & Result
+                QryComparison = String.Format(My.Resources.ScripwiseSpanCalculate, _loginId, _password, _processedData, ComparisonDate)
+                QryAsOnSpan = QryAsOnSpan & " UNION " & QryComparison
 
             Else
                 Dim QryExchange As String = My.Resources.ScripwiseSpanExchange
-                Result = String.Format(QryExchange, _loginId, _password, _processedData, ComparisonDate, Exchange)
-                QryAsOnSpan = QryAsOnSpan & Exchange & " UNION " & Result
+                QryComparison = String.Format(QryExchange, _loginId, _password, _processedData, ComparisonDate, Exchange)
+                QryAsOnSpan = QryAsOnSpan & Exchange & " UNION " & QryComparison
             End If
 
             QryAsOnSpan &= vbCrLf & "    ORDER BY Scriptname ,exchange,instType,Symbol	 "
@@ -69,7 +69,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             Dim StockSearchThreadMtmFomCom As Thread = New Thread(AddressOf ForwardThirdSpanValue)
             StockSearchThreadMtmFomCom.Name = "ThreadFOMCom"
             Dim ThreadFOMCom = CType(StockSearchThreadMtmFomCom, Thread)
-            ThreadFOMCom.Start(Result)
+            ThreadFOMCom.Start(QryComparison)
 
             Dim StockSearchThreadMtmFom As Thread = New Thread(AddressOf ForwardFourthSpanValue)
             StockSearchThreadMtmFom.Name = "ThreadFOM"
