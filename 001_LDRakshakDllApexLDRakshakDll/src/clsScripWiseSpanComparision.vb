@@ -57,8 +57,8 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
 
             Dim StockSearchThread As Thread = New Thread(AddressOf AsOnSpan)
             StockSearchThread.Name = "ThreadAsOnSpan"
-            Dim ResultLocal = CType(StockSearchThread, Thread)
-            ResultLocal.Start(QryAsOnSpan)
+            Dim ThreadAsOnSpan = CType(StockSearchThread, Thread)
+            ThreadAsOnSpan.Start(QryAsOnSpan)
 
 
             Dim StockSearchThreadComp As Thread = New Thread(AddressOf NextSpan)
@@ -76,7 +76,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             Dim ThreadFOM = CType(StockSearchThreadMtmFom, Thread)
             ThreadFOM.Start(String.Format(My.Resources.ScripwiseSpanFom, _loginId, _password, _processedData, CurrentDate))
 
-            While (ResultLocal.ThreadState = ThreadState.Running Or ResultLocal.ThreadState = ThreadState.Suspended) And (ResultLocalComp.ThreadState = ThreadState.Running Or ResultLocalComp.ThreadState = ThreadState.Suspended) And (ThreadFOMCom.ThreadState = ThreadState.Running Or ThreadFOMCom.ThreadState = ThreadState.Suspended) And (ThreadFOM.ThreadState = ThreadState.Running Or ThreadFOM.ThreadState = ThreadState.Suspended)
+            While (ThreadAsOnSpan.ThreadState = ThreadState.Running Or ThreadAsOnSpan.ThreadState = ThreadState.Suspended) And (ResultLocalComp.ThreadState = ThreadState.Running Or ResultLocalComp.ThreadState = ThreadState.Suspended) And (ThreadFOMCom.ThreadState = ThreadState.Running Or ThreadFOMCom.ThreadState = ThreadState.Suspended) And (ThreadFOM.ThreadState = ThreadState.Running Or ThreadFOM.ThreadState = ThreadState.Suspended)
                 If String.Compare(Trim(ScripWiseSpanComparisionErrorMessage), "", True) <> 0 Then
                     Exit While
                 End If
@@ -100,7 +100,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
                 Thread.Sleep(500)
             End While
 
-            ResultLocal.Join()
+            ThreadAsOnSpan.Join()
             ThreadFOMCom.Join()
             ThreadFOM.Join()
             ResultLocalComp.Join()
