@@ -63,8 +63,8 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
 
             Dim StockSearchThreadComp As Thread = New Thread(AddressOf NextSpan)
             StockSearchThreadComp.Name = "ThreadNextSpan"
-            Dim ResultLocalComp = CType(StockSearchThreadComp, Thread)
-            ResultLocalComp.Start(String.Format(My.Resources.ScripwiseSpanFom, _loginId, _password, _processedData, CurrentDate))
+            Dim ThreadNextSpan = CType(StockSearchThreadComp, Thread)
+            ThreadNextSpan.Start(String.Format(My.Resources.ScripwiseSpanFom, _loginId, _password, _processedData, CurrentDate))
 
             Dim StockSearchThreadMtmFomCom As Thread = New Thread(AddressOf ForwardThirdSpanValue)
             StockSearchThreadMtmFomCom.Name = "ThreadFOMCom"
@@ -76,7 +76,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             Dim ThreadFOM = CType(StockSearchThreadMtmFom, Thread)
             ThreadFOM.Start(String.Format(My.Resources.ScripwiseSpanFom, _loginId, _password, _processedData, CurrentDate))
 
-            While (ThreadAsOnSpan.ThreadState = ThreadState.Running Or ThreadAsOnSpan.ThreadState = ThreadState.Suspended) And (ResultLocalComp.ThreadState = ThreadState.Running Or ResultLocalComp.ThreadState = ThreadState.Suspended) And (ThreadFOMCom.ThreadState = ThreadState.Running Or ThreadFOMCom.ThreadState = ThreadState.Suspended) And (ThreadFOM.ThreadState = ThreadState.Running Or ThreadFOM.ThreadState = ThreadState.Suspended)
+            While (ThreadAsOnSpan.ThreadState = ThreadState.Running Or ThreadAsOnSpan.ThreadState = ThreadState.Suspended) And (ThreadNextSpan.ThreadState = ThreadState.Running Or ThreadNextSpan.ThreadState = ThreadState.Suspended) And (ThreadFOMCom.ThreadState = ThreadState.Running Or ThreadFOMCom.ThreadState = ThreadState.Suspended) And (ThreadFOM.ThreadState = ThreadState.Running Or ThreadFOM.ThreadState = ThreadState.Suspended)
                 If String.Compare(Trim(ScripWiseSpanComparisionErrorMessage), "", True) <> 0 Then
                     Exit While
                 End If
@@ -103,7 +103,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             ThreadAsOnSpan.Join()
             ThreadFOMCom.Join()
             ThreadFOM.Join()
-            ResultLocalComp.Join()
+            ThreadNextSpan.Join()
 
             ScripWiseSpanComparisionErrorMessage = String.Concat(ScripWiseSpanComparisionErrorMessage, SpanErrorMessage)
             ScripWiseSpanComparisionErrorMessage = String.Concat(ScripWiseSpanComparisionErrorMessage, PreviousSpanErrorMessage)
