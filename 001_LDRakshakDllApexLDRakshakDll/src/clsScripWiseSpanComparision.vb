@@ -57,23 +57,23 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
 
             Dim StockSearchThread As Thread = New Thread(AddressOf AsOnSpan)
             StockSearchThread.Name = "ThreadAsOnSpan"
-            Dim ThreadAsOnSpan = CType(StockSearchThread, Thread)
+            Dim ThreadAsOnSpan = StockSearchThread
             ThreadAsOnSpan.Start(QryAsOnSpan)
 
 
             Dim StockSearchThreadComp As Thread = New Thread(AddressOf NextSpan)
             StockSearchThreadComp.Name = "ThreadNextSpan"
-            Dim ThreadNextSpan = CType(StockSearchThreadComp, Thread)
+            Dim ThreadNextSpan = StockSearchThreadComp
             ThreadNextSpan.Start(String.Format(My.Resources.ScripwiseSpanFom, _loginId, _password, _processedData, CurrentDate))
 
             Dim StockSearchThreadMtmFomCom As Thread = New Thread(AddressOf ForwardThirdSpanValue)
             StockSearchThreadMtmFomCom.Name = "ThreadFOMCom"
-            Dim ThreadFOMCom = CType(StockSearchThreadMtmFomCom, Thread)
+            Dim ThreadFOMCom = StockSearchThreadMtmFomCom
             ThreadFOMCom.Start(QryComparison)
 
             Dim StockSearchThreadMtmFom As Thread = New Thread(AddressOf ForwardFourthSpanValue)
             StockSearchThreadMtmFom.Name = "ThreadFOM"
-            Dim ThreadFOM = CType(StockSearchThreadMtmFom, Thread)
+            Dim ThreadFOM = StockSearchThreadMtmFom
             ThreadFOM.Start(String.Format(My.Resources.ScripwiseSpanFom, _loginId, _password, _processedData, CurrentDate))
 
             While (ThreadAsOnSpan.ThreadState = ThreadState.Running Or ThreadAsOnSpan.ThreadState = ThreadState.Suspended) And (ThreadNextSpan.ThreadState = ThreadState.Running Or ThreadNextSpan.ThreadState = ThreadState.Suspended) And (ThreadFOMCom.ThreadState = ThreadState.Running Or ThreadFOMCom.ThreadState = ThreadState.Suspended) And (ThreadFOM.ThreadState = ThreadState.Running Or ThreadFOM.ThreadState = ThreadState.Suspended)
