@@ -13,7 +13,7 @@ Public NotInheritable Class clsShortSalesStatistics
     Private mdtmTransactionDate As Date
     Private mintNoOfRow As Integer
     Private mstrLocalOutPutDirectory As String
-    Private mstrOutPutColumnNames As String = String.Empty
+    Private mstrShortSalesErrorMessage As String = String.Empty
     Private mstrDBFileNameToReturn As String = String.Empty
     Private mstrExcelFileNameToReturn As String = String.Empty
     Private mblnTodaysShortSales As Boolean
@@ -47,7 +47,7 @@ Public NotInheritable Class clsShortSalesStatistics
             mintNoOfRow = NoOfRow
             mstrLocalOutPutDirectory = LocalOutPutDirectory
             mblnTodaysShortSales = TodaysShortSales
-            mstrOutPutColumnNames = String.Empty
+            mstrShortSalesErrorMessage = String.Empty
             mstrDBFileNameToReturn = String.Empty
             mstrExcelFileNameToReturn = String.Empty
 
@@ -78,7 +78,7 @@ Public NotInheritable Class clsShortSalesStatistics
             While threadShortSales.IsAlive = True Or threadShortSaleBySegment.IsAlive = True Or threadShortSalesList.IsAlive _
                 = True
 
-                If (Trim(mstrOutPutColumnNames) = "") = False Then Exit While
+                If (Trim(mstrShortSalesErrorMessage) = "") = False Then Exit While
                 If (Trim(mstrDBFileNameToReturn) = "") = False Then Exit While
                 If (Trim(mstrExcelFileNameToReturn) = "") = False Then Exit While
                 System.Threading.Thread.Sleep(100)
@@ -92,7 +92,7 @@ Public NotInheritable Class clsShortSalesStatistics
             Dim strDBPath As String = String.Empty
             ' The three fields act only as error slots, one per worker. A non-empty concatenation
             ' means at least one query failed, and every failure text is reported together.
-            strDBPath = String.Concat(String.Empty, mstrOutPutColumnNames, mstrDBFileNameToReturn, mstrExcelFileNameToReturn)
+            strDBPath = String.Concat(String.Empty, mstrShortSalesErrorMessage, mstrDBFileNameToReturn, mstrExcelFileNameToReturn)
 
             If (Trim(strDBPath) = "") = False Then
                 ShortSalesStatisticsErrorMessage = String.Concat(ApexConstants.Exception, strDBPath)
@@ -123,7 +123,7 @@ Public NotInheritable Class clsShortSalesStatistics
     'Code to get the ShortSales.
     Private Sub GetShortSales()
         ' Clears this worker's error slot so that only a failure from this run is reported.
-        mstrOutPutColumnNames = ""
+        mstrShortSalesErrorMessage = ""
         Try
             Dim StrQuery As String = ""
             StrQuery = String.Concat(StrQuery, " Select * ")
@@ -162,12 +162,12 @@ Public NotInheritable Class clsShortSalesStatistics
             ' A result counts as success only when the message starts with DataExists. Otherwise
             ' the text after that prefix is stored, labelled with the query name.
             If (Mid(strMessage, 1, Len(ApexConstants.DataExists)) = ApexConstants.DataExists) = False Then
-                mstrOutPutColumnNames = String.Concat("ShortSalesStatistics : ", Mid(strMessage, Len(ApexConstants.DataExists) + 1))
+                mstrShortSalesErrorMessage = String.Concat("ShortSalesStatistics : ", Mid(strMessage, Len(ApexConstants.DataExists) + 1))
                 Return
             End If
 
         Catch ex As Exception
-            mstrOutPutColumnNames = String.Concat("ShortSalesStatistics : ", ex.Message)
+            mstrShortSalesErrorMessage = String.Concat("ShortSalesStatistics : ", ex.Message)
         End Try
     End Sub
 
