@@ -14,7 +14,7 @@ Public NotInheritable Class clsShortSalesStatistics
     Private mintNoOfRow As Integer
     Private mstrLocalOutPutDirectory As String
     Private mstrShortSalesErrorMessage As String = String.Empty
-    Private mstrDBFileNameToReturn As String = String.Empty
+    Private mstrShortSaleBySectorErrorMessage As String = String.Empty
     Private mstrExcelFileNameToReturn As String = String.Empty
     Private mblnTodaysShortSales As Boolean
     Private _dtShortSalesStatistics As DataTable
@@ -48,7 +48,7 @@ Public NotInheritable Class clsShortSalesStatistics
             mstrLocalOutPutDirectory = LocalOutPutDirectory
             mblnTodaysShortSales = TodaysShortSales
             mstrShortSalesErrorMessage = String.Empty
-            mstrDBFileNameToReturn = String.Empty
+            mstrShortSaleBySectorErrorMessage = String.Empty
             mstrExcelFileNameToReturn = String.Empty
 
             ' Access is checked before any query starts. On failure the base class message is
@@ -79,7 +79,7 @@ Public NotInheritable Class clsShortSalesStatistics
                 = True
 
                 If (Trim(mstrShortSalesErrorMessage) = "") = False Then Exit While
-                If (Trim(mstrDBFileNameToReturn) = "") = False Then Exit While
+                If (Trim(mstrShortSaleBySectorErrorMessage) = "") = False Then Exit While
                 If (Trim(mstrExcelFileNameToReturn) = "") = False Then Exit While
                 System.Threading.Thread.Sleep(100)
             End While
@@ -92,7 +92,7 @@ Public NotInheritable Class clsShortSalesStatistics
             Dim strDBPath As String = String.Empty
             ' The three fields act only as error slots, one per worker. A non-empty concatenation
             ' means at least one query failed, and every failure text is reported together.
-            strDBPath = String.Concat(String.Empty, mstrShortSalesErrorMessage, mstrDBFileNameToReturn, mstrExcelFileNameToReturn)
+            strDBPath = String.Concat(String.Empty, mstrShortSalesErrorMessage, mstrShortSaleBySectorErrorMessage, mstrExcelFileNameToReturn)
 
             If (Trim(strDBPath) = "") = False Then
                 ShortSalesStatisticsErrorMessage = String.Concat(ApexConstants.Exception, strDBPath)
@@ -201,7 +201,7 @@ Public NotInheritable Class clsShortSalesStatistics
     End Sub
 
     Private Sub GetShortSaleBySector()
-        mstrDBFileNameToReturn = ""
+        mstrShortSaleBySectorErrorMessage = ""
         Try
             Dim StrQuery As String = ""
             StrQuery = String.Concat(StrQuery, " SELECT * ")
@@ -229,12 +229,12 @@ Public NotInheritable Class clsShortSalesStatistics
             Dim strMessage As String = String.Empty
             _dtShortSaleBySegment = Me.GetDataTable(StrQuery, mstrLoginId, mstrPassword, mstrDataString, strMessage)
             If (Mid(strMessage, 1, Len(ApexConstants.DataExists)) = ApexConstants.DataExists) = False Then
-                mstrDBFileNameToReturn = String.Concat("ShortSaleBySector : ", Mid(strMessage, Len(ApexConstants.DataExists) + 1))
+                mstrShortSaleBySectorErrorMessage = String.Concat("ShortSaleBySector : ", Mid(strMessage, Len(ApexConstants.DataExists) + 1))
                 Return
             End If
 
         Catch ex As Exception
-            mstrDBFileNameToReturn = String.Concat("ShortSaleBySector : ", ex.Message)
+            mstrShortSaleBySectorErrorMessage = String.Concat("ShortSaleBySector : ", ex.Message)
         End Try
     End Sub
 
