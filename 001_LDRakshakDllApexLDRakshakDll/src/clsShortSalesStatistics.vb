@@ -15,7 +15,7 @@ Public NotInheritable Class clsShortSalesStatistics
     Private mstrLocalOutPutDirectory As String
     Private mstrShortSalesErrorMessage As String = String.Empty
     Private mstrShortSaleBySectorErrorMessage As String = String.Empty
-    Private mstrExcelFileNameToReturn As String = String.Empty
+    Private mstrShortSalesListErrorMessage As String = String.Empty
     Private mblnTodaysShortSales As Boolean
     Private _dtShortSalesStatistics As DataTable
     Private _dtShortSalesList As DataTable
@@ -49,7 +49,7 @@ Public NotInheritable Class clsShortSalesStatistics
             mblnTodaysShortSales = TodaysShortSales
             mstrShortSalesErrorMessage = String.Empty
             mstrShortSaleBySectorErrorMessage = String.Empty
-            mstrExcelFileNameToReturn = String.Empty
+            mstrShortSalesListErrorMessage = String.Empty
 
             ' Access is checked before any query starts. On failure the base class message is
             ' copied and Nothing is returned.
@@ -80,7 +80,7 @@ Public NotInheritable Class clsShortSalesStatistics
 
                 If (Trim(mstrShortSalesErrorMessage) = "") = False Then Exit While
                 If (Trim(mstrShortSaleBySectorErrorMessage) = "") = False Then Exit While
-                If (Trim(mstrExcelFileNameToReturn) = "") = False Then Exit While
+                If (Trim(mstrShortSalesListErrorMessage) = "") = False Then Exit While
                 System.Threading.Thread.Sleep(100)
             End While
 
@@ -92,7 +92,7 @@ Public NotInheritable Class clsShortSalesStatistics
             Dim strDBPath As String = String.Empty
             ' The three fields act only as error slots, one per worker. A non-empty concatenation
             ' means at least one query failed, and every failure text is reported together.
-            strDBPath = String.Concat(String.Empty, mstrShortSalesErrorMessage, mstrShortSaleBySectorErrorMessage, mstrExcelFileNameToReturn)
+            strDBPath = String.Concat(String.Empty, mstrShortSalesErrorMessage, mstrShortSaleBySectorErrorMessage, mstrShortSalesListErrorMessage)
 
             If (Trim(strDBPath) = "") = False Then
                 ShortSalesStatisticsErrorMessage = String.Concat(ApexConstants.Exception, strDBPath)
@@ -172,7 +172,7 @@ Public NotInheritable Class clsShortSalesStatistics
     End Sub
 
     Private Sub GetShortSalesList()
-        mstrExcelFileNameToReturn = ""
+        mstrShortSalesListErrorMessage = ""
         Try
             Dim StrQuery As String = ""
             StrQuery = String.Concat(StrQuery, " SELECT * ")
@@ -192,11 +192,11 @@ Public NotInheritable Class clsShortSalesStatistics
             Dim strMessage As String = String.Empty
             _dtShortSalesList = Me.GetDataTable(StrQuery, mstrLoginId, mstrPassword, mstrDataString, strMessage)
             If (Mid(strMessage, 1, Len(ApexConstants.DataExists)) = ApexConstants.DataExists) = False Then
-                mstrExcelFileNameToReturn = String.Concat("ShortSalesList : ", Mid(strMessage, Len(ApexConstants.DataExists) + 1))
+                mstrShortSalesListErrorMessage = String.Concat("ShortSalesList : ", Mid(strMessage, Len(ApexConstants.DataExists) + 1))
                 Return
             End If
         Catch ex As Exception
-            mstrExcelFileNameToReturn = String.Concat("ShortSalesList : ", ex.Message)
+            mstrShortSalesListErrorMessage = String.Concat("ShortSalesList : ", ex.Message)
         End Try
     End Sub
 
