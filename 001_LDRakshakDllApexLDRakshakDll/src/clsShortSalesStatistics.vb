@@ -89,13 +89,13 @@ Public NotInheritable Class clsShortSalesStatistics
             threadShortSales.Abort()
             threadShortSaleBySegment.Abort()
             threadShortSalesList.Abort()
-            Dim strDBPath As String = String.Empty
+            Dim strErrorMessages As String = String.Empty
             ' The three fields act only as error slots, one per worker. A non-empty concatenation
             ' means at least one query failed, and every failure text is reported together.
-            strDBPath = String.Concat(String.Empty, mstrShortSalesErrorMessage, mstrShortSaleBySectorErrorMessage, mstrShortSalesListErrorMessage)
+            strErrorMessages = String.Concat(String.Empty, mstrShortSalesErrorMessage, mstrShortSaleBySectorErrorMessage, mstrShortSalesListErrorMessage)
 
-            If (Trim(strDBPath) = "") = False Then
-                ShortSalesStatisticsErrorMessage = String.Concat(ApexConstants.Exception, strDBPath)
+            If (Trim(strErrorMessages) = "") = False Then
+                ShortSalesStatisticsErrorMessage = String.Concat(ApexConstants.Exception, strErrorMessages)
                 Return Nothing
             End If
 
