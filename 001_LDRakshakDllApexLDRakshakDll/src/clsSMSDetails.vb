@@ -44,23 +44,23 @@ Public NotInheritable Class clsSMSDetails
                 XMLStringtoPass = XMLStringtoPass + "<ToDate>" + EndDate + "</ToDate>"
                 ' Optional filters are sent only when non-blank, and always trimmed, so blank or
                 ' space-only arguments leave the tag out entirely.
-                If CStr(StartCode).Trim() <> "" Then
-                    XMLStringtoPass = XMLStringtoPass + "<FromBranch>" + CStr(StartCode).Trim() + "</FromBranch>"
+                If StartCode.Trim() <> "" Then
+                    XMLStringtoPass = XMLStringtoPass + "<FromBranch>" + StartCode.Trim() + "</FromBranch>"
                 End If
 
 
-                If CStr(EndCode).Trim() <> "" Then
-                    XMLStringtoPass = XMLStringtoPass + "<ToBranch>" + CStr(EndCode).Trim() + "</ToBranch>"
+                If EndCode.Trim() <> "" Then
+                    XMLStringtoPass = XMLStringtoPass + "<ToBranch>" + EndCode.Trim() + "</ToBranch>"
                 End If
 
 
-                If CStr(BranchSelection).Trim() <> "" Then
-                    XMLStringtoPass = XMLStringtoPass + "<Branch>" + CStr(BranchSelection).Trim() + "</Branch>"
+                If BranchSelection.Trim() <> "" Then
+                    XMLStringtoPass = XMLStringtoPass + "<Branch>" + BranchSelection.Trim() + "</Branch>"
                 End If
 
 
-                If CStr(ReportSelection).Trim() <> "" Then
-                    XMLStringtoPass = XMLStringtoPass + "<SMSRef>" + CStr(ReportSelection).Trim() + "</SMSRef>"
+                If ReportSelection.Trim() <> "" Then
+                    XMLStringtoPass = XMLStringtoPass + "<SMSRef>" + ReportSelection.Trim() + "</SMSRef>"
                 End If
 
                 XMLStringtoPass = XMLStringtoPass + "</RagsGSMSearchingOptions>"
