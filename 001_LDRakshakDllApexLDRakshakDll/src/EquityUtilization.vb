@@ -20,7 +20,7 @@ Public NotInheritable Class EquityUtilization
 
 #Region "Function EquityUtilization"
     Public Function FetchEquityUtilization(ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByVal TransactionDate As Date, ByVal LocalOutPutDirectory As String, ByVal CalledFrom As String, ByVal BranchCode As String, ByVal ComputerName As String, ByVal ClientCode As String) As DataTable
-        Dim ActUrl As String = String.Empty
+        Dim ParameterString As String = String.Empty
         Dim strValue As String
         Dim strValueSplit() As String
         Try
@@ -45,9 +45,9 @@ Public NotInheritable Class EquityUtilization
             spreadSheetThread(0) = New Threading.Thread(AddressOf GenerateSpan)
 
             Dim inputParameters As String() = {userLoginId, "|", userPassword, "|", userDataString, "|", reportTransactionDate, "|", terminalId, "|"}
-            ActUrl = String.Concat(inputParameters)
+            ParameterString = String.Concat(inputParameters)
             spreadSheetThread(1) = New Threading.Thread(AddressOf SaveSpreadSheet)
-            spreadSheetThread(0).Start(ActUrl)
+            spreadSheetThread(0).Start(ParameterString)
             spreadSheetThread(1).Start()
 
             Do While True
