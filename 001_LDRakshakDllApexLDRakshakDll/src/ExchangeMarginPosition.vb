@@ -143,60 +143,60 @@ Public NotInheritable Class ExchangeMarginPosition
     ''' ExchangeMarginPositionErrorMessage, which ends the caller's wait early.
     ''' </summary>
     Private Sub GetBSEMgnPosition()
-        Dim tDataString As String
+        Dim tRequest As String
         Dim tOutPutTable As DataTable
         Dim tReturnTable As DataTable = New DataTable
         tOutPutTable = New DataTable
         Try
             tReturnTable = New DataTable
-            tDataString = ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
+            tRequest = ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
 
             Dim tErrorMessage As String = String.Empty
 
-            tOutPutTable = CallSpanCom(tDataString, iLoginId, iPassword, iUCC, tErrorMessage)
+            tOutPutTable = CallSpanCom(tRequest, iLoginId, iPassword, iUCC, tErrorMessage)
 
             ' The service status starts with "SUCCESS", and anything after the first seven
             ' characters is error detail. A status shorter than seven characters throws and
@@ -209,14 +209,14 @@ Public NotInheritable Class ExchangeMarginPosition
             End If
 
             tReturnTable.Merge(tOutPutTable)
-            tDataString = ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
+            tRequest = ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
 
-            tOutPutTable = CallSpanCom(tDataString, iLoginId, iPassword, iUCC, tErrorMessage)
+            tOutPutTable = CallSpanCom(tRequest, iLoginId, iPassword, iUCC, tErrorMessage)
 
             If tErrorMessage.Substring(0, 7) <> "SUCCESS" Then
 
@@ -255,7 +255,7 @@ Public NotInheritable Class ExchangeMarginPosition
         Dim tLoginId As String = iLoginId
         Dim tPassword As String = iPassword
         tUCC = iUCC
-        Dim tDataString As String
+        Dim tRequest As String
         Dim tTransactionDate As Date = iTransactionDate
 
         ' Clears a message left from an earlier call before this call's result is known.
@@ -270,25 +270,25 @@ Public NotInheritable Class ExchangeMarginPosition
             End If
 
             iReturnFOExchMgnPosTbl = New DataTable
-            tDataString = ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & String.Format("", tTransactionDate)
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ServerAddress.Replace("", "")
+            tRequest = ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & String.Format("", tTransactionDate)
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ServerAddress.Replace("", "")
             ' ClientId is appended only when it is not blank.
-            If ClientId.Trim() <> "" Then tDataString = tDataString & ClientId.Replace("", "")
-            tDataString = tDataString & AccessToken.Replace("", "")
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
+            If ClientId.Trim() <> "" Then tRequest = tRequest & ClientId.Replace("", "")
+            tRequest = tRequest & AccessToken.Replace("", "")
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
 
             Dim tErrorMessage As String = String.Empty
 
-            iReturnFOExchMgnPosTbl = CallSpanCom(tDataString, tLoginId, tPassword, tUCC, tErrorMessage)
+            iReturnFOExchMgnPosTbl = CallSpanCom(tRequest, tLoginId, tPassword, tUCC, tErrorMessage)
 
             If tErrorMessage.Substring(0, 7) <> "SUCCESS" Then
 
@@ -322,16 +322,16 @@ Public NotInheritable Class ExchangeMarginPosition
             End If
 
             iReturnExchMgnPosTbl = New DataTable
-            Dim tDataString As String = ""
-            tDataString = tDataString & String.Format("", ResponseData)
-            tDataString = tDataString & String.Format("", ResponseData)
-            tDataString = tDataString & ""
-            tDataString = tDataString & ""
-            If ClientId.Trim() <> "" Then tDataString = tDataString & ClientId.Replace("", "")
+            Dim tRequest As String = ""
+            tRequest = tRequest & String.Format("", ResponseData)
+            tRequest = tRequest & String.Format("", ResponseData)
+            tRequest = tRequest & ""
+            tRequest = tRequest & ""
+            If ClientId.Trim() <> "" Then tRequest = tRequest & ClientId.Replace("", "")
 
             Dim tErrorMessage As String = String.Empty
 
-            iReturnExchMgnPosTbl = CallSpanCom(tDataString, tLoginId, tPassword, tUCC, tErrorMessage)
+            iReturnExchMgnPosTbl = CallSpanCom(tRequest, tLoginId, tPassword, tUCC, tErrorMessage)
 
             If tErrorMessage.Substring(0, 7) <> "SUCCESS" Then
 
