@@ -30,7 +30,7 @@ Public NotInheritable Class IllequidScripTransactions
 
         Dim cnSql As Integer = 13
         Dim cnDetail As Integer = 9
-        Dim FnString As String = String.Empty
+        Dim QueryString As String = String.Empty
 
         Dim IllequidScripTransactionsTable As DataTable = FrameEmptyReportDataTable()
 
@@ -55,109 +55,109 @@ Public NotInheritable Class IllequidScripTransactions
             ' which is the only path that returns the table.
             IllequidScripTransactionsReportErrorMessage = ValidationResource.DataNotFound_ValidationMessage
 
-            FnString = ""
+            QueryString = ""
             If _DetailReport = ConstReportType.Detail Then
 
-                FnString = String.Concat(FnString, " SELECT ")
-                FnString = String.Concat(FnString, " Branch, ClientCode, ClientName, UscCode, Depository, DpAccount, TradeDate, ContractNo, ")
-                FnString = String.Concat(FnString, " TradeTime, Exchange, OrderNumber, Macro, ISIN, Symbol, BuyAvg, SellAvg, Quantity, ")
-                FnString = String.Concat(FnString, " StampDuty, STT, ServieTax, TradePrice, BrokeragePer, BrokerageActual, ")
-                FnString = String.Concat(FnString, " NSETurnOverTax, SebiTurnOverTax, ExchangeTurnOverTax, ExchangeTurnOverChrg, ChargeablePercent, ")
-                FnString = String.Concat(FnString, " PayInPayOut, DPCharges, RemisierCode, RemisierName, GrossBrokerageAmount, ")
-                FnString = String.Concat(FnString, " NetBrokerageAmount, GrossAmount, IncomeTax, ServiceTax1, EducationCess, ")
-                FnString = String.Concat(FnString, " GSTAmount, SGSTAmount, CGSTAmount, UTGSTAmount " & vbCrLf)
-                FnString = String.Concat(FnString, " FROM fmslowner.TodaysBillPosition a" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.TodaysBillPosition_detail b ON a.ContractNo = b.ContractNo AND a.BrokerCode = b.BrokerCode" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.TodaysSettDetail C ON (C.ContractNo = A.ContractNo AND C.Combinedcode = b.Combinedcode AND C.Scripcode  = b.Scripcode AND C.TradeNo  = b.TradeNo AND C.Scrip = b.Scrip)" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.TodaysSett SD ON SD.CONTRACTNO  = C.CONTRACTNO AND SD.Combinedcode = C.Combinedcode AND SD.Scripcode  = C.Scripcode AND SD.TRADENO = C.TRADENO AND SD.CommissionCode = C.CommissionCode" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.AccMast d on C.Cl_Code = d.Cl_Code AND C.CommissionCode = d.Br_Code" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.AccAdd e on d.Cl_Code = e.Cl_Code AND d.Br_Code = e.Br_Code" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.members f on b.BrokerCode = f.Code" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.trddet_log icode on C.Tag = icode.Tag AND C.CLTag = icode.CLTag" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.Scrip1 scrip on icode.ScripCode = scrip.ScripCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " SELECT ")
+                QueryString = String.Concat(QueryString, " Branch, ClientCode, ClientName, UscCode, Depository, DpAccount, TradeDate, ContractNo, ")
+                QueryString = String.Concat(QueryString, " TradeTime, Exchange, OrderNumber, Macro, ISIN, Symbol, BuyAvg, SellAvg, Quantity, ")
+                QueryString = String.Concat(QueryString, " StampDuty, STT, ServieTax, TradePrice, BrokeragePer, BrokerageActual, ")
+                QueryString = String.Concat(QueryString, " NSETurnOverTax, SebiTurnOverTax, ExchangeTurnOverTax, ExchangeTurnOverChrg, ChargeablePercent, ")
+                QueryString = String.Concat(QueryString, " PayInPayOut, DPCharges, RemisierCode, RemisierName, GrossBrokerageAmount, ")
+                QueryString = String.Concat(QueryString, " NetBrokerageAmount, GrossAmount, IncomeTax, ServiceTax1, EducationCess, ")
+                QueryString = String.Concat(QueryString, " GSTAmount, SGSTAmount, CGSTAmount, UTGSTAmount " & vbCrLf)
+                QueryString = String.Concat(QueryString, " FROM fmslowner.TodaysBillPosition a" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.TodaysBillPosition_detail b ON a.ContractNo = b.ContractNo AND a.BrokerCode = b.BrokerCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.TodaysSettDetail C ON (C.ContractNo = A.ContractNo AND C.Combinedcode = b.Combinedcode AND C.Scripcode  = b.Scripcode AND C.TradeNo  = b.TradeNo AND C.Scrip = b.Scrip)" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.TodaysSett SD ON SD.CONTRACTNO  = C.CONTRACTNO AND SD.Combinedcode = C.Combinedcode AND SD.Scripcode  = C.Scripcode AND SD.TRADENO = C.TRADENO AND SD.CommissionCode = C.CommissionCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.AccMast d on C.Cl_Code = d.Cl_Code AND C.CommissionCode = d.Br_Code" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.AccAdd e on d.Cl_Code = e.Cl_Code AND d.Br_Code = e.Br_Code" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.members f on b.BrokerCode = f.Code" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.trddet_log icode on C.Tag = icode.Tag AND C.CLTag = icode.CLTag" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.Scrip1 scrip on icode.ScripCode = scrip.ScripCode" & vbCrLf)
                 ' Only scrips whose group name starts with MF are reported.
-                FnString = String.Concat(FnString, " WHERE scrip.Group_Name LIKE 'MF%'")
+                QueryString = String.Concat(QueryString, " WHERE scrip.Group_Name LIKE 'MF%'")
 
                 ' ExchangeString goes in as it stands; a single ExchangeCode has its quotes
                 ' doubled so it stays one SQL literal. Both branches leave the IN list open for
                 ' the closing parenthesis that follows.
                 If EntireExchange Then
-                    FnString = String.Concat(FnString, " AND scrip.Exchange IN (", ExchangeString)
+                    QueryString = String.Concat(QueryString, " AND scrip.Exchange IN (", ExchangeString)
                 Else
-                    FnString = String.Concat(FnString, " AND scrip.Exchange IN ('", Replace(ExchangeCode, "'", "''"), "'")
+                    QueryString = String.Concat(QueryString, " AND scrip.Exchange IN ('", Replace(ExchangeCode, "'", "''"), "'")
                 End If
 
-                FnString = String.Concat(FnString, ")" & vbCrLf)
-                FnString = String.Concat(FnString, " AND a.ContractNo = b.ContractNo" & vbCrLf)
+                QueryString = String.Concat(QueryString, ")" & vbCrLf)
+                QueryString = String.Concat(QueryString, " AND a.ContractNo = b.ContractNo" & vbCrLf)
                 ' The date is written as eight unquoted digits, year then month then day.
-                FnString = String.Concat(FnString, " AND b.TEXTTranDate = ", _TrnxDate.ToString("yyyyMMdd"), vbCrLf)
+                QueryString = String.Concat(QueryString, " AND b.TEXTTranDate = ", _TrnxDate.ToString("yyyyMMdd"), vbCrLf)
 
                 ' ServerAddress is appended after the WHERE conditions, so it must be valid SQL at
                 ' that point.
-                If ServerAddress <> "" Then FnString = String.Concat(FnString, ServerAddress)
+                If ServerAddress <> "" Then QueryString = String.Concat(QueryString, ServerAddress)
             Else
                 ' #TBL lives only for the connection session; the batch ends by selecting from it,
                 ' so the result has two columns, BRANCHCODE and DETAILS.
-                FnString = String.Concat(FnString, " CREATE TABLE #TBL (BRANCHCODE VARCHAR(15), DETAILS VARCHAR(MAX))" & vbCrLf)
-                FnString = String.Concat(FnString, " INSERT INTO #TBL" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CREATE TABLE #TBL (BRANCHCODE VARCHAR(15), DETAILS VARCHAR(MAX))" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INSERT INTO #TBL" & vbCrLf)
                 ' STUFF(..., 1, 1, '') removes the leading '~'. For two groups, "~x|y|~p|q|"
                 ' becomes "x|y|~p|q|", so '~' separates groups and '|' ends each field.
-                FnString = String.Concat(FnString, " SELECT ob.BrokerCode BRANCHCODE, STUFF( (" & vbCrLf)
-                FnString = String.Concat(FnString, " SELECT '~' +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " SELECT ob.BrokerCode BRANCHCODE, STUFF( (" & vbCrLf)
+                QueryString = String.Concat(QueryString, " SELECT '~' +" & vbCrLf)
                 ' CONVERT to VARCHAR with no length keeps at most 30 characters per field.
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(C.TradeDate,'')) + '|' +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(c.CL_Code,'')) + '|'       +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(d.Long_Name,'')) + '|'       +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(e.Channel_Cat,0)) + '|'      +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(icode.Exchange + '_' + scrip.isin,'')) + '|'  +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(f.OrderNo,'')) + '|'  +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(f.market_type,'')) + '|'  +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(c.ScripCode,'')) + '|'  +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,ISNULL(scrip.ELMARK,'')) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(C.TradeDate,'')) + '|' +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(c.CL_Code,'')) + '|'       +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(d.Long_Name,'')) + '|'       +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(e.Channel_Cat,0)) + '|'      +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(icode.Exchange + '_' + scrip.isin,'')) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(f.OrderNo,'')) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(f.market_type,'')) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(c.ScripCode,'')) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,ISNULL(scrip.ELMARK,'')) + '|'  +" & vbCrLf)
                 ' When TradeType is not 1, rows with ExchShare 7 or 8 and a positive MBrokera -
                 ' Brokdiff add that difference instead of SqOffPrice * Qty.
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,SUM(ISNULL(CASE WHEN C.TradeType = 1 THEN SD.SqOffPrice * b.Qty ELSE (CASE WHEN B.ExchShare IN (7,8) AND (C.MBrokera - C.Brokdiff) > 0 THEN ISNULL(C.MBrokera - C.Brokdiff,0) ELSE ISNULL(SD.SqOffPrice * b.Qty, 0) END) END,0))) + '|' +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,SUM(ISNULL(CASE WHEN C.TradeType = 0 THEN SD.SqOffPrice * b.Qty ELSE (CASE WHEN B.ExchShare IN (7,8) AND (C.MBrokera - C.Brokdiff) > 0 THEN ISNULL(C.MBrokera - C.Brokdiff,0) ELSE ISNULL(SD.SqOffPrice * b.Qty, 0) END) END,0))) + '|' +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,SUM(b.Qty)) + '|'  +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,SUM(C.StampDuty)) + '|'  +" & vbCrLf)
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,SUM(C.Tax)) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,SUM(ISNULL(CASE WHEN C.TradeType = 1 THEN SD.SqOffPrice * b.Qty ELSE (CASE WHEN B.ExchShare IN (7,8) AND (C.MBrokera - C.Brokdiff) > 0 THEN ISNULL(C.MBrokera - C.Brokdiff,0) ELSE ISNULL(SD.SqOffPrice * b.Qty, 0) END) END,0))) + '|' +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,SUM(ISNULL(CASE WHEN C.TradeType = 0 THEN SD.SqOffPrice * b.Qty ELSE (CASE WHEN B.ExchShare IN (7,8) AND (C.MBrokera - C.Brokdiff) > 0 THEN ISNULL(C.MBrokera - C.Brokdiff,0) ELSE ISNULL(SD.SqOffPrice * b.Qty, 0) END) END,0))) + '|' +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,SUM(b.Qty)) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,SUM(C.StampDuty)) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,SUM(C.Tax)) + '|'  +" & vbCrLf)
                 ' Taxes other than Tax: TotalTaxes 120 and Tax 100 give 20.
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,SUM(C.TotalTaxes) - SUM(C.Tax)) + '|'  +" & vbCrLf)
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,SUM(C.TotalTaxes) - SUM(C.Tax)) + '|'  +" & vbCrLf)
                 ' [Text()] with FOR XML PATH('') joins the grouped rows into one string;
                 ' characters such as & and < come out as XML entities.
-                FnString = String.Concat(FnString, " CONVERT(VARCHAR,SUM(ISNULL(SD.SqOffPrice * b.Qty, 0))) + '|' AS [Text()] " & vbCrLf)
-                FnString = String.Concat(FnString, " FROM fmslowner.TodaysBillPosition a" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.TodaysBillPosition_detail b ON a.ContractNo = b.ContractNo AND a.BrokerCode = b.BrokerCode" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.TodaysSettDetail C ON (C.ContractNo = A.ContractNo AND C.Combinedcode = b.Combinedcode AND C.Scripcode  = b.Scripcode AND C.TradeNo  = b.TradeNo AND C.Scrip = b.Scrip)" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.TodaysSett SD ON SD.CONTRACTNO  = C.CONTRACTNO AND SD.Combinedcode = C.Combinedcode AND SD.Scripcode  = C.Scripcode AND SD.TRADENO = C.TRADENO AND SD.CommissionCode = C.CommissionCode" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.AccMast d on C.Cl_Code = d.Cl_Code AND C.CommissionCode = d.Br_Code" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.AccAdd e on d.Cl_Code = e.Cl_Code AND d.Br_Code = e.Br_Code" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.members f on b.BrokerCode = f.Code" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.trddet_log icode on C.Tag = icode.Tag AND C.CLTag = icode.CLTag" & vbCrLf)
-                FnString = String.Concat(FnString, " INNER JOIN fmslowner.Scrip1 scrip on icode.ScripCode = scrip.ScripCode" & vbCrLf)
-                FnString = String.Concat(FnString, " WHERE scrip.Group_Name LIKE 'MF%'")
+                QueryString = String.Concat(QueryString, " CONVERT(VARCHAR,SUM(ISNULL(SD.SqOffPrice * b.Qty, 0))) + '|' AS [Text()] " & vbCrLf)
+                QueryString = String.Concat(QueryString, " FROM fmslowner.TodaysBillPosition a" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.TodaysBillPosition_detail b ON a.ContractNo = b.ContractNo AND a.BrokerCode = b.BrokerCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.TodaysSettDetail C ON (C.ContractNo = A.ContractNo AND C.Combinedcode = b.Combinedcode AND C.Scripcode  = b.Scripcode AND C.TradeNo  = b.TradeNo AND C.Scrip = b.Scrip)" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.TodaysSett SD ON SD.CONTRACTNO  = C.CONTRACTNO AND SD.Combinedcode = C.Combinedcode AND SD.Scripcode  = C.Scripcode AND SD.TRADENO = C.TRADENO AND SD.CommissionCode = C.CommissionCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.AccMast d on C.Cl_Code = d.Cl_Code AND C.CommissionCode = d.Br_Code" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.AccAdd e on d.Cl_Code = e.Cl_Code AND d.Br_Code = e.Br_Code" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.members f on b.BrokerCode = f.Code" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.trddet_log icode on C.Tag = icode.Tag AND C.CLTag = icode.CLTag" & vbCrLf)
+                QueryString = String.Concat(QueryString, " INNER JOIN fmslowner.Scrip1 scrip on icode.ScripCode = scrip.ScripCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " WHERE scrip.Group_Name LIKE 'MF%'")
 
                 If EntireExchange Then
-                    FnString = String.Concat(FnString, " AND scrip.Exchange IN (", ExchangeString)
+                    QueryString = String.Concat(QueryString, " AND scrip.Exchange IN (", ExchangeString)
                 Else
-                    FnString = String.Concat(FnString, " AND scrip.Exchange IN ('", Replace(ExchangeCode, "'", "''"), "'")
+                    QueryString = String.Concat(QueryString, " AND scrip.Exchange IN ('", Replace(ExchangeCode, "'", "''"), "'")
                 End If
 
-                FnString = String.Concat(FnString, ")" & vbCrLf)
-                FnString = String.Concat(FnString, " AND ob.BrokerCode = b.BrokerCode" & vbCrLf)
-                FnString = String.Concat(FnString, " AND b.TEXTTranDate = ", _TrnxDate.ToString("yyyyMMdd"), vbCrLf)
+                QueryString = String.Concat(QueryString, ")" & vbCrLf)
+                QueryString = String.Concat(QueryString, " AND ob.BrokerCode = b.BrokerCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " AND b.TEXTTranDate = ", _TrnxDate.ToString("yyyyMMdd"), vbCrLf)
 
                 ' In the summary, ServerAddress lands before the GROUP BY, inside the subquery.
-                If ServerAddress <> "" Then FnString = String.Concat(FnString, ServerAddress)
-                FnString = String.Concat(FnString, "GROUP BY a.BrokerCode, c.Cl_Code, d.Long_Name, e.Channel_Cat, f.OrderNo, f.market_type, c.TradeDate, scrip.isin, icode.Exchange, c.scripCode, SCRIP.ELMARK FOR XML PATH('')" & vbCrLf)
-                FnString = String.Concat(FnString, "), 1, 1, '') Details" & vbCrLf)
+                If ServerAddress <> "" Then QueryString = String.Concat(QueryString, ServerAddress)
+                QueryString = String.Concat(QueryString, "GROUP BY a.BrokerCode, c.Cl_Code, d.Long_Name, e.Channel_Cat, f.OrderNo, f.market_type, c.TradeDate, scrip.isin, icode.Exchange, c.scripCode, SCRIP.ELMARK FOR XML PATH('')" & vbCrLf)
+                QueryString = String.Concat(QueryString, "), 1, 1, '') Details" & vbCrLf)
                 ' The outer query gives one row per BrokerCode in TodaysBillPosition.
-                FnString = String.Concat(FnString, " FROM fmslowner.TodaysBillPosition ob GROUP BY ob.BrokerCode" & vbCrLf)
-                FnString = String.Concat(FnString, " SELECT BRANCHCODE, DETAILS FROM #TBL" & vbCrLf)
+                QueryString = String.Concat(QueryString, " FROM fmslowner.TodaysBillPosition ob GROUP BY ob.BrokerCode" & vbCrLf)
+                QueryString = String.Concat(QueryString, " SELECT BRANCHCODE, DETAILS FROM #TBL" & vbCrLf)
             End If
 
             Dim ReportMessage As String = String.Empty
-            IllequidScripTransactionsTable = PullDataTable(Me, FnString, _LoginId, _Password, _DataString, ReportMessage)
+            IllequidScripTransactionsTable = PullDataTable(Me, QueryString, _LoginId, _Password, _DataString, ReportMessage)
 
             ' Any message that does not start with the not-found text is passed back and the table
             ' is dropped.
