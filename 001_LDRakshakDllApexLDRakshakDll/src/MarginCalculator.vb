@@ -40,14 +40,14 @@ Public NotInheritable Class MarginCalculator
                 MarginCalculatorErrorMessage = SpanErrorMessage
                 Return Nothing
             Else
-                Dim DataString03 As String = String.Empty
+                Dim ParameterString03 As String = String.Empty
                 ' Fields are separated by Chr(6) and the record ends with Chr(5); CalculateSpan
                 ' receives them in this order.
-                DataString03 = LoginId03 & Chr(6) & Password03 & Chr(6) & DataFilesPathFromDataString03 & Chr(6) & TransactionDate03 & Chr(6) &
+                ParameterString03 = LoginId03 & Chr(6) & Password03 & Chr(6) & DataFilesPathFromDataString03 & Chr(6) & TransactionDate03 & Chr(6) &
                     ClientCode & Chr(6) & "TradeExecuted" & Chr(6) & Exchange & Chr(6) & CalledType & Chr(6) & Query & Chr(5)
                 Dim QueueThread2 As Thread = New Thread(AddressOf CalculateSpan)
                 QueueThread2.Name = "CalculateSpan"
-                QueueThread2.Start(DataString03)
+                QueueThread2.Start(ParameterString03)
                 ' Polls once a second while the worker is running or blocked, and leaves early as
                 ' soon as it reports an error message.
                 While (QueueThread2.ThreadState = Threading.ThreadState.Running Or QueueThread2.ThreadState = Threading.ThreadState.WaitSleepJoin)
