@@ -21,7 +21,7 @@ Partial Public Class RkDataConnect
                 Return False
             End If
 
-            Dim x As String = String.Empty
+            Dim ProcedureName As String = String.Empty
             ' The connection object is late-bound, so member names such as Open and
             ' CreateCommand are resolved only at run time.
             objConnection = GetOracleConnection(String.Format("Data Source={0};User Id={1};Password={2};", _
@@ -29,7 +29,7 @@ Partial Public Class RkDataConnect
 
             objConnection.Open()
 
-            x = "SP_MTMRISK_CAPITAL_INSERT"
+            ProcedureName = "SP_MTMRISK_CAPITAL_INSERT"
 
             Dim objCommand As Object
             objCommand = objConnection.CreateCommand()
@@ -41,7 +41,7 @@ Partial Public Class RkDataConnect
             objCommand.CommandType = CommandType.StoredProcedure
             objCommand.ExecuteNonQuery()
 
-            objCommand.CommandText = x
+            objCommand.CommandText = ProcedureName
             objCommand.CommandType = CommandType.StoredProcedure
             ' Parameters are matched by name, so the order of the Add calls below does not
             ' matter.
