@@ -15,31 +15,31 @@ Partial Public Class RkDataConnect
         ' as an exception.
         Dim l_Result As Object = Nothing
         Try
-            Dim l_errorPath As String = String.Empty
+            Dim l_CommandText As String = String.Empty
             Dim l_Stage As Integer = 50199
 
             'Authorize the user.
             l_Result = AuthenticateUserCapital(String.Format("", p_DataString, p_UserName, p_Password))
             ' The command text is built up in pieces here. Its placeholders must match the
             ' parameter names added below, because binding is by name.
-            l_errorPath = ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
-            l_errorPath = l_errorPath + ""
+            l_CommandText = ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
+            l_CommandText = l_CommandText + ""
 
             ' The connection is late bound as Object, so Open, CreateCommand and the command
             ' members below are resolved only at run time. A misspelled member fails only when it
             ' executes.
             l_Result.Open()
             Dim l_Command As Object = l_Result.CreateCommand()
-            l_Command.CommandText = l_errorPath
+            l_Command.CommandText = l_CommandText
             l_Command.CommandType = CommandType.Text
             ' With binding by name, each parameter is matched to its placeholder by name, not by
             ' the order of the Add calls. Adding parameters in a different order does not change
