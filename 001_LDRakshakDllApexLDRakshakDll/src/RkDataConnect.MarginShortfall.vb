@@ -13,13 +13,13 @@ Partial Public Class RkDataConnect
         ' Every step sits inside this Try, so a failure in authentication, opening, parameter
         ' building or the insert reaches the caller as a False return with a message rather than
         ' as an exception.
-        Dim l_Result As Object = Nothing
+        Dim l_Connection As Object = Nothing
         Try
             Dim l_CommandText As String = String.Empty
             Dim l_Stage As Integer = 50199
 
             'Authorize the user.
-            l_Result = AuthenticateUserCapital(String.Format("", p_DataString, p_UserName, p_Password))
+            l_Connection = AuthenticateUserCapital(String.Format("", p_DataString, p_UserName, p_Password))
             ' The command text is built up in pieces here. Its placeholders must match the
             ' parameter names added below, because binding is by name.
             l_CommandText = ""
@@ -37,8 +37,8 @@ Partial Public Class RkDataConnect
             ' The connection is late bound as Object, so Open, CreateCommand and the command
             ' members below are resolved only at run time. A misspelled member fails only when it
             ' executes.
-            l_Result.Open()
-            Dim l_Command As Object = l_Result.CreateCommand()
+            l_Connection.Open()
+            Dim l_Command As Object = l_Connection.CreateCommand()
             l_Command.CommandText = l_CommandText
             l_Command.CommandType = CommandType.Text
             ' With binding by name, each parameter is matched to its placeholder by name, not by
@@ -92,13 +92,13 @@ Partial Public Class RkDataConnect
             'Insert the rows into the table.
             Dim l_Count As Integer = l_Command.ExecuteNonQuery()
             Console.WriteLine(CStr(l_Count))
-            l_Result.Close()
+            l_Connection.Close()
 
         Catch ex As Exception
             ' ex.ToString() puts the exception type and stack trace into the message as well as
             ' its text.
             p_ErrorMessage = "Failed to save Margin Shortfall <" & ex.ToString() & ">"
-            If l_Result IsNot Nothing Then l_Result.Close()
+            If l_Connection IsNot Nothing Then l_Connection.Close()
             Return False
         End Try
 
