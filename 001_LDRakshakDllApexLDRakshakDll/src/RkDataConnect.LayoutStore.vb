@@ -14,7 +14,7 @@ Partial Public Class RkDataConnect
         Dim l_SQLStr As String
         Dim l_ErrorStr As String
         Dim l_dtMaxLayout As DataTable = New DataTable
-        Dim L_QRYSTR As String
+        Dim l_UpdateErrorStr As String
         Dim l_ConnStr As String
         Dim l_Conn As Object
         Dim l_Cmd As Object
@@ -27,7 +27,7 @@ Partial Public Class RkDataConnect
             l_SQLStr = l_SQLStr & " and LOGIN_NAME='" & Replace(Trim(p_UserName), "'", "''")
             l_SQLStr = l_SQLStr & "' and LAYOUT_NAME='" & Replace(Trim(Trim(p_LayoutName)), "'", "''") & "'"
 
-            L_QRYSTR = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
+            l_UpdateErrorStr = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
 
             p_ErrorMessage = String.Empty
             Return True
@@ -62,14 +62,14 @@ Partial Public Class RkDataConnect
                     l_SQLStr = l_SQLStr & "WHERE REPORT_ID=" & p_ReportId
                     l_SQLStr = l_SQLStr & " and LOGIN_NAME='" & Replace(Trim(p_UserName), "'", "''")
                     l_SQLStr = l_SQLStr & "' and LAYOUT_NAME='" & Replace(Trim(Trim(p_LayoutName)), "'", "''") & "'"
-                    L_QRYSTR = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
+                    l_UpdateErrorStr = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
                 End If
                 If p_IsDefault = True Then
                     l_SQLStr = ""
                     l_SQLStr = l_SQLStr & "UPDATE LD_RAKSHAK_REPORT_LAYOUT SET IS_DEFAULT=0 "
                     l_SQLStr = l_SQLStr & "WHERE REPORT_ID=" & p_ReportId
                     l_SQLStr = l_SQLStr & " and LOGIN_NAME='" & Replace(Trim(p_UserName), "'", "''") & "'"
-                    L_QRYSTR = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
+                    l_UpdateErrorStr = UpdateRecords(l_SQLStr, True, p_UserName, p_Password, p_DataString, Nothing)
                 End If
                 l_SQLStr = ""
                 l_SQLStr = l_SQLStr & "INSERT INTO LD_RAKSHAK_REPORT_LAYOUT "
