@@ -34,10 +34,10 @@ Public NotInheritable Class RKTerminalSummary
         Me.TransDate = TransactionDate
 
         Try
-            ' When TryImportRecords returns False, no query runs. The LoadData result becomes the
+            ' When TryImportRecords returns False, no query runs. The ImportErrorMessage result becomes the
             ' message and Nothing is returned.
             If TryImportRecords(UserLoginID, UserPassword, DataString, OutPutDirectory, CalledFrom, BranchCode, ComputerName) = False Then
-                RKTerminalSummaryErrorMessage = LoadData()
+                RKTerminalSummaryErrorMessage = ImportErrorMessage()
                 Return Nothing
             End If
 
@@ -241,7 +241,7 @@ Public NotInheritable Class RKTerminalSummary
     Private Const dq As String = Chr(34)
 
     ''' <summary>The message the import step left (its ErrorMessage).</summary>
-    Private Function LoadData() As String
+    Private Function ImportErrorMessage() As String
         Return ErrorMessage
     End Function
 
