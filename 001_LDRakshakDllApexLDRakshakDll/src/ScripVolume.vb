@@ -8,7 +8,7 @@ Public NotInheritable Class ScripVolume
     Inherits Apex.LDRakshak.Dll.ApexClass
     Dim _LoginId As String
     Dim _Password As String
-    Dim _XMLString As String
+    Dim _ServiceUrl As String
     Dim _TransactionDate As Date
     Dim _LocalOutPutDirectory As String
     Dim _ExchangeCode As String
@@ -33,7 +33,7 @@ Public NotInheritable Class ScripVolume
         Dim sep As Char() = New Char() {"~"c}
         ' Only the text before the first "~" is kept for the server call. The full DataString
         ' still goes to TryImportRecords. With no "~", the whole string is kept.
-        _XMLString = DataString.Split(sep)(0)
+        _ServiceUrl = DataString.Split(sep)(0)
         _LocalOutPutDirectory = LocalOutPutDirectory
         _TransactionDate = TransactionDate
         _EntireExchange = EntireExchange
@@ -271,7 +271,7 @@ Public NotInheritable Class ScripVolume
 
             ' The check below reads _ErrorString after this call to decide whether this table is
             ' used.
-            currentDataTable = XMLFunction.GetData(Me, XMLRequest, _LoginId, _Password, _XMLString, _ErrorString)
+            currentDataTable = XMLFunction.GetData(Me, XMLRequest, _LoginId, _Password, _ServiceUrl, _ErrorString)
 
             ' Only a slice of _ErrorString is compared. If that slice differs, the full string
             ' becomes the message and the server table is dropped.
