@@ -4,10 +4,10 @@ Partial Public MustInherit Class SpanCalculate : Inherits ApexClass
     ''' The argument is read as ticks of 100 ns, not seconds: 10,000,000 gives "00:00:01:0". Whole
     ''' days are dropped from the hours, and milliseconds are not zero-padded.
     ''' </summary>
-    Private Function getTimeDifferece(ByVal seconds As Long) As String
+    Private Function getTimeDifferece(ByVal ticks As Long) As String
 
         Dim t As TimeSpan
-        t = New TimeSpan(seconds)
+        t = New TimeSpan(ticks)
 
 
         Dim st As String = String.Empty
