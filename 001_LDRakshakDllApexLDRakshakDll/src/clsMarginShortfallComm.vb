@@ -84,7 +84,7 @@ Public Class clsMarginShortfallComm
 
     Private Sub ReadMarginShortfallComm()
         Dim Sql As String = String.Empty
-        Dim dtReleaseFile As New DataTable
+        Dim dtResult As New DataTable
 
         LastError2 = ""
         Dim outputValue As String
@@ -157,11 +157,11 @@ Public Class clsMarginShortfallComm
                 Sql = Sql + vbCrLf + "order by [Member]"
             End If
 
-            dtReleaseFile = FillDatatable(Sql, LoginId, Password, DataString, outputValue)
+            dtResult = FillDatatable(Sql, LoginId, Password, DataString, outputValue)
             If outputValue.Replace(ControlChars.Tab, " "c) <> "" Then
                 LastError2 = outputValue
             Else
-                lastResult = dtReleaseFile
+                lastResult = dtResult
                 If lastResult.DefaultView.ToTable(True, "Security ID").Rows.Count = lastResult.Rows.Count Then
                     lastResult.PrimaryKey = New DataColumn() {lastResult.Columns("Security ID")}
                 End If
