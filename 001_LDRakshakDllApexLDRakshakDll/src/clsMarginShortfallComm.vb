@@ -87,9 +87,9 @@ Public Class clsMarginShortfallComm
         Dim dtResult As New DataTable
 
         LastError2 = ""
-        Dim outputValue As String
+        Dim queryErrorMessage As String
         Try
-            outputValue = String.Empty
+            queryErrorMessage = String.Empty
             Sql = ""
 
             If CombinedReport = True Then
@@ -157,9 +157,9 @@ Public Class clsMarginShortfallComm
                 Sql = Sql + vbCrLf + "order by [Member]"
             End If
 
-            dtResult = FillDatatable(Sql, LoginId, Password, DataString, outputValue)
-            If outputValue.Replace(ControlChars.Tab, " "c) <> "" Then
-                LastError2 = outputValue
+            dtResult = FillDatatable(Sql, LoginId, Password, DataString, queryErrorMessage)
+            If queryErrorMessage.Replace(ControlChars.Tab, " "c) <> "" Then
+                LastError2 = queryErrorMessage
             Else
                 lastResult = dtResult
                 If lastResult.DefaultView.ToTable(True, "Security ID").Rows.Count = lastResult.Rows.Count Then
