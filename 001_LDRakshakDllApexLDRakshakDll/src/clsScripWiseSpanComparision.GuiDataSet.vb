@@ -10,7 +10,7 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
     ''' as the Catch shows.
     ''' </summary>
     Private Function ReturnDataSetForGui() As DataTable
-        Dim dDifference As Double
+        Dim dSpanValue As Double
         Dim dsOutPut As DataTable
         Dim dtOutPutKey() As DataColumn
         Dim drResetPrev() As DataRow
@@ -85,115 +85,115 @@ Partial Public NotInheritable Class clsScripWiseSpanComparision
             ' where it appears and is added to in later tables, so output row order follows first
             ' appearance.
             For iSpanNsef = 0 To SummaryWiseSpanNSEF.Rows.Count - 1
-                dDifference = 0
+                dSpanValue = 0
                 ' CDbl throws on DBNull or on text that is not numeric, and that ends the whole
                 ' build in the Catch.
-                dDifference = CDbl(SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291914)))
+                dSpanValue = CDbl(SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291914)))
                 ' Each segment's span is floored at zero on its own before it is summed, so a
                 ' negative figure in one segment never offsets another. Example: 2000 from NSEF
                 ' and -300 from CALTATRA give 2000, not 1700.
-                If dDifference < 0 Then
-                    dDifference = 0
+                If dSpanValue < 0 Then
+                    dSpanValue = 0
                 End If
                 drSpanNsef = dsOutPut.Select(StringTable.GetString(937056) & SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291851)) & StringTable.GetString(593))
                 If drSpanNsef.Length > 0 Then
                     iOutNsef = dsOutPut.Rows.IndexOf(drSpanNsef(0))
-                    dsOutPut.Rows(iOutNsef)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutNsef)(StringTable.GetString(936980)) + dDifference
+                    dsOutPut.Rows(iOutNsef)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutNsef)(StringTable.GetString(936980)) + dSpanValue
                     ' The figure from column 291935 is added as it stands, with no floor at zero.
                     dsOutPut.Rows(iOutNsef)(StringTable.GetString(937020)) = dsOutPut.Rows(iOutNsef)(StringTable.GetString(937020)) + SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291935))
                 Else
                     ' Only five values are given, so the four Decimal columns start as DBNull.
                     ' That is why the amount loops check IsDBNull before adding. Positions follow
                     ' the column order above: key, 936980, 937003, 937020, 937041.
-                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291851)), dDifference, 0, SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291935)), 0})
+                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291851)), dSpanValue, 0, SummaryWiseSpanNSEF.Rows(iSpanNsef)(StringTable.GetString(291935)), 0})
                 End If
             Next
 
             For iSpanMcxd = 0 To SummaryWiseSpanMCXD.Rows.Count - 1
-                dDifference = 0
-                dDifference = CDbl(SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291914)))
-                If dDifference < 0 Then dDifference = 0
+                dSpanValue = 0
+                dSpanValue = CDbl(SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291914)))
+                If dSpanValue < 0 Then dSpanValue = 0
                 drSpanMcxd = dsOutPut.Select(StringTable.GetString(937056) & SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291851)) & StringTable.GetString(593))
                 If drSpanMcxd.Length > 0 Then
                     iOutMcxd = dsOutPut.Rows.IndexOf(drSpanMcxd(0))
-                    dsOutPut.Rows(iOutMcxd)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutMcxd)(StringTable.GetString(936980)) + dDifference
+                    dsOutPut.Rows(iOutMcxd)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutMcxd)(StringTable.GetString(936980)) + dSpanValue
                     dsOutPut.Rows(iOutMcxd)(StringTable.GetString(937020)) = dsOutPut.Rows(iOutMcxd)(StringTable.GetString(937020)) + SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291935))
                 Else
-                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291851)), dDifference, 0, SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291935)), 0})
+                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291851)), dSpanValue, 0, SummaryWiseSpanMCXD.Rows(iSpanMcxd)(StringTable.GetString(291935)), 0})
                 End If
             Next
 
             For iSpanCaltatra = 0 To SummaryWiseSpanCALTATRA.Rows.Count - 1
-                dDifference = 0
-                dDifference = CDbl(SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291914)))
-                If dDifference < 0 Then dDifference = 0
+                dSpanValue = 0
+                dSpanValue = CDbl(SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291914)))
+                If dSpanValue < 0 Then dSpanValue = 0
                 drSpanCaltatra = dsOutPut.Select(StringTable.GetString(937056) & SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291851)) & StringTable.GetString(593))
                 If drSpanCaltatra.Length > 0 Then
                     iOutCaltatra = dsOutPut.Rows.IndexOf(drSpanCaltatra(0))
-                    dsOutPut.Rows(iOutCaltatra)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutCaltatra)(StringTable.GetString(936980)) + dDifference
+                    dsOutPut.Rows(iOutCaltatra)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutCaltatra)(StringTable.GetString(936980)) + dSpanValue
                     dsOutPut.Rows(iOutCaltatra)(StringTable.GetString(937020)) = dsOutPut.Rows(iOutCaltatra)(StringTable.GetString(937020)) + SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291935))
                 Else
-                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291851)), dDifference, 0, SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291935)), 0})
+                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291851)), dSpanValue, 0, SummaryWiseSpanCALTATRA.Rows(iSpanCaltatra)(StringTable.GetString(291935)), 0})
                 End If
             Next
 
             For iSpanMcxc = 0 To SummaryWiseSpanMCXC.Rows.Count - 1
-                dDifference = 0
-                dDifference = CDbl(SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291914)))
-                If dDifference < 0 Then dDifference = 0
+                dSpanValue = 0
+                dSpanValue = CDbl(SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291914)))
+                If dSpanValue < 0 Then dSpanValue = 0
                 drSpanMcxc = dsOutPut.Select(StringTable.GetString(937056) & SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291851)) & StringTable.GetString(593))
                 If drSpanMcxc.Length > 0 Then
                     iOutMcxc = dsOutPut.Rows.IndexOf(drSpanMcxc(0))
-                    dsOutPut.Rows(iOutMcxc)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutMcxc)(StringTable.GetString(936980)) + dDifference
+                    dsOutPut.Rows(iOutMcxc)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutMcxc)(StringTable.GetString(936980)) + dSpanValue
                     dsOutPut.Rows(iOutMcxc)(StringTable.GetString(937020)) = dsOutPut.Rows(iOutMcxc)(StringTable.GetString(937020)) + SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291935))
                 Else
-                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291851)), dDifference, 0, SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291935)), 0})
+                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291851)), dSpanValue, 0, SummaryWiseSpanMCXC.Rows(iSpanMcxc)(StringTable.GetString(291935)), 0})
                 End If
             Next
 
             For iSpanNcdx = 0 To SummaryWiseSpanNCDX.Rows.Count - 1
-                dDifference = 0
-                dDifference = CDbl(SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291914)))
-                If dDifference < 0 Then dDifference = 0
+                dSpanValue = 0
+                dSpanValue = CDbl(SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291914)))
+                If dSpanValue < 0 Then dSpanValue = 0
                 drSpanNcdx = dsOutPut.Select(StringTable.GetString(937056) & SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291851)) & StringTable.GetString(593))
                 If drSpanNcdx.Length > 0 Then
                     iOutNcdx = dsOutPut.Rows.IndexOf(drSpanNcdx(0))
-                    dsOutPut.Rows(iOutNcdx)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutNcdx)(StringTable.GetString(936980)) + dDifference
+                    dsOutPut.Rows(iOutNcdx)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutNcdx)(StringTable.GetString(936980)) + dSpanValue
                     dsOutPut.Rows(iOutNcdx)(StringTable.GetString(937020)) = dsOutPut.Rows(iOutNcdx)(StringTable.GetString(937020)) + SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291935))
                 Else
-                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291851)), dDifference, 0, SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291935)), 0})
+                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291851)), dSpanValue, 0, SummaryWiseSpanNCDX.Rows(iSpanNcdx)(StringTable.GetString(291935)), 0})
                 End If
             Next
 
             For iSpanNsec = 0 To SummaryWiseSpanNSEC.Rows.Count - 1
-                dDifference = 0
-                dDifference = CDbl(SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291914)))
-                If dDifference < 0 Then dDifference = 0
+                dSpanValue = 0
+                dSpanValue = CDbl(SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291914)))
+                If dSpanValue < 0 Then dSpanValue = 0
                 drSpanNsec = dsOutPut.Select(StringTable.GetString(937056) & SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291851)) & StringTable.GetString(593))
                 If drSpanNsec.Length > 0 Then
                     iOutNsec = dsOutPut.Rows.IndexOf(drSpanNsec(0))
-                    dsOutPut.Rows(iOutNsec)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutNsec)(StringTable.GetString(936980)) + dDifference
+                    dsOutPut.Rows(iOutNsec)(StringTable.GetString(936980)) = dsOutPut.Rows(iOutNsec)(StringTable.GetString(936980)) + dSpanValue
                     dsOutPut.Rows(iOutNsec)(StringTable.GetString(937020)) = dsOutPut.Rows(iOutNsec)(StringTable.GetString(937020)) + SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291935))
                 Else
-                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291851)), dDifference, 0, SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291935)), 0})
+                    dsOutPut.Rows.Add(New Object() {SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291851)), dSpanValue, 0, SummaryWiseSpanNSEC.Rows(iSpanNsec)(StringTable.GetString(291935)), 0})
                 End If
             Next
 
             ' Previous figures go into 937003 and 937041, and the current columns are left alone.
             ' A client found only in this table gets zeros for the current span columns.
             For iPrevSpan = 0 To ClientWisePreviousSpan.Rows.Count - 1
-                dDifference = 0
-                dDifference = CDbl(ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(642)))
-                If dDifference < 0 Then dDifference = 0
+                dSpanValue = 0
+                dSpanValue = CDbl(ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(642)))
+                If dSpanValue < 0 Then dSpanValue = 0
                 drPrevSpan = dsOutPut.Select(StringTable.GetString(937056) & ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(673164)) & StringTable.GetString(593))
                 If drPrevSpan.Length > 0 Then
                     iOutPrev = dsOutPut.Rows.IndexOf(drPrevSpan(0))
                     ' Rows made by the span loops hold 0 in 937003 and 937041, so this addition
                     ' never meets DBNull.
-                    dsOutPut.Rows(iOutPrev)(StringTable.GetString(937003)) = dsOutPut.Rows(iOutPrev)(StringTable.GetString(937003)) + dDifference
+                    dsOutPut.Rows(iOutPrev)(StringTable.GetString(937003)) = dsOutPut.Rows(iOutPrev)(StringTable.GetString(937003)) + dSpanValue
                     dsOutPut.Rows(iOutPrev)(StringTable.GetString(937041)) = dsOutPut.Rows(iOutPrev)(StringTable.GetString(937041)) + ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(651))
                 Else
-                    dsOutPut.Rows.Add(New Object() {ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(673164)), 0, dDifference, 0, ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(651))})
+                    dsOutPut.Rows.Add(New Object() {ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(673164)), 0, dSpanValue, 0, ClientWisePreviousSpan.Rows(iPrevSpan)(StringTable.GetString(651))})
                 End If
             Next
 
