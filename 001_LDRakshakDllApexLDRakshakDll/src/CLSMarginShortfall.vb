@@ -154,7 +154,7 @@ Public Class clsMarginShortfall
         ' Cleared first so that an error from an earlier run cannot stop this one.
         LastError2 = ""
         Try
-            Dim toString = Me.getSpanReportComplete(LoginId, Password, DataString, LocalOutPutDirectory, LastError2, SessionId, dbtime, isExchMemReg, isExchange, bIscommodities, bIscurrency)
+            Dim SpanReport = Me.getSpanReportComplete(LoginId, Password, DataString, LocalOutPutDirectory, LastError2, SessionId, dbtime, isExchMemReg, isExchange, bIscommodities, bIscurrency)
 
             Dim dsDtime = clsGeneral.executeSqlQuery1(SpanReportComplete)
             With dsDtime
@@ -214,7 +214,7 @@ Public Class clsMarginShortfall
         ' Cleared first so that an earlier run's error is not reported again.
         LastError2 = ""
         Try
-            Dim toString = getSpanReportCompletePrev(LoginId, Password, DataString, LocalOutPutDirectory, LastError2, SessionId, dbtime, isExchMemReg, isExchange, DataString, _TransactionDate, _SequenceNo, bIscommodities, bIscurrency)
+            Dim SpanReport = getSpanReportCompletePrev(LoginId, Password, DataString, LocalOutPutDirectory, LastError2, SessionId, dbtime, isExchMemReg, isExchange, DataString, _TransactionDate, _SequenceNo, bIscommodities, bIscurrency)
 
             Dim dsDtime = clsGeneral.executeSqlQuery1(SpanReportComplete)
             With dsDtime
