@@ -120,7 +120,7 @@ namespace TalteTra
                             var aryFieldNos = strReportTitle.Split(new[] { "###" }, StringSplitOptions.None);
                             var aryCaptionNos = compname.Split(new[] { "###" }, StringSplitOptions.None);
 
-                            var photoBGColor = "WHITE";
+                            var cellStyleId = "WHITE";
                             var captionFontColor = "BLACK";
 
                             //--font color for caption - start
@@ -146,28 +146,28 @@ namespace TalteTra
                                                         if (grdData.Columns[i].FieldType.FullName.Contains("String"))
                                                             captionFontColor = "\\cf3 ";
                                                         else
-                                                            photoBGColor = "215";
+                                                            cellStyleId = "215";
                                                     }
                                                     else if (aryCaptionNos.GetValue(k).ToString() == "ORANGE")
                                                     {
                                                         if (grdData.Columns[i].FieldType.FullName.Contains("String"))
                                                             captionFontColor = "\\cf4 ";
                                                         else
-                                                            photoBGColor = "215";
+                                                            cellStyleId = "215";
                                                     }
                                                     else if (aryCaptionNos.GetValue(k).ToString() == "GREEN")
                                                     {
                                                         if (grdData.Columns[i].FieldType.FullName.Contains("String"))
                                                             captionFontColor = "\\cf5 ";
                                                         else
-                                                            photoBGColor = "215";
+                                                            cellStyleId = "215";
                                                     }
                                                     else if (aryCaptionNos.GetValue(k).ToString() == "BROWN")
                                                     {
                                                         if (grdData.Columns[i].FieldType.FullName.Contains("String"))
                                                             captionFontColor = "\\cf6 ";
                                                         else
-                                                            photoBGColor = "215";
+                                                            cellStyleId = "215";
                                                     }
                                                     break;
                                                 }
@@ -350,7 +350,7 @@ namespace TalteTra
                                     || Convert.ToInt32(strPadded.Substring(6, 4)) <= 1900))
                                 {
                                     strPadded = "";
-                                    lstData.Add(FormatField(strPadded, fileType, photoBGColor, "NONBOLD"));
+                                    lstData.Add(FormatField(strPadded, fileType, cellStyleId, "NONBOLD"));
                                 }
                                 else
                                 {
@@ -360,33 +360,33 @@ namespace TalteTra
                                     // "05-Mar-2021".
                                     if (strPadded.Length > 10 && strPadded.Substring(0, Math.Min(19, strPadded.Length)).Contains("000"))
                                     {
-                                        photoBGColor = "d-MMMM-yyyy";
+                                        cellStyleId = "d-MMMM-yyyy";
                                         var dt = DateTime.ParseExact(strPadded.Substring(0, 10),
                                                                         "dd/MM/yyyy",
                                                                         CultureInfo.InvariantCulture);
                                         var strDate = dt.ToString("dd-MMM-yyyy");
                                         lstData.Add(FormatField(strDate, fileType,
-                                                                photoBGColor, "PHOTOBLUE")
+                                                                cellStyleId, "PHOTOBLUE")
                                             );
                                     }
                                     else
                                     {
                                         if (!string.IsNullOrWhiteSpace(strPadded))
                                         {
-                                            photoBGColor = "d-MMMM-yyyy";
+                                            cellStyleId = "d-MMMM-yyyy";
                                             // Other non-empty date text is expected as dd-MMM-yy,
                                             // e.g. "05-Mar-21" becomes "05-Mar-2021".
                                             var dt = DateTime.ParseExact(strPadded, "dd-MMM-yy",
                                                                             CultureInfo.InvariantCulture);
                                             var strDate = dt.ToString("dd-MMM-yyyy");
                                             lstData.Add(FormatField(strDate, fileType,
-                                                                    photoBGColor, "PHOTOBLUE")
+                                                                    cellStyleId, "PHOTOBLUE")
                                                 );
                                         }
                                         else
                                         {
                                             strPadded = "";
-                                            lstData.Add(FormatField(strPadded, fileType, photoBGColor, "NONBOLD"));
+                                            lstData.Add(FormatField(strPadded, fileType, cellStyleId, "NONBOLD"));
                                         }
                                     }
                                 }
@@ -401,7 +401,7 @@ namespace TalteTra
                                     // accepts rewritten as a date.
                                     if (strPhotoColor == "Y" && CommonMethod.IsDate(strPadded))
                                     {
-                                        photoBGColor = "d-MMMM-yyyy";
+                                        cellStyleId = "d-MMMM-yyyy";
                                         var dtdt = "";
                                         var stringFormat = "dd/MM/yyyy";
                                         // The text length picks the pattern: 10 uses dd/MM/yyyy, 9
@@ -431,10 +431,10 @@ namespace TalteTra
                                                 dt.AddYears(1901 - dt.Year + dt.Year);
                                             dtdt = dt.ToString("dd-MMM-yyyy");
                                         }
-                                        lstData.Add(FormatField(dtdt, fileType, photoBGColor, "PHOTOBLUE"));
+                                        lstData.Add(FormatField(dtdt, fileType, cellStyleId, "PHOTOBLUE"));
                                     }
                                     else
-                                        lstData.Add(FormatField(strPadded, fileType, photoBGColor, "NONBOLD"));
+                                        lstData.Add(FormatField(strPadded, fileType, cellStyleId, "NONBOLD"));
                                 }
                                 else
                                 {
