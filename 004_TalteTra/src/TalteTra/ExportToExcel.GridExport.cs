@@ -402,7 +402,7 @@ namespace TalteTra
                                     if (strPhotoColor == "Y" && CommonMethod.IsDate(strPadded))
                                     {
                                         cellStyleId = "d-MMMM-yyyy";
-                                        var dtdt = "";
+                                        var strDate = "";
                                         var stringFormat = "dd/MM/yyyy";
                                         // The text length picks the pattern: 10 uses dd/MM/yyyy, 9
                                         // uses d/MM/yyyy, 11 uses dd-MMM-yyyy.
@@ -416,7 +416,7 @@ namespace TalteTra
                                             // gets 2 years added.
                                             if (dt.Year < 1901)
                                                 dt = dt.AddYears(1901 - dt.Year);
-                                            dtdt = dt.ToString("dd-MMM-yyyy");
+                                            strDate = dt.ToString("dd-MMM-yyyy");
                                         }
                                         else
                                         {
@@ -429,9 +429,9 @@ namespace TalteTra
                                                                             CultureInfo.InvariantCulture);
                                             if (dt.Year < 1901)
                                                 dt.AddYears(1901 - dt.Year + dt.Year);
-                                            dtdt = dt.ToString("dd-MMM-yyyy");
+                                            strDate = dt.ToString("dd-MMM-yyyy");
                                         }
-                                        lstData.Add(FormatField(dtdt, fileType, cellStyleId, "PHOTOBLUE"));
+                                        lstData.Add(FormatField(strDate, fileType, cellStyleId, "PHOTOBLUE"));
                                     }
                                     else
                                         lstData.Add(FormatField(strPadded, fileType, cellStyleId, "NONBOLD"));
