@@ -25,7 +25,7 @@ namespace TalteTra
         /// the user's documents that Excel then opens. Returns a status text; an empty string means
         /// the user cancelled or a message box already told the user what happened.
         /// </summary>
-        private static String ExportToExl(GridControl grdData, string fileName, string strPhotoColor, string strReport, string strPath, string strReportTitle,
+        private static String ExportToExl(GridControl grdData, string fileName, string strSheetName, string strReport, string strPath, string strReportTitle,
             string compname, string locname, int flag)
         {
             var skip = 0;
@@ -397,9 +397,9 @@ namespace TalteTra
                                 // never reach the date detection below.
                                 if (strPadded != "Yes" && strPadded != "Open" && strPadded != "No" && !strPadded.Contains("Stat") && strPadded != "Pending" && strPadded != "Deactive" && strPadded != "Active")
                                 {
-                                    // Only with strPhotoColor "Y" is text that CommonMethod.IsDate
+                                    // Only with strSheetName "Y" is text that CommonMethod.IsDate
                                     // accepts rewritten as a date.
-                                    if (strPhotoColor == "Y" && CommonMethod.IsDate(strPadded))
+                                    if (strSheetName == "Y" && CommonMethod.IsDate(strPadded))
                                     {
                                         cellStyleId = "d-MMMM-yyyy";
                                         var strDate = "";
