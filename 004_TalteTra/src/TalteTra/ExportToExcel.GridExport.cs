@@ -25,7 +25,7 @@ namespace TalteTra
         /// the user's documents that Excel then opens. Returns a status text; an empty string means
         /// the user cancelled or a message box already told the user what happened.
         /// </summary>
-        private static String ExportToExl(GridControl grdData, string fileName, string strSheetName, string strReport, string strPath, string strReportTitle,
+        private static String ExportToExl(GridControl grdData, string fileName, string strSheetName, string strReport, string strPath, string strColorField,
             string compname, string locname, int flag)
         {
             var skip = 0;
@@ -89,7 +89,7 @@ namespace TalteTra
                         colFieldNames.Add(col.FieldType.FullName);
                     }
 
-                    var title = strReportTitle;
+                    var title = strColorField;
 
                     var repCaption = compname;
 
@@ -114,10 +114,10 @@ namespace TalteTra
                         // after the colour lookup, so i always indexes grdData.Columns directly.
                         for (var i = 0; i <= grdData.Columns.Count - 1; i++)
                         {
-                            // strReportTitle and compname are parallel "###"-separated lists: the
+                            // strColorField and compname are parallel "###"-separated lists: the
                             // k-th field name pairs with the k-th colour name, so both lists need
                             // the same count.
-                            var aryFieldNos = strReportTitle.Split(new[] { "###" }, StringSplitOptions.None);
+                            var aryFieldNos = strColorField.Split(new[] { "###" }, StringSplitOptions.None);
                             var aryCaptionNos = compname.Split(new[] { "###" }, StringSplitOptions.None);
 
                             var cellStyleId = "WHITE";
