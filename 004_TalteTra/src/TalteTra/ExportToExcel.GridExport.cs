@@ -26,7 +26,7 @@ namespace TalteTra
         /// the user cancelled or a message box already told the user what happened.
         /// </summary>
         private static String ExportToExl(GridControl grdData, string fileName, string strSheetName, string strReport, string strPath, string strColorField,
-            string compname, string locname, int flag)
+            string strColorSet, string locname, int flag)
         {
             var skip = 0;
             try
@@ -91,7 +91,7 @@ namespace TalteTra
 
                     var title = strColorField;
 
-                    var repCaption = compname;
+                    var repCaption = strColorSet;
 
                     int intSep = 0;
                     if (strReport.Length != 0)
@@ -114,11 +114,11 @@ namespace TalteTra
                         // after the colour lookup, so i always indexes grdData.Columns directly.
                         for (var i = 0; i <= grdData.Columns.Count - 1; i++)
                         {
-                            // strColorField and compname are parallel "###"-separated lists: the
+                            // strColorField and strColorSet are parallel "###"-separated lists: the
                             // k-th field name pairs with the k-th colour name, so both lists need
                             // the same count.
                             var aryFieldNos = strColorField.Split(new[] { "###" }, StringSplitOptions.None);
-                            var aryCaptionNos = compname.Split(new[] { "###" }, StringSplitOptions.None);
+                            var aryCaptionNos = strColorSet.Split(new[] { "###" }, StringSplitOptions.None);
 
                             var cellStyleId = "WHITE";
                             var captionFontColor = "BLACK";
