@@ -25,7 +25,7 @@ namespace TalteTra
         /// the user's documents that Excel then opens. Returns a status text; an empty string means
         /// the user cancelled or a message box already told the user what happened.
         /// </summary>
-        private static String ExportToExl(GridControl grdData, string fileName, string strSheetName, string strReport, string strPath, string strColorField,
+        private static String ExportToExl(GridControl grdData, string fileName, string strSheetName, string strReport, string strTelnoFen, string strColorField,
             string strColorSet, string locname, int flag)
         {
             var skip = 0;
@@ -104,7 +104,7 @@ namespace TalteTra
                     // The header row is built from the captions first so it comes before every
                     // data row in the output.
                     BuildStringOfRow(appendLineStatement, lstData, fileType, Delimiter, title, repCaption, strReport,
-                                     lstTypes, strPath, grdData, colFieldNames, "");
+                                     lstTypes, strTelnoFen, grdData, colFieldNames, "");
 
                     for (var j = 0; j <= grdData.VisibleRowCount - 1; j++) //records
                     {
@@ -445,7 +445,7 @@ namespace TalteTra
 
                         // Each data row is appended right after the header, in grid row order.
                         BuildStringOfRow(appendLineStatement, lstData, fileType, "", title, repCaption, strReport,
-                                         lstTypes, strPath, grdData, colFieldNames, "");
+                                         lstTypes, strTelnoFen, grdData, colFieldNames, "");
 
                         // skip alternates between 0 and 1 for each row.
                         if (skip == 0)
@@ -494,7 +494,7 @@ namespace TalteTra
                     else
                         writer = new StreamWriter(saveFileDialog.OpenFile());
 
-                    // The RTF header (font table, colour table, landscape page, date lines, path
+                    // The RTF header (font table, colour table, landscape page, date lines, TelnoFen
                     // and location) has to come before the rows, and the closing brace after them.
                     if (fileType == "TXT")
                     {
@@ -509,7 +509,7 @@ namespace TalteTra
                         writer.WriteLine("\\tab Date : " + DateTime.Now.ToLocalTime().ToLongDateString() + "");
                         writer.WriteLine(" \\tab\\tab Time : " + DateTime.Now.ToLocalTime().ToLongDateString() + "");
                         writer.WriteLine("\\par");
-                        writer.WriteLine("\\pard\\plain \\b \\f1 \\fs24 \\tx600 {{\\fs24 " + strPath + "}} \\par");//path
+                        writer.WriteLine("\\pard\\plain \\b \\f1 \\fs24 \\tx600 {{\\fs24 " + strTelnoFen + "}} \\par");
                         writer.WriteLine("\\par " + "{{\\fs30 " + locname + "}}");
                         writer.WriteLine("\\par");
                     }
