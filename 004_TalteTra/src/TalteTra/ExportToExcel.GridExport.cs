@@ -26,7 +26,7 @@ namespace TalteTra
         /// the user cancelled or a message box already told the user what happened.
         /// </summary>
         private static String ExportToExl(GridControl grdData, string fileName, string strSheetName, string strReport, string strTelnoFen, string strColorField,
-            string strColorSet, string locname, int flag)
+            string strColorSet, string strVersion, int flag)
         {
             var skip = 0;
             try
@@ -495,7 +495,7 @@ namespace TalteTra
                         writer = new StreamWriter(saveFileDialog.OpenFile());
 
                     // The RTF header (font table, colour table, landscape page, date lines, TelnoFen
-                    // and location) has to come before the rows, and the closing brace after them.
+                    // and version) has to come before the rows, and the closing brace after them.
                     if (fileType == "TXT")
                     {
                         writer.WriteLine("{\\rtf1\\ansi \\deff0  " + "{\\fonttbl" + "{\\f0 Times New Roman;}\\ {\\f1 Arial;}}");
@@ -510,7 +510,7 @@ namespace TalteTra
                         writer.WriteLine(" \\tab\\tab Time : " + DateTime.Now.ToLocalTime().ToLongDateString() + "");
                         writer.WriteLine("\\par");
                         writer.WriteLine("\\pard\\plain \\b \\f1 \\fs24 \\tx600 {{\\fs24 " + strTelnoFen + "}} \\par");
-                        writer.WriteLine("\\par " + "{{\\fs30 " + locname + "}}");
+                        writer.WriteLine("\\par " + "{{\\fs30 " + strVersion + "}}");
                         writer.WriteLine("\\par");
                     }
                     writer.Write(appendLineStatement.ToString());
