@@ -89,7 +89,7 @@ namespace TalteTra
                         colFieldNames.Add(col.FieldType.FullName);
                     }
 
-                    var title = strColorField;
+                    var colorField = strColorField;
 
                     var repCaption = strColorSet;
 
@@ -103,7 +103,7 @@ namespace TalteTra
 
                     // The header row is built from the captions first so it comes before every
                     // data row in the output.
-                    BuildStringOfRow(appendLineStatement, lstData, fileType, Delimiter, title, repCaption, strReport,
+                    BuildStringOfRow(appendLineStatement, lstData, fileType, Delimiter, colorField, repCaption, strReport,
                                      lstTypes, strTelnoFen, grdData, colFieldNames, "");
 
                     for (var j = 0; j <= grdData.VisibleRowCount - 1; j++) //records
@@ -444,7 +444,7 @@ namespace TalteTra
                         } //end col for - Data
 
                         // Each data row is appended right after the header, in grid row order.
-                        BuildStringOfRow(appendLineStatement, lstData, fileType, "", title, repCaption, strReport,
+                        BuildStringOfRow(appendLineStatement, lstData, fileType, "", colorField, repCaption, strReport,
                                          lstTypes, strTelnoFen, grdData, colFieldNames, "");
 
                         // skip alternates between 0 and 1 for each row.
