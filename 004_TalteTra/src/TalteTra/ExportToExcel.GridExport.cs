@@ -91,7 +91,7 @@ namespace TalteTra
 
                     var colorField = strColorField;
 
-                    var repCaption = strColorSet;
+                    var colorSet = strColorSet;
 
                     int intSep = 0;
                     if (strReport.Length != 0)
@@ -103,7 +103,7 @@ namespace TalteTra
 
                     // The header row is built from the captions first so it comes before every
                     // data row in the output.
-                    BuildStringOfRow(appendLineStatement, lstData, fileType, Delimiter, colorField, repCaption, strReport,
+                    BuildStringOfRow(appendLineStatement, lstData, fileType, Delimiter, colorField, colorSet, strReport,
                                      lstTypes, strTelnoFen, grdData, colFieldNames, "");
 
                     for (var j = 0; j <= grdData.VisibleRowCount - 1; j++) //records
@@ -444,7 +444,7 @@ namespace TalteTra
                         } //end col for - Data
 
                         // Each data row is appended right after the header, in grid row order.
-                        BuildStringOfRow(appendLineStatement, lstData, fileType, "", colorField, repCaption, strReport,
+                        BuildStringOfRow(appendLineStatement, lstData, fileType, "", colorField, colorSet, strReport,
                                          lstTypes, strTelnoFen, grdData, colFieldNames, "");
 
                         // skip alternates between 0 and 1 for each row.
