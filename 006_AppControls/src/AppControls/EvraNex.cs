@@ -1546,13 +1546,13 @@ namespace AppControls
                     vTitle = vTitle.Replace(" | ", " ");
 
                 string valueQuote = "";
-                string Adder = ",";
+                string valueSeparator = ",";
                 // ReportCode "-1" quotes every value and skips the header block; any other code
                 // writes the report header first and leaves values unquoted.
                 if (ReportCode == "-1")
                 {
                     valueQuote = "\"";
-                    Adder = ",";
+                    valueSeparator = ",";
                 }
 
                 SaveFileDialog saveFileDialogCSV = new SaveFileDialog { FileName = vTitle };
@@ -1583,7 +1583,7 @@ namespace AppControls
                                 // The comma is left off only after the grid's last column, so a
                                 // hidden last column leaves a trailing comma on the line before
                                 // it.
-                                csvData.Append(i + 1 < Grid.Columns.Count ? valueQuote + ((DataTable)Grid.ItemsSource).Columns[i].ColumnName + valueQuote + Adder : valueQuote + ((DataTable)Grid.ItemsSource).Columns[i].ColumnName + valueQuote);
+                                csvData.Append(i + 1 < Grid.Columns.Count ? valueQuote + ((DataTable)Grid.ItemsSource).Columns[i].ColumnName + valueQuote + valueSeparator : valueQuote + ((DataTable)Grid.ItemsSource).Columns[i].ColumnName + valueQuote);
                             }
                         }
                     }
@@ -1591,7 +1591,7 @@ namespace AppControls
                     {
                         for (int i = 0; i < Grid.Columns.Count; i++)
                         {
-                            if (Grid.Columns[i].Visible) csvData.Append(i + 1 < Grid.Columns.Count ? valueQuote + Grid.Columns[i].Header + valueQuote + Adder : valueQuote + Grid.Columns[i].Header + valueQuote);
+                            if (Grid.Columns[i].Visible) csvData.Append(i + 1 < Grid.Columns.Count ? valueQuote + Grid.Columns[i].Header + valueQuote + valueSeparator : valueQuote + Grid.Columns[i].Header + valueQuote);
                         }
                     }
                     csvData.AppendLine();
@@ -1610,7 +1610,7 @@ namespace AppControls
                                     currCellValue = currCellValue.Replace("12:00:00:000AM", "");//Preventing Time from being Generated
                                 }
                                 else currCellValue = Convert.ToString(Grid.GetCellValue(row, Grid.Columns[col]));
-                                csvData.Append(col + 1 < Grid.Columns.Count ? valueQuote + currCellValue + valueQuote + Adder : valueQuote + currCellValue + valueQuote);
+                                csvData.Append(col + 1 < Grid.Columns.Count ? valueQuote + currCellValue + valueQuote + valueSeparator : valueQuote + currCellValue + valueQuote);
                             }
                         }
                         csvData.AppendLine();
