@@ -74,7 +74,7 @@ namespace TalteTra
                     List<string> lstData = new List<string>();
                     var colFieldNames = new List<string>();
                     var lstTypes = new List<double>();
-                    var Delimiter = "";
+                    var emptyStyleId = "";
                     foreach (var col in grdData.Columns)
                     {
                         // The selection column and hidden columns are left out, so the header
@@ -85,7 +85,7 @@ namespace TalteTra
                         // Column widths, in header order, are passed to the row builder with every
                         // row.
                         lstTypes.Add(col.Width.Value);
-                        lstData.Add(FormatField(lc1, fileType, Delimiter));
+                        lstData.Add(FormatField(lc1, fileType, emptyStyleId));
                         colFieldNames.Add(col.FieldType.FullName);
                     }
 
@@ -103,7 +103,7 @@ namespace TalteTra
 
                     // The header row is built from the captions first so it comes before every
                     // data row in the output.
-                    BuildStringOfRow(appendLineStatement, lstData, fileType, Delimiter, colorField, colorSet, strReport,
+                    BuildStringOfRow(appendLineStatement, lstData, fileType, emptyStyleId, colorField, colorSet, strReport,
                                      lstTypes, strTelnoFen, grdData, colFieldNames, "");
 
                     for (var j = 0; j <= grdData.VisibleRowCount - 1; j++) //records
@@ -202,13 +202,13 @@ namespace TalteTra
                                             if (strPadded.Trim() == " ")
                                             {
                                                 lstData.Add(NumberFormatField(string.Format("   0", strPadded),
-                                                                              fileType, Delimiter)
+                                                                              fileType, emptyStyleId)
                                                     );
                                             }
                                             else
                                             {
                                                 lstData.Add(NumberFormatField(string.Format("{0:###,##0}", strPadded),
-                                                                              fileType, Delimiter)
+                                                                              fileType, emptyStyleId)
                                                     );
                                             }
                                         }
@@ -438,7 +438,7 @@ namespace TalteTra
                                 }
                                 else
                                 {
-                                    lstData.Add(FormatField(strPadded, fileType, Delimiter, "NONBOLD"));
+                                    lstData.Add(FormatField(strPadded, fileType, emptyStyleId, "NONBOLD"));
                                 }
                             }
                         } //end col for - Data
