@@ -24,10 +24,10 @@ namespace AppControls
                 {
 
                     object a = Activator.CreateInstance(typeof(T));
-                    var dd = typeof(T).GetProperties(System.Reflection.BindingFlags.Instance |
+                    var properties = typeof(T).GetProperties(System.Reflection.BindingFlags.Instance |
                                        System.Reflection.BindingFlags.Public);
 
-                    foreach (var item2 in dd)
+                    foreach (var item2 in properties)
                     {
 
                         // Read-only properties are skipped, so the copy keeps its constructor
@@ -64,10 +64,10 @@ namespace AppControls
                 {
 
                     object a = Activator.CreateInstance(typeof(T));
-                    var dd = typeof(T).GetProperties(System.Reflection.BindingFlags.Instance |
+                    var properties = typeof(T).GetProperties(System.Reflection.BindingFlags.Instance |
                                        System.Reflection.BindingFlags.Public);
 
-                    foreach (var item2 in dd)
+                    foreach (var item2 in properties)
                     {
 
                         if (item2.CanWrite)
@@ -104,12 +104,12 @@ namespace AppControls
             try
             {
 
-                var dd = typeof(T).GetProperties(System.Reflection.BindingFlags.Instance |
+                var properties = typeof(T).GetProperties(System.Reflection.BindingFlags.Instance |
                                    System.Reflection.BindingFlags.Public);
 
                 // Read-only properties are skipped, so the copy keeps its constructor values for
                 // those.
-                foreach (var item2 in dd)
+                foreach (var item2 in properties)
                 {
                     if (item2.CanWrite)
                     {
