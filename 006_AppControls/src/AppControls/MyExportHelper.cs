@@ -452,8 +452,8 @@ namespace AppControls
                                 // In ungrouped mode a total is a Number cell only if its text
                                 // parses as a double. The parsed value is written, not the raw
                                 // text. For example, "1234.5" is written as 1234.5.
-                                bool TotSumm = double.TryParse(str, out dm);
-                                if (!TotSumm)
+                                bool isNumericTotal = double.TryParse(str, out dm);
+                                if (!isNumericTotal)
                                 {
 
                                     WorksheetString.AppendFormat(string.Format(@"<Cell ss:StyleID=""{0}""><Data ss:Type=""String"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine), str);
