@@ -447,12 +447,12 @@ namespace AppControls
                             if (vCol.FieldName != "Proceed")
                             {
                                 string str = string.Empty;
-                                double dm = 0;
+                                double totalValue = 0;
                                 str = string.IsNullOrWhiteSpace(vCol.TotalSummaryText) ? string.Empty : vCol.TotalSummaryText;
                                 // In ungrouped mode a total is a Number cell only if its text
                                 // parses as a double. The parsed value is written, not the raw
                                 // text. For example, "1234.5" is written as 1234.5.
-                                bool isNumericTotal = double.TryParse(str, out dm);
+                                bool isNumericTotal = double.TryParse(str, out totalValue);
                                 if (!isNumericTotal)
                                 {
 
@@ -462,7 +462,7 @@ namespace AppControls
                                 {
                                     rowstyle = rowstyle + "_Total";
 
-                                    WorksheetString.AppendFormat(string.Format(@"<Cell ss:StyleID=""{0}""><Data ss:Type=""Number"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine), dm);
+                                    WorksheetString.AppendFormat(string.Format(@"<Cell ss:StyleID=""{0}""><Data ss:Type=""Number"">{{0}}</Data></Cell>{1}", rowstyle, Environment.NewLine), totalValue);
                                 }
                                 rowstyle = rowstyle.Replace("_Total", string.Empty);
                             }
