@@ -39,7 +39,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             updateQuery = SharedHolder102.Concat(updateQuery, StringTable.GetString(153847))
             updateQuery = SharedHolder102.Concat(updateQuery, StringTable.GetString(216337))
 
-            updateQuery = BurrowTrunk.AppendFilter(updateQuery, StringTable.GetString(216509), _dateFilter, StringTable.GetString(593))
+            updateQuery = BurrowTrunk.AppendFilter(updateQuery, StringTable.GetString(216509), _reportBranchCode, StringTable.GetString(593))
 
             updateQuery = SharedHolder102.Concat(updateQuery, SharedHolder122.Slice(ClientId, StringTable.GetString(74840), StringTable.GetString(154175)))
             updateQuery = SharedHolder102.Concat(updateQuery, SharedHolder122.Slice(AccessToken, StringTable.GetString(28521), StringTable.GetString(154236)))
@@ -72,7 +72,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             updateQuery = SharedHolder102.Concat(updateQuery, StringTable.GetString(157689))
             updateQuery = SharedHolder102.Concat(updateQuery, StringTable.GetString(157819))
 
-            updateQuery = BurrowTrunk.AppendFilter(updateQuery, StringTable.GetString(216509), _dateFilter, StringTable.GetString(593))
+            updateQuery = BurrowTrunk.AppendFilter(updateQuery, StringTable.GetString(216509), _reportBranchCode, StringTable.GetString(593))
 
             updateQuery = SharedHolder102.Concat(updateQuery, SharedHolder122.Slice(ClientId, StringTable.GetString(74840), StringTable.GetString(157975)))
             updateQuery = SharedHolder102.Concat(updateQuery, SharedHolder122.Slice(AccessToken, StringTable.GetString(28521), StringTable.GetString(158028)))

@@ -7,7 +7,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
     Private _transactionDate As DateTime
     Private _previousDate As DateTime
     Private _reportType As String = String.Empty
-    Private _dateFilter As String = String.Empty
+    Private _reportBranchCode As String = String.Empty
     Private _resultTable As New DataTable
     Private _includeDetails As Boolean
     Private _localOutputDirectory As String
@@ -22,7 +22,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             _previousDate = PreviousDate
             _localOutputDirectory = LocalOutPutDirectory
             _reportType = ReportType.ToUpper
-            _dateFilter = ReportBranchCode
+            _reportBranchCode = ReportBranchCode
             _includeDetails = OnlyTraded
             If TryImportRecords(_loginId, _password, DataString, _localOutputDirectory, CalledFrom, BranchCode, ComputerName) = False Then
                 Me.BranchWiseSummaryZoomError = Me.ErrorMessage
@@ -34,7 +34,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             SqlString = ""
             SqlString = SqlString + "<SQL_PART_1>"
             SqlString = SqlString + "<SQL_PART_2>"
-            SqlString = SqlString + "<SQL_PART_3>" & _dateFilter & "<SQL_CLOSE>"
+            SqlString = SqlString + "<SQL_PART_3>" & _reportBranchCode & "<SQL_CLOSE>"
 
             Dim Dt As New DataTable
             Dt = GetCeNdotPowerData(SqlString, _loginId, _password, _dataString, ExecString)
