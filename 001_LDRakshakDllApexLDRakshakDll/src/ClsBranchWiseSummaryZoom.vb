@@ -38,20 +38,20 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
 
             Dim Dt As New DataTable
             Dt = GetCeNdotPowerData(SqlString, _loginId, _password, _dataString, ExecString)
-            Dim Path As String = String.Empty
+            Dim CodeList As String = String.Empty
             Dim i As Integer
             If Dt.Rows.Count < 1000 Then
                 For i = 0 To Dt.Rows.Count - 1
-                    Path = Path & Dt.Rows(i)("<CODE_COLUMN>") & "<SEPARATOR>"
+                    CodeList = CodeList & Dt.Rows(i)("<CODE_COLUMN>") & "<SEPARATOR>"
                 Next
-                If Path.ToUpper <> "" Then
-                    Path = Path.Substring(0, Path.Length - 1)
+                If CodeList.ToUpper <> "" Then
+                    CodeList = CodeList.Substring(0, CodeList.Length - 1)
                 End If
                 SqlString = ""
                 SqlString = SqlString + "<SQL_PART_4>"
                 SqlString = SqlString + "<SQL_PART_5>"
                 SqlString = SqlString + "<SQL_PART_6>"
-                SqlString = SqlString + "<SQL_PART_7>" & Path & "<SQL_CLOSE>"
+                SqlString = SqlString + "<SQL_PART_7>" & CodeList & "<SQL_CLOSE>"
             Else
                 SqlString = ""
                 SqlString = SqlString + "<SQL_PART_4>"
@@ -64,7 +64,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
 
             Dim PrevSpanPath As String = String.Empty
             ExecString = ""
-            If Path.ToUpper <> "" Then
+            If CodeList.ToUpper <> "" Then
                 For Each Row As DataRow In Dt.Rows
                     PrevSpanPath = PrevSpanPath & ("<ITEM_PREFIX>" & Row("<SYMBOL_COLUMN>") & "<ITEM_SUFFIX>")
                     If Row("<SECOND_SYMBOL_COLUMN>") <> "<SECOND_SYMBOL_VALUE>" Then
@@ -78,7 +78,7 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             End If
 
             Dim TempSpanPath As String = String.Empty
-            ExecString = _loginId & "%" & _password & "%" & _dataString & "%" & _transactionDate.ToShortDateString & "%" & Path & "%"
+            ExecString = _loginId & "%" & _password & "%" & _dataString & "%" & _transactionDate.ToShortDateString & "%" & CodeList & "%"
             ExecString = ExecString & "%" & PrevSpanPath & "%"
 
             Dim ThreadSummary2 As New System.Threading.Thread(AddressOf BuildBranchWiseSummary2)
