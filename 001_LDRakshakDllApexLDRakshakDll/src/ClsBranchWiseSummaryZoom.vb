@@ -62,24 +62,24 @@ Partial Public NotInheritable Class ClsBranchWiseSummaryZoom
             Dt = New DataTable
             Dt = GetCeNdotPowerData(SqlString, _loginId, _password, _dataString, ExecString)
 
-            Dim PrevSpanPath As String = String.Empty
+            Dim SymbolList As String = String.Empty
             ExecString = ""
             If CodeList.ToUpper <> "" Then
                 For Each Row As DataRow In Dt.Rows
-                    PrevSpanPath = PrevSpanPath & ("<ITEM_PREFIX>" & Row("<SYMBOL_COLUMN>") & "<ITEM_SUFFIX>")
+                    SymbolList = SymbolList & ("<ITEM_PREFIX>" & Row("<SYMBOL_COLUMN>") & "<ITEM_SUFFIX>")
                     If Row("<SECOND_SYMBOL_COLUMN>") <> "<SECOND_SYMBOL_VALUE>" Then
-                        PrevSpanPath = PrevSpanPath & ("<ITEM_PREFIX>" & Row("<SECOND_SYMBOL_COLUMN>") & "<ITEM_SUFFIX>")
+                        SymbolList = SymbolList & ("<ITEM_PREFIX>" & Row("<SECOND_SYMBOL_COLUMN>") & "<ITEM_SUFFIX>")
                     End If
                 Next
-                If Len(PrevSpanPath) > 0 Then
-                    PrevSpanPath = PrevSpanPath.Substring(0, Len(PrevSpanPath) - 1)
-                    PrevSpanPath = Left(PrevSpanPath, 4000)
+                If Len(SymbolList) > 0 Then
+                    SymbolList = SymbolList.Substring(0, Len(SymbolList) - 1)
+                    SymbolList = Left(SymbolList, 4000)
                 End If
             End If
 
             Dim TempSpanPath As String = String.Empty
             ExecString = _loginId & "%" & _password & "%" & _dataString & "%" & _transactionDate.ToShortDateString & "%" & CodeList & "%"
-            ExecString = ExecString & "%" & PrevSpanPath & "%"
+            ExecString = ExecString & "%" & SymbolList & "%"
 
             Dim ThreadSummary2 As New System.Threading.Thread(AddressOf BuildBranchWiseSummary2)
             Dim ThreadSummary As New System.Threading.Thread(AddressOf BuildBranchWiseSummary)
