@@ -44,7 +44,7 @@ Public NotInheritable Class ClsCashFuturePosition
                 Return Nothing
             End If
 
-            Dim sb As String = String.Empty
+            Dim QueryError As String = String.Empty
             Dim SqlQuery As String = ""
 
             'Cash position
@@ -58,8 +58,8 @@ Public NotInheritable Class ClsCashFuturePosition
             SqlQuery = SqlQuery & String.Format(StringTable.GetString(239338), cTransactionDate)
             SqlQuery = SqlQuery & String.Format(StringTable.GetString(239468), clientcode)
 
-            Dim dtCashPosition As DataTable = FetchDataFromDB_GetDatatable(Me, SqlQuery, cEncryptLoginId_DbUser, cEncryptPassword_DbUser, cSpanDataString, sb)
-            If sb.Substring(0, 3) <> StringTable.GetString(679) Then
+            Dim dtCashPosition As DataTable = FetchDataFromDB_GetDatatable(Me, SqlQuery, cEncryptLoginId_DbUser, cEncryptPassword_DbUser, cSpanDataString, QueryError)
+            If QueryError.Substring(0, 3) <> StringTable.GetString(679) Then
                 dtCashPosition = New DataTable
             End If
 
@@ -561,10 +561,10 @@ Public NotInheritable Class ClsCashFuturePosition
             SqlQuery = SqlQuery & AccessToken.Replace(StringTable.GetString(28521), StringTable.GetString(291438))
             SqlQuery = SqlQuery & ServerAddress
 
-            Dim sb As String = String.Empty
-            lastResult = FetchDataFromDB_GetDatatable(Me, SqlQuery, cEncryptLoginId_DbUser, cEncryptPassword_DbUser, cSpanDataString, sb)
-            If sb.Substring(0, 3) <> StringTable.GetString(679) Then
-                LastError2 = sb
+            Dim QueryError As String = String.Empty
+            lastResult = FetchDataFromDB_GetDatatable(Me, SqlQuery, cEncryptLoginId_DbUser, cEncryptPassword_DbUser, cSpanDataString, QueryError)
+            If QueryError.Substring(0, 3) <> StringTable.GetString(679) Then
+                LastError2 = QueryError
                 Exit Sub
             End If
         Catch ex As Exception
