@@ -6,7 +6,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
     Inherits ApexClass
 
     Private m_LoginId As String
-    Private m_Key As String
+    Private m_DataString As String
     Private m_Password As String
     Private m_Date As DateTime
     Private m_ClientCode As String = [String].Empty
@@ -35,7 +35,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
             Keys(32) = "3"c
             ' The inner pass uses Keys and the outer pass uses "y", so the two calls must stay
             ' nested in this order. The result is the key sent with every query.
-            m_Key = ClsEncrDecr.DecryptDirect(ClsEncrDecr.DecryptDirect(DataString, Keys), "y")
+            m_DataString = ClsEncrDecr.DecryptDirect(ClsEncrDecr.DecryptDirect(DataString, Keys), "y")
             m_Date = TransactionDate
             m_LocalOutPutDirectory = LocalOutPutDirectory
             m_ClientCode = ClientcCode
@@ -176,7 +176,7 @@ Public NotInheritable Class ClsCashFuturePositionZoom
 
             Dim ErrorMessage As String = String.Empty
             ' ErrorMessage is passed ByRef and set by the call. Non-empty means failure.
-            lastResult = GetDataTableFromExchangeServer(LsQuery, m_LoginId, m_Password, m_Key, ErrorMessage)
+            lastResult = GetDataTableFromExchangeServer(LsQuery, m_LoginId, m_Password, m_DataString, ErrorMessage)
 
             If ErrorMessage <> [String].Empty Then
                 CashPlusFuturesPositionZoomError = ErrorMessage
