@@ -10,7 +10,7 @@ Public Class ClientLedgerPosition : Inherits ApexClass
 
     Dim LoginId As String
     Dim Password As String
-    Dim Columns As String
+    Dim DataString As String
     Dim TransactionDate As Date
     Dim LocalOutPutDirectory As String
 
@@ -36,7 +36,7 @@ Public Class ClientLedgerPosition : Inherits ApexClass
 
             Me.LoginId = LoginId
             Me.Password = Password
-            Me.Columns = DataString
+            Me.DataString = DataString
             Me.TransactionDate = TransactionDate
             Me.LocalOutPutDirectory = LocalOutPutDirectory
 
