@@ -13,7 +13,7 @@ Public NotInheritable Class ClsCashIntraDay
     Public CashIntraErrorMessage As String = String.Empty
     Private cashIntraLogId As String
     Private cashIntraPassword As String
-    Private cashIntraOrderNo As String
+    Private cashIntraDataString As String
     Private CashIntraTraDate As Date
     Private lastResult As New DataTable
     Private LocalCashIntraOutPutDirectory As String
@@ -29,7 +29,7 @@ Public NotInheritable Class ClsCashIntraDay
             ' Splitting on CR and LF separately leaves an empty entry between each CRLF pair, so
             ' index 8 is the fifth line of a CRLF text. A short string throws here, which the
             ' Catch turns into an empty table.
-            cashIntraOrderNo = DataString.Split(vbCrLf.ToCharArray)(8).Split(vbTab)(2)
+            cashIntraDataString = DataString.Split(vbCrLf.ToCharArray)(8).Split(vbTab)(2)
             CashIntraTraDate = TransactionDate
             LocalCashIntraOutPutDirectory = LocalOutPutDirectory
 
@@ -42,9 +42,9 @@ Public NotInheritable Class ClsCashIntraDay
             End If
             Dim ThreadArguments As String = String.Empty
             ' The vbTab + "" + vbTab separator is just two tabs and must match the split in
-            ' BSECashIntraDayInfo. Fields come out as 0 login, 1 password, 2 order number, 3 date
+            ' BSECashIntraDayInfo. Fields come out as 0 login, 1 password, 2 data string, 3 date
             ' and 4 exchange, so no value may contain two tabs in a row.
-            ThreadArguments = cashIntraLogId + vbTab + "" + vbTab + cashIntraPassword + vbTab + "" + vbTab + cashIntraOrderNo + vbTab + "" + vbTab + CashIntraTraDate.ToString(DateFormat) + vbTab + "" + vbTab + Exchange
+            ThreadArguments = cashIntraLogId + vbTab + "" + vbTab + cashIntraPassword + vbTab + "" + vbTab + cashIntraDataString + vbTab + "" + vbTab + CashIntraTraDate.ToString(DateFormat) + vbTab + "" + vbTab + Exchange
 
             Dim New_Thread As New System.Threading.Thread(AddressOf BSECashIntraDayInfo)
             New_Thread.SetApartmentState(System.Threading.ApartmentState.MTA)
@@ -179,7 +179,7 @@ Public NotInheritable Class ClsCashIntraDay
             Dim ErrorText As String = String.Empty
             ' lastResult is assigned even on failure, but CashInTraDay then returns a new empty
             ' table instead.
-            lastResult = GetDataTable(QueryText, cashIntraLogId, cashIntraPassword, cashIntraOrderNo, ErrorText)
+            lastResult = GetDataTable(QueryText, cashIntraLogId, cashIntraPassword, cashIntraDataString, ErrorText)
 
             ' Only text starting with "OK" counts as success. An empty ErrorText leaves the
             ' message empty, and the caller treats that as success too.
