@@ -5,7 +5,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
     Inherits SpanCalculate
     Public BranchSpanMarginComparisonErrorMessage As String = String.Empty
     Public BranchSpanComparisonZoom As DataTable = New DataTable()
-    Private LoginId, Password, DataZipFilePath As String
+    Private LoginId, Password, DataString As String
     Private CurrentDate, ComparisonDate As DateTime
     Private EntireExchange As Boolean
     Private Exchange As String
@@ -27,7 +27,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
                                              ByVal ComputerName As String) As DataTable
         Me.LoginId = LoginId
         Me.Password = Password
-        Me.DataZipFilePath = DataString.Split("|"c).GetValue(1)
+        Me.DataString = DataString.Split("|"c).GetValue(1)
         Me.CurrentDate = CurrentDate
         Me.ComparisonDate = ComparisonDate
         Me.EntireExchange = EntireExchange
@@ -145,7 +145,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         Query &= ""
 
         Me.ErrorDescription = String.Empty
-        Me.lastResult = GetBhavCopyDataTable(Me, Query, Me.LoginId, Me.Password, Me.DataZipFilePath, Me.ErrorDescription)
+        Me.lastResult = GetBhavCopyDataTable(Me, Query, Me.LoginId, Me.Password, Me.DataString, Me.ErrorDescription)
         If Not Me.ErrorDescription = String.Empty Then
             Me.BranchSpanMarginComparisonErrorMessage = ErrorDescription
             Return Nothing
@@ -168,7 +168,7 @@ Public NotInheritable Class clsBranchSpanMarginComparison
                                              ByVal ComputerName As String) As DataTable
         Me.LoginId = LoginId
         Me.Password = Password
-        Me.DataZipFilePath = DataString.Split("|"c).GetValue(1)
+        Me.DataString = DataString.Split("|"c).GetValue(1)
         Me.CurrentDate = CurrentDate
         Me.ComparisonDate = ComparisonDate
         Me.EntireExchange = EntireExchange
@@ -183,13 +183,13 @@ Public NotInheritable Class clsBranchSpanMarginComparison
             Return Nothing
         End If
 
-        ClientSpanArguments = String.Format("", Me.LoginId, Me.Password, Me.DataZipFilePath, Me.CurrentDate)
+        ClientSpanArguments = String.Format("", Me.LoginId, Me.Password, Me.DataString, Me.CurrentDate)
         PreviousSpanArguments = String.Empty
         If Me.EntireExchange Then
-            PreviousSpanArguments = String.Format("", Me.LoginId, Me.Password, Me.DataZipFilePath, ComparisonDate)
+            PreviousSpanArguments = String.Format("", Me.LoginId, Me.Password, Me.DataString, ComparisonDate)
             ClientSpanArguments &= ""
         Else
-            PreviousSpanArguments = String.Format("", Me.LoginId, Me.Password, Me.DataZipFilePath, ComparisonDate, Exchange)
+            PreviousSpanArguments = String.Format("", Me.LoginId, Me.Password, Me.DataString, ComparisonDate, Exchange)
             ClientSpanArguments = ClientSpanArguments & Exchange & ""
         End If
         ClientSpanArguments &= ""
@@ -197,11 +197,11 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         ClientSpanThread = New Thread(AddressOf GetClientSpanCallPutTrade) With {.Name = ""}
         ClientSpanThread.Start(ClientSpanArguments)
         ReportThread = New Thread(AddressOf BuildSpanReport) With {.Name = ""}
-        ReportThread.Start(String.Format("", Me.LoginId, Me.Password, Me.DataZipFilePath, CurrentDate))
+        ReportThread.Start(String.Format("", Me.LoginId, Me.Password, Me.DataString, CurrentDate))
         PreviousSpanThread = New Thread(AddressOf CalculatePreviousSpan) With {.Name = ""}
         PreviousSpanThread.Start(PreviousSpanArguments)
         PremiumThread = New Thread(AddressOf BuildPremiumTable) With {.Name = ""}
-        PremiumThread.Start(String.Format("", Me.LoginId, Me.Password, Me.DataZipFilePath, CurrentDate))
+        PremiumThread.Start(String.Format("", Me.LoginId, Me.Password, Me.DataString, CurrentDate))
 
         Do
             If (ClientSpanThread.ThreadState = ThreadState.Stopped Or ClientSpanThread.ThreadState = ThreadState.Aborted) _
