@@ -58,13 +58,14 @@ Public NotInheritable Class clsScripWiseMarketLimit
             SqlStr = SqlStr & "FROM dbo.fnPRRiskPosition "
             ' Values are spliced into the SQL text, so single quotes are doubled. A blank Exchange
             ' falls back to NSE|NFO.
-            SqlStr = SqlStr & "('" & Format(_TransactionDate, "yyyyMMdd") & "', '" & _LoginId.Replace("'", "''") & "', '" & _LoginId.Replace("'", "''") & "', 2, '" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "', '', 0) WHERE NetQty <> 0 "
+            Dim ExchangeList As String = If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''"))
+            SqlStr = SqlStr & "('" & Format(_TransactionDate, "yyyyMMdd") & "', '" & _LoginId.Replace("'", "''") & "', '" & _LoginId.Replace("'", "''") & "', 2, '" & ExchangeList & "', '', 0) WHERE NetQty <> 0 "
             SqlStr = SqlStr & "UNION ALL "
             SqlStr = SqlStr & "SELECT ExchEql AS ScripCode, Exch + ' ' + Symbol + ' ' + CONVERT(VARCHAR(12),convert(datetime,Expirydate,111),106) "
             SqlStr = SqlStr & "+ ' ' + optiontype + ' ' + CONVERT(VARCHAR(38),StrikePrice) AS ScripName, Exchqty AS NetOpenQty, ExchVal AS NetOpenValue, "
             SqlStr = SqlStr & "CAST(0 as DECIMAL(14,2)) AS ExecutedQuantity, CAST(0 as DECIMAL(14,2)) AS ExecutedValue "
             SqlStr = SqlStr & "FROM dbo.fnPRRiskPosition "
-            SqlStr = SqlStr & "('" & Format(_TransactionDate, "yyyyMMdd") & "', '" & _LoginId.Replace("'", "''") & "', '" & _LoginId.Replace("'", "''") & "', 1, '" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "', 'NSE|NFO', 0) "
+            SqlStr = SqlStr & "('" & Format(_TransactionDate, "yyyyMMdd") & "', '" & _LoginId.Replace("'", "''") & "', '" & _LoginId.Replace("'", "''") & "', 1, '" & ExchangeList & "', 'NSE|NFO', 0) "
             SqlStr = SqlStr & "WHERE Exchqty <> 0 "
             SqlStr = SqlStr & "UNION ALL "
             ' These literal rows have no FROM, so their codes are always present in the result
@@ -93,7 +94,7 @@ Public NotInheritable Class clsScripWiseMarketLimit
             SqlStr = SqlStr & "WHERE tradedate = '" & Format(_TransactionDate, "yyyyMMdd") & "' "
             SqlStr = SqlStr & "AND Clcode = '" & _LoginId.Replace("'", "''") & "' "
             SqlStr = SqlStr & "AND BuySell = 'S' "
-            SqlStr = SqlStr & "AND CHARINDEX('|' + Exchange + '|', '|" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "|') > 0 "
+            SqlStr = SqlStr & "AND CHARINDEX('|' + Exchange + '|', '|" & ExchangeList & "|') > 0 "
             ' With the exchange filter above, futures and options trades appear only when the
             ' Exchange list names NFO or BFO.
             SqlStr = SqlStr & "AND Exchange IN ('NFO', 'BFO') "
@@ -108,7 +109,7 @@ Public NotInheritable Class clsScripWiseMarketLimit
             SqlStr = SqlStr & "WHERE Tradedate = '" & Format(_TransactionDate, "yyyyMMdd") & "' "
             SqlStr = SqlStr & "AND Clcode = '" & _LoginId.Replace("'", "''") & "' "
             SqlStr = SqlStr & "AND BuySell = 'S' "
-            SqlStr = SqlStr & "AND CHARINDEX('|' + Exchange + '|', '|" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "|') + CHARINDEX(CASE Exchange WHEN 'NSE' THEN '|NFO|' ELSE '|BFO|' END, '|" & If(Trim(Exchange) = "", "NSE|NFO", Trim(Exchange).Replace("'", "''")) & "|') > 0 "
+            SqlStr = SqlStr & "AND CHARINDEX('|' + Exchange + '|', '|" & ExchangeList & "|') + CHARINDEX(CASE Exchange WHEN 'NSE' THEN '|NFO|' ELSE '|BFO|' END, '|" & ExchangeList & "|') > 0 "
             ' With the exchange filter above, equity trades appear when the Exchange list names NSE
             ' or BSE, or NFO or BFO, the F&O exchange of the same market.
             SqlStr = SqlStr & "AND Exchange IN ('NSE','BSE') "
