@@ -71,7 +71,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 ' 'TRD', so 'NSEDEL' and 'NSETRD' both become 'NSE'. The match must come after the
                 ' first character (CHARINDEX > 1), so a code that starts with 'DEL' or 'TRD' is
                 ' compared whole.
-                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).Length - strData(i).LastIndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
+                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).LastIndexOf("_") - strData(i).IndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('DEL', EXCTP_TYPE_CD) - 1)"
                 sql = sql & vbCrLf & "WHEN CHARINDEX('TRD', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('TRD', EXCTP_TYPE_CD) - 1)"
@@ -91,7 +91,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 sql = sql & vbCrLf & "FROM   section"
                 sql = sql & vbCrLf & "WHERE ARDate='" & TransactionDate & "'"
                 If CBool(strData(i).Substring(0, strData(i).IndexOf("_")) <> "") Then sql = sql & vbCrLf & "AND ((EXCTP_TYPE_CD IN ('" & SqlLiteral(strData(i).Substring(0, strData(i).IndexOf("_") - 1)) & "'))"
-                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).Length - strData(i).LastIndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
+                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).LastIndexOf("_") - strData(i).IndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('DEL', EXCTP_TYPE_CD) - 1)"
                 sql = sql & vbCrLf & "WHEN CHARINDEX('TRD', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('TRD', EXCTP_TYPE_CD) - 1)"
@@ -178,7 +178,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 ' space.
                 sql = sql & "and ARDate='" & TransactionDate & "'"
                 If CBool(strData(i).Substring(0, strData(i).IndexOf("_")) <> "") Then sql = sql & vbCrLf & "AND ((EXCTP_TYPE_CD IN ('" & SqlLiteral(strData(i).Substring(0, strData(i).IndexOf("_") - 1)) & "'))"
-                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).Length - strData(i).LastIndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
+                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).LastIndexOf("_") - strData(i).IndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('DEL', EXCTP_TYPE_CD) - 1)"
                 sql = sql & vbCrLf & "WHEN CHARINDEX('TRD', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('TRD', EXCTP_TYPE_CD) - 1)"
@@ -197,7 +197,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 sql = sql & vbCrLf & "FROM sumT_New where [ShrtfllTyp] ='BSE' "
                 sql = sql & vbCrLf & "and ARDate='" & TransactionDate & "'"
                 If CBool(strData(i).Substring(0, strData(i).IndexOf("_")) <> "") Then sql = sql & vbCrLf & "AND ((EXCTP_TYPE_CD IN ('" & SqlLiteral(strData(i).Substring(0, strData(i).IndexOf("_") - 1)) & "'))"
-                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).Length - strData(i).LastIndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
+                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).LastIndexOf("_") - strData(i).IndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('DEL', EXCTP_TYPE_CD) - 1)"
                 sql = sql & vbCrLf & "WHEN CHARINDEX('TRD', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('TRD', EXCTP_TYPE_CD) - 1)"
@@ -230,7 +230,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 sql = sql & vbCrLf & "WHERE   [ShrtfllTyp] <> 'BSE'"
                 sql = sql & vbCrLf & "and ARDate='" & TransactionDate & "'"
                 If CBool(strData(i).Substring(0, strData(i).IndexOf("_")) <> "") Then sql = sql & vbCrLf & "AND ((EXCTP_TYPE_CD IN ('" & SqlLiteral(strData(i).Substring(0, strData(i).IndexOf("_") - 1)) & "'))"
-                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).Length - strData(i).LastIndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
+                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).LastIndexOf("_") - strData(i).IndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('DEL', EXCTP_TYPE_CD) - 1)"
                 sql = sql & vbCrLf & "WHEN CHARINDEX('TRD', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('TRD', EXCTP_TYPE_CD) - 1)"
@@ -241,7 +241,7 @@ Partial Public NotInheritable Class clsClientFollowup
                 sql = sql & vbCrLf & "FROM   section"
                 sql = sql & vbCrLf & "WHERE ARDate='" & TransactionDate & "'"
                 If CBool(strData(i).Substring(0, strData(i).IndexOf("_")) <> "") Then sql = sql & vbCrLf & "AND ((EXCTP_TYPE_CD IN ('" & SqlLiteral(strData(i).Substring(0, strData(i).IndexOf("_") - 1)) & "'))"
-                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).Length - strData(i).LastIndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
+                sql = sql & vbCrLf & "AND ('" & SqlLiteral(strData(i).Substring(strData(i).IndexOf("_") + 1, strData(i).LastIndexOf("_") - strData(i).IndexOf("_") - 1)) & "' = CASE WHEN CHARINDEX('DEL', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('DEL', EXCTP_TYPE_CD) - 1)"
                 sql = sql & vbCrLf & "WHEN CHARINDEX('TRD', EXCTP_TYPE_CD) > 1"
                 sql = sql & vbCrLf & "THEN SUBSTRING(EXCTP_TYPE_CD, 1, CHARINDEX('TRD', EXCTP_TYPE_CD) - 1)"
