@@ -545,10 +545,10 @@ namespace FenraTo
 
         public void OkClick()
         {
-            // A file name is required for output indexes 0 and 1 only. A lone "." is rejected so
-            // the user does not supply an extension. Focus then moves to the output combo rather
-            // than the file name.
-            if ((this.ccboOutput.SelectedIndex == 0 || this.ccboOutput.SelectedIndex == 1) && string.IsNullOrWhiteSpace(this.ctxtFilename.Text))
+            // A file name is required for output index 1 (File) only; index 0 (Printer) turns the
+            // file name box off. A lone "." is rejected for indexes 0 and 1 so the user does not
+            // supply an extension. Focus then moves to the output combo rather than the file name.
+            if (this.ccboOutput.SelectedIndex == 1 && string.IsNullOrWhiteSpace(this.ctxtFilename.Text))
             {
                 MessageHelper.Show("Insert file name", "Empty File Name");
                 this.ctxtFilename.Focus();
