@@ -291,12 +291,13 @@ namespace FenraTo.ClientMaster
 
                 // The edited row loses its transaction number once its date is set, so it is saved
                 // as a new entry; the number read into lnTransNo earlier goes onto the row added
-                // below.
+                // below, or back onto the edited row when its change is undone as a duplicate.
                 _ExtraLCSc.NBroktransno = 0;
                 grdExtraLevies.RefreshRow(grvwExtraLevies.FocusedRowHandle);
                 if (data != null)
                 {
                     MessageHelper.Show("Record Already Exist");
+                    _ExtraLCSc.NBroktransno = lnTransNo;
                     // On a duplicate the code is written back and the date is reset to 31/12/2999,
                     // undoing the clash so no two rows share one validity date.
                     grdExtraLevies.SetCellValue(e.RowHandle, "Clientextrabrokcode", lcBrokCode);
