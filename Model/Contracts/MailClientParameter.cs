@@ -43,10 +43,10 @@ namespace Model
             set { SetValue(ref m_jobType, value, "jobType"); }
         }
 
-        private object[] m_JobName;
+        private string m_JobName;
 
         [DataMember]
-        public object[] JobName
+        public string JobName
         {
             get { return m_JobName; }
             set { SetValue(ref m_JobName, value, "JobName"); }

@@ -208,7 +208,7 @@ namespace FenraTo.Mail
                     FenraTo.ServiceProxy.ServiceAddonClient proxy = FenraTo.ServiceFactory.CreateAddonClient();
                     proxy.InsertJobMasterCompleted += new EventHandler<FenraTo.ServiceProxy.InsertJobMasterCompletedEventArgs>(proxy_InsertJobMasterCompleted);
                     _MailClientParameter.TempUrl = uri.ToString();
-                    _MailClientParameter.MailURL = string.Format("{0}?UserName={1}&Password={2}&DataString={3}&JobName={4}&JobType={5}&FirmNumber={6}&FinancialYear={7}", uri, _App.gcUserid, _App.gcUserPass, _App.gcDataString, _MailClientParameter.JobName, _MailClientParameter.jobType,CurrentCompany.Firmnumber,_MailClientParameter.FinancialYear);
+                    _MailClientParameter.MailURL = string.Format("{0}?UserName={1}&Password={2}&DataString={3}&JobName={4}&JobType={5}&FirmNumber={6}&FinancialYear={7}", uri, Uri.EscapeDataString(_App.gcUserid), Uri.EscapeDataString(_App.gcUserPass), Uri.EscapeDataString(_App.gcDataString), Uri.EscapeDataString(_MailClientParameter.JobName), _MailClientParameter.jobType,CurrentCompany.Firmnumber,_MailClientParameter.FinancialYear);
                     proxy.InsertJobMasterAsync(_App.gcUserid, _App.gcUserPass, _App.gcDataString, _MailClientParameter);
                 }
             }
