@@ -194,6 +194,13 @@ Public NotInheritable Class clsBranchSpanMarginComparison
         End If
         ClientSpanArguments &= ""
 
+        Me.BranchSpanMarginComparisonErrorMessage = String.Empty
+        SpanErrorMessage = String.Empty
+        PreviousSpanErrorMessage = String.Empty
+        PremiumErrorMessage = String.Empty
+        MtmForSquareOffWErrorMessage = String.Empty
+        Me.ErrorDescription = String.Empty
+
         ClientSpanThread = New Thread(AddressOf GetClientSpanCallPutTrade) With {.Name = ""}
         ClientSpanThread.Start(ClientSpanArguments)
         ReportThread = New Thread(AddressOf BuildSpanReport) With {.Name = ""}
