@@ -431,7 +431,7 @@ Public Class AP_Login
                 mCompTel = dt.Rows(0).Item(StringTable.GetString(43485)).ToString.Trim
                 mAutoUpdatePath = dt.Rows(0).Item(StringTable.GetString(43518)).ToString.Trim
                 mAlertShowTime = CInt(dt.Rows(0).Item(StringTable.GetString(43549)).ToString.Trim)
-                If mAutoUpdatePath.EndsWith(StringTable.GetString(43578)) Then mAutoUpdatePath = mAutoUpdatePath.Substring(0, AutoUpdatePath.Length - 1)
+                If mAutoUpdatePath.EndsWith(StringTable.GetString(43578)) Then mAutoUpdatePath = mAutoUpdatePath.Substring(0, mAutoUpdatePath.Length - 1)
             End If
             ' When a newer build is found, the login succeeds at once. The workstation, version,
             ' settings and BuildXmlReport steps below are skipped, and ErrorMessage is left empty
