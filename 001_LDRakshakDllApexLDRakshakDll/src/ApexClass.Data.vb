@@ -123,7 +123,8 @@ Partial Public MustInherit Class ApexClass
         Return table
     End Function
 
-    ''' <summary>Clientturnover's queries are Oracle SQL: they run over AP_Oracle's connection.</summary>
+    ''' <summary>Clientturnover's queries are Oracle SQL: they run over AP_Oracle's connection. A query that runs leaves
+    ''' ErrorMessage as the caller set it; a failure puts its reason there.</summary>
     Friend Shared Function CompanyDBCON(ByVal Query As String, ByVal LoginId As String, ByVal Password As String, ByVal DataString As String, ByRef ErrorMessage As String) As DataTable
         Dim table As New DataTable
         Try
@@ -136,7 +137,6 @@ Partial Public MustInherit Class ApexClass
             Finally
                 connection.Close()
             End Try
-            ErrorMessage = String.Empty
         Catch ex As Exception
             ErrorMessage = ex.Message
         End Try
