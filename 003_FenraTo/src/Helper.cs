@@ -1093,5 +1093,24 @@ namespace FenraTo
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, operation);
             }
         }
+
+        /// <summary>
+        /// Doubles single quotes so a value stays inside a quoted SQL literal; for example, O'Neil
+        /// becomes O''Neil.
+        /// </summary>
+        public static string SqlText(string _Value)
+        {
+            return _Value.Trim().Replace("'", "''");
+        }
+
+        /// <summary>
+        /// Emits digits only; text that does not parse as a long becomes the literal NULL. For
+        /// example, " 12 " gives "12" and "ab" gives "NULL".
+        /// </summary>
+        public static string SqlNumber(string _Value)
+        {
+            long lnValue;
+            return long.TryParse(_Value.Trim(), out lnValue) ? lnValue.ToString() : "NULL";
+        }
     }
 }

@@ -267,17 +267,17 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                             if (_Alias.ToUpperInvariant() == "SAUDA")
                             {
                                 if (strExchbook[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && strExchbook[1].Trim().ToUpperInvariant() != "YF" && strExchbook[1].Trim().ToUpperInvariant() != "YE" && strExchbook[1].Trim().ToUpperInvariant() != "FB")
-                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, SqlNumber(strExchbook[2]));
+                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, Helper.SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, Helper.SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, Helper.SqlNumber(strExchbook[2]));
                             }
                             else if (_Alias.ToUpperInvariant() == "NODELIV")
                             {
                                 if (strExchbook[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" && strExchbook[1].Trim().ToUpperInvariant() != "YF" && strExchbook[1].Trim().ToUpperInvariant() != "YE" && strExchbook[1].Trim().ToUpperInvariant() != "FB")
-                                    strInnerQuery += string.Format(" ( {0}.Exchange = '{1}' and {2}.Booktype = '{3}' and {4}.Vallan = {5} ) or", _Alias, SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, SqlNumber(strExchbook[2]));
+                                    strInnerQuery += string.Format(" ( {0}.Exchange = '{1}' and {2}.Booktype = '{3}' and {4}.Vallan = {5} ) or", _Alias, Helper.SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, Helper.SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, Helper.SqlNumber(strExchbook[2]));
                             }
                             else
                             {
                                 if (strExchbook[1].Trim().ToUpperInvariant() != "FU" && strExchbook[1].Trim().ToUpperInvariant() != "YF" && strExchbook[1].Trim().ToUpperInvariant() != "YE")
-                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, SqlNumber(strExchbook[2]));
+                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, Helper.SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, Helper.SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, Helper.SqlNumber(strExchbook[2]));
                             }
                         }
                         else if (FormType == FormTypeName.StockExchWise)
@@ -285,17 +285,17 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                             if (_Alias.ToUpperInvariant() == "EXSAUDA")
                             {
                                 if (strExchbook[1].Trim().ToUpperInvariant() != "FU" & strExchbook[1].Trim().ToUpperInvariant() != "YF" & strExchbook[1].Trim().ToUpperInvariant() != "YE" & strExchbook[1].Trim().ToUpperInvariant() != "FB")
-                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, SqlNumber(strExchbook[2]));
+                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, Helper.SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, Helper.SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, Helper.SqlNumber(strExchbook[2]));
                             }
                             else if (_Alias.ToUpperInvariant() == "NODELIV")
                             {
                                 if (strExchbook[1].Trim().ToUpperInvariant().ToUpperInvariant() != "FU" & strExchbook[1].Trim().ToUpperInvariant() != "YF" & strExchbook[1].Trim().ToUpperInvariant() != "YE" & strExchbook[1].Trim().ToUpperInvariant() != "FB")
-                                    strInnerQuery += string.Format(" ( {0}.Exchange = '{1}' and {2}.Booktype = '{3}' and {4}.Vallan = {5} ) or", _Alias, SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, SqlNumber(strExchbook[2]));
+                                    strInnerQuery += string.Format(" ( {0}.Exchange = '{1}' and {2}.Booktype = '{3}' and {4}.Vallan = {5} ) or", _Alias, Helper.SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, Helper.SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, Helper.SqlNumber(strExchbook[2]));
                             }
                             else
                             {
                                 if (strExchbook[1].Trim().ToUpperInvariant() != "FU" && strExchbook[1].Trim().ToUpperInvariant() != "YF" && strExchbook[1].Trim().ToUpperInvariant() != "YE")
-                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, SqlNumber(strExchbook[2]));
+                                    strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or", _Alias, Helper.SqlText(strExchbook[0].Trim().ToUpperInvariant()), _Alias, Helper.SqlText(strExchbook[1].Trim().ToUpperInvariant()), _Alias, Helper.SqlNumber(strExchbook[2]));
                             }
                         }
                         
@@ -303,25 +303,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails
                 }
             if (strInnerQuery.Length > 0) strInnerQuery = string.Format(" and ({0}) ", strInnerQuery.Substring(0, strInnerQuery.Length - 2));
             return strInnerQuery;
-        }
-
-        /// <summary>
-        /// Doubles single quotes so a value stays inside a quoted SQL literal; for example, O'Neil
-        /// becomes O''Neil.
-        /// </summary>
-        private static string SqlText(string _Value)
-        {
-            return _Value.Replace("'", "''");
-        }
-
-        /// <summary>
-        /// Emits digits only; text that does not parse as a long becomes the literal NULL. For
-        /// example, " 12 " gives "12" and "ab" gives "NULL".
-        /// </summary>
-        private static string SqlNumber(string _Value)
-        {
-            long lnValue;
-            return long.TryParse(_Value.Trim(), out lnValue) ? lnValue.ToString() : "NULL";
         }
         private void SelectedIndex()
         {

@@ -511,25 +511,6 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
         }
 
         /// <summary>
-        /// Doubles single quotes so a value stays inside a quoted SQL literal; for example, O'Neil
-        /// becomes O''Neil.
-        /// </summary>
-        private static string SqlText(string _Value)
-        {
-            return _Value.Trim().Replace("'", "''");
-        }
-
-        /// <summary>
-        /// Emits digits only; text that does not parse as a long becomes the literal NULL. For
-        /// example, " 12 " gives "12" and "ab" gives "NULL".
-        /// </summary>
-        private static string SqlNumber(string _Value)
-        {
-            long lnValue;
-            return long.TryParse(_Value.Trim(), out lnValue) ? lnValue.ToString() : "NULL";
-        }
-
-        /// <summary>
         /// Turns the selected exchange, book type and settlement entries into an OR filter on the
         /// alias given, or returns an empty string when no entry qualifies. The result is also kept
         /// in strInnerQuery.
@@ -560,14 +541,14 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
                                 if (spearator[1].Trim() != "FU" && spearator[1].Trim() != "YF" 
                                     && spearator[1].Trim() != "YA" && spearator[1].Trim() != "FB")
                                     strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or",
-                                    _Alias, SqlText(spearator[0]), _Alias, SqlText(spearator[1]), _Alias, SqlNumber(spearator[2]));
+                                    _Alias, Helper.SqlText(spearator[0]), _Alias, Helper.SqlText(spearator[1]), _Alias, Helper.SqlNumber(spearator[2]));
                             }
                             else
                             {
                                 if (spearator[1].Trim() == "FU" || spearator[1].Trim() == "YF" ||
                                     spearator[1].Trim() == "YA" || spearator[1].Trim() == "FB")
                                     strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or",
-                                    _Alias, SqlText(spearator[0]), _Alias, SqlText(spearator[1]), _Alias, SqlNumber(spearator[2]));
+                                    _Alias, Helper.SqlText(spearator[0]), _Alias, Helper.SqlText(spearator[1]), _Alias, Helper.SqlNumber(spearator[2]));
                             }
                         }
                         else if (FormType == FormTypeName.BrExchWise)
@@ -578,13 +559,13 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.Transactions
                             {
                                 if (spearator[1].Trim() != "FU" && spearator[1].Trim() != "YF" && spearator[1].Trim() != "YA" && spearator[1].Trim() != "FB")
                                     strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or",
-                                    _Alias, SqlText(spearator[0]), _Alias, SqlText(spearator[1]), _Alias, SqlNumber(spearator[2]));
+                                    _Alias, Helper.SqlText(spearator[0]), _Alias, Helper.SqlText(spearator[1]), _Alias, Helper.SqlNumber(spearator[2]));
                             }
                             else
                             {
                                 if (spearator[1].Trim() == "FU" || spearator[1].Trim() == "YF" || spearator[1].Trim() == "YA" || spearator[1].Trim() == "FB")
                                     strInnerQuery += string.Format(" ( {0}.Exchcode = '{1}' and {2}.Egroup = '{3}' and {4}.Vallan = {5} ) or",
-                                    _Alias, SqlText(spearator[0]), _Alias, SqlText(spearator[1]), _Alias, SqlNumber(spearator[2]));
+                                    _Alias, Helper.SqlText(spearator[0]), _Alias, Helper.SqlText(spearator[1]), _Alias, Helper.SqlNumber(spearator[2]));
                             }
                         }
                     }
