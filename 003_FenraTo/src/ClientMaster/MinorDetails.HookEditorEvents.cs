@@ -84,8 +84,9 @@ namespace FenraTo.ClientMaster
             dtdob2.LostFocus += dtdob2_LostFocus;
             chkminor2.Checked += chkminor2_Checked;
             chkminor2.Unchecked += chkminor2_Checked;
-            // The second and third nominees reuse the first nominee's country and state handlers,
-            // so those handlers must fill the lists that belong to the sender's block.
+            // The second and third nominees reuse the first nominee's country and state handlers;
+            // the country handler fills each block's state list, while only the first nominee's
+            // boxes select a first state and fill the city list.
             cbcnomineecountry2.SelectedIndexChanged += cbcnomineecountry_SelectedIndexChanged;
             cbcnomineecountry2.PopupOpened += PopupOpenedEvent;
             cbcnomineeState2.SelectedIndexChanged += cbcnomineeState_SelectedIndexChanged;

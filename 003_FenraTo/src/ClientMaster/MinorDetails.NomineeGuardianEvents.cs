@@ -41,18 +41,21 @@ namespace FenraTo.ClientMaster
                 if (_objCountry1 != null)
                 {
                     statelist1.AddRange(stateenum1.ToList());
+                    cbcnomineeState2.ItemsSource = statelist1;
                 }
                 if (_objCountry2 != null)
                 {
                     statelist2.AddRange(stateenum2.ToList());
-                    cbcnomineecountry23.ItemsSource = statelist2;
+                    cbcnomineeState23.ItemsSource = statelist2;
                 }
-                // Only the first nominee's state list is bound here, and its first entry is
-                // selected so that the city cascade fires at once.
+                // The first nominee's state list is bound here, and its first entry is selected,
+                // only when the first nominee's own country changed, so that the city cascade
+                // fires at once.
                 cbcnomineeState.ItemsSource = statelist;
                 // Setting index 0 raises the state handler, which fills the city list in turn; an
                 // empty state list leaves no state selected, so no cities are loaded.
-                cbcnomineeState.SelectedIndex = 0;
+                if (sender == cbcnomineecountry)
+                    cbcnomineeState.SelectedIndex = 0;
             }
 
         }
@@ -65,8 +68,8 @@ namespace FenraTo.ClientMaster
 
 
             // Cities come from _cityper rather than _citystate, matched on the selected state's
-            // Oid as their parent.
-            if (_objState != null && !_chkSelectedindex)
+            // Oid as their parent. Only the first nominee's own state box cascades its cities.
+            if (_objState != null && !_chkSelectedindex && sender == cbcnomineeState)
             {
                 IEnumerable<getCityStateLookupSC> cityenum = _cityper.Where(t => t.ParentOid == _objState.Oid);
                 List<getCityStateLookupSC> citylist = new List<getCityStateLookupSC>();
