@@ -87,7 +87,8 @@ namespace FenraTo.ClientMaster
 
             var _objCountry = cbcguardiancountry.SelectedItem as getCityStateLookupSC;
 
-            if (_objCountry != null && !_chkSelectedindex)
+            // Only the first guardian's own country box refills the first guardian's states.
+            if (_objCountry != null && !_chkSelectedindex && sender == cbcguardiancountry)
             {
                 // States are the rows in _citystate whose ParentOid equals the chosen country's
                 // Oid.
@@ -153,7 +154,7 @@ namespace FenraTo.ClientMaster
             var _objState = cbcguardianstate.SelectedItem as getCityStateLookupSC;
 
 
-            if (_objState != null && !_chkSelectedindex)
+            if (_objState != null && !_chkSelectedindex && sender == cbcguardianstate)
             {
                 IEnumerable<getCityStateLookupSC> cityenum = _cityper.Where(t => t.ParentOid == _objState.Oid);
                 List<getCityStateLookupSC> citylist = new List<getCityStateLookupSC>();
