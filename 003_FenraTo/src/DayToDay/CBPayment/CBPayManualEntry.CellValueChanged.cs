@@ -126,8 +126,8 @@ namespace FenraTo.DayToDay.CBPayment
                 {
                     if ("Dr".Equals(e.Value))
                     {
-                        colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
-                        colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
+                        colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
                         // Switching a row to Dr moves any amount already in the Cr column over to
                         // Dr. Cr becomes 0, so each row keeps only one side.
                         double lnDrAmount = Convert.ToDouble(grAutoCashBank.GetCellValue(e.RowHandle, "CrAmount"));
@@ -141,8 +141,8 @@ namespace FenraTo.DayToDay.CBPayment
                     }
                     else if ("Cr".Equals(e.Value))
                     {
-                        colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
-                        colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                        colDrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.False;
+                        colCrAmount.AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                         // Switching to Cr moves the amount from Dr to Cr in the same way.
                         double lnCrAmount = Convert.ToDouble(grAutoCashBank.GetCellValue(e.RowHandle, "DrAmount"));
                         if (lnCrAmount != 0)

@@ -228,8 +228,8 @@ namespace FenraTo.DayToDay.CBPayment
                         colDrAmount.AllowFocus = true;
                         colCrAmount.TabStop = false;
                         colCrAmount.AllowFocus = false;
-                        colDrAmount.AllowEditing = DefaultBoolean.False;
-                        colCrAmount.AllowEditing = DefaultBoolean.True;
+                        colDrAmount.AllowEditing = DefaultBoolean.True;
+                        colCrAmount.AllowEditing = DefaultBoolean.False;
                     }
                     else if (!string.IsNullOrWhiteSpace(loBrowse22[e.RowHandle].DrCr) && loBrowse22[e.RowHandle].DrCr == "Cr")
                     {
@@ -237,8 +237,8 @@ namespace FenraTo.DayToDay.CBPayment
                         colDrAmount.AllowFocus = false;
                         colCrAmount.TabStop = true;
                         colCrAmount.AllowFocus = true;
-                        colDrAmount.AllowEditing = DefaultBoolean.True;
-                        colCrAmount.AllowEditing = DefaultBoolean.False;
+                        colDrAmount.AllowEditing = DefaultBoolean.False;
+                        colCrAmount.AllowEditing = DefaultBoolean.True;
                     }
                 }
 
@@ -326,16 +326,16 @@ namespace FenraTo.DayToDay.CBPayment
                     colDrAmount.TabStop = true;
                     colDrAmount.AllowFocus = true;
                     colCrAmount.AllowFocus = false;
-                    colDrAmount.AllowEditing = DefaultBoolean.False;
-                    colCrAmount.AllowEditing = DefaultBoolean.True;
+                    colDrAmount.AllowEditing = DefaultBoolean.True;
+                    colCrAmount.AllowEditing = DefaultBoolean.False;
                 }
                 if (e.Column.Name == "colDrCr" && ((object)e.Value).Equals("Cr"))
                 {
                     colDrAmount.TabStop = false;
                     colCrAmount.TabStop = true;
                     colCrAmount.AllowFocus = true;
-                    colDrAmount.AllowEditing = DefaultBoolean.True;
-                    colCrAmount.AllowEditing = DefaultBoolean.False;
+                    colDrAmount.AllowEditing = DefaultBoolean.False;
+                    colCrAmount.AllowEditing = DefaultBoolean.True;
                 }
             }
             catch (Exception ex)
