@@ -210,12 +210,13 @@ namespace FenraTo.DayToDay.CBReceipt
             }
             else if (e.Column.FieldName == "Account" && !ThirdpartychqAccept && e.OldValue != e.Value) //Reset the Acc code to its actual one if changed
             {
-                // A hand-edited account number is put back to the one stored for the bank record
-                // whose ValMember equals the entered value. The number can only change through the
-                // bank selection.
-                BankDetails ldrBankdetl = BankNameSC.Where(i => i.ValMember == Convert.ToString(e.Value)).First();
-                loBrowse22[e.RowHandle].Account = ldrBankdetl.Account;
-                grAutoCashBank.SetCellValue(e.RowHandle, colAcNo.FieldName, ldrBankdetl.Account);
+                // A hand-edited account number is put back to the one stored for the row's chosen
+                // bank record, or to the number the cell held before when no bank is chosen. The
+                // number can only change through the bank selection.
+                BankDetails ldrBankdetl = BankNameSC.Where(i => i.ValMember == loBrowse22[e.RowHandle].ValMember).FirstOrDefault();
+                string lcAccount = ldrBankdetl != null ? ldrBankdetl.Account : Convert.ToString(e.OldValue);
+                loBrowse22[e.RowHandle].Account = lcAccount;
+                grAutoCashBank.SetCellValue(e.RowHandle, colAcNo.FieldName, lcAccount);
                 AppControls.MessageHelper.Show("You cannot change the Bank Account Number");
             }
             else if (e.Column.FieldName == "Cheque" && !string.IsNullOrWhiteSpace(Convert.ToString(e.Value)))
