@@ -189,9 +189,9 @@ namespace FenraTo.DayToDay.CollateralDetails
                                             {
                                                 while (!Reader.EndOfStream)
                                                 {
+                                                    string data = Reader.ReadLine();
                                                     if (i > 1)
                                                     {
-                                                        string data = Reader.ReadLine();
 
                                                         if (data == null)
                                                             Message += "This is not a valid file";
