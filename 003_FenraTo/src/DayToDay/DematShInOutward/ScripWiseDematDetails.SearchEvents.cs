@@ -387,10 +387,9 @@ namespace FenraTo.DayToDay.DematShInOutward {
 
 							// A DP code is split at a fixed position: the first 8 characters are
 							// matched against DPID and the rest against BENFID. A DPCode shorter
-							// than 8 characters makes Substring throw, and this handler has no
-							// try/catch around it.
-							listclientss = listclients.Where(p => p.DPID == param.DPCode.Substring(0,8) && p.BENFID == param.DPCode.Substring(8)).ToList();
-							bool b = listclients.Any(p => p.DPID == param.DPCode.Substring(0,8) && p.BENFID == param.DPCode.Substring(8));
+							// than 8 characters matches no client.
+							listclientss = listclients.Where(p => param.DPCode.Length >= 8 && p.DPID == param.DPCode.Substring(0,8) && p.BENFID == param.DPCode.Substring(8)).ToList();
+							bool b = listclients.Any(p => param.DPCode.Length >= 8 && p.DPID == param.DPCode.Substring(0,8) && p.BENFID == param.DPCode.Substring(8));
 							if (!b) {
 								this.param.DPID = null;
 								this.param.BrCd = null;
