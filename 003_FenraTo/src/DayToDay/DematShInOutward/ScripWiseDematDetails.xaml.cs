@@ -286,9 +286,10 @@ namespace FenraTo.DayToDay.DematShInOutward
                                 MessageHelper.Show(e2.Error.Message.ToString());
                             }
                             _ClientProxy = null;
-                            // Re-attaching here, after the outer method has already re-attached,
-                            // adds the handler a second time, because += on an event does not skip
-                            // duplicates.
+                            // The outer method has already re-attached the handler, and += on an
+                            // event does not skip duplicates, so it is detached first and the grid
+                            // keeps a single subscription.
+                            gridAllocateDetails.CurrentItemChanged -= gridAllocateDetails_CurrentItemChanged;
                             gridAllocateDetails.CurrentItemChanged += gridAllocateDetails_CurrentItemChanged;
                             viewAllocateDetails.FocusedColumnChanged -= new FocusedColumnChangedEventHandler(viewAllocateDetails_FocusedColumnChanged);
 
