@@ -291,16 +291,18 @@ namespace FenraTo.DayToDay.DematShInOutward
                             // keeps a single subscription.
                             gridAllocateDetails.CurrentItemChanged -= gridAllocateDetails_CurrentItemChanged;
                             gridAllocateDetails.CurrentItemChanged += gridAllocateDetails_CurrentItemChanged;
+                            // Column validation, held off while the lookup ran, is attached again
+                            // once, as the outer method detached it after starting the call.
                             viewAllocateDetails.FocusedColumnChanged -= new FocusedColumnChangedEventHandler(viewAllocateDetails_FocusedColumnChanged);
+                            viewAllocateDetails.FocusedColumnChanged += new FocusedColumnChangedEventHandler(viewAllocateDetails_FocusedColumnChanged);
 
                             
                             
                         };
                         this.IsLoading = true;
                         _ClientProxy.getClientSearchbyClientCodeAsync(NewValue.CCLIENTCODE, "", null);
-                        // FocusedColumnChanged is detached both here and inside the callback;
-                        // removing an absent handler is a no-op, so the second removal has no
-                        // effect.
+                        // FocusedColumnChanged stays detached while the lookup runs; the callback
+                        // attaches it again.
                         viewAllocateDetails.FocusedColumnChanged -= new FocusedColumnChangedEventHandler(viewAllocateDetails_FocusedColumnChanged);
                     }
 
