@@ -807,10 +807,10 @@ namespace FenraTo.DayToDay
                         input = input.AddDays(1);
                     //for Saturdays
                     else if (input.DayOfWeek == DayOfWeek.Saturday)
-                        input = input.AddDays(3);
+                        input = input.AddDays(2);
                     //for Sundays
                     else if (input.DayOfWeek == DayOfWeek.Sunday)
-                        input = input.AddDays(2);
+                        input = input.AddDays(1);
                     else //not a holiday, not a saturday, not a sunday, then return it
                         break;
                 }
@@ -844,8 +844,8 @@ namespace FenraTo.DayToDay
         /// <summary>
         /// Two working days after input. When the next day is a Saturday, it starts from input+4,
         /// which is Tuesday when input is a Friday. Otherwise it starts from input+2, which can
-        /// land on a weekend; HolidayCheck then pushes that on to Monday or Tuesday. Example:
-        /// Thursday gives Saturday, which becomes Tuesday.
+        /// land on a weekend; HolidayCheck then pushes that on to Monday. Example: Thursday
+        /// gives Saturday, which becomes Monday.
         /// </summary>
         private DateTime getTplus2WorkingDate(DateTime input)
         {
@@ -1676,9 +1676,9 @@ namespace FenraTo.DayToDay
             {
                 // HolidayCheck loops until it lands on a date that is not in HolidayList and is
                 // not a Saturday or Sunday. A holiday moves the date on by one day. A Saturday
-                // jumps three days to Monday, and a Sunday jumps two days to Tuesday. Example:
+                // jumps two days and a Sunday one day, both to Monday. Example:
                 // Friday the 10th is a holiday, so it becomes Saturday the 11th, which then jumps
-                // to Monday the 14th. nSegment stays 0, so only entries with NSEGMENT 0 match. If
+                // to Monday the 13th. nSegment stays 0, so only entries with NSEGMENT 0 match. If
                 // HolidayList is null, the exception is logged and the input date is returned as
                 // it stands.
                 IsLoading = false;
