@@ -1393,6 +1393,8 @@ namespace FenraTo.DayToDay
             Roles = null;
             objUploader = null;
             app = null;
+            PaymentRequestEntity = null;
+            SourceClientAccount = null;
 
             CRUDD = null;
             lyData = null;
@@ -1428,8 +1430,6 @@ namespace FenraTo.DayToDay
             cUserState = null;
             ExcelFileName = null;
             lcXmlFileName = null;
-            PaymentRequestEntity = null;
-            SourceClientAccount = null;
             tcReferencenumber = null;
             TempCode = null;
             dgvPaymentRequest = null;
