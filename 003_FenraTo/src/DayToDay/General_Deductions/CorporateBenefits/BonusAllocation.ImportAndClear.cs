@@ -89,7 +89,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                                             cBENdpid = Convert.ToString(values[2]),
                                             cBendpcode = Convert.ToString(values[3]),
                                             cBENname = Convert.ToString(values[4]),
-                                            nBenpos = iLoop == 1 ? Convert.ToDouble(values[6]) : Convert.ToDouble(values[5]),
+                                            nBenpos = Convert.ToDouble(values[5]),
                                             nDivrate = Convert.ToDouble(values[7])
                                         });
                                     }
