@@ -310,10 +310,9 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                             fileformat = 2;
                         }
                         loData.getdetforBonusallocCompleted += new EventHandler<FenraTo.DayToDayProxy.getdetforBonusallocCompletedEventArgs>(loData_getdetforBonusallocCompleted);
-                        // The ratios are read again with Convert.ToInt16 even when lbScripimport
-                        // skipped their validation, so a blank or non-numeric ratio box throws
-                        // here and lands in the catch block instead of showing a message.
-                        loData.getdetforBonusallocAsync(loholding, SettlementMaster.EXCHCODE, SettlementMaster.GROUPCODE, SettlementMaster.VALLAN, leScrip.DisplayText, Convert.ToInt16(ntxtBonusRatio.Text), Convert.ToInt16(ntxtBonusRatio2.Text), ldtbhavdate, Convert.ToInt32(nchkAvoidfrac.IsChecked), tcOption, chkAllocatebyQty.IsChecked == true, chkPOAstock.IsChecked == true, (chkPoolac.IsChecked == true ? 1 : 0), dtPoolfrom, dtPoolTo, _ImportScripcode, (chkonlyPOAstock.IsChecked??false ? true:false),fileformat,chkonlyPool.IsChecked??false);
+                        // The ratios are read again even when lbScripimport skipped their
+                        // validation; a blank ratio box is sent as 0.
+                        loData.getdetforBonusallocAsync(loholding, SettlementMaster.EXCHCODE, SettlementMaster.GROUPCODE, SettlementMaster.VALLAN, leScrip.DisplayText, string.IsNullOrWhiteSpace(ntxtBonusRatio.Text) ? 0 : Convert.ToInt16(ntxtBonusRatio.Text), string.IsNullOrWhiteSpace(ntxtBonusRatio2.Text) ? 0 : Convert.ToInt16(ntxtBonusRatio2.Text), ldtbhavdate, Convert.ToInt32(nchkAvoidfrac.IsChecked), tcOption, chkAllocatebyQty.IsChecked == true, chkPOAstock.IsChecked == true, (chkPoolac.IsChecked == true ? 1 : 0), dtPoolfrom, dtPoolTo, _ImportScripcode, (chkonlyPOAstock.IsChecked??false ? true:false),fileformat,chkonlyPool.IsChecked??false);
                     }
                 }
 
