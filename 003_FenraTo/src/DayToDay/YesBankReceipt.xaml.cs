@@ -20,7 +20,7 @@ namespace FenraTo.DayToDay
 {
     public partial class YesBankReceipt : BaseControl, IBaseControl
     {
-        public static readonly List<string> ImageExtensions = new List<string> { ".JPG", ".JPE", ".JPEG", ".BMP", ".GIF", ".PNG", ".TIF" };
+        public readonly List<string> ImageExtensions = new List<string> { ".JPG", ".JPE", ".JPEG", ".BMP", ".GIF", ".PNG", ".TIF" };
         public event EventHandler<UploadItemEventArgs> UploadedSuccessfully;
 
         /// <summary>
@@ -1527,8 +1527,8 @@ namespace FenraTo.DayToDay
             leSeries = null;
             dtVoucherdate = null;
             btnBasic = null;
-            // ImageExtensions is static, so clearing it here empties it for every instance. Image
-            // imports on screens opened afterwards then reject every file.
+            // Each screen holds its own ImageExtensions, so clearing it here leaves other open or
+            // later screens' image imports as they were.
             if (ImageExtensions != null) ImageExtensions.Clear();
             ctxtthirdpartyaccount.Validate -= new DevExpress.Xpf.Editors.Validation.ValidateEventHandler(ctxtthirdpartyaccount_Validate); ctxtthirdpartyaccount = null;
             cTxtNarr4 = cTxtNarr3 = cTxtNarr2 = cTxtNarr1 = cTxtMerchant = null;
