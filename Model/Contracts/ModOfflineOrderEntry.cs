@@ -11,6 +11,18 @@ namespace Model
         public int IgnoreFirmNumber { get; set; }
 
         [DataMember]
+        public int IgnoreSpanMargin { get; set; }
+
+        [DataMember]
+        public int IncludeMarginStock { get; set; }
+
+        [DataMember]
+        public int ExportFile { get; set; }
+
+        [DataMember]
+        public int TriggerPrice { get; set; }
+
+        [DataMember]
         public DateTime TransactionDate { get; set; }
 
         [DataMember]

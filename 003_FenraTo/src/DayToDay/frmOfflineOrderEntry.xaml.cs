@@ -300,11 +300,11 @@ namespace FenraTo.DayToDay
                 objOffline.POADate = Convert.ToDateTime(dtPoadate.EditValue);
                 objOffline.TransactionDate = Convert.ToDateTime(dtTransactionDate.EditValue);
                 objOffline.TransactionDate = Convert.ToDateTime(dtTransactionDate.EditValue);
-                objOffline.IgnoreFirmNumber = CheckOption.Text.Contains("Ignore Span Margin") == true ? 1 : 0;
+                objOffline.IgnoreSpanMargin = CheckOption.Text.Contains("Ignore Span Margin") == true ? 1 : 0;
                 objOffline.IgnoreFirmNumber = CheckOption.Text.Contains("Ignore Firmnumber") == true ? 1 : 0;
-                objOffline.IgnoreFirmNumber = CheckOption.Text.Contains("Include Margin Stock") == true ? 1 : 0;
-                objOffline.IgnoreFirmNumber = CheckOption.Text.Contains("ODIN Export File") == true ? 1 : 0;
-                objOffline.IgnoreFirmNumber = CheckOption.Text.Contains("Trigger Price") == true ? 1 : 0;
+                objOffline.IncludeMarginStock = CheckOption.Text.Contains("Include Margin Stock") == true ? 1 : 0;
+                objOffline.ExportFile = CheckOption.Text.Contains("ODIN Export File") == true ? 1 : 0;
+                objOffline.TriggerPrice = CheckOption.Text.Contains("Trigger Price") == true ? 1 : 0;
                 getSettlementMaster GrpID = cboExchangeBooktype.SelectedItem as getSettlementMaster;
                 if (GrpID != null)
                 {
