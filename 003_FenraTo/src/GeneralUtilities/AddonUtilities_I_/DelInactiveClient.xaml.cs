@@ -57,8 +57,6 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         #region Function delare
         private Boolean Import_Click()
         {
-            cAction = "DelImported";
-            lstImportedClient = new List<DelInactiveClients>();
             StreamReader reader = null;
             OpenFileDialog openFileDialog = null;
             Stream myStream = null;
@@ -71,6 +69,8 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
                     openFileDialog.Filter = "All files (*.*)|*.*";
                     if (openFileDialog.ShowDialog().Value)
                     {
+                        cAction = "DelImported";
+                        lstImportedClient = new List<DelInactiveClients>();
                         myStream = openFileDialog.OpenFile();
                         reader = new StreamReader(myStream, false);
                         // The first line is read and discarded as a header, so data starts on the
