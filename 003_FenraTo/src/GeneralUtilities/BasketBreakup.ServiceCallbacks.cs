@@ -285,23 +285,23 @@ namespace FenraTo.GeneralUtilities
                             return;
                         }
                     }
-                }
-                else if (e.UserState.Equals("ClientLost"))
-                {
-                    if (_MainClientDetails != null && _MainClientDetails.Count > 0)
+                    else if (e.UserState.Equals("ClientLost"))
                     {
-                        // FIBSACCT is reset to a single space in both outcomes, and the cursor
-                        // returns to the client code column.
-                        grdBasketBreakup.SetCellValue(grdBasketBreakup.View.FocusedRowHandle, grdBasketBreakup.Columns["FIBSACCT"], " ");
-                        grdBasketBreakup.CurrentColumn = gcClientCode;
-                        this.grdBasketBreakup.Focus();
-                    }
-                    else
-                    {
-                        grdBasketBreakup.SetCellValue(grdBasketBreakup.View.FocusedRowHandle, grdBasketBreakup.Columns["FIBSACCT"], " ");
-                        grdBasketBreakup.CurrentColumn = gcClientCode;
-                        MessageHelper.Show("Client Code not found", "No Data", this.grdBasketBreakup);
-                        return;
+                        if (_MainClientDetails != null && _MainClientDetails.Count > 0)
+                        {
+                            // FIBSACCT is reset to a single space in both outcomes, and the cursor
+                            // returns to the client code column.
+                            grdBasketBreakup.SetCellValue(grdBasketBreakup.View.FocusedRowHandle, grdBasketBreakup.Columns["FIBSACCT"], " ");
+                            grdBasketBreakup.CurrentColumn = gcClientCode;
+                            this.grdBasketBreakup.Focus();
+                        }
+                        else
+                        {
+                            grdBasketBreakup.SetCellValue(grdBasketBreakup.View.FocusedRowHandle, grdBasketBreakup.Columns["FIBSACCT"], " ");
+                            grdBasketBreakup.CurrentColumn = gcClientCode;
+                            MessageHelper.Show("Client Code not found", "No Data", this.grdBasketBreakup);
+                            return;
+                        }
                     }
                 }
                 ListCont = null;
