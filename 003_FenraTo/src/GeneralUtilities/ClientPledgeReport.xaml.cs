@@ -95,8 +95,6 @@ namespace FenraTo.GeneralUtilities
             ShortCutBind();
             GridColumnCreator();
             _CurrActionControl = navCrud;
-            // OK stays disabled until a report callback enables it again.
-            navCrud.EnableButton(ButtonType.Ok, false);
         }
         void dtStartCreationDate_Validate(object sender, DevExpress.Xpf.Editors.ValidationEventArgs e)
         {
@@ -649,6 +647,8 @@ namespace FenraTo.GeneralUtilities
                 }
                 // Set after the async call is queued. The callback clears it.
                 IsLoading = true;
+                // OK stays disabled until the report callback enables it again.
+                navCrud.EnableButton(ButtonType.Ok, false);
             }
         }
 
