@@ -62,7 +62,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
             Stream myStream = null;
             try
             {
-                if (MessageHelper.Show("Would you like to import file ?", "Save", MsgBoxBtnType.YesNo) == ErrorWindow.Result.Ok)
+                if (MessageHelper.Show("Would you like to import file ?", "Save", MsgBoxBtnType.YesNo) == ErrorWindow.Result.Yes)
                 {
                     openFileDialog = new OpenFileDialog();
                     openFileDialog.Multiselect = false;
@@ -169,7 +169,7 @@ namespace FenraTo.GeneralUtilities.AddonUtilities_I_
         }
         private Boolean OK_Click()
         {
-            if (MessageHelper.Show("Do You Want to Delete?", "Delete Inactive Clients", MsgBoxBtnType.YesNo) == ErrorWindow.Result.Ok)
+            if (MessageHelper.Show("Do You Want to Delete?", "Delete Inactive Clients", MsgBoxBtnType.YesNo) == ErrorWindow.Result.Yes)
             {
                 if (cAction == "DelImported")
                 {
