@@ -145,8 +145,8 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                     tcFirmstring = tcFirmstring.Substring(0, tcFirmstring.Length - 1);
 
                 // Surveillance flags are worked out from the checked items. Both checked gives
-                // auto=1, sur=1. None checked gives 0, 0. With one checked, SelectedIndex 0 gives
-                // auto=0, sur=1, and any other index gives auto=1, sur=0.
+                // auto=1, sur=1. None checked gives 0, 0. With one checked, SelectedIndex 0 (Auto
+                // Surveillance) gives auto=1, sur=0, and any other index gives auto=0, sur=1.
                 if (ccboSurveillance.SelectedItems.Count == 2)
                 {
                     lcnAutoSur = 1;
@@ -161,13 +161,13 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                 {
                     if (ccboSurveillance.SelectedIndex == 0)
                     {
-                        lcnAutoSur = 0;
-                        lcnSur = 1;
+                        lcnAutoSur = 1;
+                        lcnSur = 0;
                     }
                     else
                     {
-                        lcnAutoSur = 1;
-                        lcnSur = 0;
+                        lcnAutoSur = 0;
+                        lcnSur = 1;
                     }
                 }
 
