@@ -603,7 +603,8 @@ namespace FenraTo.GeneralUtilities.Export.PortfolioExport
         /// <summary>
         /// Loads the prepared zip parts one at a time. Each completed download removes the head of
         /// FileList and calls this method again. When the list is empty, the rows collected in
-        /// ReportGrid are bound to the grid that CurrGrid names.
+        /// ReportGrid are bound to the grid that CurrGrid names; after the cash grid, the
+        /// derivative parts are loaded into a fresh ReportGrid.
         /// </summary>
         private void FillGridDataCall()
         {
@@ -622,8 +623,10 @@ namespace FenraTo.GeneralUtilities.Export.PortfolioExport
                 if (CurrGrid == "Cash")
                 {
                     grConCashSegment.ItemsSource = ReportGrid;
+                    ReportGrid = new List<getMilesSoftwareExport>();
+                    DerivativeGridCall();
                 }
-                if (CurrGrid == "Derivative")
+                else if (CurrGrid == "Derivative")
                 {
                     grConDrevSegment.ItemsSource = ReportGrid;
                 }
