@@ -173,10 +173,8 @@ namespace FenraTo.GeneralUtilities
         void loutility_SaveRakshakDetailsCompleted(object sender, SaveRakshakDetailsCompletedEventArgs e)
         {
             IsLoading = false;
-            // The grid is cleared before the reply is checked, so after a failed or empty save
-            // reply the grid stays empty until the screen is reloaded.
-            grdRakshakAct.ItemsSource = null;
-
+            // The grid keeps the rows that were sent until a good reply replaces them, so a
+            // failed or empty save reply leaves the user's edits in place for the next save.
             try
             {
 
