@@ -184,10 +184,11 @@ namespace FenraTo.Import
                     do
                     {
                         string[] lcStr = ls.Split(new string[] { "|" }, StringSplitOptions.None);
-                        // Reading stops at the first row with fewer than 25 pipe fields, and rows
-                        // after it are not loaded, even well-formed ones. The header counts then
-                        // cover only the rows read before that point.
-                        if (lcStr.Length < 25)
+                        // Reading stops at the first row with fewer than 31 pipe fields (field 30
+                        // is the last one read), and rows after it are not loaded, even
+                        // well-formed ones. The header counts then cover only the rows read before
+                        // that point.
+                        if (lcStr.Length < 31)
                             break;
                         string IFSC = string.Empty;
                         if (_IFSC != null && _IFSC.Count > 0)

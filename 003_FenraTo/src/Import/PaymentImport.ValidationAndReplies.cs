@@ -79,14 +79,14 @@ namespace FenraTo.Import
                     // StringSplitOptions.None keeps empty fields, so each field keeps its position
                     // index. For example, "a||b" gives three fields with an empty middle one.
                     string[] Fields = ReadLine.Split(new string[] { "|" }, StringSplitOptions.None);
-                    // All four options share the 30-field minimum, but only ImportUtil746 has
+                    // All four options share the 31-field minimum, but only ImportUtil746 has
                     // field-level checks in the switch below. The other three options pass on the
                     // field count alone.
                     if (lcOptionName == "ImportUtil746" | lcOptionName == "PersonalAd2071" | lcOptionName == "SEBICOMP" | lcOptionName == "ImportUtil744")
                     {
-                        // Thirty fields means the line needs at least 29 pipe separators. Any
-                        // extra trailing fields are ignored.
-                        if (Fields.Length < 30)
+                        // Thirty-one fields means the line needs at least 30 pipe separators, as
+                        // the parsers read up to field 30. Any extra trailing fields are ignored.
+                        if (Fields.Length < 31)
                         {
                             MessageHelper.Show("File is not in correct format.File Length has to be 29"); IsLoading = false; BtnEnableDissable(true, false, false);
                             ntxtCorrectVouchers.Content = "";
