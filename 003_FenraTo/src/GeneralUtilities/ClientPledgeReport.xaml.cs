@@ -285,7 +285,7 @@ namespace FenraTo.GeneralUtilities
         {
             ErrorWindow.Result tobjResult = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.OkCancel, "");
 
-            if (tobjResult == ErrorWindow.Result.Ok)
+            if (tobjResult == ErrorWindow.Result.Yes)
             {
                 IsLoading = true;
                 System.Collections.Generic.IDictionary<string, string> loDic = new System.Collections.Generic.Dictionary<string, string>();
@@ -523,7 +523,7 @@ namespace FenraTo.GeneralUtilities
             {
                 ErrorWindow.Result _loOption = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.Ok);
 
-                if (_loOption == ErrorWindow.Result.Ok)
+                if (_loOption == ErrorWindow.Result.Yes)
                 {
                     try
                     {
@@ -674,7 +674,7 @@ namespace FenraTo.GeneralUtilities
                     {
                         byte[] Stream = e.Result.ZipStream;
                         ErrorWindow.Result _loOption = MessageHelper.Show("Would you like to Download File ?", "File Download", MsgBoxBtnType.OkCancel);
-                        if (_loOption == ErrorWindow.Result.Ok)
+                        if (_loOption == ErrorWindow.Result.Yes)
                         {
                             SaveFileDialog saveFile = new SaveFileDialog();
                             saveFile.DefaultExt = "*.zip";
@@ -884,7 +884,7 @@ namespace FenraTo.GeneralUtilities
                 {
                     var result = MessageHelper.Show("PDF Exported successfully. Click OK to Save", "Export Completed", MsgBoxBtnType.Ok);
 
-                    if (result == ErrorWindow.Result.Ok)
+                    if (result == ErrorWindow.Result.Yes)
                     {
                         try
                         {

@@ -417,7 +417,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
 
                 ErrorWindow.Result m = MessageHelper.Show("Do you want to Save the Details? ", lcCompany, MsgBoxBtnType.OKCancel);
 
-                if (m == ErrorWindow.Result.Ok)
+                if (m == ErrorWindow.Result.Yes)
                 {
                     List<Model.ListContainer> ListSC = new List<ListContainer>();
                     // The list is rebuilt from _Maincllist below, so the POA-MTF selection made

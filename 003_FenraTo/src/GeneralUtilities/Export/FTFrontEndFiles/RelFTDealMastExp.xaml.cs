@@ -412,7 +412,7 @@ namespace FenraTo.GeneralUtilities.Export.FTFrontEndFiles
                 if (byteResult != null)
                 {
                     var ldrResult = AppControls.MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed", AppControls.MsgBoxBtnType.Ok);
-                    if (ldrResult == AppControls.ErrorWindow.Result.Ok)
+                    if (ldrResult == AppControls.ErrorWindow.Result.Yes)
                     {
                         try
                         {

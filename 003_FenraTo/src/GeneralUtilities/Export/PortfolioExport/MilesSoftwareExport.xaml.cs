@@ -230,7 +230,7 @@ namespace FenraTo.GeneralUtilities.Export.PortfolioExport
                     bw.Write(_FileExport.ZipStream);
                     bw.Close();
                     var rlo1 = MessageHelper.Show("File Saved Successfully", "File Saved", MsgBoxBtnType.Ok);
-                    if (rlo1 == ErrorWindow.Result.Ok)
+                    if (rlo1 == ErrorWindow.Result.Yes)
                         DeCompressor.UnZipFileOpen(objSFD.FileName);
                 }
             }
