@@ -93,9 +93,8 @@ namespace FenraTo.Import
                         item.iccFiller1 = item.icnarration1 + " " + item.icnarration2 + " " + item.icnarration3 + " " + item.icnarration4;
                         if (_PayDetFundTransBankSel != null && _PayDetFundTransBankSel.Count > 0)
                         {
-                            // Rows whose code has no match get a null account name. Here the
-                            // client code is compared with COMM_IFSC.
-                            item.iccFiller3 = _PayDetFundTransBankSel.Where(y => y.COMM_IFSC == item.ICCLIENTCODE).Select(y => y.CCLIENTNAME).FirstOrDefault();
+                            // Rows whose client code has no match in the list get a null account name.
+                            item.iccFiller3 = _PayDetFundTransBankSel.Where(y => y.CCLIENTCODE == item.ICCLIENTCODE).Select(y => y.CCLIENTNAME).FirstOrDefault();
                         }
                         // The amount uses the n2 format, so 1234.5 becomes "1,234.50" under a
                         // culture with comma grouping. The comma in that output sits inside a CSV
