@@ -55,9 +55,10 @@ namespace FenraTo.MISReportProxy {
 
                 try {
                     if (TwoTier) {
-                        // The local branch passes RoleButtonArrey by reference, while the remote
-                        // branch fills RoleButton through an out parameter.
+                        // The local branch fills RoleButtonArrey by reference and copies it into
+                        // RoleButton, which the remote branch fills through an out parameter.
                         mResult = new BLL.bllClientRiskTemplate(CurrentUserObj).GetRiskTemplateCode(ref RoleButtonArrey);
+                        RoleButton = new System.Collections.Generic.List<string>(RoleButtonArrey);
                     }
                     else {
                         mISReportsServiceClient = ServiceFactory.CreateMISReportsClient();
