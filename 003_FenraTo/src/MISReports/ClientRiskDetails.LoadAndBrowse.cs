@@ -194,10 +194,10 @@ namespace FenraTo.MISReports
                 FetchRecords(1);
                 ln_RecNo = 1;
                 myPager._CurrRec = 1;
-                AllowEditing(false);
                 myPager.IsEnabled = true;
                 ClearsText();
                 ccboRiskTemplateCode.Text = "";
+                AllowEditing(false);
                 leCldetails.IsEnabled = false;
                 ccboRiskTemplateCode.IsEnabled = false;
                 crud.SetEnable(AppControls.ButtonType.Edit, false);
