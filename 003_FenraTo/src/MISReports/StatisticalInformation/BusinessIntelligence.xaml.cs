@@ -995,7 +995,7 @@ namespace FenraTo.MISReports.StatisticalInformation
             {
                 IsLoading = false;
                 mContainer = new List<ListContainer>();
-                grdBuisness.ItemsSource = null;
+                grdBuisClient.ItemsSource = grdBuisness.ItemsSource = null;
                 mclient.GetBusinessDetailsCompleted -= mclient_GetBusinessDetailsCompleted;
                 if (DeCompressor.ErrorHandle(e.Error) && DeCompressor.Execute<List<ListContainer>>(e.Result, e.Error, out mContainer))
                 {
