@@ -1067,7 +1067,7 @@ namespace FenraTo.MISReports.StatisticalInformation
         void _AddonProxy_FiletoClszipCompleted(object sender, FiletoClszipCompletedEventArgs e)
         {
             // When e.Error is set the chain stops here. The remaining files are left in FileList,
-            // and the client grid is not rebound.
+            // the client grid is not rebound, and the loading overlay is taken down.
             _AddonProxy.FiletoClszipCompleted -= _AddonProxy_FiletoClszipCompleted;
             if (DeCompressor.ErrorHandle(e.Error))
             {
@@ -1080,6 +1080,8 @@ namespace FenraTo.MISReports.StatisticalInformation
                     FileList.RemoveAt(0);
                 FillGridDataCall();
             }
+            else
+                IsLoading = false;
         }
 
         private void loData_GetBenidCompleted(object sender, GetBenidCompletedEventArgs e)
