@@ -104,7 +104,7 @@ namespace FenraTo.MainReport
         string tcStartclientname = string.Empty;
         string tcEndclientname = string.Empty;
         SearchBox grdColumnGenerate = new SearchBox();
-        bool PageLoad = false;
+        bool PageLoad = true;
         private BaseDXWindow _window = null;
         List<tbllds> lstShortcutInfo = new List<tbllds>();
         private ReportProgressServiceClient _ReportProgressDuplexProxy = null;
