@@ -258,17 +258,17 @@ namespace FenraTo.MainReport.ContractNote
                 ctrl = dtFrm;
                 List<DevExpress.Xpf.Grid.GridControl> gridCtrlList = new List<DevExpress.Xpf.Grid.GridControl>();
                 List<string> gridSheetName = new List<string>();
-                // Both checks test the same grid, so when it has data it is added twice, each time
-                // under a different sheet name. When it has no data, the list is empty and is
-                // still passed to the export.
+                // The detail grid and the breakdown grid are each added, under their own sheet
+                // name, only when they hold data. When neither has data, the list is empty and
+                // is still passed to the export.
                 if (grdSebimtfctrl.ItemsSource != null)
                 {
                     gridCtrlList.Add(grdSebimtfctrl);
                     gridSheetName.Add("SEBIMTFShortfallDet");
                 }
-                if (grdSebimtfctrl.ItemsSource != null)
+                if (grdSebimtfBreak.ItemsSource != null)
                 {
-                    gridCtrlList.Add(grdSebimtfctrl);
+                    gridCtrlList.Add(grdSebimtfBreak);
                     gridSheetName.Add("SEBIMTFShortfallBreak");
                 }
                 xdata = "QuanevoData";
