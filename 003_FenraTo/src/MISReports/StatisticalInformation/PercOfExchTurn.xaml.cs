@@ -215,9 +215,9 @@ namespace FenraTo.MISReports.StatisticalInformation
                     return;
                 }
                 this.IsLoading = true;
-                // The suffix is added to OptionName itself and is carried into the report's
-                // OptionName parameter; Refresh_Click strips it again by restoring lcOptName.
-                this.OptionName = OptionName + @"|Window Preview";
+                // The suffix is added to the bare option name in lcOptName and is carried into the
+                // report's OptionName parameter; the completed handler restores the bare name.
+                this.OptionName = this.lcOptName + @"|Window Preview";
                 this.mReport = ServiceFactory.CreateMyReportsClient();
                 this.mReport.getPercOfExchTurnCompleted += new EventHandler<ReportDataProxy.getPercOfExchTurnCompletedEventArgs>(mReport_getPercOfExchTurnCompleted);
                 this.mReport.getPercOfExchTurnAsync(lcStartDate, lcEndDate, this.OptionName);
@@ -421,6 +421,7 @@ namespace FenraTo.MISReports.StatisticalInformation
                 ReportModel model = new ReportModel(report, this, null, true);
                 report = null;
             }
+            this.OptionName = this.lcOptName;
         }
 
         private void mReport_getDOSPercOfExchCompleted(object sender, getDOSPercOfExchCompletedEventArgs e)
