@@ -2212,6 +2212,7 @@ namespace FenraTo.MainReport.DebitCreditNote
         {
             _ReportProxy.getJournalVoucherCompleted -= _ReportProxy_getJournalVoucherCompleted;
             IsLoading = false;
+            DisableAll(false);
             if (e.Error != null)
                 MessageHelper.Show("No Data Found");
             else if (ccboSendOutput.DisplayText == "Window Preview")
