@@ -265,14 +265,14 @@ namespace FenraTo.MainReport.PLStatement
                     else
                         cmb.ShowPopup();
                 }
-                if (control is DevExpress.Xpf.Editors.LookUpEditBase)
+                else if (control is DevExpress.Xpf.Editors.LookUpEditBase)
                 {
                     var cmb = (DevExpress.Xpf.Editors.LookUpEditBase)control;
 
                     if (cmb.IsPopupOpen)
-                        cmb.ShowPopup();
-                    else
                         cmb.ClosePopup();
+                    else
+                        cmb.ShowPopup();
                 }
             }
         }
