@@ -318,7 +318,8 @@ namespace FenraTo
                             // fewer, leads to the "does not exist" message.
                             if (e.p_Error.Length > 3 && e.p_Error.Substring(3, 1) != "0")
                             {
-                                    loMarRiskMonitorData = new List<ModelMarRiskMonitor>();
+                                    if (!DeCompressor.Execute(e.Result, out loMarRiskMonitorData, true, "", ""))
+                                        loMarRiskMonitorData = new List<ModelMarRiskMonitor>();
                                     grdMarRiskMonitor.ItemsSource = loMarRiskMonitorData;
                                     base.IsLoading = false;
                                     EnableDisableButtons(true);
