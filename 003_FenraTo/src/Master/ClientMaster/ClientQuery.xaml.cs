@@ -313,7 +313,7 @@ namespace FenraTo.Master.ClientMaster
 
                 foreach (CheckEdit chkzone in GetChildren<CheckEdit>(lyoutCtrl))
                 {
-                    if (string.IsNullOrWhiteSpace(chkzone.Name)) return;
+                    if (string.IsNullOrWhiteSpace(chkzone.Name)) continue;
                     // Substring(0, 3) assumes every named CheckEdit has at least three characters
                     // in its name.
                     if (chkzone.Name.Substring(0, 3) == "chk")
@@ -341,7 +341,7 @@ namespace FenraTo.Master.ClientMaster
                 //check box list enable set
                 foreach (CheckEdit chkzone in GetChildren<CheckEdit>(lyoutCtrl))
                 {
-                    if (string.IsNullOrWhiteSpace(chkzone.Name)) return;
+                    if (string.IsNullOrWhiteSpace(chkzone.Name)) continue;
                     if (chkzone.Name.Substring(0, 3) == "chk")
                     {
                         chkzone.IsEnabled = true;
@@ -351,7 +351,7 @@ namespace FenraTo.Master.ClientMaster
                 //LookUpedit list enable set
                 foreach (LookUpEdit lekk in GetChildren<LookUpEdit>(lyoutCtrl))
                 {
-                    if (string.IsNullOrWhiteSpace(lekk.Name)) return;
+                    if (string.IsNullOrWhiteSpace(lekk.Name)) continue;
                     if (lekk.Name.Substring(0, 2) == "le")
                     {
                         lekk.IsEnabled = true;
