@@ -735,8 +735,7 @@ namespace FenraTo.Master.ClientMaster
 
                 if (e.VariableName == "DPDETAILS")
                 {
-                    // The DP handler loads streamDetails, the bank template.
-                    result.LoadDocument(streamDetails, DocumentFormat.Doc);
+                    result.LoadDocument(streamDPDetails, DocumentFormat.Doc);
                     e.Value = GetJobbingDetails(e.Arguments[0].Value, 4);
 
                     result.MailMerge(options, result1);
