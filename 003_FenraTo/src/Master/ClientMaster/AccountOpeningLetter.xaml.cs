@@ -626,8 +626,7 @@ namespace FenraTo.Master.ClientMaster
 
             if (e.VariableName == "BENDETAILS")
             {
-                // The BEN handler loads streamDerivDetails, not streamBENDetails.
-                result.LoadDocument(streamDerivDetails, DocumentFormat.Doc);
+                result.LoadDocument(streamBENDetails, DocumentFormat.Doc);
                 e.Value = GetJobbingDetails(e.Arguments[0].Value, 6);
 
                 result.MailMerge(options, result1);
