@@ -1544,7 +1544,7 @@ namespace FenraTo.Master.BrokerageMaster
             else
             {
                 ldResult = AppControls.MessageHelper.Show("Record " + CurrCRUDState.ToString() + " Successfully");
-                if (ldResult == ErrorWindow.Result.Ok)
+                if (ldResult == ErrorWindow.Result.Yes)
                 {
                     grVwBSBrok.RowCellMenuCustomizations.Remove(addRowItem);
                     grVwBSBrok.RowCellMenuCustomizations.Remove(deleteRowItem);
