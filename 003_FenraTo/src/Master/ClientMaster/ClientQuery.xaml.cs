@@ -871,7 +871,7 @@ namespace FenraTo.Master.ClientMaster
             try
             {
                 ErrorWindow.Result _result = MessageHelper.Show("Would you like to Download File ?", "File Download", MsgBoxBtnType.YesNo);
-                if (_result == ErrorWindow.Result.Ok)
+                if (_result == ErrorWindow.Result.Yes)
                 {
                     OpenFileDialog objFileDialog = new OpenFileDialog();
                     objFileDialog.Multiselect = false;
