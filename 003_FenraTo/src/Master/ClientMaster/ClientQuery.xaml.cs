@@ -1649,7 +1649,7 @@ namespace FenraTo.Master.ClientMaster
             else if (DeCompressor.ErrorHandle(e.Error, "Error Message", null, "") && Option == "Export")
             {
                 ErrorWindow.Result _result = MessageHelper.Show("Data Exported Successfully. Click OK to Save", "Export Completed");
-                if (_result == ErrorWindow.Result.Ok)
+                if (_result == ErrorWindow.Result.Yes)
                 {
                     try
                     {
