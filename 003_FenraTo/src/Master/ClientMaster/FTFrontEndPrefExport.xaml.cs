@@ -327,14 +327,13 @@ namespace FenraTo.Master.ClientMaster
                     objSFD.DefaultExt = "*.zip";
                     objSFD.Filter = "All files (*.zip)|*.zip";
                     objSFD.FileName = _FileName;
-                    // This check and delete use only the bare suggested name, so they act on a
-                    // file in the process's current directory, before the user picks a location.
-                    if (File.Exists(objSFD.FileName))
-                    {
-                        File.Delete(objSFD.FileName);
-                    }
                     if (objSFD.ShowDialog() == true)
                     {
+                        // The check and delete act only on the full path picked in the dialog.
+                        if (File.Exists(objSFD.FileName))
+                        {
+                            File.Delete(objSFD.FileName);
+                        }
                         // The dialog's stream is opened in create mode, so an existing file chosen
                         // in the dialog is overwritten.
                         System.IO.BinaryWriter sw = new System.IO.BinaryWriter(objSFD.OpenFile());
