@@ -321,7 +321,7 @@ namespace FenraTo.Master.ClientMaster
                 _FileName = _Getfile.ZipName;
                 ErrorWindow.Result expoVal = MessageHelper.Show("Do you want to Save ?", "", MsgBoxBtnType.OkCancel);
 
-                if (expoVal == ErrorWindow.Result.Ok)
+                if (expoVal == ErrorWindow.Result.Yes)
                 {
                     objSFD = new SaveFileDialog();
                     objSFD.DefaultExt = "*.zip";
