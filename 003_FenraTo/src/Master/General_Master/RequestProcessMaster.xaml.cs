@@ -72,14 +72,14 @@ namespace FenraTo.Master.General_Master
         {
             lstproc = new ProcessMasterSC()
             {
-                lnminleg = Convert.ToDouble(ntxtminleg.Text),
-                lnadddebitper = Convert.ToDouble(ntxtadddeb.Text),
-                lnaddinterper = Convert.ToDouble(ntxtaddinterest.Text),
-                lnaddspanper = Convert.ToDouble(ntxtaddspan.Text),
-                lnaddstockper = Convert.ToDouble(ntxtaddstock.Text),
-                lnnetmarbhaircut = Convert.ToDouble(ntxtnetmarbhcut.Text),
-                lnnetmargin = Convert.ToDouble(ntxtnetmar.Text),
-                lnossaleper = Convert.ToDouble(ntxtossale.Text),
+                lnminleg = string.IsNullOrWhiteSpace(ntxtminleg.Text) ? 0 : Convert.ToDouble(ntxtminleg.Text),
+                lnadddebitper = string.IsNullOrWhiteSpace(ntxtadddeb.Text) ? 0 : Convert.ToDouble(ntxtadddeb.Text),
+                lnaddinterper = string.IsNullOrWhiteSpace(ntxtaddinterest.Text) ? 0 : Convert.ToDouble(ntxtaddinterest.Text),
+                lnaddspanper = string.IsNullOrWhiteSpace(ntxtaddspan.Text) ? 0 : Convert.ToDouble(ntxtaddspan.Text),
+                lnaddstockper = string.IsNullOrWhiteSpace(ntxtaddstock.Text) ? 0 : Convert.ToDouble(ntxtaddstock.Text),
+                lnnetmarbhaircut = string.IsNullOrWhiteSpace(ntxtnetmarbhcut.Text) ? 0 : Convert.ToDouble(ntxtnetmarbhcut.Text),
+                lnnetmargin = string.IsNullOrWhiteSpace(ntxtnetmar.Text) ? 0 : Convert.ToDouble(ntxtnetmar.Text),
+                lnossaleper = string.IsNullOrWhiteSpace(ntxtossale.Text) ? 0 : Convert.ToDouble(ntxtossale.Text),
 
 
             };
