@@ -187,28 +187,28 @@ namespace FenraTo.Master.General_Master
             {
                 if (txt.Name == "ntxtadddeb")
                 {
-                    if (Convert.ToDouble(ntxtadddeb.Text) > 100)
+                    if (!string.IsNullOrWhiteSpace(ntxtadddeb.Text) && Convert.ToDouble(ntxtadddeb.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Debit Percentage Should not be greater than 100", "Percentage Validation", ntxtadddeb);
 
                 }
                 else if (txt.Name == "ntxtossale")
                 {
-                    if (Convert.ToDouble(ntxtossale.Text) > 100)
+                    if (!string.IsNullOrWhiteSpace(ntxtossale.Text) && Convert.ToDouble(ntxtossale.Text) > 100)
                         AppControls.MessageHelper.Show("O/S Sale Percentage Should not be greater than 100", "Percentage Validation", ntxtossale);
                 }
                 else if (txt.Name == "ntxtaddspan")
                 {
-                    if (Convert.ToDouble(ntxtaddspan.Text) > 100)
+                    if (!string.IsNullOrWhiteSpace(ntxtaddspan.Text) && Convert.ToDouble(ntxtaddspan.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Span Percentage Should not be greater than 100", "Percentage Validation", ntxtaddspan);
                 }
                 else if (txt.Name == "ntxtaddstock")
                 {
-                    if (Convert.ToDouble(ntxtaddstock.Text) > 100)
+                    if (!string.IsNullOrWhiteSpace(ntxtaddstock.Text) && Convert.ToDouble(ntxtaddstock.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Stock Percentage Should not be greater than 100", "Percentage Validation", ntxtaddstock);
                 }
                 else if (txt.Name == "ntxtaddinterest")
                 {
-                    if (Convert.ToDouble(ntxtaddinterest.Text) > 100)
+                    if (!string.IsNullOrWhiteSpace(ntxtaddinterest.Text) && Convert.ToDouble(ntxtaddinterest.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Interest Percentage Should not be greater than 100", "Percentage Validation", ntxtaddinterest);
 
                 }
