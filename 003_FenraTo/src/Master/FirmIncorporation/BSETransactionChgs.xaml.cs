@@ -1141,8 +1141,8 @@ namespace FenraTo.Master.FirmIncorporation
         }
 
         /// <summary>
-        /// tcEnable true means browse mode: the exchange combo is read-only and every grid column
-        /// can be edited; false is the edit mode used by Add and Edit.
+        /// tcEnable true means browse mode: the exchange combo is read-only and End Trades and
+        /// Charges cannot be edited; false is the edit mode used by Add and Edit, where they can.
         /// </summary>
         public object EnableDisableControls(bool tcEnable)
         {
@@ -1151,7 +1151,7 @@ namespace FenraTo.Master.FirmIncorporation
             // name suggests.
             ccboExchange.IsReadOnly = tcEnable;
 
-            if (tcEnable)
+            if (!tcEnable)
             {
                 GrConOpWrBrok.Columns[0].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
                 GrConOpWrBrok.Columns[1].AllowEditing = DevExpress.Utils.DefaultBoolean.True;
