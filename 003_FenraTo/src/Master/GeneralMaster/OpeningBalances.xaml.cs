@@ -657,13 +657,13 @@ namespace FenraTo.Master.GeneralMaster
                     if (oSelected != null)
                     {
                         completedWork = false;
-                        // The index comes from _OpBal in its own order, but the grid shows a copy
-                        // sorted by account name. The two indices agree only when _OpBal is
-                        // already in that order.
-                        var ind = _OpBal.Select((value, index) => new { index, value }).
+                        // The index is taken in the account-name order of the copy the grid is
+                        // bound to, and is turned into the grid's row handle, so a column sort in
+                        // the grid is followed as well.
+                        var ind = _OpBal.OrderBy(x => x.FIBSACCT).Select((value, index) => new { index, value }).
                                      Where(k => k.value.OOWNCODE == oSelected.OOWNCODE && k.value.PRODUCTCODE == oSelected.PRODUCTCODE).First();
                         int index = ind.index;
-                        tblOpBal.FocusedRowHandle = index;
+                        tblOpBal.FocusedRowHandle = grdOpBal.GetRowHandleByListIndex(index);
                         search.Hide();
                         search.ItemsSource = null;
                         search.DataContext = null;
