@@ -685,12 +685,16 @@ namespace FenraTo.Master.GeneralMaster
             if (OptionTyp.Equals("brGeneralMas2739"))
             {
                 IsLoading = true;
-                // A new SearchBox is made for each browse, so the double-click handler is attached
-                // to the new instance only.
-                mSearchBox = new SearchBox();
-                GenerateBrowseWindow();
+                // A new SearchBox is made only while no browse tab is open, so the double-click
+                // handler is attached to it once and a later browse refills the grid shown in
+                // that tab.
+                if (!ContainsTab(string.Format("{0}-Browse Window", TitleHint)))
+                {
+                    mSearchBox = new SearchBox();
+                    GenerateBrowseWindow();
+                    mSearchBox.GridDoubleClickHandler += mSearchBox_GridDoubleClickHandler;
+                }
                 mSearchBox.Open(true);
-                mSearchBox.GridDoubleClickHandler += mSearchBox_GridDoubleClickHandler;
                 mSearchBox.GridControl.ShowLoadingPanel = true;
                 FillRecords(null, "Browse", false, true);
             }
