@@ -873,11 +873,16 @@ namespace FenraTo.Master.GeneralMaster
             mOptionHistory.OptionHistoryCompleted -= mOptionHistory_OptionHistoryCompleted;
 
             IsLoading = true;
-            mSearchBox = new SearchBox();
-            if (Convert.ToString(CurrCRUDState) != "Search")
+            // A browse while its tab is open keeps the SearchBox shown in that tab and refills
+            // its grid.
+            if (Convert.ToString(CurrCRUDState) == "Search" || !ContainsTab(string.Format("{0}-Browse Window", TitleHint)))
             {
-                mSearchBox.GridDoubleClickHandler += mSearchBox_GridDoubleClickHandler;
-                AddTabItem(mSearchBox.GridControl, string.Format("{0}-Browse Window", TitleHint));
+                mSearchBox = new SearchBox();
+                if (Convert.ToString(CurrCRUDState) != "Search")
+                {
+                    mSearchBox.GridDoubleClickHandler += mSearchBox_GridDoubleClickHandler;
+                    AddTabItem(mSearchBox.GridControl, string.Format("{0}-Browse Window", TitleHint));
+                }
             }
             GenerateBrowseWindow();
             mSearchBox.Open(true);
