@@ -8,13 +8,13 @@ namespace Model
     public class GetTerminalBrokerageDetails
     {
         [DataMember]
-        public int BROKRATE { get; set; }
+        public double BROKRATE { get; set; }
 
         [DataMember]
         public string BROKRS { get; set; }
 
         [DataMember]
-        public int ENDRS { get; set; }
+        public double ENDRS { get; set; }
 
         [DataMember]
         public double STARTS { get; set; }
