@@ -11,9 +11,7 @@ namespace FenraTo.AddonProxy
     {
         public void getSampleFilesAsync(string cFileType, string cInternalFileFormat, AppControls.BaseControl _BaseControl, object userState = null) 
         {
-            Task.Factory.StartNew(()=>
-            {
-            });
+            getSampleFilesAsync(cFileType, cInternalFileFormat, _BaseControl);
         }
 
         #region "GetNewVersionNo"
