@@ -72,14 +72,14 @@ namespace FenraTo.Master.General_Master
         {
             lstproc = new ProcessMasterSC()
             {
-                lnminleg = string.IsNullOrWhiteSpace(ntxtminleg.Text) ? 0 : Convert.ToDouble(ntxtminleg.Text),
-                lnadddebitper = string.IsNullOrWhiteSpace(ntxtadddeb.Text) ? 0 : Convert.ToDouble(ntxtadddeb.Text),
-                lnaddinterper = string.IsNullOrWhiteSpace(ntxtaddinterest.Text) ? 0 : Convert.ToDouble(ntxtaddinterest.Text),
-                lnaddspanper = string.IsNullOrWhiteSpace(ntxtaddspan.Text) ? 0 : Convert.ToDouble(ntxtaddspan.Text),
-                lnaddstockper = string.IsNullOrWhiteSpace(ntxtaddstock.Text) ? 0 : Convert.ToDouble(ntxtaddstock.Text),
-                lnnetmarbhaircut = string.IsNullOrWhiteSpace(ntxtnetmarbhcut.Text) ? 0 : Convert.ToDouble(ntxtnetmarbhcut.Text),
-                lnnetmargin = string.IsNullOrWhiteSpace(ntxtnetmar.Text) ? 0 : Convert.ToDouble(ntxtnetmar.Text),
-                lnossaleper = string.IsNullOrWhiteSpace(ntxtossale.Text) ? 0 : Convert.ToDouble(ntxtossale.Text),
+                lnminleg = bllBase.Double(ntxtminleg.Text),
+                lnadddebitper = bllBase.Double(ntxtadddeb.Text),
+                lnaddinterper = bllBase.Double(ntxtaddinterest.Text),
+                lnaddspanper = bllBase.Double(ntxtaddspan.Text),
+                lnaddstockper = bllBase.Double(ntxtaddstock.Text),
+                lnnetmarbhaircut = bllBase.Double(ntxtnetmarbhcut.Text),
+                lnnetmargin = bllBase.Double(ntxtnetmar.Text),
+                lnossaleper = bllBase.Double(ntxtossale.Text),
 
 
             };
@@ -187,28 +187,28 @@ namespace FenraTo.Master.General_Master
             {
                 if (txt.Name == "ntxtadddeb")
                 {
-                    if (!string.IsNullOrWhiteSpace(ntxtadddeb.Text) && Convert.ToDouble(ntxtadddeb.Text) > 100)
+                    if (bllBase.Double(ntxtadddeb.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Debit Percentage Should not be greater than 100", "Percentage Validation", ntxtadddeb);
 
                 }
                 else if (txt.Name == "ntxtossale")
                 {
-                    if (!string.IsNullOrWhiteSpace(ntxtossale.Text) && Convert.ToDouble(ntxtossale.Text) > 100)
+                    if (bllBase.Double(ntxtossale.Text) > 100)
                         AppControls.MessageHelper.Show("O/S Sale Percentage Should not be greater than 100", "Percentage Validation", ntxtossale);
                 }
                 else if (txt.Name == "ntxtaddspan")
                 {
-                    if (!string.IsNullOrWhiteSpace(ntxtaddspan.Text) && Convert.ToDouble(ntxtaddspan.Text) > 100)
+                    if (bllBase.Double(ntxtaddspan.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Span Percentage Should not be greater than 100", "Percentage Validation", ntxtaddspan);
                 }
                 else if (txt.Name == "ntxtaddstock")
                 {
-                    if (!string.IsNullOrWhiteSpace(ntxtaddstock.Text) && Convert.ToDouble(ntxtaddstock.Text) > 100)
+                    if (bllBase.Double(ntxtaddstock.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Stock Percentage Should not be greater than 100", "Percentage Validation", ntxtaddstock);
                 }
                 else if (txt.Name == "ntxtaddinterest")
                 {
-                    if (!string.IsNullOrWhiteSpace(ntxtaddinterest.Text) && Convert.ToDouble(ntxtaddinterest.Text) > 100)
+                    if (bllBase.Double(ntxtaddinterest.Text) > 100)
                         AppControls.MessageHelper.Show("Additional Interest Percentage Should not be greater than 100", "Percentage Validation", ntxtaddinterest);
 
                 }

@@ -312,7 +312,7 @@ namespace FenraTo.DayToDay.General_Deductions.CorporateBenefits
                         loData.getdetforBonusallocCompleted += new EventHandler<FenraTo.DayToDayProxy.getdetforBonusallocCompletedEventArgs>(loData_getdetforBonusallocCompleted);
                         // The ratios are read again even when lbScripimport skipped their
                         // validation; a blank ratio box is sent as 0.
-                        loData.getdetforBonusallocAsync(loholding, SettlementMaster.EXCHCODE, SettlementMaster.GROUPCODE, SettlementMaster.VALLAN, leScrip.DisplayText, string.IsNullOrWhiteSpace(ntxtBonusRatio.Text) ? 0 : Convert.ToInt16(ntxtBonusRatio.Text), string.IsNullOrWhiteSpace(ntxtBonusRatio2.Text) ? 0 : Convert.ToInt16(ntxtBonusRatio2.Text), ldtbhavdate, Convert.ToInt32(nchkAvoidfrac.IsChecked), tcOption, chkAllocatebyQty.IsChecked == true, chkPOAstock.IsChecked == true, (chkPoolac.IsChecked == true ? 1 : 0), dtPoolfrom, dtPoolTo, _ImportScripcode, (chkonlyPOAstock.IsChecked??false ? true:false),fileformat,chkonlyPool.IsChecked??false);
+                        loData.getdetforBonusallocAsync(loholding, SettlementMaster.EXCHCODE, SettlementMaster.GROUPCODE, SettlementMaster.VALLAN, leScrip.DisplayText, bllBase.IntShort(ntxtBonusRatio.Text), bllBase.IntShort(ntxtBonusRatio2.Text), ldtbhavdate, Convert.ToInt32(nchkAvoidfrac.IsChecked), tcOption, chkAllocatebyQty.IsChecked == true, chkPOAstock.IsChecked == true, (chkPoolac.IsChecked == true ? 1 : 0), dtPoolfrom, dtPoolTo, _ImportScripcode, (chkonlyPOAstock.IsChecked??false ? true:false),fileformat,chkonlyPool.IsChecked??false);
                     }
                 }
 
