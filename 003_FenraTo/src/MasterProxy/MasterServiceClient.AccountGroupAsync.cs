@@ -97,6 +97,8 @@ namespace FenraTo.MasterProxy {
         #region getAccountGroupDetail
         private void Oncoin_getAccountGroupDetailCompleted(System.Nullable<int> RecordNum, bool AllRecords, string OptionType, object userState) {
             System.Exception _Exception = null;
+            string[] RoleButtonArrey = null;
+            List<string> RoleButton = null;
             Model.clsZipFile mResult = null;
             int vCount = 0;
             // Filled as a second result set beside mResult and passed to the handler as the fourth
@@ -118,7 +120,7 @@ namespace FenraTo.MasterProxy {
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
-                    // The service writes the out values straight into the RoleButton field; the
+                    // The service writes the out values straight into RoleButton; the
                     // two paths take their parameters in different orders. Match each call to its
                     // own signature, not to the other path.
                     mResult = Child.getAccountGroupDetail(out vCount, out RoleButton, out AccountGroup, RecordNum, AllRecords, OptionType);
@@ -128,8 +130,7 @@ namespace FenraTo.MasterProxy {
             {
                 _Exception = ex;
             }
-            // The lambda reads the RoleButton field when it runs on the UI thread, not a copy
-            // taken here. Whatever the field holds at that moment is what the handler receives.
+            // The lambda hands this call's own RoleButton to the handler on the UI thread.
             Application.Current.Dispatcher.BeginInvoke(new Action(() => {
                 if ((this.getAccountGroupDetailCompleted != null))
                 {
@@ -264,6 +265,8 @@ namespace FenraTo.MasterProxy {
         #region getGlobalChargesDetails
         private void Oncoin_getGlobalChargesDetailsCompleted(System.Nullable<int> RecordNum, bool AllRecords, string lcClientCode, string tcOptionType, object userState) {
             System.Exception _Exception = null;
+            string[] RoleButtonArrey = null;
+            List<string> RoleButton = null;
             Model.clsZipFile mResult = null;
             int vCount = 0;
             try
@@ -271,7 +274,7 @@ namespace FenraTo.MasterProxy {
                 if (TwoTier)
                 {
                     BLL.bllGlobalCharges BllINfo = new BLL.bllGlobalCharges(CurrentUserObj);
-                    // As with account groups, the role list comes back in the shared
+                    // As with account groups, the role list comes back in
                     // RoleButtonArrey and is copied into a new RoleButton list. A null array ends
                     // up as the event's error.
                     mResult = BllINfo.GetGlobalChargesDetails(RecordNum, AllRecords, lcClientCode, tcOptionType, ref vCount, ref RoleButtonArrey);
@@ -432,6 +435,8 @@ namespace FenraTo.MasterProxy {
         #region getClientMaxCount
         private void Oncoin_getClientMaxCountCompleted(object userState) {
             System.Exception _Exception = null;
+            string[] RoleButtonArrey = null;
+            List<string> RoleButton = null;
             // An int result, so a failed call reports 0 rather than null. Check Error before
             // trusting the count.
             int mResult = 0;
@@ -441,14 +446,14 @@ namespace FenraTo.MasterProxy {
                 {
                     BLL.bllClientInformation BllINfo = new BLL.bllClientInformation(CurrentUserObj);
                     // The count is the return value, and the role list comes back through the
-                    // shared array, copied into RoleButton the same way as the detail calls.
+                    // array, copied into RoleButton the same way as the detail calls.
                     mResult = BllINfo.getClientMaxCount(ref RoleButtonArrey);
                     RoleButton = new List<string>(RoleButtonArrey);
                 }
                 else
                 {
                     var Child = ServiceFactory.CreateMasterClient();
-                    // The service writes the role list straight into the RoleButton field.
+                    // The service writes the role list straight into RoleButton.
                     mResult = Child.getClientMaxCount(out RoleButton);
                 }
             }

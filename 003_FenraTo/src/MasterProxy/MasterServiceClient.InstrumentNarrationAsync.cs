@@ -19,6 +19,8 @@ namespace FenraTo.MasterProxy {
             {
 
                 System.Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                List<string> RoleButton = null;
                 // Stays null when the call throws, so handlers must check the Error of the event
                 // args before reading the result.
                 Model.clsZipFile mResult = null;
@@ -125,6 +127,8 @@ namespace FenraTo.MasterProxy {
             {
 
                 System.Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                List<string> RoleButton = null;
                 Model.clsZipFile mResult = null;
                 try
                 {
@@ -261,6 +265,8 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                List<string> RoleButton = null;
                 Model.clsZipFile mResult = null;
                 try
                 {
@@ -395,6 +401,8 @@ namespace FenraTo.MasterProxy {
                 System.Collections.Generic.List<string>
           _result;
                 System.Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                List<string> RoleButton = null;
                 string[] mResult = null;
                 try
                 {
@@ -764,6 +772,8 @@ namespace FenraTo.MasterProxy {
 
 
                 System.Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                List<string> RoleButton = null;
                 Model.clsZipFile mResult = null;
                 try
                 {
@@ -858,6 +868,8 @@ namespace FenraTo.MasterProxy {
                // Defaults to 0, so a failed call reports a count of zero.
                int count =0;
                 System.Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                List<string> RoleButton = null;
                 Model.clsZipFile mResult = null;
                 try
                 {

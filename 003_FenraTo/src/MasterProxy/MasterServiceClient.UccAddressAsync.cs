@@ -38,6 +38,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 int vCount = 0;
                 try
@@ -130,6 +132,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 int vCount = 0;
                 try
@@ -222,6 +226,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 try
                 {
@@ -283,6 +289,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 int vCount = 0;
                 try
@@ -405,6 +413,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 int vCount = 0;
                 try
@@ -467,6 +477,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 int vCount = 0;
                 try
@@ -521,6 +533,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 int vCount = 0;
                 try
@@ -583,6 +597,8 @@ namespace FenraTo.MasterProxy {
             System.Threading.Tasks.Task.Run(() =>
             {
                 Exception _Exception = null;
+                string[] RoleButtonArrey = null;
+                System.Collections.Generic.List<string> RoleButton = null;
                 object mResult = null;
                 int vCount = 0;
                 try
