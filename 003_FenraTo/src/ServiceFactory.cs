@@ -281,7 +281,7 @@ namespace FenraTo
             EndpointAddress epa = new EndpointAddress(string.Format("{0}/Services/DuplexService.svc", CurrentCompany.ReportURI.ToLower().Replace("solvora.report/reportservice", "sendemail.web")));
             // "binding" names a binding configuration that is read from the application config
             // file. The explicit address overrides the address in that config.
-            var service = new DuplexServiceProxy.DuplexServiceClient(new System.ServiceModel.InstanceContext(InstanceContextMode.PerCall), "binding", epa);
+            var service = new DuplexServiceProxy.DuplexServiceClient(new System.ServiceModel.InstanceContext(new ServiceFactorySEBI.DuplexCallbackHandler()), "binding", epa);
             service.Endpoint.Address = epa;
             service.Endpoint.Behaviors.Add(new LdCustomBehavior());
             ServicePointManager.FindServicePoint(service.Endpoint.Address.Uri).ConnectionLimit = 100;
@@ -316,7 +316,7 @@ namespace FenraTo
             // Same rewrite as the e-mail duplex client, but it targets the duplex add-on
             // application.
             EndpointAddress epa = new EndpointAddress(string.Format("{0}/Services/DuplexService.svc", CurrentCompany.ReportURI.ToLower().Replace("solvora.report/reportservice", "solvora.duplex")));
-            var service = new DuplexProxy.DuplexServiceClient(new System.ServiceModel.InstanceContext(InstanceContextMode.PerCall), "binding", epa);
+            var service = new DuplexProxy.DuplexServiceClient(new System.ServiceModel.InstanceContext(new ServiceFactoryDuplex.DuplexCallbackHandler()), "binding", epa);
             service.Endpoint.Address = epa;
             service.Endpoint.Behaviors.Add(new LdCustomBehavior());
             ServicePointManager.FindServicePoint(service.Endpoint.Address.Uri).ConnectionLimit = 100;
