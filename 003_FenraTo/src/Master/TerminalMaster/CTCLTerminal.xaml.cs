@@ -240,7 +240,7 @@ namespace FenraTo.Master.TerminalMaster
                 idctclidallotementdate = dtxtOtherAllodate.DateTime.ToString("dd/MMM/yyyy"),
                 idctcliddisabledate = dtxtOtherdisabdate.DateTime.ToString("dd/MMM/yyyy"),
                 icnatureofpayment = ctxtOtherpaym.Text == string.Empty ? " " : ctxtOtherpaym.Text,
-                icctclidstatus = ccboOtherstatus.Text == "ACTIVE" ? "A" : "C",
+                icctclidstatus = ccboOtherstatus.Text == "ACTIVE" ? "A" : "D",
                 icncfmregistration = ctxtOtherNCFMreg.Text == string.Empty ? " " : ctxtOtherNCFMreg.Text,
                 idncfmvalidupto = dtxtOthervalidupdate.DateTime.ToString("dd/MMM/yyyy"),
                 icctclidpurpose = ccboOtherpurpus.Text, 
