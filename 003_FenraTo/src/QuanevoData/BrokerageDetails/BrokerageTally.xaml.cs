@@ -929,7 +929,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
                     {
                         GridControl grd = tab.Key;
                         _GridLists.Add(grd);
-                        _GridCaptionLists.Add(grd.Name = tab.Value.Header.ToString());
+                        _GridCaptionLists.Add(tab.Value.Header.ToString());
                     }
                 }
                 if (mOptionHistory == null)
@@ -959,7 +959,7 @@ namespace FenraTo.QuanevoData.BrokerageDetails
                     {
                         GridControl grd = tab.Key;
                         _GridLists.Add(grd);
-                        _GridCaptionLists.Add(grd.Name = tab.Value.Header.ToString());
+                        _GridCaptionLists.Add(tab.Value.Header.ToString());
                     }
                 }
                 if (mOptionHistory == null)
