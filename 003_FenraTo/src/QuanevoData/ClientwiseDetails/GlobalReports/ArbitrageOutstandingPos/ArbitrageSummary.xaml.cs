@@ -227,9 +227,9 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
                 // success and on empty results alike.
                 IsLoading = false;
 
-                // The date editors stay disabled after a load, both when data arrives and when
-                // none is found; only the catch re-enables them.
-                EnableDisable(false);
+                // The date editors are enabled again after a load, both when data arrives and when
+                // none is found.
+                EnableDisable(true);
 
 
 
@@ -820,7 +820,7 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
 
 
 
-                EnableDisable(true);
+                EnableDisable(false);
 
                 IsLoading = true;
 
@@ -837,6 +837,8 @@ namespace FenraTo.QuanevoData.ClientwiseDetails.GlobalReports.ArbitrageOutstandi
             {
 
                 IsLoading = false;
+
+                EnableDisable(true);
 
                 LDErrorWriter.LDErrorWriter.WriteToErrorLog(ex.Message, ex.StackTrace, MethodBase.GetCurrentMethod().Name);
 
