@@ -489,9 +489,9 @@ namespace FenraTo
                     tcExchangecode = "";
                 }
 
-                // When the ticked book type count equals the list count minus one, the request is
-                // sent as Entire Booktype with an empty code list.
-                if (cboBooktype.SelectedItems.Count == (cboBooktype.ItemsSource as List<Booktype>).Count - 1)
+                // When every book type in the list is ticked, the request is sent as Entire
+                // Booktype with an empty code list.
+                if (cboBooktype.SelectedItems.Count == (cboBooktype.ItemsSource as List<Booktype>).Count)
                 {
                     lnEntireBooktpe = 1;
                     tcBooktypecode = "";
