@@ -177,8 +177,8 @@ namespace FenraTo
                     lstFields.Clear();
                     for (int j = 0; j <= dGrid.Columns.Count - 1; j++)
                     {
-                        // In data rows, only hidden columns are skipped.
-                        if (dGrid.Columns[j].Visible)
+                        // In data rows, the same columns as in the header row are skipped.
+                        if (dGrid.Columns[j].Visible && !dGrid.Columns[j].HeaderCaption.Equals("Token"))
                         {
                             // A null cell becomes a single space, so the cell is still emitted and
                             // later cells keep their column position.
@@ -461,9 +461,9 @@ namespace FenraTo
                         #region Total Row Building
                         for (int y = 0; y <= tcCellLine.Length - 1; y++)
                         {
-                            // Hidden columns are skipped, matching the data rows, so each total
-                            // lands under its own column.
-                            if (dGrid.Columns[y].Visible)
+                            // Hidden and Token columns are skipped, matching the data rows, so
+                            // each total lands under its own column.
+                            if (dGrid.Columns[y].Visible && !dGrid.Columns[y].HeaderCaption.Equals("Token"))
                             {
                                 if (tcCellLine[y] != "")
                                 {
