@@ -245,11 +245,11 @@ namespace FenraTo
                     swFile.WriteLine(" xmlns:ss=\"urn:schemas-microsoft-com:office:spreadsheet\"");
                     swFile.WriteLine(" xmlns:html=\"http://www.w3.org/TR/REC-html40\">");
                     swFile.WriteLine("<DocumentProperties xmlns=\"urn:schemas-microsoft-com:office:office\">");
-                    swFile.WriteLine("<Author>" + app.gcTelnofen + "</Author>");
+                    swFile.WriteLine("<Author>" + System.Security.SecurityElement.Escape(app.gcTelnofen) + "</Author>");
                     swFile.WriteLine("<Created>" + DateTime.Now.ToLocalTime().ToLongDateString() + "</Created>");
                     swFile.WriteLine("<LastSaved>" + DateTime.Now.ToLocalTime().ToLongDateString() + "</LastSaved>");
                     swFile.WriteLine("<Font ss:FontName=\"Merriweather-Regular.ttf\" ss:Size=\"8\" ss:Color=\"#000000\" ss:Bold=\"1\"/>");
-                    swFile.WriteLine("<Company>" + app.gcTelnofen + "</Company>");
+                    swFile.WriteLine("<Company>" + System.Security.SecurityElement.Escape(app.gcTelnofen) + "</Company>");
                     swFile.WriteLine("<Version>12.00</Version>");
                     swFile.WriteLine("</DocumentProperties>");
                     swFile.WriteLine("<Styles>");

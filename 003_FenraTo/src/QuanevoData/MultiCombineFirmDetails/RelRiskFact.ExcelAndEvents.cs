@@ -33,15 +33,14 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
 
         /// <summary>
         /// Wraps one value as a string cell for the XML spreadsheet format or as a quoted CSV
-        /// field. Any other format returns the value unchanged. In XML the data is inserted without
-        /// escaping, so a value containing "&lt;" or "&amp;" ends up in the markup as it is.
+        /// field. Any other format returns the value unchanged. The XML value is escaped.
         /// </summary>
         private static string FormatField(string data, string format, string lcStyle)
         {
             switch (format)
             {
                 case "XML":
-                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", data);
+                    return string.Format("<Cell ss:StyleID='" + lcStyle + "'><Data ss:Type=\"String\">{0}</Data></Cell>", System.Security.SecurityElement.Escape(data));
                 case "CSV":
                     // In CSV, embedded quotes are doubled and line breaks are removed, so each
                     // record stays on one line. For example, a"b becomes "a""b".
@@ -346,11 +345,11 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
                         }
                         if (nchkExclFO.IsChecked == true)
                         {
-                            lc_Asc_ChkExclFO = " Excl. F & O : Yes ";
+                            lc_Asc_ChkExclFO = " Excl. F &amp; O : Yes ";
                         }
                         else
                         {
-                            lc_Asc_ChkExclFO = " Excl. F & O : No ";
+                            lc_Asc_ChkExclFO = " Excl. F &amp; O : No ";
                         }
                         if (nchkSetOffCash.IsChecked == true)
                         {
@@ -363,13 +362,13 @@ namespace FenraTo.QuanevoData.MultiCombineFirmDetails
 
                         // The company name and financial year come from CurrentCompany. A null
                         // company name throws on ToUpper here.
-                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + CurrentCompany.Telnofen.ToUpper() + "</Data></Cell></Row>");
+                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + System.Security.SecurityElement.Escape(CurrentCompany.Telnofen.ToUpper()) + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">Margin Funding Risk Monitoring Report for the Financial Year " + CurrentCompany.FinancialYear + "</Data></Cell></Row>");
                         // Substring(0, 10) keeps only the first ten characters of each date's
                         // text, e.g. "05/04/2024 00:00:00" becomes "05/04/2024". A date text
                         // shorter than ten characters throws ArgumentOutOfRangeException, so all
                         // three date editors must hold a full date before the header is built.
-                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">Transaction Date : " + lcTransactionDate.Substring(0, 10) + "  Cash Pay-in Date : " + lcCashPayinDate.Substring(0, 10) + "  F & O Pay-in Date : " + lcFOPayinDate.Substring(0, 10) + "</Data></Cell></Row>");
+                        strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">Transaction Date : " + lcTransactionDate.Substring(0, 10) + "  Cash Pay-in Date : " + lcCashPayinDate.Substring(0, 10) + "  F &amp; O Pay-in Date : " + lcFOPayinDate.Substring(0, 10) + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + lcLossPer + lcProfitPer + lcHaircut + lcOssalesper + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + lcClearStock + lcProductGroup + lcCategoryClient + lcIgnoreSpan + lcClearFinBalance + lcBalMargin + lcIgnoreMaxPos + "</Data></Cell></Row>");
                         strBuilder.AppendLine("<Row ss:Height=\"18\"><Cell ss:StyleID='s70'><Data ss:Type=\"String\">" + lcExchangeString + lcFirmString + "</Data></Cell></Row>");
