@@ -140,5 +140,11 @@ namespace CsTests
             List<int> list = null;
             Assert.Empty(list.ToObservableCollection());
         }
+
+        [Fact]
+        public void MyNumberConverter_AsianAmountIsSpelledInWords()
+        {
+            Assert.Equal("مبلغ یک هزار دو صد پنجاه ریال", MyNumberConverter.ConvertAmountToWord(1250));
+        }
     }
 }

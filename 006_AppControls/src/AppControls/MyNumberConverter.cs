@@ -26,11 +26,13 @@ namespace AppControls
             "پانزده", "شانزده", "هفده", "هجده", "نوزده"};
     private string[] yek = new string[] {"", "ده", "بیست", "سی", "چهل",
             "پنجاه", "شصت", "هفتاد", "هشتاد", "نود"};
-    private string[] dah2 = new string[] {"", "", "هزار", "ملیون",
+    private string[] dah2 = new string[] {"", "صد", "هزار", "ملیون",
             "میلیارد", "تریلیون", "کودراپ", "مودراپ", "زودراپ"};
-    private string[] dah3 = new string[] {"", "", "هزارها"};
-    private string[] bydah2 = new string[] { "", "", "هزار", "ملیون", "میلیاردتا", "تریلیونتا", "کودراپتا", "مودراپتا" };
-    private string[] bydah3 = new string[] { "", "", "هزارها", "میلیونتا", "میلیاردتا", "تریلیونتا", "کودراپتا", "مودراپتا", "زودراپتا", "هروبرتا", "مودراپها", "زودراپها", "هروبروها" };
+    // Per digit position from the right: "" is the units digit; otherwise the first digit is the
+    // 1-based index of the scale word, and a second character marks a tens position.
+    private string[] dah3 = new string[] {"", "10", "2"};
+    private string[] bydah2 = new string[] { "", "صد", "هزار", "ملیون", "میلیاردتا", "تریلیونتا", "کودراپتا", "مودراپتا" };
+    private string[] bydah3 = new string[] { "", "10", "2", "3", "30", "2", "4", "40", "2", "5", "50", "2", "6" };
 
     public MyNumberConverter(long amount, ConvertStyle style)
     {
@@ -224,7 +226,7 @@ namespace AppControls
                 cn = n[nn];
 
                 DTG = dah3[i - 1];
-                tn = dah2[System.Convert.ToInt32(DTG.Substring(0, 1)) - 1];
+                tn = DTG == "" ? "" : dah2[System.Convert.ToInt32(DTG.Substring(0, 1)) - 1];
 
                 if (DTG == "")
                 {
@@ -286,7 +288,7 @@ namespace AppControls
                 cn = n[nn];
 
                 DTG = bydah3[i - 1];
-                tn = bydah2[System.Convert.ToInt32(DTG.Substring(0, 1)) - 1];
+                tn = DTG == "" ? "" : bydah2[System.Convert.ToInt32(DTG.Substring(0, 1)) - 1];
 
                 if (DTG == "")
                 {
