@@ -146,5 +146,11 @@ namespace CsTests
         {
             Assert.Equal("مبلغ یک هزار دو صد پنجاه ریال", MyNumberConverter.ConvertAmountToWord(1250));
         }
+
+        [Fact]
+        public void MyNumberConverter_AsianRoundHundredThousandKeepsItsScale()
+        {
+            Assert.Equal("یک صد هزار", new MyNumberConverter(100000, MyNumberConverter.ConvertStyle.Asian).Convert());
+        }
     }
 }

@@ -323,6 +323,11 @@ namespace AppControls
                     word = (word + Ander) + (unit[cn] + " " + tn);
 
                 }
+                else if (i % 3 == 1 && nn >= 2 && n[nn - 1] == 0 && n[nn - 2] != 0)
+                {
+                    // A group with only its hundreds digit set still takes its scale word.
+                    word = word + Ander + tn;
+                }
 
                 Ander = " ";
             }
