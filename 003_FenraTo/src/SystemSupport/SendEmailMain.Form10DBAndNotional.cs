@@ -108,10 +108,10 @@ namespace FenraTo.SystemSupport
 							base.AddTabItem(this.DuplexForm10DB, "Form 10 DB");
 						}
 						this.DuplexForm10DB.myFlipper.StartTimer();
-						this.DuplexForm10DB.IntializeGrid(this.mlistForm10DB);
-						this.DuplexForm10DB.IntializeValue();
-						this.DuplexForm10DB.PDFCompleted += new EventHandler(this.DuplexForm10DB_PDFCompleted);
 					}
+					this.DuplexForm10DB.IntializeGrid(this.mlistForm10DB);
+					this.DuplexForm10DB.IntializeValue();
+					this.DuplexForm10DB.PDFCompleted += new EventHandler(this.DuplexForm10DB_PDFCompleted);
 				}
 				this._ReportProgressduplexformdb = ServiceFactory.CreateReportProgressServiceClient();
 				this._ReportProgressduplexformdb.getSttcalculationPDFCompleted += new EventHandler<AsyncCompletedEventArgs>(this._ReportProgressduplexformdb_getSttcalculationPDFCompleted);
