@@ -114,8 +114,8 @@ namespace FenraTo.SystemSupport.YearEndFiles
 
                     _ReportProgressDuplexProxy = ServiceFactory.CreateReportProgressServiceClient();
                     // The static progress event is hooked before the transfer starts so no status
-                    // update is missed. It is unhooked only once a status carries a file name or
-                    // an error description.
+                    // update is missed. It is unhooked once a status carries a file name or an
+                    // error description, or when the transfer call itself fails.
                     ServiceFactory.PdfGeneratedCountReceived += new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
                     _ReportProgressDuplexProxy.MyportfoliotransferCompleted += new EventHandler<AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_MyportfoliotransferCompleted);
                     // Settlement text must parse as an Int32 or this throws a FormatException; the
@@ -138,7 +138,12 @@ namespace FenraTo.SystemSupport.YearEndFiles
 
         private void _ReportProgressDuplexProxy_MyportfoliotransferCompleted(object sender, AsyncCompletedEventArgs e)
         {
-            if (DeCompressor.ErrorHandle(e.Error)) { }
+            if (!DeCompressor.ErrorHandle(e.Error))
+            {
+                myFlipper.StopTimer();
+                IsLoading = false;
+                ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
+            }
         }
         #region PDF Status Receiver
         /// <summary>
