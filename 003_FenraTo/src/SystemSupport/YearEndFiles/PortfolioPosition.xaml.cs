@@ -293,11 +293,12 @@ namespace FenraTo.SystemSupport.YearEndFiles
         /// </summary>
         public void Dispose()
         {
+            ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
+            if (_ReportProgressDuplexProxy != null)
+                _ReportProgressDuplexProxy.MyportfoliotransferCompleted -= new EventHandler<AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_MyportfoliotransferCompleted);
             if (_ReportDataProxy != null)
             {
                 _ReportDataProxy.FiletoClszipCompleted -= new EventHandler<ReportDataProxy.FiletoClszipCompletedEventArgs>(_ReportDataProxy_FiletoClszipCompleted);
-                ServiceFactory.PdfGeneratedCountReceived -= new ServiceFactory.PdfGeneratedCountRecd(ServiceFactory_PdfGeneratedCountReceived);
-                _ReportProgressDuplexProxy.MyportfoliotransferCompleted -= new EventHandler<AsyncCompletedEventArgs>(_ReportProgressDuplexProxy_MyportfoliotransferCompleted);
                 _ReportDataProxy.Abort();
                 _ReportDataProxy = null;
             }
