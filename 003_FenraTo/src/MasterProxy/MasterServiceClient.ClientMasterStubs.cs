@@ -144,13 +144,13 @@ namespace FenraTo.MasterProxy {
         
         public void getGroupExchangeBookDetailAsync(Model.getExchangeBooktype vExchParam, string UserAction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getGroupExchangeBookDetailCompleted(vExchParam, UserAction, userState);
             });
         }
         
         public void getExchBookTypeComboAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getExchBookTypeComboCompleted(userState);
             });
         }
         
@@ -159,25 +159,25 @@ namespace FenraTo.MasterProxy {
         /// </summary>
         public void getAccountGroupDetailAsync(System.Nullable<int> RecordNum, bool AllRecords, string OptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                    
+                Oncoin_getAccountGroupDetailCompleted(RecordNum, AllRecords, OptionType, userState);
             });
         }
         
         public void getAccountGroupMasterAsync(Model.getAccountGroup vExchParam, string UserAction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getAccountGroupMasterCompleted(vExchParam, UserAction, userState);
             });
         }
         
         public void getGroupCodeUpdateAsync(Model.getAccountGroup vActGrpParam, string UserAction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getGroupCodeUpdateCompleted(vActGrpParam, UserAction, userState);
             });
         }
         
         public void getAccountGroupComboAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getAccountGroupComboCompleted(userState);
             });
         }
         
@@ -192,25 +192,25 @@ namespace FenraTo.MasterProxy {
         /// </summary>
         public void getGlobalChargesDetailsAsync(System.Nullable<int> RecordNum, bool AllRecords, string lcClientCode, string tcOptionType, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                    
+                Oncoin_getGlobalChargesDetailsCompleted(RecordNum, AllRecords, lcClientCode, tcOptionType, userState);
             });
         }
         
         public void getGlobalChargesUpdateAsync(Model.getglobalcharges vGlobalParm, string UserAction, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getGlobalChargesUpdateCompleted(vGlobalParm, UserAction, userState);
             });
         }
         
         public void getChargesUpdateDetailsAsync(string lcClientCode, object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getChargesUpdateDetailsCompleted(lcClientCode, userState);
             });
         }
         
         public void getChargesMasterGridAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getChargesMasterGridCompleted(userState);
             });
         }
         
@@ -225,7 +225,7 @@ namespace FenraTo.MasterProxy {
         
         public void getClientMaxCountAsync(object userState = null) {
             System.Threading.Tasks.Task.Factory.StartNew(delegate {
-                
+                Oncoin_getClientMaxCountCompleted(userState);
             });
         }
         
