@@ -328,9 +328,8 @@ namespace AppControls
                 else
                     mMsg = Convert.ToString(mNewValue);
 
-                mValidationSettings = new ValidationSettings(mMsg, mBaseEdit);
+                mValidationSettings = mBaseControl.AddValidation(mMsg, mBaseEdit);
                 mValidationSettings.TabIndex = mBaseEdit.TabIndex;
-                mcollector.Add(mValidationSettings);
 
                 //當 Panel 沒有 FrameworkElement，且該 BaseEdit 有 Error，代表這個元件進入 TabEnter 狀態
                 if (!mBaseControl.ValidationPanel.IsOpen && mBaseEdit.IsKeyboardFocusWithin)
